@@ -1,0 +1,380 @@
+Imports DevExpress.XtraGrid
+Imports DevExpress.Skins
+Imports DevExpress.XtraGrid.Views.Grid
+Imports DevExpress.LookAndFeel
+Imports DranoLia.Objects
+Imports DevExpress.XtraEditors
+Imports DevExpress.XtraTreeList.Nodes
+Imports System.IO
+Imports DevExpress.XtraPrinting
+Imports DevExpress.XtraGrid.Views.Base
+Imports DevExpress.XtraTreeList
+Imports DevExpress.XtraBars
+
+
+Namespace DranoLia
+Partial Public Class frmMain
+    Inherits DevExpress.XtraEditors.XtraForm
+
+#Region " DECLARATION "
+
+#End Region
+
+#Region " EVENTS "
+
+    ''' <summary>
+    ''' Toggles the current tab between the grid and the thumbnail view and, for normal folders,
+    ''' stores the choice per user and folder in foldersetting under property TH0000.
+    ''' </summary>
+    Private Sub tbtnThumbnail_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tbtnthumbnails.ItemClick, mnuThumbnails.ItemClick
+        Dim dbspace As String
+        Try
+            ' blnStartThumbnail blocks a second click from both handled buttons while a switch is
+            ' running. The Finally block clears it on every exit, including the Exit Sub paths and
+            ' exceptions.
+            If blnStartThumbnail Then
+                Exit Sub
+            End If
+            blnStartThumbnail = True
+            Dim orderid, position, resultcode As Integer
+            ' Search result tabs only switch views. Nothing is written to foldersetting for them.
+            If tcMain.SelectedTabPage.Tag = "<Search>" Then
+                dbspace = "<Search>"
+                ' A Tag of Nothing on the first control means the grid is on top, so a thumbnail
+                ' view is created. Otherwise the thumbnail control is on top and is removed.
+                If tcMain.SelectedTabPage.Controls(0).Tag Is Nothing Then
+                    objMain.pnlPicture.Visible = False
+                    objMain.mnuPrint.Enabled = False
+                    objGrid = New clsGrid
+                    objGrid.ThumbnailViewCreate()
+                    blnthumbnail = True
+                Else
+                    blnthumbnail = False
+                    objMain.mnuPrint.Enabled = True
+
+                    If mnuImagePreview.Checked Then
+                        objMain.pnlPicture.Visible = True
+                    End If
+                    objMain.tbtnthumbnails.Glyph = objMain.imglstcardview.Images(3)
+                    objMain.tbtnthumbnails.Caption = "Thumbnails"
+                    objMain.tbtnthumbnails.Hint = "Thumbnail View"
+                    objMain.mnuThumbnails.Caption = "Thumbnails"
+                    tcMain.SelectedTabPage.Controls(0).Controls.Clear()
+                    ' Dispose takes the control off the tab page, so the following Controls(0) is
+                    ' the control that was beneath it, normally the grid.
+                    tcMain.SelectedTabPage.Controls(0).Dispose()
+                    tcMain.SelectedTabPage.Controls(0).BringToFront()
+                End If
+                blnStartThumbnail = False
+                Exit Sub
+            End If
+            ' The first two characters of the node tag pick the folderid key. DV uses a null
+            ' folderid, DR uses the node's second column value, and FD uses the whole tag.
+            If trvExplorer.FocusedNode.Tag.Substring(0, 2) = "DV" Then
+                dbspace = "DV"
+            ElseIf trvExplorer.FocusedNode.Tag.substring(0, 2) = "DR" Then
+                dbspace = objMain.trvExplorer.FocusedNode(1)
+            ElseIf trvExplorer.FocusedNode.Tag.substring(0, 2) = "FD" Then
+                dbspace = trvExplorer.FocusedNode.Tag
+            End If
+
+            ' The orderid of the TH0000 row also holds the view choice. A value of 200 or more
+            ' means detail view, and anything below 200 means thumbnails. Adding or subtracting
+            ' 200 keeps the base number. For example, a stored 3 becomes 203 when leaving
+            ' thumbnails and 3 again when returning.
+            If tcMain.SelectedTabPage.Controls(0).Tag Is Nothing Then
+                ' Nodes under an LC root get no stored setting.
+                If trvExplorer.FocusedNode.RootNode.Tag.Substring(0, 2) <> "LC" Then
+                    If dbspace = "DV" Then
+                        orderid = MainModule.objDB.cmdExecuteScalar("select orderid from foldersetting where folderid is null and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", False)
+                        ' The code treats -1 as "no row yet". The new row starts at 0, which
+                        ' already means thumbnails.
+                        If orderid = -1 Then
+                            MainModule.objDB.cmdExecuteNonQuery("insert into foldersetting values(null,'TH0000',0,'" & Replace(MainModule.strUserId, "'", "''") & "')", Nothing, Nothing)
+
+                        ElseIf orderid >= 200 Then
+                            MainModule.objDB.cmdExecuteNonQuery("update foldersetting set orderid= (orderid - 200) where folderid is null and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", Nothing, Nothing)
+                        End If
+                    Else
+                        orderid = MainModule.objDB.cmdExecuteScalar("select orderid from foldersetting where folderid='" & Replace(dbspace, "'", "''") & "'and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", False)
+                        If orderid = -1 Then
+                            MainModule.objDB.cmdExecuteNonQuery("insert into foldersetting values('" & Replace(dbspace, "'", "''") & "','TH0000',0,'" & Replace(MainModule.strUserId, "'", "''") & "')", Nothing, Nothing)
+
+                        ElseIf orderid >= 200 Then
+                            MainModule.objDB.cmdExecuteNonQuery("update foldersetting set orderid= (orderid - 200) where folderid='" & Replace(dbspace, "'", "''") & "'and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", Nothing, Nothing)
+                        End If
+                    End If
+                End If
+                objGrid = New clsGrid
+                objMain.pnlPicture.Visible = False
+                objMain.mnuPrint.Enabled = False
+                objGrid.ThumbnailViewCreate()
+                blnthumbnail = True
+
+            Else
+                ' The thumbnail button and menu get back their "Thumbnails" glyph, caption and
+                ' hint once the grid is shown again.
+                objMain.tbtnthumbnails.Glyph = objMain.imglstcardview.Images(3)
+                objMain.tbtnthumbnails.Caption = "Thumbnails"
+                objMain.tbtnthumbnails.Hint = "Thumbnail View"
+                objMain.mnuThumbnails.Caption = "Thumbnails"
+                blnthumbnail = False
+                ' The +200 marks detail view for this user and folder. The folderid key follows
+                ' the same DV/DR/FD rule as above.
+                If dbspace = "DV" Then
+                    MainModule.objDB.cmdExecuteNonQuery("update foldersetting set orderid= (orderid + 200) where folderid is null and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", Nothing, Nothing)
+                Else
+                    MainModule.objDB.cmdExecuteNonQuery("update foldersetting set orderid= (orderid + 200) where folderid='" & Replace(dbspace, "'", "''") & "'and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", Nothing, Nothing)
+                End If
+                tcMain.SelectedTabPage.Controls(0).Controls.Clear()
+                tcMain.SelectedTabPage.Controls(0).Dispose()
+                tcMain.SelectedTabPage.Controls(0).BringToFront()
+                objMain.mnuPrint.Enabled = True
+                ' The image preview panel is shown again only if the user still has it switched
+                ' on. Thumbnail view always hides it.
+                If mnuImagePreview.Checked Then
+                    mnuImagePreview.Enabled = True
+                    objMain.pnlPicture.Visible = True
+                End If
+            End If
+
+            blnStartThumbnail = False
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        Finally
+            blnStartThumbnail = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sets detail layout on the active grid. The Icon column is placed first.
+    ''' </summary>
+    Private Sub tbtnDetail_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tbtnDetail.ItemClick
+        Try
+            gvActiveView.RefreshData()
+            gvActiveView.RowHeight = 20
+            gvActiveView.OptionsView.ShowHorzLines = False
+            gvActiveView.Columns("Icon").VisibleIndex = 0
+            gvActiveView.RowSeparatorHeight = -1
+            gvActiveView.ScrollStyle = DevExpress.XtraGrid.Views.Grid.ScrollStyleFlags.None
+            CType(tcMain.SelectedTabPage.Controls(0), DevExpress.XtraGrid.GridControl).Refresh()
+            gvActiveView.Focus()
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Every task button is enabled first, and the later checks only disable them. This means their
+    ''' order decides the result, and the empty-grid check has the last word.
+    ''' </summary>
+    Private Sub SetTaskToolbar()
+        Dim blnFilter As Boolean
+        Try
+            ' A SimpleButton captioned "Current Tasks" on the tab marks the filed-task list. There
+            ' only Unfile Task stays available.
+            For Each ctl As Control In tcMain.SelectedTabPage.Controls
+                If TypeOf ctl Is SimpleButton Then
+                    If ctl.Text = "Current Tasks" Then
+                        blnFilter = True
+                    End If
+                End If
+            Next
+            tbtnNewTask.Enabled = True
+            tbtnEditTask.Enabled = True
+            tbtnDeleteTask.Enabled = True
+            tbtnPriority.Enabled = True
+            tbtnMarkDone.Enabled = True
+            tbtnFileTask.Enabled = True
+            If blnFilter = False Then
+                ' This reads characters 5 and 6 of the focused task node's first cell. A shorter
+                ' value throws, and the exception is logged by the Catch below.
+                If trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
+                    tbtnNewTask.Enabled = False
+                    tbtnDeleteTask.Enabled = False
+                    tbtnPriority.Enabled = False
+                    tbtnFileTask.Enabled = False
+                End If
+                tbtnFileTask.Glyph = imglstTaskActions.Images(8)
+                tbtnFileTask.Caption = "File Task"
+            Else
+                tbtnFileTask.Glyph = imglstTaskActions.Images(9)
+                tbtnFileTask.Enabled = True
+                tbtnNewTask.Enabled = False
+                tbtnEditTask.Enabled = False
+                tbtnDeleteTask.Enabled = False
+                tbtnPriority.Enabled = False
+                tbtnMarkDone.Enabled = False
+                tbtnFileTask.Caption = "Unfile Task"
+            End If
+            ' An empty list disables every row action, including File and Unfile. New Task is left
+            ' as set above. If gvActiveView is Nothing, this check is skipped.
+            If Not gvActiveView Is Nothing AndAlso gvActiveView.RowCount = 0 Then
+                tbtnEditTask.Enabled = False
+                tbtnDeleteTask.Enabled = False
+                tbtnPriority.Enabled = False
+                tbtnMarkDone.Enabled = False
+                tbtnFileTask.Enabled = False
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error Then MsgBox(ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' After the user confirms, the task panel is hidden, the choice is saved through editXml, and
+    ''' SetRightPanel runs last so it sees the panel already hidden.
+    ''' </summary>
+    Private Sub cmdTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTask.Click
+        Try
+            If XtraMessageBox.Show(Message("A134"), strDVTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = DialogResult.OK Then
+                mnuChkTask.Checked = False
+                pnlTask.Visible = False
+                editXml("ShowTask", "False", False)
+                SetRightPanel()
+            End If
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Works the same way as the task panel close, but for the profile panel and its ShowProfile
+    ''' setting.
+    ''' </summary>
+    Private Sub cmdProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdProfile.Click
+        Try
+            If XtraMessageBox.Show(Message("A134"), strDVTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = DialogResult.OK Then
+                mnuChkProfile.Checked = False
+                pnlProperty.Visible = False
+                editXml("ShowProfile", "False", False)
+                SetRightPanel()
+            End If
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub trvExplorer_CompareNodeValues(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CompareNodeValuesEventArgs) Handles trvExplorer.CompareNodeValues
+        Try
+            ' Result 0 makes the tree treat these pairs as equal when sorting: an LC root node
+            ' against a DV root node, and two children of an LC parent. Any exception here is
+            ' ignored, and the default comparison result stays in effect.
+            If e.Node1.RootNode.Tag = "LC" And e.Node2.RootNode.Tag = "DV" Then
+                e.Result = 0
+            End If
+            If e.Node1.ParentNode IsNot Nothing And e.Node2.ParentNode IsNot Nothing Then
+                If e.Node1.ParentNode.Tag = "LC" And e.Node2.ParentNode.Tag = "LC" Then
+                    e.Result = 0
+                End If
+            End If
+
+        Catch Ex As Exception
+        End Try
+    End Sub
+
+    Private Sub mnuMelranexonWeb_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuMelranexonWeb.ItemClick
+        Try
+            ' If the page cannot be opened, message A213 is shown instead of logging the
+            ' exception. The help links below work the same way.
+            System.Diagnostics.Process.Start("http://www.vendor.example/redir/dvp/dv_on_web.html")
+        Catch Ex As Exception
+            XtraMessageBox.Show(Message("A213"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+        End Try
+    End Sub
+
+    Private Sub mnuSupportOnline_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuSupportOnline.ItemClick
+        Try
+            System.Diagnostics.Process.Start("http://www.vendor.example/redir/dvp/support.html")
+        Catch Ex As Exception
+            XtraMessageBox.Show(Message("A213"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+        End Try
+    End Sub
+
+    Private Sub mnuStartedTutorial_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuStartedTutorial.ItemClick
+        Try
+            System.Diagnostics.Process.Start("http://www.vendor.example/redir/dvp/tutorials.html")
+        Catch Ex As Exception
+            XtraMessageBox.Show(Message("A213"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+        End Try
+    End Sub
+
+    Private Sub mnuReportBug_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuReportBug.ItemClick
+        Try
+            System.Diagnostics.Process.Start("http://www.vendor.example/redir/dvp/bugs.html")
+        Catch Ex As Exception
+            XtraMessageBox.Show(Message("A213"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+        End Try
+    End Sub
+
+    Private Sub mnuSuggestAFeature_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuSuggestAFeature.ItemClick
+        Try
+            System.Diagnostics.Process.Start("http://www.vendor.example/redir/dvp/suggs.html")
+        Catch Ex As Exception
+            XtraMessageBox.Show(Message("A213"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+        End Try
+    End Sub
+
+    Private Sub mnuAbout_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuAbout.ItemClick, popAbout.ItemClick
+        Try
+            ' about is only set while ShowDialog is running and is cleared after the dialog
+            ' closes. A click that arrives while it is open activates the existing box instead of
+            ' opening a second one.
+            If about Is Nothing Then
+                about = New frmAbout
+                about.ShowDialog()
+                about = Nothing
+            Else
+                about.Activate()
+            End If
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Works the same way as the task panel close, but for the notes panel and its ShowNote
+    ''' setting.
+    ''' </summary>
+    Private Sub cmdDocumentNotes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDocumentNotes.Click
+        Try
+            If XtraMessageBox.Show(Message("A134"), strDVTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = DialogResult.OK Then
+                mnuChkNote.Checked = False
+                pnlNotes.Visible = False
+                editXml("ShowNote", "False", False)
+                SetRightPanel()
+            End If
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Uses message A144 and saves ShowImage. Unlike the other panel closes, it does not call
+    ''' SetRightPanel.
+    ''' </summary>
+    Private Sub cmdImageClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImageClose.Click
+        Try
+            If XtraMessageBox.Show(Message("A144"), strDVTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = DialogResult.OK Then
+                mnuImagePreview.Checked = False
+                pnlPicture.Visible = False
+                editXml("ShowImage", "False", False)
+            End If
+        Catch Ex As Exception
+            WriteLog(Ex.ToString)
+            If Show_Error = True Then MsgBox(Ex.ToString)
+        End Try
+    End Sub
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,483 @@
+Imports DevExpress.XtraEditors
+Imports GalbeRio.ModMain
+
+Namespace ZenvaVan
+Partial Public Class frmMain
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Public Sub ShowRightPanelProfile()
+
+        Try
+
+            ' Nothing is updated while the property panel is hidden or no tree node is focused.
+            If objMain.pnlProperty.Visible = False Then Exit Sub
+            If objMain.trvExplorer.FocusedNode Is Nothing Then Exit Sub
+
+            If gvActiveView Is Nothing Then Exit Sub
+            ' Anything other than exactly one selected row resets the form.
+            If gvActiveView.SelectedRowsCount = 1 Then
+
+                blnRename = False
+
+                gvActiveView.OptionsBehavior.Editable = False
+
+                ' "DR" rows disable new tasks, reset the form and leave before the page reset at
+                ' the end.
+                If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "ID").ToString = "DR" Then
+
+                    picNewTask.Enabled = False
+                    SetMainForm()
+                    Exit Sub
+
+                Else
+                    If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "ID").ToString.StartsWith("FD") Then picNewTask.Enabled = False
+                End If
+
+                ' The cast needs the active view to be a GridView when thumbnails are off; any
+                ' other ColumnView throws into the catch below.
+                If blnthumbnail = False Then CType(gvActiveView, DevExpress.XtraGrid.Views.Grid.GridView).OptionsSelection.InvertSelection = False
+
+                ' Items under the "DV" root and search results take the profile path; everything
+                ' else takes the local thumbnail path.
+                If trvExplorer.FocusedNode.RootNode.Tag = "DV" OrElse tcmain.SelectedTabPage.Tag = "<Search>" Then
+
+                    If IsDBNull(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path")) = False Then
+
+                        If Not gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path") Is Nothing Then
+
+                            Dim strName As String
+                            Dim ary(), aryProfilePath() As String
+
+                            If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("LinkTo")) IsNot DBNull.Value Then
+                                strName = gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "LinkTo").ToString
+                            Else
+                                strName = gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path").ToString
+                                ' Without LinkTo, the ID is the text after the last backslash, so
+                                ' "a\b\FL1" gives "FL1". A path with no backslash is used whole,
+                                ' because LastIndexOf returns -1.
+                                strName = strName.Substring(strName.LastIndexOf("\") + 1)
+                            End If
+
+
+                            If FileFolderRight(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), MainModule.RIGHT.LIST) Then
+
+                                If strName.StartsWith("FL") OrElse strName.StartsWith("FD") Then
+
+                                    cmdOpenFile.Visible = True
+
+                                    If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("LinkTo")) IsNot DBNull.Value Then
+                                        ary = GetPath(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("ID")), "N").Split(">")
+                                        ShowProfile(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("LinkTo")))
+                                    Else
+                                        ShowProfile(strName)
+                                    End If
+
+                                    If blnthumbnail = False Then
+                                        ' Navigation appears only for PDF, TIF or TIFF names whose
+                                        ' row already has a thumbnail. TIFFs always get navigation
+                                        ' without consulting PageCount. Prev starts disabled
+                                        ' because each selection resets to page 1 at the end of
+                                        ' this method.
+                                        If (gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Name").ToString.ToLower.EndsWith(".pdf") Or gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Name").ToString.ToLower.EndsWith(".tif") Or gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Name").ToString.ToLower.EndsWith(".tiff")) And Not gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Thumbnail") Is DBNull.Value Then
+
+                                            If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Name").ToString.ToLower.EndsWith(".pdf") Then
+
+                                                ' The conversion happens after IIf has chosen a
+                                                ' value. An empty or DBNull PageCount becomes "" and
+                                                ' counts as one page, which hides navigation. For
+                                                ' example, PageCount 3 shows Prev disabled and Next
+                                                ' enabled.
+                                                If CInt(IIf(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "PageCount").ToString = "", 1, gvActiveView.GetRowCellValue(CInt(gvActiveView.GetSelectedRows(0).ToString), "PageCount"))) > 1 Then
+                                                    pnlPrevNext.Visible = True
+                                                    cmdPrevPg.Enabled = False
+                                                    cmdPrevPg.Visible = True
+                                                    cmdNextPg.Visible = True
+                                                    cmdNextPg.Enabled = True
+                                                Else
+                                                    pnlPrevNext.Visible = False
+                                                    cmdPrevPg.Visible = False
+                                                    cmdNextPg.Visible = False
+                                                End If
+                                            Else
+                                                pnlPrevNext.Visible = True
+                                                cmdPrevPg.Enabled = False
+                                                cmdPrevPg.Visible = True
+                                                cmdNextPg.Visible = True
+                                                cmdNextPg.Enabled = True
+                                            End If
+                                        Else
+                                            pnlPrevNext.Visible = False
+                                            cmdPrevPg.Visible = False
+                                            cmdNextPg.Visible = False
+                                        End If
+
+                                    Else
+                                        pnlPrevNext.Visible = False
+                                        cmdPrevPg.Visible = False
+                                        cmdNextPg.Visible = False
+                                    End If
+
+                                    ' FD items show their grid icon as the preview only while
+                                    ' blnSearchThread is set, and they always lose the task menu.
+                                    If strName.StartsWith("FD") Then
+                                        If blnSearchThread Then
+                                            pictbtmpanel.Image = objMain.imglstMain.Images(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "Icon"))
+                                        End If
+
+                                        DisableTaskMenu()
+                                    End If
+
+                                Else
+
+                                    ' Items whose ID starts with neither FL nor FD clear the
+                                    ' profile panel and detach the notes window with id "-1".
+                                    ProfPropRightPanel.clear_lkpProfile()
+                                    grpProfile.Text = "Profile"
+                                    objMain.cmdEditProfile.Image = My.Resources.editProfile
+                                    objMain.cmdEditProfile.ToolTip = "Edit Profile"
+                                    ToolTipCtlProfile.SetToolTip(grpProfile, "Profile")
+                                    DocNoteWindow.Notes = ""
+                                    DocNoteWindow.FileFolderId = "-1"
+
+                                End If
+
+                                If tcmain.SelectedTabPage.Tag = "<Search>" Then
+
+                                    ' A negative row handle, which has no data row, leaves before
+                                    ' the path lookup.
+                                    If gvActiveView.GetSelectedRows(0) < 0 Then Exit Sub
+                                    ' GetPath's "N" result needs at least two ">"-separated parts.
+                                    ' Part 1 becomes the status text, so "a>b>c" shows
+                                    ' "Docsvault\b". Fewer parts throw into the catch.
+                                    aryProfilePath = GetPath(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("ID")), "N").Split(">")
+
+                                    BarStaticblnk.Caption = "Docsvault\" & aryProfilePath(1)
+                                    ToolTipControllerGrid.ShowHint(BarStaticblnk.Caption)
+                                    BarStaticblnk.Hint = "Docsvault\" & aryProfilePath(1)
+                                Else
+                                    BarStaticblnk.Caption = ""
+                                    BarStaticblnk.Hint = ""
+                                End If
+
+                            Else
+                                SetMainForm()
+                            End If
+                        Else
+                            SetMainForm()
+                        End If
+                    Else
+                        SetMainForm()
+                    End If
+                    ' IDs longer than ten characters turn off note editing, profile editing and
+                    ' new tasks, then reset the form. Shorter IDs re-enable editing, and re-enable
+                    ' new tasks only for "FL" IDs.
+                    If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "ID").ToString.Length > 10 Then
+
+                        DocNoteWindow.EnableEditButton = False
+                        cmdEditProfile.Enabled = False
+                        picNewTask.Enabled = False
+                        SetMainForm()
+
+                    Else
+
+                        DocNoteWindow.EnableEditButton = True
+                        cmdEditProfile.Enabled = True
+                        If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "ID").ToString.StartsWith("FL") Then picNewTask.Enabled = True
+
+                    End If
+
+                Else
+
+                    ' Local items use a stored thumbnail first. One is generated only when a path
+                    ' exists and blnSearchThread is set; otherwise the no-preview image shows.
+                    If IsDBNull(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("Thumbnail"))) = False Then
+
+                        pictbtmpanel.Image = ShowThumbnails(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("Thumbnail")))
+
+
+                    ElseIf IsDBNull(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path")) = False AndAlso blnSearchThread = True Then
+
+
+                        Dim iPageCount As Integer
+                        Dim bytThumbnail As Byte()
+
+                        ' A generated thumbnail is cached in the row, together with PageCount from
+                        ' iPageCount for PDFs, so later selections take the stored-thumbnail
+                        ' branch.
+                        bytThumbnail = CreateThumbnail(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path"), WT, HT, iPageCount, 1)
+
+                        If bytThumbnail IsNot Nothing Then
+
+                            pictbtmpanel.Image = ShowThumbnails(bytThumbnail)
+
+                            ' ActiveTable is indexed by the grid's selected row handle, so the
+                            ' cached values land on the right row only while handles match table
+                            ' positions.
+                            Dim DataRow As DataRow = ActiveTable.Rows(gvActiveView.GetSelectedRows(0))
+                            DataRow("Thumbnail") = bytThumbnail
+                            If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path").ToString.ToLower.EndsWith(".pdf") Then DataRow("PageCount") = iPageCount
+                            ' AcceptChanges keeps the cached thumbnail and page count from showing
+                            ' up as pending edits to the row.
+                            ActiveTable.Rows(gvActiveView.GetSelectedRows(0)).AcceptChanges()
+
+                        Else
+
+                            pictbtmpanel.Image = SetNoPreviewImage()
+
+                        End If
+                    Else
+
+                        pictbtmpanel.Image = SetNoPreviewImage()
+
+                    End If
+
+                    ' For "LC" items, Open and navigation need a stored thumbnail. The file type
+                    ' comes from the extension of Path, while the page-count rule reads Name.
+                    If trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
+
+                        If IsDBNull(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), gvActiveView.Columns("Thumbnail"))) = False Then
+                            objMain.cmdOpenFile.Visible = True
+                            Dim strExt As String = System.IO.Path.GetExtension(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path").ToString)
+                            If strExt.ToLower.EndsWith(".pdf") Or strExt.ToLower.EndsWith(".tif") Or strExt.ToLower.EndsWith(".tiff") Then
+
+                                If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Name").ToString.ToLower.EndsWith(".pdf") Then
+
+                                    If CInt(IIf(gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "PageCount").ToString = "", 1, gvActiveView.GetRowCellValue(CInt(gvActiveView.GetSelectedRows(0).ToString), "PageCount"))) > 1 Then
+                                        pnlPrevNext.Visible = True
+                                        cmdPrevPg.Enabled = False
+                                        cmdPrevPg.Visible = True
+                                        cmdNextPg.Visible = True
+                                        cmdNextPg.Enabled = True
+                                    Else
+                                        pnlPrevNext.Visible = False
+                                        cmdPrevPg.Visible = False
+                                        cmdNextPg.Visible = False
+                                    End If
+                                Else
+                                    pnlPrevNext.Visible = True
+                                    cmdPrevPg.Enabled = False
+                                    cmdPrevPg.Visible = True
+                                    cmdNextPg.Visible = True
+                                    cmdNextPg.Enabled = True
+                                End If
+                            Else
+                                objMain.pnlPrevNext.Visible = False
+                                objMain.cmdPrevPg.Visible = False
+                                objMain.cmdNextPg.Visible = False
+                            End If
+
+                        End If
+
+                    End If
+
+                End If
+
+            Else
+
+                SetMainForm()
+
+            End If
+
+            ' Every path that reaches here resets to page 1 and clears the PDF control. The early
+            ' exits for a "DR" row or a negative search row skip this reset.
+            intNoOfPages = 1
+
+            AxVSPDFEditmain.[New]()
+
+        Catch ex As Exception
+
+            ' Errors are always logged and are shown only when show_error is set.
+            WriteLog(ex.ToString)
+            If show_error = True Then MessageBox.Show(ex.ToString)
+
+        End Try
+
+    End Sub
+
+    Public Sub PendingReminder()
+
+        Try
+
+            Dim dtpending As New DataTable
+            Dim tempdate As Date
+            Dim strAppClosetime As String
+            Dim T As Byte
+            Dim x As Short
+            Dim H, n, Pn As Byte
+            Dim taskdate As Date
+            Dim i As Integer
+
+            strAppClosetime = getXml("ApplicationCloseTime")
+            If strAppClosetime = "" Then Exit Sub
+            ' The close time is read by fixed position: month from characters 0-1, day 3-4, year
+            ' 6-9, hour 11-12, minute 14-15, and the single characters between are skipped. A
+            ' value shorter than 16 characters throws in Substring, and the catch below ends the
+            ' run with no reminders shown.
+            H = strAppClosetime.Substring(0, 2)
+            T = strAppClosetime.Substring(3, 2)
+            x = strAppClosetime.Substring(6, 4)
+            n = strAppClosetime.Substring(11, 2)
+            Pn = strAppClosetime.Substring(14, 2)
+
+            tempdate = New Date(x, H, T, n, Pn, 0)
+            dtpending = dtPersonalTask.Copy()
+
+            With dtpending
+
+                For i = 0 To .Rows.Count - 1
+
+                    If Not .Rows(i)("reminderdate") Is DBNull.Value Then
+
+                        ' The date and time columns are joined with a space and then converted to
+                        ' Date using the current culture.
+                        taskdate = CStr(.Rows(i)("reminderdate") & " " & .Rows(i)("remindertime"))
+                        ' Only reminders falling between the last close and now, with both ends
+                        ' included, are shown. Each one opens its own non-modal frmReminder.
+                        If taskdate >= tempdate And taskdate <= Now Then
+
+                            ' A null due date is passed to the reminder as Nothing.
+                            If .Rows(i)("duedate") Is DBNull.Value Then
+
+                                ' "TR" and "RS" tasks also pass the member id and name. A taskid
+                                ' shorter than two characters throws, and the catch then ends the
+                                ' loop, so later reminders are not shown.
+                                If .Rows(i)("taskid").ToString.Substring(0, 2) = "TR" Or .Rows(i)("taskid").ToString.Substring(0, 2) = "RS" Then
+                                    Dim reminderform As New frmReminder(.Rows(i)("taskid"), .Rows(i)("tasktitle"), Nothing, .Rows(i)("memberid"), .Rows(i)("membername"))
+                                    reminderform.Show()
+                                Else
+                                    Dim reminderform As New frmReminder(.Rows(i)("taskid"), .Rows(i)("tasktitle"), Nothing, Nothing, Nothing)
+                                    reminderform.Show()
+                                End If
+
+                            Else
+                                If .Rows(i)("taskid").ToString.Substring(0, 2) = "TR" Or .Rows(i)("taskid").ToString.Substring(0, 2) = "RS" Then
+                                    Dim reminderform As New frmReminder(.Rows(i)("taskid"), .Rows(i)("tasktitle"), .Rows(i)("duedate"), .Rows(i)("memberid"), .Rows(i)("membername"))
+                                    reminderform.Show()
+                                Else
+                                    Dim reminderform As New frmReminder(.Rows(i)("taskid"), .Rows(i)("tasktitle"), .Rows(i)("duedate"), Nothing, Nothing)
+                                    reminderform.Show()
+                                End If
+
+
+                            End If
+
+                        End If
+
+                    End If
+                Next
+            End With
+
+        Catch ex As Exception
+
+            WriteLog(ex.ToString)
+            If show_error = True Then MessageBox.Show(ex.ToString)
+
+        End Try
+
+    End Sub
+
+    Private Sub lbDocuments_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+
+    End Sub
+
+
+    Private Sub miCheckOut_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles miCheckOut.ItemClick
+
+        Dim blnReplace As Boolean = True
+        Dim blnOverwrite As Boolean = True
+
+        Try
+
+            Dim drCheckout As DataRow
+            Dim dtCheckout As DataTable
+            Dim strID As String
+
+            Dim checkin As New clsCheckInCheckout(False, "", "")
+
+            ' The dialog appears when the ShowCheckoutForm setting compares equal to False.
+            ' Otherwise the stored checkoutfileopen value is used and subfolders are excluded.
+            If getXml("ShowCheckoutForm") = False Then
+                Dim Cform As New frmCheckOut
+                Cform.blnSubFld = False
+                Cform.blnFileCheckout = True
+                Cform.rbtnOpen.Enabled = True
+                Cform.ChkSubFolders.Checked = False
+                Cform.ChkSubFolders.Enabled = False
+
+                ' blnClose is tested both before and after the dialog, and a set flag at either
+                ' point cancels the checkout.
+                If Cform.blnClose = True Then Exit Sub
+
+                Cform.ShowDialog()
+
+                If Cform.blnClose = True Then Exit Sub
+
+                ' Only the first rbtnOpen option passes False as the third parameter.
+                If Cform.rbtnOpen.SelectedIndex = 0 Then
+                    checkin.SetCheckoutParameter(Cform.blnOpenFile, Cform.blnSubFld, False)
+                Else
+                    checkin.SetCheckoutParameter(Cform.blnOpenFile, Cform.blnSubFld, True)
+                End If
+
+            Else
+                checkin.SetCheckoutParameter(getXml("checkoutfileopen"), False, False)
+            End If
+
+            dtCheckout = New DataTable
+
+            dtCheckout.Columns.Add(New DataColumn("ID"))
+            dtCheckout.Columns.Add(New DataColumn("NAME"))
+            dtCheckout.Columns.Add(New DataColumn("LINKTO"))
+
+            ' documents must line up with the lbDocuments items, because the ID is the last path
+            ' segment of the entry at the same index. With no selection the index is -1, which
+            ' throws into the catch.
+            strID = documents.Item(lbDocuments.SelectedIndex).ToString.Substring(documents.Item(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
+
+            If lbDocuments.SelectedItem.ToString.EndsWith(".lnk") Then
+                ' Shortcut items are resolved to their target's fileid. Single quotes are doubled
+                ' to keep the SQL literal intact.
+                strID = objDB.cmdExecuteScalar("select linkto from container where fileid='" & strID.Replace("'", "''") & "'", False)
+            End If
+
+            ' Checks run in this order: the item exists, the user holds the overwrite-and-delete
+            ' or create-version right, and the item is not already checked out. Each failure shows
+            ' its own message.
+            If IsFileFolderExist(strID) = True Then
+                ' Rights are evaluated for strID using the focused grid row's SEID and OWNERID.
+                If FileFolderRight(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), MainModule.RIGHT.OVERWRITEANDDELETE, strID) OrElse FileFolderRight(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), MainModule.RIGHT.CREATEVERSION, strID) Then
+
+                    If IsCheckOut(strID) = False Then
+
+                        drCheckout = dtCheckout.NewRow
+
+                        drCheckout("ID") = strID
+                        drCheckout("NAME") = lbDocuments.SelectedItem
+                        ' LINKTO repeats the ID because shortcuts were already resolved above.
+                        drCheckout("LINKTO") = strID
+
+                        If checkin.Checkout(drCheckout) = True Then
+                            ' The list icon changes only when Checkout reports success.
+                            lbDocuments.SelectedItem.ImageIndex = GetIconIDX(System.IO.Path.GetExtension(lbDocuments.SelectedItem.ToString), 1, False)
+                        End If
+                    Else
+                        XtraMessageBox.Show(Message("A137"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End If
+                Else
+                    XtraMessageBox.Show(Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                End If
+            Else
+                XtraMessageBox.Show(Message("A156"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+
+        Catch ex As Exception
+
+            WriteLog(ex.ToString)
+            If show_error = True Then MessageBox.Show(ex.ToString)
+
+        End Try
+
+    End Sub
+
+End Class
+End Namespace

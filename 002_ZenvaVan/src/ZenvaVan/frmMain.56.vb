@@ -1,0 +1,42 @@
+#Region "Imports"
+Imports DVProIPC
+Imports GalbeRio.ModMain
+Imports GalbeRio.ModStrings
+Imports DevExpress.XtraEditors
+Imports DevExpress.XtraTreeList.Nodes
+Imports DevExpress.XtraGrid.Views.Grid
+Imports DevExpress.XtraEditors.Controls
+Imports DevExpress.XtraVerticalGrid.Rows
+Imports System.Data.SqlClient
+Imports DevExpress.XtraTreeList
+Imports DevExpress.XtraVerticalGrid
+Imports DevExpress.XtraGrid.Columns
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraLayout
+Imports DevExpress.XtraTreeList.Columns
+Imports DevExpress.XtraEditors.ButtonPanel
+Imports System.Drawing.Imaging
+Imports DevExpress.XtraPrinting
+Imports DevExpress.XtraGrid
+Imports DevExpress.Utils
+Imports System.Deployment.Internal.CodeSigning
+Imports DevExpress.XtraGrid.Views.Base
+Imports GalbeRio.ModDVRecord
+#End Region
+
+Namespace ZenvaVan
+Partial Public Class frmMain
+    Inherits DevExpress.XtraEditors.XtraForm
+#Region "Declarations"
+
+    ''' <summary>
+    ''' A parameterless Sub signature, so any method bound to PasteMenu must take no arguments and
+    ''' return nothing. It is Private, so only frmMain code can use it.
+    ''' </summary>
+    Private Delegate Sub PasteMenu()
+
+#End Region
+
+End Class
+
+End Namespace

@@ -1,0 +1,73 @@
+Namespace ZenvaVan
+Partial Class frmNewTask
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents gbxTaskProperties As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents txtTaskTitle As DevExpress.XtraEditors.MemoEdit
+    Friend WithEvents lblPriority As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents rbtnPriority As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents dtpDueDate As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents lblDueDate As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblTaskTitle As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lnkAddDoc As DevExpress.XtraEditors.HyperLinkEdit
+    Friend WithEvents gbxReminder As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents pnlReminder As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents dtpReminderTime As DevExpress.XtraEditors.TimeEdit
+    Friend WithEvents lblTime As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblReminderDate As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dtpReminderDate As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents cbxReminder As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents gbxTaskRecurrence As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cbxRepeatTask As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents rbtnTaskRecurrence As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents gbxTaskAllocation As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cmdRemoveAllMembers As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents cmdRemoveMember As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents cmdAddMember As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents clbUsers As DevExpress.XtraEditors.CheckedListBoxControl
+    Friend WithEvents lbTaskMembers As DevExpress.XtraEditors.ListBoxControl
+    Friend WithEvents GroupControl2 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents rbtnUsers As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents lblEditMembers As System.Windows.Forms.LinkLabel
+    Friend WithEvents lbUsers As DevExpress.XtraEditors.ListBoxControl
+    Friend WithEvents cmdAddAllMembers As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents pnlTaskAssignee As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents lblAssignby As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents rbtnPriority1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents dtpDueDate1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtTaskTitle1 As DevExpress.XtraEditors.MemoEdit
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents gbxNotesEvents As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cmdCancel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents cmdSave As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents popupDocuments As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents miOpen As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents miCheckOut As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents miCheckIn As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents miRequestCheckIn As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents pnlTaskAssignor As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkMarkDonePersonal As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents pnlTask As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlButton As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlNotes As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlAlloc As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlRecc As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlReminaderMain As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents gdNotes As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvNotes As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents gdIcon As DevExpress.XtraGrid.GridControl
+    Friend WithEvents layoutIcon As DevExpress.XtraGrid.Views.Layout.LayoutView
+    Friend WithEvents layoutIconCard As DevExpress.XtraGrid.Views.Layout.LayoutViewCard
+    Friend WithEvents ToolTipController1 As DevExpress.Utils.ToolTipController
+    Friend WithEvents btnRemove As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents grpNextAction As DevExpress.XtraEditors.GroupControl
+End Class
+End Namespace

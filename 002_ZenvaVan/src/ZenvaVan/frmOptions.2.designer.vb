@@ -1,0 +1,74 @@
+Namespace ZenvaVan
+Partial Class frmOptions
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents chkEvenRows As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkOddRows As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lblAuditTrail As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents grpAuditTrail As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents btnQuery As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lblColor As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkpdfeditor As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents GroupControl1 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents btnCustomizeFlag As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lblFlag As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkDblClickCheckout As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents rdoOption As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents PopupContainerControlThemes As DevExpress.XtraEditors.PopupContainerControl
+    Friend WithEvents gdThemes As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvThemes As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents popUpConThemes As DevExpress.XtraEditors.PopupContainerEdit
+    Friend WithEvents imglstOption As DevExpress.Utils.ImageCollection
+    Friend WithEvents tpImport As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents gcImport As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents chkImportKeepSysDate As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkImportDeleteSource As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents gcCollectFolder As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents gcDropFolder As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents chkDropfolder As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cmbDropLoc As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents chkExcel As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkOutlook As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkPowerpoint As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkWord As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lblDefaultView As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents rdoView As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents PanelControl1 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents PanelControl3 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents PanelControl2 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents gdCollectFolder As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvCollectFolder As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents btncltfldrDelete As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnCltFldrAdd As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btncltfldredit As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents tpEmailAlerts As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents GroupControl2 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents chkTaskEmailAlertOwn As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkTaskEmailAlert As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LabelControl3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents GroupControl3 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents lblAlert As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents gdAlert As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvAlert As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents cmdDelete As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents cmbEdit As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents pnlGeneralRight As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents GroupControl4 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents chkUsePwd As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents btnChangePwd As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lblenter As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtRePwd As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtpwd As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents lblReEnter As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl6 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents peInfo As DevExpress.XtraEditors.PictureEdit
+    Friend WithEvents chkSysIdle As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents spnIdleTime As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents LabelControl7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ToolTipController1 As DevExpress.Utils.ToolTipController
+    Friend WithEvents btnResetSettings As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents chkCheckinSub As DevExpress.XtraEditors.CheckEdit
+End Class
+End Namespace

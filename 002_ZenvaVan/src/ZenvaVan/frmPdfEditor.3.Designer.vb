@@ -1,0 +1,77 @@
+Namespace ZenvaVan
+Partial Class frmPdfEditor
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents btnExtracttextAll As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnexprtJPGall As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnShowProfile As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents btnShowDoc As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents SplitterControl1 As DevExpress.XtraEditors.SplitterControl
+    Friend WithEvents ProfileWindow As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cmdCloseProfile As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents ProfileProperties1 As ZenvaVan.ProfileProperties
+    Friend WithEvents btnCancel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnSaveProfile As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents DocNotesWindow As ZenvaVan.ctlDocumentNotes
+    Friend WithEvents dcProfileProp As DevExpress.XtraBars.Docking.DockPanel
+    Friend WithEvents ControlContainer1 As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents hideContainerBottom As DevExpress.XtraBars.Docking.AutoHideContainer
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents clrFont As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents btnAllExportImage As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popExport As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents btnCrop As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents pnlLinkOthers As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlURL As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlPage As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents pnlAction As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents Label15 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents btnCropPage As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents grpLink As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cmbLinkAction As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents spnPages As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label13 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label14 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtURL As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtcanPrnt As System.Windows.Forms.TextBox
+    Friend WithEvents txtflname As System.Windows.Forms.TextBox
+    Friend WithEvents txtcancopy As System.Windows.Forms.TextBox
+    Friend WithEvents txtPHt As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtPWd As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents grpProperty As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents txtkeywrds As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtprod As System.Windows.Forms.TextBox
+    Friend WithEvents txtcrt As System.Windows.Forms.TextBox
+    Friend WithEvents txtauthor As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label5 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label8 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblflname As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtsub As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblcancopy As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblIconType As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cmbIconType As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Label3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents TrackBarControl1 As DevExpress.XtraEditors.TrackBarControl
+    Friend WithEvents spnRoundness As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lblRoundness As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents popupCopy As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popupPaste As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popupProp As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents DockManager1 As DevExpress.XtraBars.Docking.DockManager
+    Friend WithEvents dcpnlProperty As DevExpress.XtraBars.Docking.DockPanel
+    Friend WithEvents DockPanel1_Container As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents grpLocSize As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents grpAnnotation As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents grpOther As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents grpFont As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents spnWordspc As DevExpress.XtraEditors.SpinEdit
+End Class
+End Namespace

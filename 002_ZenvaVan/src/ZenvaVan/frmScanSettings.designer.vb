@@ -1,0 +1,85 @@
+Namespace ZenvaVan
+Partial Class frmScanSettings
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents Label1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents PanelControl1 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents grpBatchScan As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents grpBasicScanOptions As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents lblfeeder As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblpapersize As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblfileformat As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblquality As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblscanmode As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblpercent As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spnblnkpg As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lblskipblkpg As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkBrit_Contr As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkThreshold As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkduplex As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkautodeskew As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkSkipBlnkPg As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cmbfileformat As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cmbquality As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cmbpapersize As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cmbscanmode As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents spnthreshold As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lblthresh As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spncontrast As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lblContrast As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spnbrightness As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lblbrigt As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents rdgFlSep As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents chkfilesep As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Label13 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label14 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblFlSepPgs As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spnPgs As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Label16 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents PanelControl2 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents chkHdIndi As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents btnCancel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnSave As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lblpercent1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spnBatBlnkPg As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lkpscansettings As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents rdgFeeder As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents PopCntADR As DevExpress.XtraEditors.PopupContainerControl
+    Friend WithEvents gdadr As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvADR As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents popADR As DevExpress.XtraEditors.PopupContainerEdit
+    Friend WithEvents popContBarcd As DevExpress.XtraEditors.PopupContainerControl
+    Friend WithEvents gdBarcode As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvbarcode As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents popBarcode As DevExpress.XtraEditors.PopupContainerEdit
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnADROk As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents btnBrcdOK As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents ImageList3 As System.Windows.Forms.ImageList
+    Friend WithEvents lblCntrVal As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spnAutoIncr As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents txtScanSetting As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents lblPreview As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtFlNmPreview As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents cmbDateFormat As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lblDatefrmt As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lblText As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtFlNmText As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents cmbSuffix As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lblsuffix As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cmbPrefix As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lblPrefx As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents pnlPreview As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents btnnew As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnEdit As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnDelete As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lblError As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkLocked As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents grpOCR As DevExpress.XtraEditors.GroupControl
+
+End Class
+End Namespace

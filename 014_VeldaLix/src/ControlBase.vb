@@ -1,0 +1,3 @@
+Public Class ControlBase
+
+End Class
