@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Builds every part listed in build.proj and runs the tests under Mono; prints "N passed, N failed".
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet msbuild build.proj -restore -m -v:m -nologo
+runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+rc=0
+(cd tests/bin/Debug && mono "$runner" Tests.dll -noshadow -parallel none -xml ../../TestResults.xml) || rc=$?
+python3 - <<'PY'
+import xml.etree.ElementTree as E
+a = E.parse('tests/TestResults.xml').getroot().find('assembly')
+print(f"{a.get('passed')} passed, {a.get('failed')} failed, {a.get('skipped')} skipped")
+PY
+exit $rc
