@@ -3,6 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+rm -f tests/counts.txt tests/TestResults.xml
 dotnet msbuild build.proj -restore -m -v:m -nologo
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 rc=0
@@ -10,6 +11,8 @@ rc=0
 python3 - <<'PY'
 import xml.etree.ElementTree as E
 a = E.parse('tests/TestResults.xml').getroot().find('assembly')
-print(f"{a.get('passed')} passed, {a.get('failed')} failed, {a.get('skipped')} skipped")
+line = f"{a.get('passed')} passed, {a.get('failed')} failed, {a.get('skipped')} skipped"
+print(line)
+open('tests/counts.txt', 'w').write(line + "\n")
 PY
 exit $rc
