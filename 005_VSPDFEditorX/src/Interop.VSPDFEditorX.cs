@@ -8,7 +8,7 @@ namespace VSPDFEditorX
     [ComImport]
     [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)]
     [Guid("CE083AD1-1798-4BA3-960A-635C410A7A87")]
-    public interface IVSPDFEdit
+    public partial interface IVSPDFEdit
     {
         /// <summary>
         /// Member order in this interface must match the vtable order of the component's type

@@ -10,7 +10,7 @@ namespace VSPDFEditorX
     /// to the wrong native method, even though each DispId stays right.
     /// </summary>
     [ComImport, Guid("99794DC8-3E21-47B6-BA07-1347E64445C8"), TypeLibType(0x1040)]
-    public interface IVSPDFTextObj
+    public partial interface IVSPDFTextObj
     {
         /// <summary>
         /// DispIds need not be unique across interfaces. Each interface has its own dispatch table,

@@ -8,7 +8,7 @@ namespace AxVSPDFEditorX
 	/// class that AxHost instantiates.
 	/// </summary>
 	[System.ComponentModel.DesignTimeVisible(true), System.Windows.Forms.AxHost.ClsidAttribute("{89f968a1-dbac-4807-9b3c-405a55e4a279}")]
-	public class AxVSPDFEdit: System.Windows.Forms.AxHost
+	public class AxVSPDFEdit: AxHostStandIn
 	{
 		/// <summary>
 		/// Typed interface to the hosted control. It is set only in AttachInterfaces and is read by
@@ -23,7 +23,7 @@ namespace AxVSPDFEditorX
 		/// Kept so DetachSink can disconnect the event connection point. It is null when CreateSink
 		/// failed.
 		/// </summary>
-		private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+		private ConnectionPointCookie cookie;
 
 		/// <summary>
 		/// Backing delegates for the public events. The public add and remove accessors combine
@@ -122,7 +122,7 @@ namespace AxVSPDFEditorX
 				value = this.ocx.Color;
 				// The OLE color value is converted so callers work with System.Drawing.Color
 				// rather than the raw UInt32.
-				return System.Windows.Forms.AxHost.GetColorFromOleColor(value);
+				return GetColorFromOleColor(value);
 			}
 			set
 			{
@@ -132,7 +132,7 @@ namespace AxVSPDFEditorX
 				}
 				// The conversion runs before the call, so the control only ever receives the
 				// OLE_COLOR form.
-				ocx.Color = System.Windows.Forms.AxHost.GetOleColorFromColor(value);
+				ocx.Color = GetOleColorFromColor(value);
 			}
 		}
 		/// <summary>
@@ -580,7 +580,7 @@ namespace AxVSPDFEditorX
 				uint value = 0;
 				value = this.ocx.HandlesColor;
 				// The OLE color value is turned into a System.Drawing.Color for callers.
-				return System.Windows.Forms.AxHost.GetColorFromOleColor(value);
+				return GetColorFromOleColor(value);
 			}
 			set
 			{
@@ -589,7 +589,7 @@ namespace AxVSPDFEditorX
 					throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HandlesColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
 				}
 				// The setter converts back to the OLE form before passing the value on.
-				ocx.HandlesColor = System.Windows.Forms.AxHost.GetOleColorFromColor(value);
+				ocx.HandlesColor = GetOleColorFromColor(value);
 			}
 		}
 
@@ -2055,7 +2055,7 @@ namespace AxVSPDFEditorX
 				// point. It depends on ocx, so this must run after AttachInterfaces. If ocx is
 				// still null or the connection fails, the exception is discarded, no events reach
 				// the application, and cookie stays null.
-				this.cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(VSPDFEditorX.IVSPDFEditEvents));
+				this.cookie = new ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(VSPDFEditorX.IVSPDFEditEvents));
 			}
 			catch (System.Exception ex)
 			{

@@ -12,7 +12,7 @@ namespace MCDBXLib {
     [ClassInterface(ClassInterfaceType.None)]
     [Guid("920109CD-79C7-44D6-AAF1-524615CB3EE2")]
     [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FControl)]
-    public class MCDBControlClass : IMCDBControl, MCDBControl, _IMCDBControlEvents_Event {
+    public partial class MCDBControlClass : IMCDBControl, MCDBControl, _IMCDBControlEvents_Event {
         /// <summary>
         /// AbortOperation is void, so nothing here reports whether an operation was running; State
         /// and ErrorNumber can be read afterwards.
