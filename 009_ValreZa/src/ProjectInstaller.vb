@@ -52,7 +52,7 @@ Imports System.ComponentModel
         'DocsIndex
         '
         Me.DocsIndex.DisplayName = "ValreZa Pro"
-        Me.DocsIndex.ServiceName = "ValreZaPro"
+        Me.DocsIndex.ServiceName = "MelranexOCRPro"
         Me.DocsIndex.Description = "Indexes contents and other attributes of files and folders stored in Melranex r" & _
             "epository. Stopping or disabling this service will stop the indexing of new file" & _
             "s imported into Melranex and will adversely affect the search results."

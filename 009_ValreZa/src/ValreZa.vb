@@ -91,7 +91,7 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container
-        Me.ServiceName = "IndexingService"
+        Me.ServiceName = "MelranexOCRPro"
     End Sub
 
 #End Region
@@ -107,7 +107,8 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
             ' On first start, a default encrypted password is written if none exists yet.
             If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd") Is Nothing Then Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DBpwd", "<ENCRYPTED_DEFAULT_DB_PASSWORD>")
 
-            dbPwd = Decrypt(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "<PASS_PHRASE>", "<SALT_VALUE>", "MD5", 9, "<INIT_VECTOR_16>", 192)
+            ' DBpwd is written by the client's parts (002, 016), so it is read with their key.
+            dbPwd = Decrypt(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
 
 
             connectionString = "Server=" & strServerName & ";Database=" & strDocsLocation & "Tab\DVPro.fdb" & ";User=SYSDBA" & _
@@ -173,7 +174,11 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
 
     Sub initilizeThread()
         Try
-            cpuID = GetCpuid()
+            ' WMI is not to be had on every machine (Mono has none); the OCR check below does not use the id.
+            Try
+                cpuID = GetCpuid()
+            Catch ex As Exception
+            End Try
             OCR_Register = IsRegister()
             ' The timer fires at once and then every 30000 ms. It is created after IsRegister so
             ' OCR_Register is already set for the first pass.
@@ -191,7 +196,8 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
             pProcesses = Process.GetProcessesByName("Idle")
             ' WorkingSet is in bytes, so this reads the Idle process working set in KB. A pass
             ' starts only below 30 KB; for example, 24576 bytes is 24 KB and passes the check.
-            If pProcesses(0).WorkingSet / 1024 < 30 Then
+            ' Where there is no Idle process (not Windows), the machine counts as idle.
+            If pProcesses.Length = 0 OrElse pProcesses(0).WorkingSet / 1024 < 30 Then
                 ' A pass can take longer than the 30-second timer period, so this flag keeps a new
                 ' callback from starting a second pass. StartInexing sets it first and clears it
                 ' in its Finally block.

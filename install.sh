@@ -1,0 +1,107 @@
+#!/bin/bash
+# Install step of the Firebird client (part 002, App.exe) and the parts that share its database.
+# Run as root after apt installed firebird3.0-server and mono-complete:   sudo bash install.sh
+# Idempotent: a second run keeps an existing DVPro.FDB (DVPRO_RECREATE=1 makes a new one).
+#  - Firebird 3 server: SYSDBA password "masterkey" (also in /etc/firebird/3.0/SYSDBA.password), started.
+#  - data folder $DVPRO_DATA (default /var/lib/dvpro/) with Docs, Idx Data, Tab; Tab/DVPro.FDB made from
+#    the client's schema script 002_ZenvaVan/src/Resources/DranoLia.NewDataScript.sql with isql-fb.
+#  - the registry values the installer writes and the start reads, in Mono's registry files:
+#    HKLM and HKCU Software\Melranex\DVPro (no licence key, no trial values).
+set -euo pipefail
+
+REPO="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
+DATA="${DVPRO_DATA:-/var/lib/dvpro/}"
+DATA="${DATA%/}/"
+PW=masterkey
+SCRIPT="$REPO/002_ZenvaVan/src/Resources/DranoLia.NewDataScript.sql"
+FBCONF=/etc/firebird/3.0
+VERSION=3.5          # SETTING.DBVERSION of the script; IsCorrectDB compares it with HKLM "version"
+
+# ---- Firebird server -------------------------------------------------------------------------
+# Dns.GetHostName() is the server name the client connects to; the server listens on localhost
+# only, so it must listen on all addresses when the host name does not resolve to 127.0.0.1.
+if ! getent ahostsv4 "$(hostname)" | grep -q '^127\.0\.0\.1 '; then
+    sed -i 's/^RemoteBindAddress *=.*/#RemoteBindAddress = localhost/' "$FBCONF/firebird.conf"
+fi
+
+fb_running() { pidof fbguard >/dev/null 2>&1 || pidof firebird >/dev/null 2>&1; }
+if ! fb_running; then
+    service firebird3.0 start >/dev/null 2>&1 || true
+    if ! fb_running; then
+        mkdir -p /var/run/firebird3.0 && chown firebird:firebird /var/run/firebird3.0
+        start-stop-daemon --start --quiet --chuid firebird --exec /usr/sbin/fbguard -- -daemon -forever \
+            -pidfile /var/run/firebird3.0/firebird.pid || true
+    fi
+fi
+for i in $(seq 1 50); do
+    (exec 3<>/dev/tcp/127.0.0.1/3050) 2>/dev/null && break
+    sleep 0.2
+done
+
+sql_as() {  # sql_as PASSWORD DATABASE SQL
+    echo "$3" | isql-fb -q -user SYSDBA -password "$1" "$2" 2>&1
+}
+pw_ok() { fbsvcmgr localhost:service_mgr user SYSDBA password "$1" action_display_user >/dev/null 2>&1; }
+# SYSDBA password: the one the package made (SYSDBA.password) is changed to masterkey once.
+if ! pw_ok "$PW"; then
+    OLD="$(sed -n 's/^ISC_PASSWORD="\{0,1\}\([^"]*\)"\{0,1\}$/\1/p' "$FBCONF/SYSDBA.password")"
+    fbsvcmgr localhost:service_mgr user SYSDBA password "$OLD" action_modify_user sec_username SYSDBA sec_password "$PW"
+    pw_ok "$PW" || { echo "install.sh: could not set the SYSDBA password" >&2; exit 1; }
+fi
+sed -i "s/^ISC_PASSWORD=.*/ISC_PASSWORD=\"$PW\"/" "$FBCONF/SYSDBA.password"
+
+# ---- data folder and DVPro.FDB ---------------------------------------------------------------
+mkdir -p "${DATA}Docs" "${DATA}Idx Data" "${DATA}Tab"
+chmod 0777 "${DATA}Docs" "${DATA}Idx Data"
+chown firebird:firebird "${DATA}Tab"
+DB="${DATA}Tab/DVPro.FDB"
+if [ "${DVPRO_RECREATE:-0}" = 1 ] && [ -e "$DB" ]; then rm -f "$DB"; fi
+if [ ! -e "$DB" ]; then
+    sql_as "$PW" "" "create database 'localhost:$DB' default character set UTF8;" >/dev/null
+    OUT="$(isql-fb -q -bail -user SYSDBA -password "$PW" -i "$SCRIPT" "localhost:$DB" 2>&1)" || {
+        echo "$OUT" >&2; rm -f "$DB"; echo "install.sh: the schema script failed" >&2; exit 1; }
+fi
+# The client names the database <DocsLocation>Tab\DVPro.FDB with a backslash (MainModule.3.vb
+# ServerLogin), and the server, which sees no MONO_IOMAP, takes that as a file name in the data
+# folder: a link of that name leads it to Tab/DVPro.FDB.
+ln -sfn "Tab/DVPro.FDB" "${DATA}Tab\\DVPro.FDB"
+# 009, 015 and 020 spell it DVPro.fdb.
+ln -sfn "Tab/DVPro.FDB" "${DATA}Tab\\DVPro.fdb"
+
+# ---- registry (Mono keeps it in files: a folder per key, lower case, values.xml) --------------
+# DBpwd is "masterkey" as the program's own MainModule.Encrypt makes it with the parameters
+# ServerLogin (MainModule.3.vb) decrypts with.
+DBPWD='8TT7Y+vS8rOdyup57OPj3Q=='
+APP="$REPO/002_ZenvaVan/src/bin/Debug/"
+USERHOME="$HOME"
+if [ -n "${SUDO_USER:-}" ] && [ "$SUDO_USER" != root ]; then USERHOME="$(getent passwd "$SUDO_USER" | cut -d: -f6)"; fi
+
+xml() { local s="$1"; s="${s//&/&amp;}"; s="${s//</&lt;}"; s="${s//>/&gt;}"; printf '%s' "$s"; }
+write_key() {  # write_key DIR name=value ...
+    local dir="$1"; shift
+    mkdir -p "$dir"
+    {
+        echo "<values>"
+        for nv in "$@"; do
+            echo "<value name=\"${nv%%=*}\""
+            echo "type=\"string\">$(xml "${nv#*=}")</value>"
+        done
+        echo "</values>"
+    } > "$dir/values.xml"
+}
+write_key /etc/mono/registry/LocalMachine/software/melranex/dvpro \
+    "DocsLocation=$DATA" "version=$VERSION" "DBpwd=$DBPWD" "AppPath=$APP" \
+    "schBackupLocation=$USERHOME" "schBackupFileName=Melranex Backup" "BackupLocation=$USERHOME" \
+    "Alluser=True" "OpenVault=Melranex" "DonotPromptIdx=False" "OCRService=False"
+# HKCU: what RegistryEntry (MainModule.2.vb) writes at a user's first start, with the real DBpwd.
+HKCU="$USERHOME/.mono/registry/CurrentUser/software/melranex/dvpro"
+write_key "$HKCU" \
+    "AppPath=$APP" "DBpwd=$DBPWD" "DVHandle=" "AllUser=True" \
+    "optimize=$(date -d '+15 days' +%m/%d/%Y)" "optimizeDays=15" \
+    "schBackupLocation=$USERHOME" "BackupLocation=$USERHOME" "RestoreLocation=" \
+    "schBackupFileName=Melranex Backup" "UserID=UR0001" "BurningDevice=-1" "FinalizeDisk=false" \
+    "CDWriteSpeed=" "DVDWriteSpeed=" "OpenVault=Melranex" "FirstRun=True" "ShowOpenDV=1" "SP=" \
+    "step=0" "OCRService=False" "InstallByUs=False" "DonotPromptIdx=False" "DocsLocation=$DATA"
+if [ -n "${SUDO_USER:-}" ] && [ "$SUDO_USER" != root ]; then chown -R "$SUDO_USER" "$USERHOME/.mono"; fi
+
+echo "install.sh: Firebird SYSDBA/$PW, database ${DB}, DVPRO_DATA=${DATA}"
