@@ -20,11 +20,11 @@ VERSION=3.5          # SETTING.DBVERSION of the script; IsCorrectDB compares it 
 # ---- Firebird server -------------------------------------------------------------------------
 # Dns.GetHostName() is the server name the client connects to; the server listens on localhost
 # only, so it must listen on all addresses when the host name does not resolve to 127.0.0.1.
-if ! getent ahostsv4 "$(hostname)" | grep -q '^127\.0\.0\.1 '; then
-    sed -i 's/^RemoteBindAddress *=.*/#RemoteBindAddress = localhost/' "$FBCONF/firebird.conf"
-fi
-
 fb_running() { pidof fbguard >/dev/null 2>&1 || pidof firebird >/dev/null 2>&1; }
+if ! getent ahostsv4 "$(hostname)" | grep -q '^127\.0\.0\.1 ' && grep -q '^RemoteBindAddress *= *localhost' "$FBCONF/firebird.conf"; then
+    sed -i 's/^RemoteBindAddress *=.*/#RemoteBindAddress = localhost/' "$FBCONF/firebird.conf"
+    if fb_running; then service firebird3.0 stop >/dev/null 2>&1 || true; fi
+fi
 if ! fb_running; then
     service firebird3.0 start >/dev/null 2>&1 || true
     if ! fb_running; then
