@@ -374,7 +374,7 @@ Partial Public Class clsFile
             If strPath.ToLower.EndsWith(".pdf") Then
                 intFileNumber = FreeFile()
                 If System.IO.File.Exists(strPath) Then
-                    FileOpen(intFileNumber, strPath, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead)
+                    FileSystem.FileOpen(intFileNumber, strPath, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead)
                     FileClose(intFileNumber)
                 End If
                 Return False

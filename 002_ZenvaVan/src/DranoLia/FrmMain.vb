@@ -125,8 +125,8 @@ Partial Public Class frmMain
     ''' until its Visible is set False or it is disposed, and hiding or disposing one leaves the
     ''' other in place.
     ''' </summary>
-    Private WithEvents dvNotify As System.Windows.Forms.NotifyIcon
-    Private WithEvents TaskNotify As System.Windows.Forms.NotifyIcon
+    Friend WithEvents dvNotify As System.Windows.Forms.NotifyIcon
+    Friend WithEvents TaskNotify As System.Windows.Forms.NotifyIcon
     ''' <summary>
     ''' Separate field from the private blnLOut above; setting one leaves the other unchanged.
     ''' </summary>

@@ -23,13 +23,13 @@ Partial Public Class frmPdfEditor
     ''' </summary>
     Dim blnFrstSrch As Boolean = True
 
-    Dim blnfrmfind As Boolean = False
+    Public blnfrmfind As Boolean = False
 
-    Dim blnfrmReorder As Boolean = False
+    Public blnfrmReorder As Boolean = False
 
-    Dim blnfrmFlProp As Boolean = False
+    Public blnfrmFlProp As Boolean = False
 
-    Dim blnfrmGoto As Boolean = False
+    Public blnfrmGoto As Boolean = False
     Dim blnNavigation As Boolean = False
 
     ''' <summary>

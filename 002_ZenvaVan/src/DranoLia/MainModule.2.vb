@@ -11,9 +11,6 @@ Imports System.Configuration.Install
 Namespace DranoLia
 Partial Module MainModule
 
-    Declare Function ShowWindow Lib "user32" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
-
-    Declare Auto Function SetLayeredWindowAttributes Lib "User32.Dll" (ByVal hWnd As Integer, ByVal crKey As Integer, ByVal Alpha As Byte, ByVal dwFlags As Integer) As Boolean
 
 #Region "CreateDefaultCabinet"
 

@@ -12,7 +12,7 @@ Imports Microsoft.Win32
 Imports System.Management
 
 Namespace DranoLia
-Module MainModule
+Partial Module MainModule
 
 #Region "Variable Declaration"
     Public arrColumnWidth() As String
@@ -20,13 +20,8 @@ Module MainModule
 
     Public expandNewCab As Boolean
 
-    Public alternateRow As Boolean
-    Public colorOddrows As Boolean
 
-    Public useDVPDFView As Boolean
     Public connectionString As String
-    Public xmldoc As XmlDocument
-    Public strDVTitle As String
 
     Public strUserId As String
     Public strUserName As String 'Login UserName
@@ -36,7 +31,6 @@ Module MainModule
     Public dbPwd As String
     Public strCheckoutFilePath As String
     ''' <summary>Show Exceptions</summary>
-    Public Show_Error As Boolean
     Public blnIsAdmin As Boolean
 
     Public PDFEditorSize As String
@@ -47,7 +41,6 @@ Module MainModule
     Public strDocsLocation As String
     Public strDocsPath As String
 
-    Public dsMain As DataSet
 
     Public doc As XmlDocument
 #End Region
@@ -66,10 +59,10 @@ Module MainModule
             ' catch makes ServerLogin return False. DocsLocation must end with a path separator
             ' because it is concatenated directly. For example, "C:\DV\" gives "C:\DV\Docs" and
             ' "C:\DV\Tab\DVPro.FDB".
-            strDocsLocation = CStr(Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("DocsLocation"))
+            strDocsLocation = CStr(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DocsLocation"))
             strDocsPath = strDocsLocation + "Docs"
 
-            dbPwd = Decrypt(CStr(Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro").GetValue("DBpwd")), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
+            dbPwd = Decrypt(CStr(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd")), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
 
             ' Server is this machine's host name, so the database file is opened through the
             ' Firebird server on the local computer.
@@ -114,12 +107,12 @@ Module MainModule
                     Try
                         ' The local settings file is rebuilt from the database copy at every
                         ' login. If that download fails, the catch below falls back to defaults.
-                        If System.IO.File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml") Then
-                            File.Delete(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                        If System.IO.File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml") Then
+                            File.Delete(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                         End If
                         Dim fs As System.IO.FileStream
                         Try
-                            fs = New System.IO.FileStream(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml", IO.FileMode.Create, IO.FileAccess.Write)
+                            fs = New System.IO.FileStream(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml", IO.FileMode.Create, IO.FileAccess.Write)
                             Dim buf() As Byte  ' Holds the file's bytes
                             buf = objDB.cmdExecuteScalar("Select USERSETTING from USERMASTER WHERE USERID='" & strUserId & "'and delflag='1'", False)
                             fs.Write(buf, 0, buf.Length - 1)
@@ -129,8 +122,8 @@ Module MainModule
                             ' CheckXMLFile writes defaults only when the file is absent, so the
                             ' partly written download must be removed first or the defaults step
                             ' is skipped.
-                            If System.IO.File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml") Then
-                                File.Delete(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                            If System.IO.File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml") Then
+                                File.Delete(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                             End If
                             CheckXMLFile()
                         End Try
@@ -162,7 +155,7 @@ Module MainModule
                 Case CStr(2)
                     ServerLogin = False
                 Case CStr(3)
-                    Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("DVHandle", hDVWnd)
+                    Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", hDVWnd)
                     ServerLogin = False
             End Select
             ' This runs after the Select for every mode. The default "162,215,60,30,60,80,80,80"
@@ -375,7 +368,7 @@ Module MainModule
 
             dsXML.Tables.Add(tblPro)
             dsXML.Tables.Add(tblRepo)
-            dsXML.WriteXml(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+            dsXML.WriteXml(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
 
         Catch ex As Exception
             If Show_Error Then
@@ -391,17 +384,17 @@ Module MainModule
     ''' </summary>
     Public Sub CheckXMLFile()
         Try
-            If Not System.IO.File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml") Then
-                If Not System.IO.Directory.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault") Then
-                    System.IO.Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault")
+            If Not System.IO.File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml") Then
+                If Not System.IO.Directory.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex") Then
+                    System.IO.Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex")
                 End If
                 xmlWriteFirst()
                 doc = New XmlDocument
                 ' With no resolver, external DTDs and entities are not fetched while loading.
                 doc.XmlResolver = Nothing
-                doc.Load(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                doc.Load(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                 DefaultEntry()
-                doc.Save(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                doc.Save(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
             End If
 
         Catch ex As Exception
@@ -419,7 +412,7 @@ Module MainModule
     Public Sub xmlWriteFirst()
         Dim writer As XmlTextWriter = Nothing
         Try
-            writer = New XmlTextWriter(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml", Nothing)
+            writer = New XmlTextWriter(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml", Nothing)
             writer.WriteStartDocument()
             writer.WriteStartElement("ZenvaVan")
             writer.WriteEndElement()
@@ -463,7 +456,7 @@ Module MainModule
         Dim doc1 As XmlDocument = New XmlDocument()
         Try
             doc1.XmlResolver = Nothing
-            doc1.Load(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+            doc1.Load(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
             Application.DoEvents()
             Dim nodes As XmlNodeList = doc1.GetElementsByTagName(tagname.ToLower)
             If tagname.ToLower = "shortcut" Then
@@ -477,7 +470,7 @@ Module MainModule
             Else
                 nodes.Item(0).InnerText = text
             End If
-            doc1.Save(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+            doc1.Save(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
         Catch ex As Exception
             WriteLog(ex.ToString())
             If Show_Error Then
@@ -523,7 +516,7 @@ Module MainModule
         Dim nodes As XmlNodeList
         Dim xmlfile As String
         Try
-            xmlfile = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml"
+            xmlfile = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml"
             doc.XmlResolver = Nothing
             doc.Load(xmlfile)
             nodes = doc.GetElementsByTagName(tag.ToLower)

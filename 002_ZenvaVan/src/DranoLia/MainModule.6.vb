@@ -383,7 +383,7 @@ tryagain:
             GoTo tryagain
         End Try
     End Function
-    Public Sub NewCabinetFolder(ByVal blnIsFolder As Boolean, ByVal strpath As String, Optional ByVal blnTop As Boolean = False)
+    Public Sub NewCabinetFolder(ByVal blnIsFolder As Boolean, ByVal strpath As String, Optional ByVal blnTop As Boolean = False) Handles objOpenvault.NewCabinetFolder
         Try
             Dim frmObj As New frmNewCabinetFolder(blnIsFolder, strpath)
             If blnTop = True Then

@@ -30,6 +30,31 @@ Namespace DranoLia
             Viewed
             AuditTrail
             NewVersion = 18
+            DeleteVersion = 19
+            ' The same events under the names their callers use.
+            AudittrailChanged = AuditTrail
+            ChangedProfile = ProfileChanged
+            CheckIn = CheckedIn
+            Checkout = CheckedOut
+            CopySource = Copy
+            FileCopied = Copy
+            FileCreated = Add
+            FileModified = Add
+            Import = Add
+            FileScanned = Scanned
+            Scan = Scanned
+            FileVersion = NewVersion
+            OPEN = Viewed
+            OPEN_FILE = Viewed
+            VersionView = Viewed
+            ObjectsRenamed = Renamed
+            Rename = Renamed
+            RenameDocument = Renamed
+            PERMANENTLY_DELETED = PermanentDeleted
+            REMOVED = Delete
+            RESTORED = Restore
+            Version = VersionChanged
+            VersionCurrent = VersionChanged
         End Enum
 
         Enum Modules

@@ -365,7 +365,7 @@ Public Class clsCheckInCheckout
                     XtraMessageBox.Show(Message("A164"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 Else
-                    If IsFileOpen(strCheckoutFilePath & strFilePath(1).ToString) Then
+                    If clsFile.IsFileOpen(strCheckoutFilePath & strFilePath(1).ToString) Then
                         XtraMessageBox.Show(Message("A104"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return False
                     End If
@@ -620,7 +620,7 @@ Public Class clsCheckInCheckout
                 EditHashTable(dtRow("ID").ToString(), True)
             ElseIf strIDPath.Substring(strIDPath.LastIndexOf("\") + 1, 2) = "FL" Then
                 sArray = GetPath(strIDPath.Substring(strIDPath.LastIndexOf("\") + 1, 10), "N").Split(">")
-                If IsFileOpen(strCheckoutFilePath & sArray(1).ToString) Then
+                If clsFile.IsFileOpen(strCheckoutFilePath & sArray(1).ToString) Then
                     XtraMessageBox.Show(Message("A138"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If

@@ -73,7 +73,7 @@ Partial Public Class clsFile
                             MainModule.blnOuttoIn = False
                             Return False
                         End If
-                        For Each loc In lines
+                        For Each loc As String In lines
                             arrFilePaste.Add(loc)
                         Next
                         MainModule.frmImport = New frmAddFileFolder(strFolderHeaderIDPath.ToString(), False)               'if copy is from local then we have to create an object of form to get paths
@@ -122,7 +122,7 @@ Partial Public Class clsFile
                     End If
                 ElseIf MainModule.blnDragOrCopy = True AndAlso copyStr(0) IsNot Nothing Then
                     MainModule.strCutorCopy = ""
-                    For Each loc In copyStr
+                    For Each loc As String In copyStr
                         arrFilePaste.Add(loc)
                     Next
                     MainModule.frmImport = New frmAddFileFolder(strFolderHeaderIDPath.ToString(), False)               'if copy is from local then we have to create an object of form to get paths
@@ -373,7 +373,7 @@ Partial Public Class clsFile
                                     MainModule.blnOuttoIn = False
                                     Return False
                                 End If
-                                For Each loc In lines
+                                For Each loc As String In lines
                                     arrFilePaste.Add(loc)
                                 Next
                                 MainModule.frmImport = New frmAddFileFolder(strFolderHeaderIDPath.ToString(), False)               'if copy is from local then we have to create an object of form to get paths
@@ -417,7 +417,7 @@ Partial Public Class clsFile
                             End If
                         ElseIf MainModule.blnDragOrCopy = True AndAlso copyStr(0) IsNot Nothing Then
                             MainModule.strCutorCopy = ""
-                            For Each loc In copyStr
+                            For Each loc As String In copyStr
                                 arrFilePaste.Add(loc)
                             Next
                             MainModule.frmImport = New frmAddFileFolder(strFolderHeaderIDPath.ToString(), False)               'if copy is from local then we have to create an object of form to get paths

@@ -132,7 +132,7 @@ Partial Public Class clsFile
             ' ID. For example, FL00000001 owns FL0000000100003.
             fbReader = objDB.cmdExecuteReader("select fileid, filepath from FileVersion where substring(fileid from 1 for 10)='" & Replace(FileID, "'", "''") & "'")
             While fbReader.Read
-                strFilePath = (fbReader.Item("filepath").ToString.Substring(0, IIf(InStr(fbReader.Item("filepath").ToString.LastIndexOf("\"), "\", CompareMethod.Binary) > 0, (fbReader.Item("filepath").ToString.LastIndexOf("\")), 10)) + "\") & fbReader.Item("fileid") & StrFileExtension
+                strFilePath = (fbReader.Item("filepath").ToString.Substring(0, IIf(InStr(fbReader.Item("filepath").ToString, "\", CompareMethod.Binary) > 0, (fbReader.Item("filepath").ToString.LastIndexOf("\")), 10)) + "\") & fbReader.Item("fileid") & StrFileExtension
                 mySocket.FileDelete(strDocsPath & "\" & strFilePath)
             End While
             ' The command behind the open reader is disposed before objDB runs the delete.
@@ -148,7 +148,6 @@ Partial Public Class clsFile
             End If
         End Try
     End Sub
-    Public Declare Function GetDriveType Lib "kernel32" Alias "GetDriveTypeA" (ByVal nDrive As String) As Integer
     Public Shared Sub CheckDrives()
         Try
             ' GetLogicalDrives returns roots such as "D:\", which is the form GetDriveTypeA

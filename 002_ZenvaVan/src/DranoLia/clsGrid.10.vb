@@ -67,10 +67,10 @@ Partial Public Class clsGrid
                 ' example, 5 selected rows including ".." show "4 Objects Selected".
                 Dim strFocusRowValue As String = objMain.gvActiveView.GetRowCellValue(0, objMain.gvActiveView.Columns(0))
                 Dim intSelectedRows As Integer = objMain.gvActiveView.SelectedRowsCount()
-                If strFocusRowValue = ".." And Me.objMain.gvActiveView.IsRowSelected(0) Then
+                If strFocusRowValue = ".." And objMain.gvActiveView.IsRowSelected(0) Then
                     intSelectedRows = intSelectedRows - 1
                 End If
-                Me.objMain.BarStaticLeftPane.Caption = intSelectedRows & " Objects Selected"
+                objMain.BarStaticLeftPane.Caption = intSelectedRows & " Objects Selected"
                 If objMain.tcMain.SelectedTabPage.Tag = "<Search>" Then
                     objMain.barStaticTotal.Caption = "Total Objects: " & objMain.gvActiveView.RowCount
                 End If
@@ -267,7 +267,7 @@ Partial Public Class clsGrid
                     If strFocusRowValue = ".." And Me.gvExplorer.IsRowSelected(0) Then
                         intSelectedRows = intSelectedRows - 1
                     End If
-                    Me.objMain.BarStaticLeftPane.Caption = intSelectedRows & " Objects Selected"
+                    objMain.BarStaticLeftPane.Caption = intSelectedRows & " Objects Selected"
                     ' The path is shown only when exactly one real row (not "..") is selected on
                     ' the Search tab.
                     If intSelectedRows = 1 And Not strFocusRowValue = ".." And objMain.tcMain.SelectedTabPage.Tag = "<Search>" Then

@@ -31,7 +31,7 @@ Partial Public Class clsGrid
     ''' </summary>
     Private Sub MyNetworkPlace(ByVal path As String, ByVal node As TreeListNode)
 
-        Dim objshell As New Shell32.Shell
+        Dim objshell As New Shell32.ShellClass
         Dim objfolder As Shell32.Folder
         Dim objfolderitem, objfileitem As Shell32.FolderItem
         Dim strFileType As String

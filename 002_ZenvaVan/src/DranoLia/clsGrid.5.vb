@@ -245,9 +245,9 @@ Partial Public Class clsGrid
                                 ' exception is swallowed here, and the cursor is still restored.
                                 If expi.ToString.StartsWith("System.InvalidCastException") Then
                                     doc = New XmlDocument()
-                                    doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                                    doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                                     addXml("ondblclickcheckoutfile", CStr(False), Nothing)
-                                    doc.Save(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                                    doc.Save(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                                     Dim blnOpen As Boolean = clsFile.FileOpen(False, False)
                                     If blnOpen = False Then
 
@@ -350,9 +350,9 @@ Partial Public Class clsGrid
                                         Catch expi As Exception
                                             If expi.ToString.StartsWith("System.InvalidCastException") Then
                                                 doc = New XmlDocument()
-                                                doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                                                doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                                                 addXml("ondblclickcheckoutfile", CStr(False), Nothing)
-                                                doc.Save(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Docsvault\ZenvaVan.xml")
+                                                doc.Save(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                                                 Dim blnOpen As Boolean = clsFile.FileOpen(False, False)
                                                 If blnOpen = False Then
 

@@ -55,7 +55,7 @@ Partial Public Class clsGrid
                     Case "DV", "LC"
                         Select Case Source.RootNode.Tag
                             Case "DV", "LC"
-                                FileCutOrCopy(dest)
+                                clsFile.FileCutOrCopy(dest)
                                 ' Focus and blnClickOnGrid are set before FilePaste runs. A
                                 ' negative handle (no row under the cursor) or a "c" row leaves
                                 ' blnClickOnGrid False.
@@ -69,7 +69,7 @@ Partial Public Class clsGrid
                                 Else
                                     blnClickOnGrid = False
                                 End If
-                                FilePaste()
+                                clsFile.FilePaste()
                         End Select
                 End Select
             Else
@@ -78,11 +78,11 @@ Partial Public Class clsGrid
 
                     Dim FileList As String() = e.Data.GetData(DataFormats.FileDrop) ' Capture data to array
 
-                    ReDim copyStr(FileList.Length) ' Resize and Set the Final Count for Global Variable
+                    ReDim clsFile.copyStr(FileList.Length) ' Resize and Set the Final Count for Global Variable
 
                     ' The assignment replaces the array from ReDim, so copyStr holds exactly the
                     ' dropped paths.
-                    copyStr = FileList ' Output the String Value to the Global Variable copyStr
+                    clsFile.copyStr = FileList ' Output the String Value to the Global Variable copyStr
                     gvExplorer.FocusedRowHandle = gridHitInfo.RowHandle
                     'this below code for focus to be lie on row of gda as copy to attach file on gda
                     If gridHitInfo.RowHandle >= 0 Then
@@ -94,7 +94,7 @@ Partial Public Class clsGrid
                     Else
                         blnClickOnGrid = False
                     End If
-                    FilePaste()
+                    clsFile.FilePaste()
                 Else
 
                     ' Data that is neither a tree node nor a file drop is taken as grid rows. Its
@@ -106,9 +106,9 @@ Partial Public Class clsGrid
 
                     Select Case dest.RootNode.Tag
                         Case "LC", "DV"
-                            FileCutOrCopy(dest)
+                            clsFile.FileCutOrCopy(dest)
                             gvExplorer.FocusedRowHandle = gridHitInfo.RowHandle
-                            FilePaste()
+                            clsFile.FilePaste()
                     End Select
 
                 End If

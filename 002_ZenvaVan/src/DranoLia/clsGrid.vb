@@ -59,7 +59,7 @@ Partial Public Class clsGrid
     Private arrPropList As ArrayList
     Private CurrentRow As Integer
     Private ImgSize As Size
-    Private SizeConst As Size
+    Private SizeConst As Size = New Size(90, 130)
     Private blnEmptyClick As Boolean
     Private t As Integer
     Private blntik As Boolean
@@ -295,7 +295,7 @@ Partial Public Class clsGrid
                 Case "DV"
                     WaitCursor()
                     If focNode.Level = 0 Then
-                        FillMelranex()
+                        FillDocsvault()
                     Else
                         FillFoldersFiles(node)
                     End If

@@ -553,7 +553,7 @@ Public Class clsTask
                                     objDB.storeProcedureNonQuery("mark_read_task_note", arrParam, arrValue)
                                     NewTaskInNotes = NewTaskInNotes - 1
                                     objMain.trvTask.Refresh()
-                                    objNote = New clsTaskManipulation(Nothing, Nothing)
+                                    objNote = New clsTaskManipulation()
                                     objNote.RefreshDataSource()
                                     objMain.setFocus()
 
@@ -571,7 +571,7 @@ Public Class clsTask
                                     objDB.storeProcedureNonQuery("mark_read_task_note", arrParam, arrValue)
                                     NewTaskOutNotes = NewTaskOutNotes - 1
                                     objMain.trvTask.Refresh()
-                                    objNote = New clsTaskManipulation(Nothing, Nothing)
+                                    objNote = New clsTaskManipulation()
                                     objNote.RefreshDataSource()
                                     objMain.setFocus()
                                 End If
@@ -585,7 +585,7 @@ Public Class clsTask
                         objMain.strTaskId = gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "TASKID")
                         Select Case strTaskType
                             Case "Task In"
-                                objNote = New clsTaskManipulation(Nothing, Nothing)
+                                objNote = New clsTaskManipulation()
                                 If gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "NEWTASKFLAG") = "Y" Then
                                     arrParam.Clear()
                                     arrValue.Clear()
@@ -598,10 +598,10 @@ Public Class clsTask
                                 End If
                                 objNote.EditTask(gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "STATUS"))
                             Case "Task Out"
-                                objNote = New clsTaskManipulation(Nothing, Nothing)
+                                objNote = New clsTaskManipulation()
                                 objNote.EditTask(gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "STATUS"))
                             Case "Personal"
-                                objNote = New clsTaskManipulation(Nothing, Nothing)
+                                objNote = New clsTaskManipulation()
                                 objNote.EditTask(gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "STATUS"))
                         End Select
                         objMain.setFocus()
@@ -764,7 +764,7 @@ Public Class clsTask
                 objMain.strTaskId = gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "TASKID")
                 Select Case strTaskType
                     Case "Task In"
-                        objEdit = New clsTaskManipulation(Nothing, Nothing)
+                        objEdit = New clsTaskManipulation()
                         If gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "NEWTASKFLAG") = "Y" Then
                             arrParam.Clear()
                             arrValue.Clear()
@@ -777,10 +777,10 @@ Public Class clsTask
                         End If
                         objEdit.EditTask(gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "STATUS"))
                     Case "Task Out"
-                        objEdit = New clsTaskManipulation(Nothing, Nothing)
+                        objEdit = New clsTaskManipulation()
                         objEdit.EditTask(gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "STATUS"))
                     Case "Personal"
-                        objEdit = New clsTaskManipulation(Nothing, Nothing)
+                        objEdit = New clsTaskManipulation()
                         objEdit.EditTask(gvTask.GetRowCellValue(gvTask.FocusedRowHandle, "STATUS"))
                 End Select
                 objMain.setFocus()
@@ -790,7 +790,7 @@ Public Class clsTask
                     frm = New frmYesNo("Task", Nothing, Nothing, False, "")
                     frm.TopMost = True
                     If frm.ShowDialog = Windows.Forms.DialogResult.Yes Then
-                        objDelete = New clsTaskManipulation(Nothing, Nothing)
+                        objDelete = New clsTaskManipulation()
                         objDelete.DeleteTask(False)
                     End If
                 Else

@@ -277,7 +277,7 @@ Public Class clsTaskManipulation
                         alParam.Add("userid")
                         alParamValue.Add(strUserId)
                         objDB.storeProcedureDataTable("FILL_PERSONAL_TASKS", dtTask, alParam, alParamValue)
-                        GetPersonalTasks()
+                        refreshPersonalTasks()
                 End Select
 
                 ' For example, 0 rows give "0 Task" and 3 rows give "3 Task(s)".
@@ -290,7 +290,7 @@ Public Class clsTaskManipulation
                 ' List view. Personal and outgoing tasks also reload the personal task data.
                 ShowTasks()
                 If strTaskType = "Personal" Or strTaskType = "Task Out" Then
-                    GetPersonalTasks()
+                    refreshPersonalTasks()
                 End If
             End If
         Catch ex As Exception

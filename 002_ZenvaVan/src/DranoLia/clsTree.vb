@@ -709,7 +709,7 @@ Public Class clsTree
     '-------------------------------------------------------------------------------
 
     Public Sub MyNetWorkPlace(ByRef node As TreeListNode)
-        Dim shellFolder As New Shell32.Shell()
+        Dim shellFolder As New Shell32.ShellClass()
         Try
             Dim shellNetWorkFolder As Shell32.Folder
             Dim nodeNetWork As TreeListNode
@@ -768,7 +768,7 @@ Public Class clsTree
 
     Public Sub NetworkSubFolder(ByRef node As TreeListNode, ByVal Mode As Short)
         Try
-            Dim shellFolder As New Shell32.Shell()
+            Dim shellFolder As New Shell32.ShellClass()
             Dim shellNetWorkFolder As Shell32.Folder
             Dim nodeNetWork As TreeListNode
             Dim fiare As Shell32.FolderItem

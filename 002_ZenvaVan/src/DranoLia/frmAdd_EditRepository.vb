@@ -83,7 +83,7 @@ Public Class frmAdd_EditRepository
 
     Private Function NewRepository(ByVal strPath As String) As Boolean
         Dim isqlScript As FbScript
-        Dim scriptCommand As String
+        Dim scriptCommand As FbStatement
         Dim fbConnect As FbConnection
         Dim fbConnString As FbConnectionStringBuilder
         Dim myStream As Stream
@@ -146,7 +146,7 @@ Public Class frmAdd_EditRepository
                 ' 2. run all sql statements from the isql file
                 ' get the results from the script (sql statements)
                 For Each scriptCommand In isqlScript.Results
-                    isqlBatch.SqlStatements.Add(scriptCommand)
+                    isqlBatch.Statements.Add(scriptCommand)
                 Next scriptCommand
 
                 ' make sure to make the call to execute

@@ -822,10 +822,10 @@ Public Class frmArchiveToCD
     Private Sub GetExportSettings()
 ErrStart:
         Try
-            strBurningDevice = Registry.CurrentUser.OpenSubKey("Software\Melranex\NorlaRel", False).GetValue("BurningDevice")
-            strFinalizeDisk = Registry.CurrentUser.OpenSubKey("Software\Melranex\NorlaRel", False).GetValue("FinalizeDisk")
-            strCDWriteSpeed = Registry.CurrentUser.OpenSubKey("Software\Melranex\NorlaRel", False).GetValue("CDWriteSpeed")
-            strDVDWriteSpeed = Registry.CurrentUser.OpenSubKey("Software\Melranex\NorlaRel", False).GetValue("DVDWriteSpeed")
+            strBurningDevice = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("BurningDevice")
+            strFinalizeDisk = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("FinalizeDisk")
+            strCDWriteSpeed = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("CDWriteSpeed")
+            strDVDWriteSpeed = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DVDWriteSpeed")
             ' A missing key or value leads to the catch block, which writes the defaults and reads
             ' again. The reads repeat until both values are present.
             If strBurningDevice = Nothing Or strFinalizeDisk = Nothing Then Throw New Exception

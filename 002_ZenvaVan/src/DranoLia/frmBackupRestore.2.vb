@@ -246,7 +246,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub cmdRestorePath_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdRestorePath_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRestorePath.Click
         Dim FBD As New FolderBrowserDialog
         Dim ofd As New OpenFileDialog
         Dim strVal As String

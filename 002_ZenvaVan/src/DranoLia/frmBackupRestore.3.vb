@@ -117,7 +117,7 @@ Partial Public Class frmBackupRestore
 #End Region
 
 #Region "Private"
-    Private Sub cmdBackupLocationSchFull_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdBackupLocationSchFull_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBackupLocationSchFull.Click
         Try
             Dim objFolderBrowser As New FolderBrowserDialog
             objFolderBrowser.ShowNewFolderButton = True
@@ -151,7 +151,7 @@ Partial Public Class frmBackupRestore
     Private Sub cmdBackupLocationSchIncremental_Click(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub cmdScheduleFullBackup_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdScheduleFullBackup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdScheduleFullBackup.Click
         Dim mySched As TaskScheduler.ScheduledTasks = New TaskScheduler.ScheduledTasks
         Dim myTask As TaskScheduler.Task
         Dim taskI As Short
@@ -218,7 +218,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub cmdScheduleIncrementalBackup_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdScheduleIncrementalBackup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdScheduleIncrementalBackup.Click
         Dim mySched As TaskScheduler.ScheduledTasks = New TaskScheduler.ScheduledTasks
         Dim myTask As TaskScheduler.Task
         Dim taskI As Short

@@ -150,7 +150,7 @@ Partial Public Class frmBackupRestore
     End Sub
 
 
-    Private Sub cmbRestoreDevice_Closed(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ClosedEventArgs)
+    Private Sub cmbRestoreDevice_Closed(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ClosedEventArgs) Handles cmbRestoreDevice.Closed
         Try
             If cmbRestoreDevice.SelectedIndex = -1 Then Exit Sub
             MCDBurner.SelectDevice(CShort(cmbRestoreDevice.SelectedIndex))
@@ -212,7 +212,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Function
 
-    Private Sub rbtnBackup_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnBackup_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnBackup.SelectedIndexChanged
         Try
             If rbtnBackup.SelectedIndex = 0 Then
                 picBackup.Image = Image.FromStream(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType, "manual_backup.png"))
@@ -227,7 +227,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub MCDBurner_OnWriteDone1(ByVal sender As System.Object, ByVal e As AxMCDBXLib._IMCDBControlEvents_OnWriteDoneEvent)
+    Private Sub MCDBurner_OnWriteDone1(ByVal sender As System.Object, ByVal e As AxMCDBXLib._IMCDBControlEvents_OnWriteDoneEvent) Handles MCDBurner.OnWriteDone
         Try
             If e.failed Then
                 If MCDBurner.ErrorString() = "Aborted by user." Then
@@ -316,7 +316,7 @@ Partial Public Class frmBackupRestore
             If Show_Error = True Then MessageBox.Show(ex.ToString())
         End Try
     End Sub
-    Private Sub MCDBurner_OnVerifyDone(ByVal sender As System.Object, ByVal e As AxMCDBXLib._IMCDBControlEvents_OnVerifyDoneEvent)
+    Private Sub MCDBurner_OnVerifyDone(ByVal sender As System.Object, ByVal e As AxMCDBXLib._IMCDBControlEvents_OnVerifyDoneEvent) Handles MCDBurner.OnVerifyDone
         Try
             If e.failed Then
                 picProcessImage.Visible = False
@@ -336,7 +336,7 @@ Partial Public Class frmBackupRestore
 
     End Sub
 
-    Private Sub MCDBurner_OnEraseDone1(ByVal sender As System.Object, ByVal e As AxMCDBXLib._IMCDBControlEvents_OnEraseDoneEvent)
+    Private Sub MCDBurner_OnEraseDone1(ByVal sender As System.Object, ByVal e As AxMCDBXLib._IMCDBControlEvents_OnEraseDoneEvent) Handles MCDBurner.OnEraseDone
         Try
             ' The next split is sized to the erased disc: free blocks times 2048 bytes, less a 5
             ' MiB margin. For example, 2,000,000 blocks gives 4,096,000,000 - 5,242,880 =
@@ -383,7 +383,7 @@ Partial Public Class frmBackupRestore
 
     End Sub
 
-    Private Sub cmdDeleteFullBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDeleteFullBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteFullBackup.Click
 
         Try
             Dim Result As DialogResult
@@ -404,7 +404,7 @@ Partial Public Class frmBackupRestore
     End Sub
 
 
-    Private Sub cmdDeleteIncrementalBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDeleteIncrementalBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteIncrementalBackup.Click
         Try
             Dim Result As DialogResult
             Result = XtraMessageBox.Show(Message("BR18"), strDVTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -422,7 +422,7 @@ Partial Public Class frmBackupRestore
     End Sub
 
 
-    Private Sub cbxEraseDisk_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbxEraseDisk_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxEraseDisk.CheckStateChanged
         Try
             If cbxEraseDisk.Checked = True Then
                 cmbEraseType.Enabled = True
@@ -443,7 +443,7 @@ Partial Public Class frmBackupRestore
 
     End Sub
 
-    Private Sub rbtnDiskType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnDiskType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnDiskType.SelectedIndexChanged
         Try
             ' While the device list is rebuilt, this flag stops
             ' cmbBackupDevice_SelectedIndexChanged from selecting a device by combo index.
@@ -487,7 +487,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub cmbBackupDevice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbBackupDevice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbBackupDevice.SelectedIndexChanged
         Try
             cmbSpeed.Properties.Items.Clear()
             If cmbBackupDevice.SelectedIndex >= 0 And blnMediaChanged = False Then

@@ -400,7 +400,7 @@ Partial Public Class frmBackupRestore
             Throw ex
         End Try
     End Sub
-    Private Sub cmdBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBrowse.Click
         Dim objFolderBrowser As New FolderBrowserDialog
         Dim ofdBackupConfig As New OpenFileDialog
         Try

@@ -14,7 +14,7 @@ Namespace DranoLia
 Partial Public Class frmBackupRestore
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private Sub frmBackupRestore_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmBackupRestore_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
 
             ' When no worker thread was ever started, nothing here runs and the form closes.
@@ -77,7 +77,7 @@ Partial Public Class frmBackupRestore
 
     End Sub
 
-    Private Sub frmBackupRestore_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmBackupRestore_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             LoadApplicationIcon(Me)
             GetBackupSettings()
@@ -155,7 +155,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click
         Try
 
             Select Case tcBackupRestore.SelectedTabPageIndex
@@ -434,7 +434,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub cmdBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBack.Click
         Try
 
             Select Case tcBackupRestore.SelectedTabPageIndex
@@ -461,7 +461,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub rbtnBackupType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnBackupType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnBackupType.SelectedIndexChanged
         Try
             If rbtnBackupType.SelectedIndex = 0 Then
                 pnlLocalBackup.Visible = True
@@ -483,7 +483,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub rbtnFullIncremental_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnFullIncremental_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnFullIncremental.SelectedIndexChanged
         Try
 
             If rbtnFullIncremental.SelectedIndex = 0 Then
@@ -508,7 +508,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub rbtnRestoreType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnRestoreType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnRestoreType.SelectedIndexChanged
         Try
 
             If rbtnRestoreType.SelectedIndex = 0 Then
@@ -532,7 +532,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Try
 
             ' Closing is abandoned when the settings cannot be saved. Otherwise Close still passes
@@ -549,7 +549,7 @@ Partial Public Class frmBackupRestore
         End Try
     End Sub
 
-    Private Sub tmrMediaCheck_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmrMediaCheck_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrMediaCheck.Tick
         Try
             ' Set once a backup starts, so late ticks leave the buttons alone.
             If blnTimerStop = True Then Exit Sub

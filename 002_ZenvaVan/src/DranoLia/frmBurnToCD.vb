@@ -595,7 +595,7 @@ Public Class frmBurnToCD
         End Try
     End Function
 
-    Private Sub lblUsedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub lblUsedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblUsedSpace.Paint
         Try
             Dim br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Blue, Color.Blue, Drawing2D.LinearGradientMode.Horizontal)
             e.Graphics.FillRectangle(br, e.ClipRectangle)
@@ -607,7 +607,7 @@ Public Class frmBurnToCD
         End Try
     End Sub
 
-    Private Sub lblSelectedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub lblSelectedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblSelectedSpace.Paint
         Try
             Dim br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Yellow, Color.Azure, Drawing2D.LinearGradientMode.ForwardDiagonal)
             e.Graphics.FillRectangle(br, e.ClipRectangle)
@@ -619,7 +619,7 @@ Public Class frmBurnToCD
         End Try
     End Sub
 
-    Private Sub lblExceedSize_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub lblExceedSize_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblExceedSize.Paint
         Try
             Dim br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Red, Color.Azure, Drawing2D.LinearGradientMode.ForwardDiagonal)
             e.Graphics.FillRectangle(br, e.ClipRectangle)

@@ -11,12 +11,12 @@ Public Class frmDeleteRecurrenceTask
             ' Index 0 passes True (this occurrence only). Any other index, including no selection,
             ' deletes the entire task.
             If rbtnDeleteOptions.SelectedIndex = 0 Then
-                Dim objTask As New clsTaskManipulation(Nothing, Nothing)
+                Dim objTask As New clsTaskManipulation()
 
                 objTask.DeleteTask(True)
                 objTask = Nothing
             Else
-                Dim objTask As New clsTaskManipulation(Nothing, Nothing)
+                Dim objTask As New clsTaskManipulation()
 
                 objTask.DeleteTask(False)
                 objTask = Nothing

@@ -54,7 +54,6 @@ Partial Public Class frmEditCabinetFolder
     Dim dsDefProp As New DataSet
     Dim dsAssgProp As New DataSet
     Dim blnCCSet As Boolean = False
-    Dim rpilookupedit As New RepositoryItemLookUpEdit
 
     'Form overrides dispose to clean up the component list.
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -393,15 +393,15 @@ Partial Public Class frmMain
                     ' tag shorter than 2 characters throws here and ends the loop for the
                     ' remaining siblings.
                     If trvnode1.Tag.ToString.Substring(0, 2) = "DR" Then
-                        trvnode1.HasChildren = HasFolderDocs(trvnode1("Path"))
+                        trvnode1.HasChildren = clsTree.HasFolderDocs(trvnode1("Path"))
                     Else
-                        trvnode1.HasChildren = HasFolderDocs(trvnode1.Tag)
+                        trvnode1.HasChildren = clsTree.HasFolderDocs(trvnode1.Tag)
                     End If
                 ElseIf trvnode1.Expanded = False And Not trvnode1.FirstNode Is Nothing Then
                     ' Collapsed nodes drop their loaded children so that expanding them loads them
                     ' fresh. Only HasChildren is kept up to date.
                     trvnode1.Nodes.Clear()
-                    trvnode1.HasChildren = HasFolderDocs(trvnode1.Tag)
+                    trvnode1.HasChildren = clsTree.HasFolderDocs(trvnode1.Tag)
 
                 ElseIf Not trvnode1.FirstNode Is Nothing And trvnode1.Expanded = True Then
                     addChildNode(trvnode1)
@@ -465,7 +465,7 @@ Partial Public Class frmMain
                         ' selected image.
                         ptrtreeNode = trvExplorer.AppendNode(New Object() {rdrDataReader(1)}, node.Id, -1, intIcon, intIcon)
                         ptrtreeNode.Tag = rdrDataReader(0)
-                        ptrtreeNode.HasChildren = HasFolderDocs(rdrDataReader(0))
+                        ptrtreeNode.HasChildren = clsTree.HasFolderDocs(rdrDataReader(0))
                         ptrtreeNode("Path") = rdrDataReader(3)
 
                     Else
@@ -482,7 +482,7 @@ Partial Public Class frmMain
 
                         ptrtreeNode = trvExplorer.AppendNode(New Object() {rdrDataReader(1)}, node.Id, -1, StateIndex, StateIndex)
                         ptrtreeNode.Tag = rdrDataReader(0)
-                        ptrtreeNode.HasChildren = HasFolderDocs(rdrDataReader(0))
+                        ptrtreeNode.HasChildren = clsTree.HasFolderDocs(rdrDataReader(0))
                         ' Column 1 holds a chain of IDs. A parent path "A\FD1" and a child ID
                         ' "FD7" give "A\FD1\FD7".
                         ptrtreeNode(1) = node(1) & "\" & rdrDataReader(0)

@@ -29,7 +29,6 @@ Imports DevExpress.XtraBars
 Imports System.Threading.Thread
 Imports System.Net.WebRequestMethods
 Imports DevExpress.XtraEditors.Controls
-Imports Interop.Shell32
 Imports DranoLia.IWshRuntimeLibrary
 Imports Microsoft.Win32.TaskScheduler
 Imports System.Management.ManagementObject
@@ -327,7 +326,7 @@ Partial Public Class frmMain
         Finally
         End Try
     End Sub
-    Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Try
             ' Without an explicit exit, closing only hides the form and cancels the close, so the
             ' application stays running behind dvNotify.

@@ -104,7 +104,7 @@ Partial Public Class frmMain
             End If
         End Try
     End Sub
-    Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Try
             ' The form is shown only when not silent and the connect mode is neither 2 nor 3.
             ' Otherwise the silent flag is cleared, so it hides the form for one activation only;

@@ -23,7 +23,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
             strTaskId = Me.gvTasks.GetFocusedRowCellValue("TASKID")
-            oTask = New clsTaskManipulation(Nothing, Nothing)
+            oTask = New clsTaskManipulation()
             oTask.EditTask(Me.gvTasks.GetRowCellValue(Me.gvTasks.FocusedRowHandle, "STATUS"))
             setFocus()
         Catch ex As Exception
@@ -48,7 +48,7 @@ Partial Public Class frmMain
                 frm.Height = 116
                 frm.TopMost = True
                 If frm.ShowDialog(Me) = Windows.Forms.DialogResult.Yes Then
-                    oTask = New clsTaskManipulation(Nothing, Nothing)
+                    oTask = New clsTaskManipulation()
                     oTask.DeleteTask(False)
                 End If
             Else
@@ -72,7 +72,7 @@ Partial Public Class frmMain
             If Me.gvTasks.RowCount = 0 Then Exit Sub
 
             strTaskId = Me.gvTasks.GetFocusedRowCellValue("TASKID")
-            oTask = New clsTaskManipulation(Nothing, Nothing)
+            oTask = New clsTaskManipulation()
             ' Both branches read the focused row's PRIORITY: H becomes N and any other value
             ' becomes H.
             If Me.trvTask.Visible = True Then
@@ -104,7 +104,7 @@ Partial Public Class frmMain
             If Mouse_RightClick = True Then Exit Sub
             If Me.gvTasks.RowCount = 0 Then Exit Sub
             strTaskId = Me.gvTasks.GetFocusedRowCellValue("TASKID")
-            oTask = New clsTaskManipulation(Nothing, Nothing)
+            oTask = New clsTaskManipulation()
             ' Both branches read the focused row, so the result is the same either way: C becomes
             ' D and any other status becomes C.
             If Me.trvTask.Visible = True Then

@@ -127,7 +127,7 @@ Partial Public Class frmMain
             trvExplorer.Columns(0).OptionsColumn.AllowSort = False
             ' In silent mode the form stays hidden, but the rest of loading still runs.
             If blnSilent = False Then Me.Visible = True
-            GetPersonalTasks()
+            refreshPersonalTasks()
             ' Only the exact string "False" enables reminders. Any other value, including an empty
             ' one, turns the timer off.
             If getXml("donotpopupreminder") = "False" Then
@@ -146,7 +146,7 @@ Partial Public Class frmMain
 
             ' If the key does not exist, OpenSubKey returns Nothing. The call then throws and the
             ' rest of LoadMain is skipped.
-            Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("DVHandle", Me.Handle)
+            Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
 
             ' Tray icon image index 0 is used here. Indexes 1 and 2 are used in connect modes 2
             ' and 3, and index 3 is used for tasks.
@@ -206,7 +206,7 @@ Partial Public Class frmMain
     End Function
 #End Region
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.Text = strDVTitleLong
             LoadApplicationIcon(Me)
@@ -242,6 +242,8 @@ Partial Public Class frmMain
             ' AutoFileTasks runs only after a successful load in modes 1 and 3.
             Select Case strConnectMode
                 Case 1
+                    ' The document store is moved and copied through mySocket.
+                    mySocket = New clsClientSocket()
                     LoadMain()
                     Call AutoFileTasks()
                 Case 2

@@ -1,4 +1,5 @@
 Namespace DranoLia
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

@@ -499,7 +499,7 @@ Partial Public Class frmMain
                 End If
             Next
 
-            objTM = New clsTaskManipulation(Nothing, Nothing)
+            objTM = New clsTaskManipulation()
             objTM.AddTask()
 
             Dim obi As BarItemLink

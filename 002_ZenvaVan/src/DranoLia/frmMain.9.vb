@@ -407,7 +407,7 @@ Partial Public Class frmMain
                 Dim strParts() As String
 
                 If strPart = "DR" Then
-                    frmScan = New frmScanner(tnNode.Item("Path"), tnNode.Item("Folder"))
+                    frmScan = New frmScanner(tnNode.Item("Path"), tnNode.Item("Folder"), False)
                 ElseIf strPart = "FD" Then
                     Dim strPath1 As String = GetPath(tnNode.Tag, "N")
                     ' The value from GetPath is split on ">". Part 0 is passed as the path
@@ -417,7 +417,7 @@ Partial Public Class frmMain
                     If strParts(0) = False Then
                         Exit Sub
                     End If
-                    frmScan = New frmScanner(strParts(0), strParts(1))
+                    frmScan = New frmScanner(strParts(0), strParts(1), False)
                 End If
 
                 frmScan.ShowDialog()

@@ -11,7 +11,7 @@ Partial Public Class frmNewCabinetFolder
             ' height used by cmdAdvance_Click.
             strFrmHeight = Me.Height
             LoadApplicationIcon(Me)
-            cmdAdvance.Image = CType(ImageCollection.Item(1), Image)
+            cmdAdvance.Image = CType(ImageCollection(1), Image)
 
             If blnFolder Then
                 ' expandNewCab is toggled only for folders in cmdAdvance_Click, so a folder form
@@ -567,12 +567,12 @@ Partial Public Class frmNewCabinetFolder
             End If
             If Me.Height < strFrmHeight Then
                 Me.Height = strFrmHeight
-                cmdAdvance.Image = CType(ImageCollection.Item(0), Image)
+                cmdAdvance.Image = CType(ImageCollection(0), Image)
             Else
                 ' Collapsing hides the tab control plus a 5 pixel margin. For example, a 400-pixel
                 ' form with a 200-pixel tab becomes 195 pixels tall.
                 Me.Height = Me.Height - tabbctrlNew.Height - 5
-                cmdAdvance.Image = CType(ImageCollection.Item(1), Image)
+                cmdAdvance.Image = CType(ImageCollection(1), Image)
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)

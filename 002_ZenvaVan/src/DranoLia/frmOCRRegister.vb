@@ -186,14 +186,14 @@ Public Class frmOCRRegister
             ValidateKeyDVP3 = False
             Exit Function
         End If
-        If Not Mid(strKey1, 1, 1) = Right(strKey5, 1) Then
+        If Not Mid(strKey1, 1, 1) = Strings.Right(strKey5, 1) Then
             ValidateKeyDVP3 = False
             Exit Function
         End If
         strKey6 = strKey1 & strKey2 & strKey3 & strKey4 & strKey5
         strKey7 = Mid(strKey6, 1, 3) & Mid(strKey6, 6, 2) & Mid(strKey6, 9, 1) & Mid(strKey6, 14, 3) & Mid(strKey6, 19, 1)
         strKey8 = Mid(strKey6, 4, 2) & Mid(strKey6, 8, 1) & Mid(strKey6, 10, 4) & Mid(strKey6, 17, 2) & Mid(strKey6, 20, 1)
-        strRightKey7 = Right(strKey6, 5)
+        strRightKey7 = Strings.Right(strKey6, 5)
         If Not Mid(strRightKey7, 1, 1) = Mid(strKey7, 5, 1) Then
             ValidateKeyDVP3 = False
             Exit Function
@@ -202,26 +202,26 @@ Public Class frmOCRRegister
             ValidateKeyDVP3 = False
             Exit Function
         End If
-        If Not Right(strRightKey7, 1) = Mid(strKey7, 1, 1) Then
+        If Not Strings.Right(strRightKey7, 1) = Mid(strKey7, 1, 1) Then
             ValidateKeyDVP3 = False
             Exit Function
         End If
         For i = 1 To Len(strKey8)
-            strKey11 = strKey11 & Right(Asc(Mid(strKey8, i, 1)) - 65, 1)
+            strKey11 = strKey11 & Strings.Right(Asc(Mid(strKey8, i, 1)) - 65, 1)
         Next
         For i = 1 To Len(strKey7)
-            strKey12 = strKey12 & Right(Asc(Mid(strKey7, i, 1)), 1)
+            strKey12 = strKey12 & Strings.Right(Asc(Mid(strKey7, i, 1)), 1)
         Next
         If Not strKey11 = strKey12 Then
             ValidateKeyDVP3 = False
             Exit Function
         End If
         For i = 1 To Len(strKey8)
-            intCount = intCount + CInt(Right(Asc(Mid(strKey8, i, 1)) - 65, 1))
+            intCount = intCount + CInt(Strings.Right(Asc(Mid(strKey8, i, 1)) - 65, 1))
         Next
         strKey11 = intCount
         strRightKey7 = Mid(strRightKey7, 3, 2)
-        strRightKey7 = Right(Asc(Mid(strRightKey7, 1, 1)) - 65, 1) & Right(Asc(Mid(strRightKey7, 2, 1)) - 65, 1)
+        strRightKey7 = Strings.Right(Asc(Mid(strRightKey7, 1, 1)) - 65, 1) & Strings.Right(Asc(Mid(strRightKey7, 2, 1)) - 65, 1)
         If Not strKey11 = ReverseString(strRightKey7) Then
             ValidateKeyDVP3 = False
             Exit Function
@@ -246,7 +246,7 @@ Public Class frmOCRRegister
             Exit Function
         End If
 
-        If Not Mid(strKey1, 2, 1) = Right(strKey5, 1) Then
+        If Not Mid(strKey1, 2, 1) = Strings.Right(strKey5, 1) Then
             ValidateKeyOCRProf = False
             Exit Function
         End If
@@ -254,7 +254,7 @@ Public Class frmOCRRegister
         strKey7 = Mid(strKey6, 1, 3) & Mid(strKey6, 6, 2) & Mid(strKey6, 9, 1) & Mid(strKey6, 14, 3) & Mid(strKey6, 19, 1)
         strKey8 = Mid(strKey6, 4, 2) & Mid(strKey6, 8, 1) & Mid(strKey6, 10, 4) & Mid(strKey6, 17, 2) & Mid(strKey6, 20, 1)
 
-        strRightKey7 = Right(strKey6, 5)
+        strRightKey7 = Strings.Right(strKey6, 5)
 
         If Not Mid(strRightKey7, 1, 1) = Mid(strKey7, 5, 1) Then
             ValidateKeyOCRProf = False
@@ -273,10 +273,10 @@ Public Class frmOCRRegister
         ' digit of the code of the strKey7 character; "C" (67) gives 2, which "R" (82) matches. A
         ' character below "A" gives a negative value, so "0" (48) gives -17 and then "7".
         For i = 1 To Len(strKey8)
-            strKey11 = strKey11 & Right(Asc(Mid(strKey8, i, 1)) - 65, 1)
+            strKey11 = strKey11 & Strings.Right(Asc(Mid(strKey8, i, 1)) - 65, 1)
         Next
         For i = 1 To Len(strKey7)
-            strKey12 = strKey12 & Right(Asc(Mid(strKey7, i, 1)), 1)
+            strKey12 = strKey12 & Strings.Right(Asc(Mid(strKey7, i, 1)), 1)
         Next
         If Not strKey11 = strKey12 Then
             ValidateKeyOCRProf = False
@@ -287,12 +287,12 @@ Public Class frmOCRRegister
         ' a sum of 34 needs digits 4 and 3 there. A sum under 10 has one character and can never
         ' match.
         For i = 1 To Len(strKey8)
-            intCount = intCount + CInt(Right(Asc(Mid(strKey8, i, 1)) - 65, 1))
+            intCount = intCount + CInt(Strings.Right(Asc(Mid(strKey8, i, 1)) - 65, 1))
         Next
 
         strKey11 = intCount
         strRightKey7 = Mid(strRightKey7, 3, 2)
-        strRightKey7 = Right(Asc(Mid(strRightKey7, 1, 1)) - 65, 1) & Right(Asc(Mid(strRightKey7, 2, 1)) - 65, 1)
+        strRightKey7 = Strings.Right(Asc(Mid(strRightKey7, 1, 1)) - 65, 1) & Strings.Right(Asc(Mid(strRightKey7, 2, 1)) - 65, 1)
 
         If Not strKey11 = ReverseString(strRightKey7) Then
             ValidateKeyOCRProf = False

@@ -27,7 +27,7 @@ Partial Public Class frmOptions
             CheckoutOptionDisp()
             tcOptions.ShowTabHeader = DevExpress.Utils.DefaultBoolean.True
             'showen the options checked as per the registry
-            chkStartDV.Checked = IIf(Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).GetValue("ShowOpenDV") = 0, False, True)
+            chkStartDV.Checked = IIf(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).GetValue("ShowOpenDV") = 0, False, True)
             Try
                 ' blnCheckStatus is True only while the Word add-in state is copied into the
                 ' checkbox. If the Word key is missing, the Catch skips the reset below and the
@@ -49,13 +49,13 @@ Partial Public Class frmOptions
             ' Turning startup off stores an empty string rather than deleting the value, so the
             ' empty string here means "off".
             cbxStartDocsvault.Checked = IIf(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).GetValue("DVPro") = "", False, True)
-            chkIndex_Disable.Checked = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro").GetValue("DonotPromptIdx")
+            chkIndex_Disable.Checked = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DonotPromptIdx")
             chkPdfOpen.Checked = useDVPDFView
             chkEvenRows.Checked = alternateRow
             chkOddRows.Checked = colorOddrows
             cbxStartDocsvault.Focus()
             lblIcon.Image = imglstOption.Images(0)
-            chkOCR.Checked = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro").GetValue("OCRService")
+            chkOCR.Checked = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRService")
             blnOCRChange = False
             blnIdxRights = True
         Catch ex As Exception
@@ -126,7 +126,7 @@ Partial Public Class frmOptions
                         txtRepository.Text = strDocsLocation
                         ' Only 15, 30 and 45 are mapped. Any other stored value leaves the current
                         ' selection unchanged.
-                        Select Case Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro").GetValue("optimizeDays")
+                        Select Case Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("optimizeDays")
                             Case "15"
                                 cmbOptInterval.SelectedIndex = 0
                             Case "30"
@@ -358,7 +358,7 @@ Partial Public Class frmOptions
             ' ShowOpenDV is stored as the string "1" or "0". The load code compares it with 0
             ' through conversion.
             Dim showdv As Integer = IIf(chkStartDV.Checked = True, 1, 0)
-            Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("ShowOpenDV", showdv.ToString)
+            Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("ShowOpenDV", showdv.ToString)
             'to hide or unhide row colors
             alternateRow = chkEvenRows.Checked
             colorOddrows = chkOddRows.Checked
@@ -436,13 +436,13 @@ Partial Public Class frmOptions
             ' The stored value is the string "True" or "False", and it is compared to the Boolean
             ' checkbox by conversion. A missing key makes OpenSubKey return Nothing, and the
             ' exception is logged below.
-            If chkIndex_Disable.Checked <> Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro").GetValue("DonotPromptIdx") Then
+            If chkIndex_Disable.Checked <> Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DonotPromptIdx") Then
                 Dim objIndex As New ClsIndexing
                 If chkIndex_Disable.Checked Then
-                    Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("DonotPromptIdx", "True")
+                    Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DonotPromptIdx", "True")
                     objIndex.RemoveIndexing(strDocsPath)
                 Else
-                    Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("DonotPromptIdx", "False")
+                    Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DonotPromptIdx", "False")
                     ' If creating the index fails, the user can choose to quit. End then stops the
                     ' process at once, after Application.Exit.
                     If objIndex.CreateIndexing(strDocsPath) = False Then
@@ -465,10 +465,10 @@ Partial Public Class frmOptions
     Public Sub ocr_service()
         Try
             If chkOCR.Checked = True Then
-                Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRService", "True")
+                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRService", "True")
                 Disable_OCR()
             Else
-                Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRService", "False")
+                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRService", "False")
                 Enable_OCR()
             End If
         Catch ex As Exception

@@ -43,7 +43,7 @@ Partial Public Class frmOptions
                 Me.Cursor = Cursors.WaitCursor
                 ' DocsLocation must end with a backslash, because "Docs\" is appended straight to
                 ' it here and in ExportDocs.
-                DocFolderPath = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("DocsLocation")
+                DocFolderPath = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DocsLocation")
                 Dim PB As New DevExpress.Utils.WaitDialogForm("", "Export Repository in progress..." & vbCrLf & "Please wait...", New Size(250, 75), Me)
                 Application.DoEvents()
 

@@ -357,7 +357,7 @@ Partial Public Class frmPdfEditor
     ''' This repeats the selection dispatch using the object already held in objpdf, without
     ''' querying the control again. Any type not listed falls through to the ellipse view.
     ''' </summary>
-    Private Sub AxVSPDFEdit1_OnClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AxVSPDFEdit1_OnClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxVSPDFEdit1.OnClick
         Try
             If objpdf IsNot Nothing Then
                 objpdf.getBounds(tx, ty, wd, hg)

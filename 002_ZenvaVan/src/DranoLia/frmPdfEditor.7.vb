@@ -501,7 +501,7 @@ Partial Public Class frmPdfEditor
         End Try
     End Sub
     ''' <summary>set content for annotation, update text in selected annotation object</summary>
-    Private Sub txtAppContents_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtAppContents_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAppContents.KeyDown
         Try
             If e.KeyCode = Keys.Enter Then
                 ' Annotation edits are written only when an annotation object is selected. The box
@@ -517,7 +517,7 @@ Partial Public Class frmPdfEditor
         End Try
     End Sub
     ''' <summary>set title for annotation, update text in selected annotation object</summary>
-    Private Sub txttitle_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txttitle_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txttitle.KeyDown
         Try
             If e.KeyCode = Keys.Enter Then
                 If objann Is Nothing Then Exit Sub
@@ -531,7 +531,7 @@ Partial Public Class frmPdfEditor
         End Try
     End Sub
     ''' <summary>set subject for annotation, update text in selected annotation object</summary>
-    Private Sub txtsubject_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtsubject_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtsubject.KeyDown
         Try
             If e.KeyCode = Keys.Enter Then
                 If objann Is Nothing Then Exit Sub

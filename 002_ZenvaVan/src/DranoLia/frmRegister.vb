@@ -93,12 +93,12 @@ Public Class frmRegister
                         strEncryptedKey = Encrypt(strKey, "<PASS_PHRASE>", "<SALT_VALUE>", _
                                 "MD5", 9, "<INIT_VECTOR>", 192)
 
-                        Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True).SetValue("DVPKEY", strEncryptedKey)
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVPKEY", strEncryptedKey)
                         StrCompanyName = Encrypt(txtFName.Text & " " & txtLname.Text, _
                     "<PASS_PHRASE>", "<SALT_VALUE>", "MD5", 9, _
                     "<INIT_VECTOR>", 192)
 
-                        Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True).SetValue("DVPUSER", StrCompanyName)
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVPUSER", StrCompanyName)
                         If blnRegIn Then
                             objMain.mnuActivateMelranexOCR.Enabled = True
                         End If
@@ -256,7 +256,7 @@ Public Class frmRegister
                 End
             Else
                 If blnSilent Then
-                    Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True).SetValue("RegHandle", "Nothing")
+                    Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("RegHandle", "Nothing")
                     blnRegistration = False
                     objMain.Visible = True
                     objMain.setFocus()

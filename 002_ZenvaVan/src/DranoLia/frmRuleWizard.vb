@@ -111,7 +111,7 @@ Public Class frmRuleWizard
 
             Dim objRegistry As Microsoft.Win32.RegistryKey
             Dim strRegPath As String
-            strRegPath = "Software\Melranex\NorlaRel"
+            strRegPath = "Software\Melranex\DVPro"
             ' OpenSubKey returns Nothing when the key is missing. GetValue then throws, and the
             ' outer Catch skips the rest of the grid setup.
             objRegistry = Registry.CurrentUser.OpenSubKey(strRegPath, False)

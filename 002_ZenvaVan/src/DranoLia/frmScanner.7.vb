@@ -14,7 +14,6 @@ Namespace DranoLia
 Partial Public Class frmScanner
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Public Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 
 #Region "Show Scanner Inteface"
 

@@ -1010,7 +1010,7 @@ Public Class frmTask
             ' are left alone.
             For Each ctl As Control In objMain.tcMain.SelectedTabPage.Controls
                 If TypeOf ctl Is DevExpress.XtraGrid.GridControl Then
-                    Dim taskmanipulation As New clsTaskManipulation(Nothing, Nothing)
+                    Dim taskmanipulation As New clsTaskManipulation()
                     taskmanipulation.RefreshDataSource()
                 End If
             Next

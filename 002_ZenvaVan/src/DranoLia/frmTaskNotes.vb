@@ -229,7 +229,7 @@ Public Class frmTaskNotes
             ' One refresh runs per grid control on the selected tab page.
             For Each c As Control In objMain.tcMain.SelectedTabPage.Controls
                 If TypeOf c Is DevExpress.XtraGrid.GridControl Then
-                    objtaskmanipulation = New clsTaskManipulation(Nothing, Nothing)
+                    objtaskmanipulation = New clsTaskManipulation()
                     objtaskmanipulation.RefreshDataSource()
                 End If
             Next

@@ -255,7 +255,7 @@ Partial Public Class frmPdfEditor
     ''' The viewer tool is reset to vstNone before the property panel opens, so the next click on
     ''' the page does not carry on drawing or placing with the previous tool.
     ''' </summary>
-    Private Sub AxVSPDFEdit1_OnDblClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AxVSPDFEdit1_OnDblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxVSPDFEdit1.OnDblClick
         Try
             AxVSPDFEdit1.ViewerTool = vstNone
             pnlproperty.Visible = True

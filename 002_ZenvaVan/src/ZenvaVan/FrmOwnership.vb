@@ -27,7 +27,7 @@ Public Class FrmOwnership
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             Else
-                DevExpress.XtraEditors.XtraMessageBox.Show(Message("A90"), CStr(strDVTitleClient), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A90"), CStr(strDVTitleClient), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
         Catch ex As Exception

@@ -19,48 +19,6 @@ Partial Public Class clsFile
     End Enum
     '''-------------------------------------------------------------------------
     ''' <summary>
-    ''' Its Used for checking whether the folder is has drive letter or not.
-    ''' </summary>
-    ''' <param name="strDrive">its Contains Drive Name</param>
-    ''' <returns>TRUE when the given folder has drive other wise returns false</returns>
-    '''-------------------------------------------------------------------------
-    Public Shared Function IsDrive1(ByVal strDrive As String) As Boolean
-
-        Dim booDrive As Boolean = False
-        Try
-            ' Only the first character is compared against Chr(65) to Chr(90), A to Z; lowercase
-            ' matching follows Option Compare. No colon is checked, so "C:\Docs" and "Cabinet"
-            ' both return True.
-            For sht As Short = 65 To 90
-
-                ' An empty or Nothing strDrive throws at Substring; the exception is logged and
-                ' False is returned.
-                If StrComp(Chr(sht).ToString(), strDrive.Substring(0, 1)) = 0 Then
-
-                    booDrive = True
-                    Exit For
-                Else
-                    booDrive = False
-                End If
-
-            Next
-            If booDrive Then
-                Return True
-            ElseIf Not booDrive Then
-                Return False
-
-            End If
-
-
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If show_error Then MessageBox.Show(ex.ToString)
-
-        End Try
-
-    End Function
-    '''-------------------------------------------------------------------------
-    ''' <summary>
     ''' Its used to declare NotDoneFileFolder table to check folders id having invalid characters or not
     ''' </summary>
     '''-------------------------------------------------------------------------

@@ -259,7 +259,7 @@ Public Class frmFlag
         Try
             strFlagID = gvFlg.GetRowCellValue((gvFlg.GetSelectedRows)(0), "flagid")
             If (gvFlg.GetSelectedRows)(0) >= 0 Then
-                If DevExpress.XtraEditors.XtraMessageBox.Show(Message("A268"), "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+                If DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A268"), "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     ' The flag's assignments are deleted along with its master row.
                     objDB.cmdExecuteNonQuery("Delete from FLAGMASTER where FLAGID ='" & Replace(strFlagID, "'", "''") & "'")
                     objDB.cmdExecuteNonQuery("Delete from FLAGASSIGN where FLAGID ='" & Replace(strFlagID, "'", "''") & "'")
@@ -306,7 +306,7 @@ Public Class frmFlag
             ' cmbIcon.Tag holds the chosen image index (see SelectedIndexChanged). An empty name
             ' or no image gives message A189.
             If txtFlgName.Text.Trim = "" Or cmbIcon.Tag Is Nothing OrElse cmbIcon.Tag.ToString = "" Then
-                DevExpress.XtraEditors.XtraMessageBox.Show(Message("A189"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+                DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A189"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 Exit Sub
             Else
                 If strRecMode = "Add" Then
@@ -315,11 +315,11 @@ Public Class frmFlag
                     c = objDB.cmdExecuteScalar("Select count(*) from FLAGMASTER WHERE FLGNAME ='" & _
                     Replace(txtFlgName.Text, "'", "''") & "' OR FLAGIMAGEID =" & cmbIcon.Tag)
                     If CDbl(c) > 0 Then
-                        DevExpress.XtraEditors.XtraMessageBox.Show(Message("A194"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A194"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
                     ' The same trimmed id is written to the database row and to the grid row.
-                    strFlagID = MainModule.GETMAXNO("FLAG", "", 10)
+                    strFlagID = CStr(MainModule.Max_ID("cast(FLAGID as integer)", "FLAGMASTER"))
                     objDB.cmdExecuteNonQuery("Insert into FLAGMASTER VALUES('" & strFlagID.Trim() & "','" & Replace(txtFlgName.Text.Trim, "'", "''") & "'," & cmbIcon.Tag & ")")
                     drRow = dsFlg.Tables(0).NewRow
                     drRow("flagid") = strFlagID.Trim()
@@ -337,7 +337,7 @@ Public Class frmFlag
                     c = objDB.cmdExecuteScalar("Select count(*) from FLAGMASTER WHERE FLAGID <> '" & Replace(gvFlg.GetRowCellValue(gvFlg.FocusedRowHandle, "flagid").ToString, "'", "''") & "'AND (FLGNAME ='" & _
                 Replace(txtFlgName.Text, "'", "''") & "' OR FLAGIMAGEID =" & cmbIcon.Tag & ")")
                     If CDbl(c) > 0 Then
-                        DevExpress.XtraEditors.XtraMessageBox.Show(Message("A194"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A194"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
                     objDB.cmdExecuteNonQuery("Update FLAGMASTER SET FLGNAME ='" & Replace(txtFlgName.Text.Trim, "'", "''") & "',FLAGIMAGEID =" & cmbIcon.Tag & " where FLAGID ='" & _

@@ -290,20 +290,6 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Public Sub SocketLoadMain()
-        Try
-            If strConnectMode = True Then
-                mySocket = New clsClientSocket()
-                LoadMain()
-                Me.Visible = True
-            End If
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-
-            If show_error = True Then MessageBox.Show(ex.ToString)
-
-        End Try
-    End Sub
 
 
 #End Region

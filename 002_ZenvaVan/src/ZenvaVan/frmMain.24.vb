@@ -30,21 +30,6 @@ Partial Public Class frmMain
 
 #Region "Declarations"
     ''' <summary>
-    ''' Sets paste from clipboard file-drop data alone. Unlike the menu routines below, it ignores
-    ''' arrCutCopyList, so pending cut or copy items do not enable paste here.
-    ''' </summary>
-    Private Sub HandlePasteMenu()
-        Dim data As New DataObject()
-        data = Clipboard.GetDataObject
-        If data.GetDataPresent(DataFormats.FileDrop) Then
-            tbtnPaste.Enabled = True
-            mnuPaste.Enabled = True
-        Else
-            tbtnPaste.Enabled = False
-            mnuPaste.Enabled = False
-        End If
-    End Sub
-    ''' <summary>
     ''' Sets list and toolbar commands for a right click in the file list. Strstring selects the
     ''' case: 2 for empty space, 4 and 5 for a selection. strFileFolder qualifies it ("T", "S",
     ''' "FD", "FL"), and the default "E" matches none of them.

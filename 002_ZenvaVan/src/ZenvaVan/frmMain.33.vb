@@ -12,63 +12,6 @@ Partial Public Class frmMain
 
     'Reference of Search Form
 
-    ''' <summary>
-    ''' Enables the task toolbar for the focused row in gvTasks. Other users' tasks can be edited
-    ''' and marked done but not deleted or reprioritised; a row with no OWNERID only allows a new
-    ''' task; the user's own task enables everything, with priority only while STATUS is "C".
-    ''' </summary>
-    Public Sub SetDocumentTaskToolbar()
-        Dim blnSuccess As Boolean
-        Try
-            If blnSuccess = False Then
-                If gvTasks.GetRowCellValue(gvTasks.FocusedRowHandle, "OWNERID") <> Nothing AndAlso gvTasks.GetRowCellValue(gvTasks.FocusedRowHandle, "OWNERID").ToString.Trim <> strUserId Then
-                    Me.picNewTask.Enabled = True
-                    Me.picDeleteTask.Enabled = False
-                    Me.picTaskPriority.Enabled = False
-                    Me.picEditTask.Enabled = True
-                    Me.picMarkDone.Enabled = True
-                ElseIf gvTasks.GetRowCellValue(gvTasks.FocusedRowHandle, "OWNERID") = Nothing Then
-                    Me.picNewTask.Enabled = True
-                    Me.picEditTask.Enabled = False
-                    Me.picDeleteTask.Enabled = False
-                    Me.picTaskPriority.Enabled = False
-                    Me.picMarkDone.Enabled = False
-                Else
-                    Me.picNewTask.Enabled = True
-                    Me.picEditTask.Enabled = True
-                    Me.picDeleteTask.Enabled = True
-                    If gvTasks.GetRowCellValue(gvTasks.FocusedRowHandle, "STATUS") = "C" Then
-                        Me.picTaskPriority.Enabled = True
-                    Else
-                        Me.picTaskPriority.Enabled = False
-                    End If
-                    Me.picMarkDone.Enabled = True
-                End If
-            Else
-                Me.picNewTask.Enabled = False
-                Me.picEditTask.Enabled = False
-                Me.picDeleteTask.Enabled = False
-                Me.picTaskPriority.Enabled = False
-                Me.picMarkDone.Enabled = False
-            End If
-
-            ' This runs after the owner checks and overrides them, so an empty grid leaves only
-            ' New Task enabled.
-            If gvTasks.RowCount = 0 Then
-                Me.picEditTask.Enabled = False
-                Me.picDeleteTask.Enabled = False
-                Me.picTaskPriority.Enabled = False
-                Me.picMarkDone.Enabled = False
-            End If
-        Catch ex As Exception
-            ' Errors are always logged and shown in a message box only when show_error is set.
-            WriteLog(ex.ToString)
-
-            If show_error = True Then
-                MessageBox.Show(ex.ToString)
-            End If
-        End Try
-    End Sub
 
     Private Sub popTabNewTab_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popTabNewTab.ItemClick
         Try

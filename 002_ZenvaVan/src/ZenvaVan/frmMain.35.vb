@@ -353,60 +353,6 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Public Sub CloseTabLocalComputer(ByVal strDeletedID As String)
-        Try
-            ' Nothing or an empty string does nothing.
-            If Not strDeletedID Is Nothing And Not strDeletedID = "" Then
-                ' The trailing "@" is trimmed so Split yields no trailing empty entry. InStr with
-                ' an empty search string returns a position above zero, so an empty entry would
-                ' match every tab. Example: "C:\a@C:\b@" gives "C:\a" and "C:\b".
-                If strDeletedID.EndsWith("@") Then strDeletedID = strDeletedID.Substring(0, strDeletedID.Length - 1)
-                Dim arr() As String = Split(strDeletedID, "@")
-
-
-                Dim i As Short
-                Dim j As Short
-                Dim tabcnt As Short = 0
-                ' The loop walks backwards so that RemoveAt(j) does not shift pages that are still
-                ' to be visited.
-                For j = objMain.tcmain.TabPages.Count - 1 To 0 Step -1
-                    ' Tabs whose Tag contains "<" are skipped and not counted. tabcnt ends as the
-                    ' number of the other tabs that were not removed, so zero means none of them
-                    ' is left.
-                    If objMain.tcmain.TabPages.Item(j).Tag.ToString.IndexOf("<") < 0 Then
-                        tabcnt = tabcnt + 1
-
-                        For i = 0 To arr.Length - 1
-                            ' This is a substring match, so deleting "C:\a" also matches a tab
-                            ' tagged "C:\a\b". A tab is removed only when its path exists neither
-                            ' as a folder nor as a file.
-                            If InStr(objMain.tcmain.TabPages.Item(j).Tag, arr(i)) > 0 Then
-                                If Not Directory.Exists(arr(i)) Then
-                                    If Not File.Exists(arr(i)) Then
-                                        tabcnt = tabcnt - 1
-
-                                        objMain.tcmain.TabPages.RemoveAt(j)
-                                    End If
-                                End If
-                            End If
-                        Next
-                    End If
-
-                Next
-                If tabcnt = 0 Then
-                    objMain.tcmain.SelectedTabPage = objMain.tcmain.TabPages.Item(objMain.tcmain.TabPages.Count - 1)
-
-                    ' Unless the grid was clicked, explorer focus moves to the parent node.
-                    If blnClickOnGrid = False Then trvExplorer.SetFocusedNode(trvExplorer.FocusedNode.ParentNode)
-                    If objMain.trvExplorer.Visible = False Then objMain.setModuleContext("Explorer")
-                End If
-            End If
-
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If show_error = True Then System.Windows.Forms.MessageBox.Show(ex.ToString)
-        End Try
-    End Sub
 
     Private Sub gvTasks_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gvTasks.MouseDown
         Try

@@ -432,32 +432,5 @@ Partial Public Class frmMain
             AxVSPDFEditmain.New()
         End Try
     End Sub
-    Public Sub DisposePicture()
-        Dim idx As Integer
-        Dim img As Object
-        Try
-            ' Task In, Task Out and Personal tabs are skipped entirely.
-            If Not (tcmain.SelectedTabPage.Tag = "<Task In>" OrElse tcmain.SelectedTabPage.Tag = "<Task Out>" OrElse tcmain.SelectedTabPage.Tag = "<Personal>") Then
-                For idx = 0 To gvActiveView.RowCount - 1
-                    ' Only rows tagged "c" release their thumbnails.
-                    If gvActiveView.GetRowCellValue(idx, "Tag") = "c" Then
-                        If Not gvActiveView.GetRowCellValue(idx, "Thumbnail") Is DBNull.Value Then
-                            ' Image thumbnails are disposed through a late-bound call, while byte
-                            ' arrays hold no handle and are only dereferenced.
-                            If Not TypeOf gvActiveView.GetRowCellValue(idx, "Thumbnail") Is Byte() Then
-                                gvActiveView.GetRowCellValue(idx, "Thumbnail").dispose()
-                            Else
-                                img = CType(gvActiveView.GetRowCellValue(idx, "Thumbnail"), Byte())
-                                img = Nothing
-                            End If
-                        End If
-                    End If
-                Next
-            End If
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If show_error Then MessageBox.Show(ex.ToString)
-        End Try
-    End Sub
 End Class
 End Namespace

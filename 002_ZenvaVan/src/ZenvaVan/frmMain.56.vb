@@ -29,11 +29,6 @@ Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 #Region "Declarations"
 
-    ''' <summary>
-    ''' A parameterless Sub signature, so any method bound to PasteMenu must take no arguments and
-    ''' return nothing. It is Private, so only frmMain code can use it.
-    ''' </summary>
-    Private Delegate Sub PasteMenu()
 
 #End Region
 

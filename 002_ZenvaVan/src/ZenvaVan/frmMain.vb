@@ -390,7 +390,6 @@ Partial Public Class frmMain
     Dim objfrmpswd As frmPdfPswd
 
 #Region "Paste"
-    Private SaveTabCrash As PasteMenu
 
 #End Region
 

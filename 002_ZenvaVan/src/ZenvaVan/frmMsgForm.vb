@@ -11,7 +11,7 @@ Public Class frmMsgForm
             LoadApplicationIcon(Me)
             Me.Text = strDVTitleClient
             ' Replaces the designer's placeholder label text when the form loads.
-            Me.lblConnMsg.Text = Message("A285")
+            Me.lblConnMsg.Text = MainModule.Message("A285")
         Catch ex As Exception
 
         End Try

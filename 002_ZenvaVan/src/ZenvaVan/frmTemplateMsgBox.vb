@@ -8,7 +8,7 @@ Public Class frmTemplateMsgBox
             Me.Text = strDVTitleClient
             ' Replaces the designer text with the configured messages; if loading fails, the
             ' designer text stays.
-            lblMsg.Text = Message("A216") & vbCrLf & vbCrLf & Message("A216a")
+            lblMsg.Text = MainModule.Message("A216") & vbCrLf & vbCrLf & MainModule.Message("A216a")
             Dim questionBmp As Bitmap = System.Drawing.SystemIcons.Question.ToBitmap()
             questionBmp.MakeTransparent(Color.Transparent)
             PictureEdit1.Image = questionBmp

@@ -580,7 +580,7 @@ Public Class frmWatchFolderWizard
             ' This check is repeated here because the Validating handler only warns and never
             ' cancels. It runs before BeginTran so that exiting early leaves no transaction open.
             If Not IO.Directory.Exists(txtwatchfolderpath.Text) Then
-                XtraMessageBox.Show(Message("WF3"), strDVTitleServer, MessageBoxButtons.OK)
+                XtraMessageBox.Show(MainModule.Message("WF3"), strDVTitleServer, MessageBoxButtons.OK)
                 txtwatchfolderpath.Focus()
                 Exit Sub
             End If
@@ -768,7 +768,7 @@ Public Class frmWatchFolderWizard
             ' This only warns and does not set e.Cancel, so focus can still leave the field.
             ' btnFinish_Click repeats the check.
             If Not IO.Directory.Exists(txtwatchfolderpath.Text) Then
-                XtraMessageBox.Show(Message("WF3"), strDVTitleServer, MessageBoxButtons.OK)
+                XtraMessageBox.Show(MainModule.Message("WF3"), strDVTitleServer, MessageBoxButtons.OK)
                 txtwatchfolderpath.Focus()
             End If
         Catch ex As Exception
