@@ -18,10 +18,10 @@ FBCONF=/etc/firebird/3.0
 VERSION=3.5          # SETTING.DBVERSION of the script; IsCorrectDB compares it with HKLM "version"
 
 # ---- Firebird server -------------------------------------------------------------------------
-# Dns.GetHostName() is the server name the client connects to; the server listens on localhost
-# only, so it must listen on all addresses when the host name does not resolve to 127.0.0.1.
+# Dns.GetHostName() is the server name the programs connect to, and Mono may resolve it to the machine's
+# own network address rather than 127.0.0.1: the server listens on all of this machine's addresses.
 fb_running() { pidof fbguard >/dev/null 2>&1 || pidof firebird >/dev/null 2>&1; }
-if ! getent ahostsv4 "$(hostname)" | grep -q '^127\.0\.0\.1 ' && grep -q '^RemoteBindAddress *= *localhost' "$FBCONF/firebird.conf"; then
+if grep -q '^RemoteBindAddress *= *localhost' "$FBCONF/firebird.conf"; then
     sed -i 's/^RemoteBindAddress *=.*/#RemoteBindAddress = localhost/' "$FBCONF/firebird.conf"
     if fb_running; then service firebird3.0 stop >/dev/null 2>&1 || true; fi
 fi
@@ -67,6 +67,10 @@ fi
 ln -sfn "Tab/DVPro.FDB" "${DATA}Tab\\DVPro.FDB"
 # 009, 015 and 020 spell it DVPro.fdb.
 ln -sfn "Tab/DVPro.FDB" "${DATA}Tab\\DVPro.fdb"
+
+# The log folders the programs write into (%ProgramData%\Melranex, %AppData%\Melranex under Mono).
+mkdir -p /usr/share/Melranex "${HOME}/.config/Melranex"
+chmod 0777 /usr/share/Melranex
 
 # ---- registry (Mono keeps it in files: a folder per key, lower case, values.xml) --------------
 # DBpwd is "masterkey" as the program's own MainModule.Encrypt makes it with the parameters

@@ -166,6 +166,7 @@ Public Class clsOpenDialog
     Public Function showOpenDialog(ByVal skn As String) As ArrayList
         Try
             frmImport = New frmImport
+            strPath = New ArrayList
             frmImport.Text = Title
 
             frmImport.Icon = Icon

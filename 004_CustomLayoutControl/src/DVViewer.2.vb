@@ -83,12 +83,6 @@ Partial Public Class DVViewer
 
 #Region "Selections"
 
-    Private Enum SelectionOn
-        Document = 0
-        Page = 1
-        NoSelection = 2
-    End Enum
-
     Private Property NoActionPage As Boolean
         Get
             Return _NoActionPage
@@ -221,12 +215,6 @@ Partial Public Class DVViewer
         End Set
     End Property
 
-
-    Public Enum ControlMode
-        Viewer = 0
-        PDFEditor = 1
-        QCInterface = 2
-    End Enum
 
     Public Property UserControlMode As ControlMode
         Get

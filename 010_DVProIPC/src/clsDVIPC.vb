@@ -52,6 +52,76 @@ Partial Public Class clsDVIPC
         sendToDVPRO(StrParam)
     End Sub
 
+    Public Function MELRANEX_exists(ByVal StrParam As String) As Boolean
+        ' Returns true if the DV is running
+        Dim hWnd_ As IntPtr = Nothing
+
+        Dim retVal As Boolean = False
+        Try
+
+            hWnd_ = GET_HANDLE(StrParam)
+            If System.IntPtr.Zero.Equals(hWnd_) Then
+                retVal = False
+            Else
+                retVal = True
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then
+                MsgBox(ex.ToString)
+            End If
+            retVal = False
+        End Try
+
+        Return retVal
+
+    End Function
+
+    Public Function DOCSVAULT_exists(ByVal StrParam As String) As Boolean
+        DOCSVAULT_exists = False
+        Try
+            Dim hwdDV As New IntPtr
+            hwdDV = GET_HANDLE(StrParam)
+            If IntPtr.Zero.Equals(hwdDV) Then
+                DOCSVAULT_exists = False
+            Else
+                DOCSVAULT_exists = True
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then
+                MsgBox(ex.ToString)
+                DOCSVAULT_exists = False
+            End If
+
+        End Try
+    End Function
+
+    Public Function sendToDVPRO(ByVal StrParam As String)
+        ' Sends the message to the window titled StrParam
+        Try
+
+            Dim hWnd_ As IntPtr = Nothing
+            Dim cpd As CopyData
+
+            hWnd_ = GET_HANDLE(StrParam)
+
+            cpd.lpData = System.Runtime.InteropServices.Marshal.StringToHGlobalAuto(messageADDIN)
+            cpd.cbData = messageADDIN.Length * System.Runtime.InteropServices.Marshal.SystemDefaultCharSize
+            If Not System.IntPtr.Zero.Equals(hWnd_) Then
+                ' SendMessage blocks until the receiver has handled WM_COPYDATA, which keeps
+                ' lpData valid during use.
+                SendMessage(hWnd_, WM_COPYDATA, Me.Handle, cpd)
+                messageADDIN = ""
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then
+                MsgBox(ex.ToString)
+            End If
+        End Try
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         ' A zero handle has nothing to release.
         If Me.Handle.Equals(System.IntPtr.Zero) = False Then

@@ -347,7 +347,7 @@ Partial Public Class frmOpenvault
             arrParam.Clear()
             arrValue.Clear()
             dstIcon = New DataSet
-            dstIcon = objDB.storeProcedureDataset("iconlist", arrParam, arrValue, Nothing, Nothing, Nothing, Nothing)
+            dstIcon = objDB.storeProcedureDataset("iconlist", arrParam, arrValue)
             For con As Int16 = 0 To dstIcon.Tables(0).Rows.Count - 1
                 If IsDBNull(dstIcon.Tables(0).Rows(con)("icon")) = False Then
                     ' A bad icon blob is logged and skipped, and the remaining rows are still
@@ -436,13 +436,13 @@ Partial Public Class frmOpenvault
             arrValue.Add(0)
             arrValue.Add(strUserId)
 
-            dstdrw = objDB.storeProcedureDataset("SELECTDRFL", arrParam, arrValue, Nothing, Nothing, Nothing, Nothing)
+            dstdrw = objDB.storeProcedureDataset("SELECTDRFL", arrParam, arrValue)
             arrValue = Nothing
             arrParam = Nothing
 
             ' Only rows the user has the LIST right on are shown.
             For con = 0 To dstdrw.Tables(0).Rows.Count - 1
-                If FileFolderRight(dstdrw.Tables(0).Rows(con)("FOLDERID").ToString, RIGHT.LIST, Nothing) Then
+                If FileFolderRight(dstdrw.Tables(0).Rows(con)("FOLDERID").ToString, modOpenvault.RIGHT.LIST, Nothing) Then
                     Dim ltvstr As New ListViewItem(dstdrw.Tables(0).Rows(con)("DFNAME").ToString)
                     ' IndexOf returns -1 for an icon id that was never loaded, and the item is
                     ' then shown without an image.
@@ -461,7 +461,7 @@ Partial Public Class frmOpenvault
                 End If
             Next
             dstdrw.Dispose()
-            objDB.sqlcmd.Dispose()
+            objDB.fbCmd.Dispose()
 
             Me.lvdrfl.Columns.Clear()
             Me.lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
@@ -546,7 +546,7 @@ Partial Public Class frmOpenvault
             If Me.lvdrfl.SelectedItems(0).Selected = True Then
                 Dim strFid As String = "" 'under implementation of delete file in checked out checked In concept. 'ITS-XXXXX-433
                 If strFid.Length <> 0 AndAlso strFid.ToString <> "-1" Then
-                    If FileFolderRight(strFid, RIGHT.LIST, Nothing) = False Then
+                    If FileFolderRight(strFid, modOpenvault.RIGHT.LIST, Nothing) = False Then
                         XtraMessageBox.Show(Me, Message("A10"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         blnPath = False
                         Exit Sub
@@ -554,7 +554,7 @@ Partial Public Class frmOpenvault
                 Else
                     ' Without the LIST right the user is warned and blnPath is cleared before
                     ' leaving, so the folder is not entered.
-                    If FileFolderRight(Me.lvdrfl.SelectedItems(0).Tag, RIGHT.LIST, Nothing) = False Then
+                    If FileFolderRight(Me.lvdrfl.SelectedItems(0).Tag, modOpenvault.RIGHT.LIST, Nothing) = False Then
                         XtraMessageBox.Show(Me, Message("A10"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         blnPath = False
                         Exit Sub

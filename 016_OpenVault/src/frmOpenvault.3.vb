@@ -48,23 +48,23 @@ Partial Public Class frmOpenvault
             ' the dialog can close only on a later click after OK is enabled again.
             If blnPath = False Then
                 blnPath = True
-                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OpenVault", "DocsVault")
+                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", "MelraNex")
                 btnOk.Enabled = False
                 Exit Sub
             End If
           
             ' OpenSubKey returns Nothing when the key is missing or cannot be opened for writing;
             ' SetValue then throws, the Catch below logs it and the dialog stays open.
-            Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OpenVault", strfolid)
+            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", strfolid)
 
             ' Save mode is detected by the button caption, so changing the caption text also turns
             ' off the rights and file name checks.
             If btnOk.Text = "&Save" Then
-                If trvDir.FocusedNode(0).ToString = "Docsvault" Then
+                If trvDir.FocusedNode(0).ToString = "Melranex" Then
                     ' At the root node with nothing selected in the list, no rights check runs and
                     ' blnrights stays False, so the file name checks below are skipped too.
                     If lvdrfl.SelectedItems.Count > 0 Then
-                        If Not FileFolderRight(lvdrfl.SelectedItems(0).Tag.ToString, RIGHT.NEWFILE, Nothing) Then
+                        If Not FileFolderRight(lvdrfl.SelectedItems(0).Tag.ToString, modOpenvault.RIGHT.NEWFILE, Nothing) Then
                             XtraMessageBox.Show(Me, Message("A10"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Exit Sub
                         End If
@@ -72,7 +72,7 @@ Partial Public Class frmOpenvault
                     End If
                 Else
                     If trvDir.FocusedNode.Tag.ToString.StartsWith("FD") Then
-                        If Not FileFolderRight(trvDir.FocusedNode.Tag.ToString, RIGHT.NEWFILE, Nothing) Then
+                        If Not FileFolderRight(trvDir.FocusedNode.Tag.ToString, modOpenvault.RIGHT.NEWFILE, Nothing) Then
                             XtraMessageBox.Show(Me, Message("A10"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Exit Sub
                         End If
@@ -113,7 +113,7 @@ Partial Public Class frmOpenvault
                         End If
                     Else
                         ' With nothing selected at the root, SCAN returns without adding a path.
-                        If trvDir.FocusedNode(0).ToString = "Docsvault" Then Exit Sub
+                        If trvDir.FocusedNode(0).ToString = "Melranex" Then Exit Sub
                     End If
 
                     arrIDPath.Add(strfolid)
@@ -132,7 +132,7 @@ Partial Public Class frmOpenvault
                             strnamepath = strnamepath & "\" & lvdrfl.SelectedItems(0).Text
                         End If
                     Else
-                        If trvDir.FocusedNode(0).ToString = "Docsvault" Then Exit Sub
+                        If trvDir.FocusedNode(0).ToString = "Melranex" Then Exit Sub
                     End If
 
                     ' Unlike SCAN, the ID path is stored without its first character, so "\A\B" is
@@ -215,7 +215,7 @@ Partial Public Class frmOpenvault
                                 strnamepath = strnamepath & "\" & lvdrfl.SelectedItems(0).Text
                             End If
                         Else
-                            If trvDir.FocusedNode(0).ToString = "Docsvault" Then Exit Sub
+                            If trvDir.FocusedNode(0).ToString = "Melranex" Then Exit Sub
                         End If
                         arrIDPath.Add(strfolid)
                         arrNamePath.Add(strnamepath)
@@ -233,7 +233,7 @@ Partial Public Class frmOpenvault
                         arrIDPath.Add(strfolid)
                         arrNamePath.Add(strnamepath)
                         strFileName = lvdrfl.SelectedItems(0).Text
-                    ElseIf lvdrfl.SelectedItems.Count = 0 Or trvDir.FocusedNode(0).ToString = "Docsvault" Then
+                    ElseIf lvdrfl.SelectedItems.Count = 0 Or trvDir.FocusedNode(0).ToString = "Melranex" Then
                         XtraMessageBox.Show(Me, Message("A8"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
@@ -247,7 +247,7 @@ Partial Public Class frmOpenvault
                         strnamepath = strnamepath & "\" & lvdrfl.SelectedItems(0).Text
                         arrIDPath.Add(strfolid)
                         arrNamePath.Add(strnamepath)
-                    ElseIf lvdrfl.SelectedItems.Count = 0 Or trvDir.FocusedNode(0).ToString = "Docsvault" Then
+                    ElseIf lvdrfl.SelectedItems.Count = 0 Or trvDir.FocusedNode(0).ToString = "Melranex" Then
                         XtraMessageBox.Show(Me, Message("A8"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
@@ -271,7 +271,7 @@ Partial Public Class frmOpenvault
 
             ' At the root the dialog stays open, but paths added above remain in arrIDPath and
             ' arrNamePath.
-            If strnamepath = "Docsvault" Then
+            If strnamepath = "Melranex" Then
                 Exit Sub
             End If
             ' Setting DialogResult closes the modal dialog and returns OK to the caller.
@@ -321,11 +321,11 @@ Partial Public Class frmOpenvault
                 ' Combo item 1 holds the current location and is replaced on every move, so the
                 ' combo must already have at least two items.
                 imgcmbDir.Properties.Items.RemoveAt(1)
-                imgcmbDir.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("Docsvault", "Docsvault", 2)})
+                imgcmbDir.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("Melranex", "Melranex", 2)})
                 imgcmbDir.SelectedIndex = 1
                 FillDrawer()
                 FillDocsvauttOnTree()
-                strnamepath = "Docsvault"
+                strnamepath = "Melranex"
                 strfolid = ""
                 btnUp.Enabled = False
                 btnNew.Enabled = True
@@ -407,7 +407,7 @@ Partial Public Class frmOpenvault
                 btnUp.Enabled = True
 
                 ' A tag starting with "0" reloads the drawer list at the root and resets the name
-                ' path to "Docsvault".
+                ' path to "Melranex".
                 If id.StartsWith("0") Then
                     imgcmbDir.Properties.Items.RemoveAt(1)
                     imgcmbDir.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem(strfolname, strfolname, imageindex)})
@@ -420,7 +420,7 @@ Partial Public Class frmOpenvault
                     Next
                     FillDrawer()
                     btnNew.Enabled = True
-                    strnamepath = "Docsvault"
+                    strnamepath = "Melranex"
                 ElseIf id.StartsWith("1") Then
                     ' In SCAN mode an item whose tag starts with "1" disables OK; in every mode
                     ' such an item leaves the path text unchanged.

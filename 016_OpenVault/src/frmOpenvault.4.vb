@@ -36,7 +36,7 @@ Partial Public Class frmOpenvault
             If lvdrfl.SelectedItems.Count > 0 Then
                 intSelTag = lvdrfl.SelectedItems(0).ImageIndex
             End If
-            If FileFolderRight(flid, RIGHT.LIST) Then
+            If FileFolderRight(flid, modOpenvault.RIGHT.LIST) Then
 
                 Dim dst As DataSet
                 Dim dstFiles As DataSet
@@ -71,7 +71,7 @@ Partial Public Class frmOpenvault
                         End If
                     Else
                         newNode(1) = "\" & newNode.Tag
-                        newNode(2) = "Docsvault\" & flname
+                        newNode(2) = "Melranex\" & flname
                         newNode(3) = drid    ''Drawer Id 
                         newNode.StateImageIndex = intSelTag
                         newNode.SelectImageIndex = intSelTag
@@ -101,7 +101,7 @@ Partial Public Class frmOpenvault
                     arrValue = Nothing
                     arrParam = Nothing
                     For intSelect As Integer = 0 To dst.Tables(0).Rows.Count - 1
-                        If FileFolderRight(dst.Tables(0).Rows(intSelect).Item("FOLDERID").ToString, RIGHT.LIST) Then
+                        If FileFolderRight(dst.Tables(0).Rows(intSelect).Item("FOLDERID").ToString, modOpenvault.RIGHT.LIST) Then
                             Dim lvItems As New ListViewItem(dst.Tables(0).Rows(intSelect).Item("DFNAME").ToString)
                             ' IndexOf gives -1 when the key is absent, which leaves the item
                             ' without an image.
@@ -118,7 +118,7 @@ Partial Public Class frmOpenvault
                         End If
                     Next intSelect
                     btnUp.Enabled = True
-                    objDB.sqlcmd.Dispose()
+                    objDB.fbCmd.Dispose()
                 ElseIf blnIsNewFile Then
                     lvdrfl.Clear()
                     arrParam = New ArrayList
@@ -135,7 +135,7 @@ Partial Public Class frmOpenvault
                     arrValue = Nothing
                     arrParam = Nothing
                     For intIdx As Integer = 0 To dstFiles.Tables(0).Rows.Count - 1
-                        If FileFolderRight(dstFiles.Tables(0).Rows(intIdx).Item("FFID").ToString, RIGHT.LIST) Then
+                        If FileFolderRight(dstFiles.Tables(0).Rows(intIdx).Item("FFID").ToString, modOpenvault.RIGHT.LIST) Then
 
                             ' Ids starting with "FD" are folders and always appear. Files appear
                             ' only when FilterExtension accepts their name.
@@ -173,7 +173,7 @@ Partial Public Class frmOpenvault
                     Next intIdx
 
                     dstFiles.Dispose()
-                    objDB.sqlcmd.Dispose()
+                    objDB.fbCmd.Dispose()
                 End If
             End If
             ' ListView.Clear also removes the columns, so the headers are rebuilt on every call.
@@ -208,11 +208,11 @@ Partial Public Class frmOpenvault
         Try
             ' At the root no folder can be created, so listeners are told to disable and the
             ' drawers are listed again.
-            If imgcmbDir.Text = "Docsvault" Then
+            If imgcmbDir.Text = "Melranex" Then
                 RaiseEvent NewCabinetFolder(False, "")   '----Disable
                 lvdrfl.Clear()
                 FillDrawer()
-                strnamepath = "Docsvault"
+                strnamepath = "Melranex"
                 strfolid = ""
             Else
                 Dim strTrFolderID As String
@@ -221,7 +221,7 @@ Partial Public Class frmOpenvault
                 strFolderPath = CStr(trvDir.FocusedNode(2))
                 ' The NEWFILE right is checked on the last id in the node's path, which is the
                 ' folder itself.
-                If FileFolderRight((strTrFolderID.Substring(strTrFolderID.LastIndexOf("\") + 1)), RIGHT.NEWFILE) Then
+                If FileFolderRight((strTrFolderID.Substring(strTrFolderID.LastIndexOf("\") + 1)), modOpenvault.RIGHT.NEWFILE) Then
                     RaiseEvent NewCabinetFolder(True, CStr(trvDir.FocusedNode.Tag))  '----Enable
                     ' blndra suppresses a duplicate tree node while the current folder is
                     ' refilled. It must be set back to False afterwards, or later folder opens
@@ -261,8 +261,8 @@ Partial Public Class frmOpenvault
             imgcmbDir.Properties.Items.RemoveAt(1)
             imgcmbDir.Properties.Items.AddRange(New Object() {New ImageComboBoxItem(CStr(trvDir.FocusedNode.GetValue(0)), trvDir.FocusedNode.GetValue(0), trvDir.FocusedNode.StateImageIndex)})
             imgcmbDir.SelectedIndex = 1
-            strnamepath = "Docsvault"
-            txtPath.Text = "Docsvault"
+            strnamepath = "Melranex"
+            txtPath.Text = "Melranex"
             strfolid = ""
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -387,7 +387,7 @@ Partial Public Class frmOpenvault
                 arrValue = Nothing
                 arrParam = Nothing
                 For intSelect As Integer = 0 To dst.Tables(0).Rows.Count - 1
-                    If FileFolderRight(dst.Tables(0).Rows(intSelect).Item("FOLDERID").ToString, RIGHT.LIST) Then
+                    If FileFolderRight(dst.Tables(0).Rows(intSelect).Item("FOLDERID").ToString, modOpenvault.RIGHT.LIST) Then
                         Dim lvItems As New ListViewItem(dst.Tables(0).Rows(intSelect).Item("DFNAME").ToString)
                         lvItems.ImageIndex = IconArrayMain.IndexOf("AUM" & dst.Tables(0).Rows(intSelect).Item("ICONID"))
                         lvItems.Tag = dst.Tables(0).Rows(intSelect).Item("FOLDERID").ToString
@@ -400,7 +400,7 @@ Partial Public Class frmOpenvault
                     End If
                 Next intSelect
                 btnUp.Enabled = True
-                objDB.sqlcmd.Dispose()
+                objDB.fbCmd.Dispose()
             ElseIf blnIsNewFile Then
                 arrParam = New ArrayList
                 arrParam.Add("INTID")
@@ -417,7 +417,7 @@ Partial Public Class frmOpenvault
                 arrParam = Nothing
                 For intSelect As Integer = 0 To dst.Tables(0).Rows.Count - 1
 
-                    If FileFolderRight(dst.Tables(0).Rows(intSelect).Item("FFID").ToString, RIGHT.LIST) Then
+                    If FileFolderRight(dst.Tables(0).Rows(intSelect).Item("FFID").ToString, modOpenvault.RIGHT.LIST) Then
 
                         If FilterExtension(dst.Tables(0).Rows(intSelect).Item("FNAME").ToString) = True OrElse dst.Tables(0).Rows(intSelect).Item("FFID").ToString.StartsWith("FD") Then
                             Dim lvitems As New ListViewItem(dst.Tables(0).Rows(intSelect).Item("FNAME").ToString)
@@ -444,7 +444,7 @@ Partial Public Class frmOpenvault
                     End If
                 Next intSelect
                 dst.Dispose()
-                objDB.sqlcmd.Dispose()
+                objDB.fbCmd.Dispose()
             End If
             lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
             lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)

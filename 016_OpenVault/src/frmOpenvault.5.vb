@@ -109,7 +109,7 @@ Partial Public Class frmOpenvault
                     End If
                 End If
                 'drawer selected
-                If StrComp(trvDir.FocusedNode(0).ToString, "Docsvault") <> 0 Then
+                If StrComp(trvDir.FocusedNode(0).ToString, "Melranex") <> 0 Then
 
                     ' Both the plain and the "&" accelerator forms of the caption are accepted,
                     ' because the same form is reused for Create, Save and Open.
@@ -353,7 +353,7 @@ Partial Public Class frmOpenvault
             ' Server-side mode offers only the vault root shortcut and never reads stored
             ' shortcuts.
             If blnServerSide Then
-                FillShortCut("Docsvault", "DV", 2)
+                FillShortCut("Melranex", "DV", 2)
                 Exit Sub
             End If
             Dim dtblShortcut As DataTable
@@ -363,7 +363,7 @@ Partial Public Class frmOpenvault
             Dim i As Int16
             For i = 0 To strID.Length - 1
                 If strID(i) = "DV" Then
-                    FillShortCut("Docsvault", "DV", 2)
+                    FillShortCut("Melranex", "DV", 2)
                     Continue For
                 End If
                 ' Only 10-character ids are looked up, and only when the user has READ rights on
@@ -393,7 +393,7 @@ Partial Public Class frmOpenvault
         Try
             Dim drshortcut As DevExpress.XtraNavBar.NavBarItem
             drshortcut = NavBarControl1.Items.Add
-            If strCaption <> "Docsvault" Then
+            If strCaption <> "Melranex" Then
                 ' An image index of -1 (icon not found) or 0 falls back to image 0. The root
                 ' caption always uses image 2.
                 If imgIndex = -1 Or imgIndex = 0 Then
@@ -423,7 +423,7 @@ Partial Public Class frmOpenvault
             'select group before calling this function
             Dim drshortcut As DevExpress.XtraNavBar.NavBarItem
             drshortcut = NavBarControl1.Items.Add
-            If strCaption <> "Docsvault" Then
+            If strCaption <> "Melranex" Then
                 If imgIndex = 0 Then
                     drshortcut.LargeImageIndex = 0
                 Else
@@ -517,7 +517,7 @@ Partial Public Class frmOpenvault
 
             End If
             btnCreateLink.Enabled = False
-            If Not e.Link.Item.ToString.Trim = "Docsvault" Then
+            If Not e.Link.Item.ToString.Trim = "Melranex" Then
                 If btnOk.Text = "&Create" Or btnOk.Text = "Create" Then
                     btnOk.Enabled = True
                 End If

@@ -23,7 +23,7 @@ Partial Public Class frmOpenvault
             FillDefaultData = True
             ' GetPath returns "ids>names", each side backslash-joined; a first id of "false" means
             ' the path could not be resolved.
-            strPath = GetPath(strID, "N")
+            strPath = GetPath(strID)
             arrPath = strPath.Split(">")
             arrFolderName = arrPath(1).Split("\")
             arrFolderId = arrPath(0).Split("\")
@@ -47,10 +47,10 @@ Partial Public Class frmOpenvault
                 node.Tag = arrFolderId(i)
                 node.Item(0) = arrFolderName(i)
                 If i = 0 Then
-                    ' Column 1 holds the id path, column 2 the display path under "Docsvault",
+                    ' Column 1 holds the id path, column 2 the display path under "Melranex",
                     ' column 3 the root id; doubled separators are collapsed.
                     node.Item(1) = Replace("\" & arrFolderId(i), "\\", "\")
-                    node.Item(2) = "Docsvault" & Replace("\" & arrFolderName(i), "\\", "\")
+                    node.Item(2) = "Melranex" & Replace("\" & arrFolderName(i), "\\", "\")
                     node.Item(3) = arrFolderId(i)
                 Else
                     node.Item(1) = Replace(trvDir.FocusedNode.Item(1) & "\" & arrFolderId(i), "\\", "\")
@@ -90,7 +90,7 @@ Partial Public Class frmOpenvault
         End Try
     End Sub
 
-    Private Sub btnCreateLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCreateLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateLink.Click
 
         Try
             If lvdrfl.SelectedItems.Count = 1 Then
@@ -98,7 +98,7 @@ Partial Public Class frmOpenvault
                 ' them.
                 If lvdrfl.SelectedItems(0).Tag.ToString.StartsWith("FD") Then
                     If lvdrfl.SelectedItems.Item(0).Selected = True Then
-                        If FileFolderRight(CStr(lvdrfl.SelectedItems(0).Tag), RIGHT.READ, Nothing) = False Then
+                        If FileFolderRight(CStr(lvdrfl.SelectedItems(0).Tag), modOpenvault.RIGHT.READ, Nothing) = False Then
                             XtraMessageBox.Show(Me, Message("A10"), strDVTitle, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
                             blnPath = False
                             Exit Sub
@@ -145,7 +145,7 @@ Partial Public Class frmOpenvault
         End Try
     End Sub
 
-    Private Sub lvdrfl_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub lvdrfl_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvdrfl.MouseDown
         Try
             If lvdrfl.SelectedItems.Count = 0 Then Exit Sub
             If lvdrfl.Items(0).Selected Then
@@ -161,7 +161,7 @@ Partial Public Class frmOpenvault
         End Try
     End Sub
 
-    Private Sub lvdrfl_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub lvdrfl_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lvdrfl.KeyUp
         Try
             If e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
                 ' With nothing selected, SelectedItems.Item(0) throws and the handler only logs
@@ -181,7 +181,7 @@ Partial Public Class frmOpenvault
         End Try
     End Sub
 
-    Private Sub lvdrfl_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lvdrfl_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvdrfl.MouseHover
         Try
             ' myNode is the last node setPath reached; hovering returns focus to it.
             If Not myNode Is Nothing Then
@@ -195,7 +195,7 @@ Partial Public Class frmOpenvault
         End Try
     End Sub
 
-    Private Sub txtPath_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtPath_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtPath.MouseMove
         Try
             If Not strnamepath Is Nothing Then
                 txtPath.ToolTip = strnamepath
@@ -218,7 +218,7 @@ Partial Public Class frmOpenvault
             Dim cnt As Int16
             RootNode = Nothing
             strIcon = ""
-            strPathdef = "Docsvault"
+            strPathdef = "Melranex"
             btnOk.Enabled = True
             Dim arrPath As String()
             ' Both "\\X" and "\X" are reduced to "X" before splitting, so the first element is
@@ -244,7 +244,7 @@ Partial Public Class frmOpenvault
             strFName = CStr(dsResult.Tables(0).Rows(0).Item("FOLDERNAME"))
             strSecid = CStr(dsResult.Tables(0).Rows(0).Item("SECURITYID"))
             strOwnerid = CStr(dsResult.Tables(0).Rows(0).Item("OWNERID"))
-            If strFName <> "DocsVault" Then
+            If strFName <> "MelraNex" Then
                 i = CShort(IconArrayMain.IndexOf("AUM" & dsResult.Tables(0).Rows(0).Item("ICONID")))
                 RootNode = trvDir.AppendNode(New Object() {strFName}, node1)
                 RootNode.Tag = arrPath(0)
@@ -308,7 +308,7 @@ Partial Public Class frmOpenvault
                     RootNode.Item(5) = strSOwnerid
                 Else
                     RootNode.Item(1) = "\" & RootNode.Tag
-                    RootNode.Item(2) = "Docsvault\" & strFldName
+                    RootNode.Item(2) = "Melranex\" & strFldName
                     RootNode.Item(3) = strFName
                     RootNode.StateImageIndex = 0
                     RootNode.SelectImageIndex = 0
@@ -370,7 +370,7 @@ Partial Public Class frmOpenvault
         End Try
     End Function
 
-    Private Sub trvDir_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub trvDir_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles trvDir.MouseHover
         Try
             If Not myNode Is Nothing Then
                 trvDir.FocusedNode = myNode
@@ -381,11 +381,11 @@ Partial Public Class frmOpenvault
             If show_error = True Then MessageBox.Show(ex.ToString)
         End Try
     End Sub
-    Private Sub trvDir_ChangeUICues(ByVal sender As Object, ByVal e As System.Windows.Forms.UICuesEventArgs)
+    Private Sub trvDir_ChangeUICues(ByVal sender As Object, ByVal e As System.Windows.Forms.UICuesEventArgs) Handles trvDir.ChangeUICues
 
     End Sub
 
-    Private Sub frmOpenvault_Disposed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmOpenvault_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
     End Sub
 
     Public Function GetPathFromRegistry(ByVal strOrignalPath As String) As String
@@ -410,8 +410,8 @@ Partial Public Class frmOpenvault
             arrOPath = strOPath.Split("\")
             ' Only the last segment is checked for the list right; without it the saved path is
             ' dropped in favour of the root.
-            If FileFolderRight(arrOPath(arrOPath.Length - 1), RIGHT.LIST, Nothing) = False Then
-                Return "Docsvault"
+            If FileFolderRight(arrOPath(arrOPath.Length - 1), modOpenvault.RIGHT.LIST, Nothing) = False Then
+                Return "Melranex"
             End If
 
             For i = 0 To arrOPath.Length - 1
@@ -435,7 +435,7 @@ Partial Public Class frmOpenvault
             Else
                 ' When a segment is missing or deleted, the path falls back to the segments found
                 ' before it, for example "A\B\C" with C deleted gives "A\B", without a leading
-                ' backslash; prefixes shorter than 10 characters fall back to "Docsvault".
+                ' backslash; prefixes shorter than 10 characters fall back to "Melranex".
                 If Len(strPath) >= 10 Then
                     If strPath.EndsWith("\") Then
                         strPath = strPath.Substring(0, strPath.LastIndexOf("\"))
@@ -443,7 +443,7 @@ Partial Public Class frmOpenvault
 
                     Return strPath
                 Else
-                    Return "Docsvault"
+                    Return "Melranex"
                 End If
             End If
 
@@ -454,7 +454,7 @@ Partial Public Class frmOpenvault
         End Try
     End Function
 
-    Private Sub frmOpenvault_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmOpenvault_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         Try
             objDB.closeConnection()
         Catch ex As Exception
@@ -463,7 +463,7 @@ Partial Public Class frmOpenvault
         End Try
     End Sub
 
-    Private Sub frmOpenvault_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmOpenvault_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             ' The connection is opened on every activation and closed only when the form closes.
             objDB.OpenConnection()

@@ -133,13 +133,12 @@ Partial Public Class frmOpenvault
             strSQlInstanceName = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("SQLInstanceName"))
             strSQlDataBase = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBName"))
         End If
-        ' Only the instance name and database name go into the connection string, and it logs in
-        ' with the Windows account running the process. For example, instance "SRV\INST" and
-        ' database "Vault" give "Data Source=SRV\INST;Initial Catalog=Vault;Integrated
-        ' Security=True".
-        strConnection = "Data Source=" & strSQlInstanceName & ";Initial Catalog=" & strSQlDataBase & ";Integrated Security=True"
+        ' The repository is the client's Firebird database <DocsLocation>Tab\DVPro.FDB on this
+        ' machine's server, as the client's ServerLogin opens it: SYSDBA with the stored database
+        ' password (DBpwd).
+        strConnection = "Server=" & Dns.GetHostName() & ";Database=" & CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation")) & "Tab\DVPro.FDB;User=SYSDBA;Password=" & Decrypt(CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd")), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
 
-        objDB = New DBOperation.clsSQLDBOperation(strConnection)
+        objDB = New DBOperation.clsDBOperation(strConnection)
 
         strUserId = struid
         strOpenFor = strFlag

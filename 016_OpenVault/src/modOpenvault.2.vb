@@ -66,6 +66,20 @@ Module modOpenvault
     Private Const SHGFI_UseFileAttributes = &H10
 
     Public blnIsAdmin As Boolean
+    Public Enum RIGHT
+        LIST = 1
+        PREVIEW = 2
+        READ = 3
+        NEWFILE = 4
+        CREATEVERSION = 5
+        UNDOCHECKOUT = 6
+        OVERWRITEANDDELETE = 7
+        CHANGESECURITY = 8
+        CHANGEOWNER = 9
+        NEWFOLDER = 10
+        EXPORT = 11
+        SETAVAILABLEPROFILE = 12
+    End Enum
 #End Region
 
     ''' <summary>
@@ -376,6 +390,98 @@ Module modOpenvault
         End Try
     End Sub
 
+    Public Function FileFolderRight(ByVal fid As String, ByVal FR As RIGHT, Optional ByVal UID As String = Nothing) As Boolean
+        Try
+            Dim flg As Integer
+
+            If Not UID Is Nothing Then
+                ' A user in group GR0001 gets every right without the procedure check. blnIsAdmin
+                ' is consulted only when no UID is passed.
+                If objDB.cmdExecuteScalar("Select userid from UserGroup where Groupid='GR0001' and userid='" & UID.Replace("'", "''") & "'", False).ToString = UID.ToString Then
+                    Return True
+                End If
+            ElseIf modOpenvault.blnIsAdmin = True Then
+                Return True
+            End If
+            ' A 15-character id is cut to its first 10 characters. Ids of any other length are
+            ' sent unchanged.
+            If fid.Length = 15 Then
+                fid = fid.Substring(0, 10)
+            End If
+            ' Each right maps to its own enum value, so RIGHTID equals CInt(FR).
+            Select Case FR
+                Case RIGHT.CHANGEOWNER
+                    flg = 9
+                Case RIGHT.CHANGESECURITY
+                    flg = 8
+                Case RIGHT.CREATEVERSION
+                    flg = 5
+                Case RIGHT.EXPORT
+                    flg = 11
+                Case RIGHT.LIST
+                    flg = 1
+                Case RIGHT.NEWFILE
+                    flg = 4
+                Case RIGHT.NEWFOLDER
+                    flg = 10
+                Case RIGHT.OVERWRITEANDDELETE
+                    flg = 7
+                Case RIGHT.PREVIEW
+                    flg = 2
+                Case RIGHT.READ
+                    flg = 3
+                Case RIGHT.SETAVAILABLEPROFILE
+                    flg = 12
+                Case RIGHT.UNDOCHECKOUT
+                    flg = 6
+
+            End Select
+
+            arrParam = New ArrayList
+            arrValue = New ArrayList
+
+            arrParam.Add("FLFDID")
+            arrValue.Add(fid)
+
+            arrParam.Add("UID")
+            If UID Is Nothing Then
+                arrValue.Add(strUserId)
+            Else
+                arrValue.Add(UID)
+            End If
+
+            ' SETEMPID is always sent as database NULL.
+            arrParam.Add("SETEMPID")
+            arrValue.Add(System.DBNull.Value)
+
+            arrParam.Add("RIGHTID")
+            arrValue.Add(flg)
+
+
+            Dim val As Integer
+            fbReader = objDB.storeProcedureReader("FILEFOLDERRIGHT", arrParam, arrValue)
+            If fbReader.Read Then val = fbReader.Item(0)
+            ' Any nonzero result from the procedure counts as granted.
+            If val <> 0 Then
+                Return True
+            Else
+                Return False
+            End If
+
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then
+                MessageBox.Show(ex.ToString)
+            End If
+            ' Errors are always rethrown after logging, so a failure is never reported as a plain
+            ' False.
+            Throw ex
+
+        Finally
+        End Try
+
+    End Function
+
     ''' <summary>
     ''' The skin mapping must stay in step with SkinSettings so that navigation bars match their
     ''' forms.
@@ -453,12 +559,12 @@ Module modOpenvault
         Dim rkey As RegistryKey
         Dim rkey1 As RegistryKey
         Try
-            rkey = Registry.CurrentUser
+            rkey = Registry.LocalMachine
             rkey1 = rkey.OpenSubKey("Software\Melranex\DVPro")
             If rkey1.GetValue("OpenVault") Is Nothing Then
                 ' The first key was opened read-only, so it has to be reopened writable before
                 ' SetValue.
-                rkey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                rkey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
                 rkey.SetValue("OpenVault", "MelraNex")
             End If
         Catch ex As Exception

@@ -123,7 +123,7 @@ namespace Server_Service
                 if (!strDocsPath.StartsWith("\\\\"))
                 {
                     string uncPath = UNCPath(Strings.Mid(strDocsPath, 1, 2));
-                    if (Operators.CompareString(uncPath.Trim(), "", false) != 0)
+                    if (uncPath != null && Operators.CompareString(uncPath.Trim(), "", false) != 0)
                         strDocsPath = uncPath.ToString().Trim() + Strings.Mid(strDocsPath, 3, strDocsPath.Length);
                 }
                 if (!Directory.Exists(strDocsPath))
@@ -284,6 +284,40 @@ namespace Server_Service
         }
 
         #endregion " initilizesocket "
+
+        #region " listensend "
+
+        /// <summary>
+        /// Serves one client: greets it with CON5, then reads each command (a 4-character code and
+        /// its parameters), hands it to ParseCommand and goes on while ParseCommand returns true.
+        /// </summary>
+        public void listensend()
+        {
+            Socket mySocket = clientSocket;
+            try
+            {
+                byte[] bytes = new byte[513];
+                if (SendMessage(ref mySocket, CONNECTION + " " + strServerName) == false)
+                    return;
+                while (true)
+                {
+                    int recv = mySocket.Receive(bytes, bytes.Length, SocketFlags.None);
+                    string clientmessage = Encoding.ASCII.GetString(bytes, 0, recv);
+                    if (ParseCommand(ParseMessage(clientmessage), clientmessage, ref mySocket) == false)
+                        break;
+                }
+            }
+            catch (Exception exc)
+            {
+                GalbeRio.ModMain.WriteLogServer(exc.ToString());
+            }
+            finally
+            {
+                mySocket.Close();
+            }
+        }
+
+        #endregion " listensend "
 
         #region " SendMessage "
 
@@ -1124,6 +1158,11 @@ namespace Server_Service
 
                         return cpuId;
 
+                    }
+                    catch (NotImplementedException)
+                    {
+                        // No WMI on this runtime (Mono): there is no CPU id to read.
+                        return string.Empty;
                     }
                     catch (Exception)
                     {

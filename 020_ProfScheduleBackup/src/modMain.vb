@@ -43,13 +43,19 @@ Module modMain
                 Dim disk As Object
                 Dim freeSpace As ULong
                 letter = strBackupLocation.Substring(0, 2)
-                disk = New ManagementObject("win32_logicaldisk.deviceid='" + letter + "'")
-                disk.Get()
-                freeSpace = disk("FreeSpace")
+                Try
+                    disk = New ManagementObject("win32_logicaldisk.deviceid='" + letter + "'")
+                    disk.Get()
+                    freeSpace = disk("FreeSpace")
+                Catch ex As Exception
+                    ' Without WMI (not to be had under Mono) the free space is unknown: the check is skipped.
+                    WriteLog(ex.ToString)
+                    disk = Nothing
+                End Try
                 ' Free space is compared with the uncompressed size of the documents, index and
                 ' database folders, even for an incremental. UNC paths skip this check because
                 ' they have no drive letter to query.
-                If CLng(freeSpace.ToString) < backupsize() Then
+                If disk IsNot Nothing AndAlso CLng(freeSpace.ToString) < backupsize() Then
                     WriteLog("Backup could not be started due to lack of free space available on the specified backup location.")
                     Exit Sub
                 End If
@@ -186,7 +192,7 @@ Module modMain
             ' The parent path of the documents root is stripped, so the copy keeps "Docs\..."
             ' below the backup folder. For example, with root "D:\Store\Docs", LastIndexOf gives 8
             ' and nine characters are removed.
-            IO.Directory.CreateDirectory(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1))
+            IO.Directory.CreateDirectory(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1))
             Dim subdirs() As DirectoryInfo = dirInfo.GetDirectories()
             Dim files() As FileInfo = dirInfo.GetFiles()
             Dim i As Int16
@@ -196,14 +202,14 @@ Module modMain
                 If strBackupType = "Full" OrElse dtLastBackupDate = Nothing Then
                     ' Each file goes into its own zip named after it, and an existing zip is
                     ' overwritten.
-                    Dim zipArchive As New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip", FileMode.Create)
+                    Dim zipArchive As New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip", FileMode.Create)
                     zipArchive.Add(files(i).FullName, False)
                     zipArchive.Close()
                 Else
                     ' Creation time is checked as well, because a copied-in file can carry an
                     ' older write time.
                     If files(i).CreationTime >= dtLastBackupDate OrElse files(i).LastWriteTime >= dtLastBackupDate Then
-                        Dim zipArchive As New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip", FileMode.Create)
+                        Dim zipArchive As New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip", FileMode.Create)
                         zipArchive.Add(files(i).FullName, False)
                         zipArchive.Close()
                     End If
@@ -226,7 +232,7 @@ Module modMain
             ' The indexing service is stopped so the index files do not change while they are
             ' zipped. Finally restarts it even when zipping fails.
             stop_indexing()
-            Dim dirInfo As New DirectoryInfo(Path.GetDirectoryName(strDocsLocation) & "\Idx data")
+            Dim dirInfo As New DirectoryInfo(Path.GetDirectoryName(strDocsLocation) & "\Idx Data")
             IO.Directory.CreateDirectory(strBackupSubDirectory & "\Idx data")
             Dim subdirs() As FileInfo = dirInfo.GetFiles
             Dim intCounter As Int16
@@ -253,23 +259,30 @@ Module modMain
         Try
             If strBackupSubDirectory.StartsWith("\\") = False Then
                 sParentDrive = strBackupSubDirectory.Substring(0, 2)
-                dParenthd = New ManagementObject("win32_logicaldisk.deviceid='" + sParentDrive + "'")
-                dParenthd.Get()
+                Try
+                    dParenthd = New ManagementObject("win32_logicaldisk.deviceid='" + sParentDrive + "'")
+                    dParenthd.Get()
+                Catch ex As Exception
+                    ' Without WMI (not to be had under Mono) the drive type is unknown: the backup
+                    ' goes through the temp folder, as for a network drive.
+                    WriteLog(ex.ToString)
+                    dParenthd = Nothing
+                End Try
             End If
 
             Dim strDBpwd As String
-            strDBpwd = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_HERE", "SALT_VALUE_HERE", "MD5", 9, "IV_PLACEHOLDER16", 192)
-            fbBackup.ConnectionString = "Server=" & Environment.MachineName & ";Database=" & strDBLocation & "\DVPro.fdb;User=SYSDBA;Password=" & strDBpwd
+            strDBpwd = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
+            fbBackup.ConnectionString = "Server=" & Environment.MachineName & ";Database=" & strDBLocation & "\DVPro.FDB;User=SYSDBA;Password=" & strDBpwd
             fbBackup.Verbose = True
             fbBackup.Options = FbBackupFlags.IgnoreLimbo
             ' The database server writes the backup file itself. For a network target, the file is
             ' written to the local temp folder first and then copied. Win32_LogicalDisk reports 4
             ' for a network drive, which is the same number as DriveType.Network.
-            If strBackupSubDirectory.StartsWith("\\") = True OrElse dParenthd("DriveType").ToString = DriveType.Network Then
+            If strBackupSubDirectory.StartsWith("\\") = True OrElse dParenthd Is Nothing OrElse dParenthd("DriveType").ToString = DriveType.Network Then
 
                 ' The second argument caps the backup file at the current size of the database
                 ' file.
-                fbBackup.BackupFiles.Add(New FbBackupFile(Path.GetTempPath & "\DVPro.gbk", FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
+                fbBackup.BackupFiles.Add(New FbBackupFile((Path.GetTempPath & "\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
 
                 fbBackup.Execute()
 
@@ -364,8 +377,7 @@ Module modMain
     Public Sub WriteConfig()
         Try
             If strBackupType = "Full" Then
-                ' Windows paths ignore case, so "DVBackConf" and "DVbackconf" name the same file.
-                sw = IO.File.CreateText(strBackupLocation & "\" & strBackupFileName & "\" & strBackupSet & "\DVBackConf.dvf")
+                sw = IO.File.CreateText(strBackupLocation & "\" & strBackupFileName & "\" & strBackupSet & "\DVbackconf.dvf")
                 sw.WriteLine(strBackupFileName)
                 sw.WriteLine(Format(dtBackupDate, "MM/dd/yyyy hh:mm tt"))
                 sw.WriteLine(strDBVersion)
@@ -384,7 +396,7 @@ Module modMain
                 Catch ex As Exception
 
                 End Try
-                sw = IO.File.AppendText(strBackupLocation & "\" & strBackupFileName & "\" & strBackupSet & "\DVBackConf.dvf")
+                sw = IO.File.AppendText(strBackupLocation & "\" & strBackupFileName & "\" & strBackupSet & "\DVbackconf.dvf")
                 sw.WriteLine(strBackupSubDirectory.Substring(strBackupSubDirectory.LastIndexOf("\") + 1))
                 sw.WriteLine(backupsize())
                 sw.Close()
@@ -454,7 +466,7 @@ Module modMain
         Try
             Dim lngSize As Long
             lngSize = GetFolderSize(strDocsLocation)
-            lngSize += GetFolderSize(Path.GetDirectoryName(strDocsLocation) & "\Idx data")
+            lngSize += GetFolderSize(Path.GetDirectoryName(strDocsLocation) & "\Idx Data")
             lngSize += GetFolderSize(Path.GetDirectoryName(strDocsLocation) & "\Tab")
             backupsize = lngSize
         Catch exp As Exception
@@ -539,8 +551,8 @@ Module modMain
             Dim ConStr As String
             Dim oConnection As FbConnection
             Dim fbcmd As FbCommand
-            Dim strPass As String = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_HERE", "SALT_VALUE_HERE", "MD5", 9, "IV_PLACEHOLDER16", 192)
-            ConStr = "Server=" & Environment.MachineName & ";Database=" & strDBLocation & "\DVPro.fdb;User=SYSDBA;Password=" & strPass
+            Dim strPass As String = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
+            ConStr = "Server=" & Environment.MachineName & ";Database=" & strDBLocation & "\DVPro.FDB;User=SYSDBA;Password=" & strPass
             oConnection = New FbConnection(ConStr)
 
             oConnection.Open()

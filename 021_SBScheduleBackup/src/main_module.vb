@@ -13,7 +13,7 @@ Module main_module
     ''' The store path is read once, when the module loads, and always ends in "Docs"; every
     ''' relative path below is built from it.
     ''' </summary>
-    Dim strDocsLocation As String = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DocsLocation") & "\" & "Docs"
+    Dim strDocsLocation As String = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation") & "\" & "Docs"
     Dim strBackupType As String
     Dim strBackupLocation As String
     Dim strBackupFileName As String
@@ -42,7 +42,7 @@ Module main_module
     Dim bk As New Microsoft.SqlServer.Management.Smo.Backup()
     Dim full_lastbackupdate As DateTime = Nothing
     Dim lastincremental_backupdate As DateTime = Nothing
-    Dim mainFolderName As String = "Docsvault backup "
+    Dim mainFolderName As String = "Melranex backup "
     Dim incrementMainfoldername As String = "Increment backup "
     Public blnCopyRepException As Boolean
     Dim fullFoldername As String = "Full"
@@ -55,7 +55,7 @@ Module main_module
         Try
             xmlMessage.Load(New StreamReader([Assembly].GetExecutingAssembly.GetManifestResourceStream(GetType(main_module), "Message.xml")))
 
-            sqlInstanceName = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("SQLInstanceName")
+            sqlInstanceName = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("SQLInstanceName")
             ' Only a SQL Server on this machine is backed up; the host name is compared with the
             ' part of the instance name before "\".
             If Dns.GetHostName.ToString.ToUpper = sqlInstanceName.Split("\")(0).ToString.ToUpper Then
@@ -65,16 +65,16 @@ Module main_module
                 WriteLogServer("Since you specified your own database server. Docsvault will not be able to backup your data.")
                 Exit Sub
             End If
-            DBName = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DBName")
+            DBName = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBName")
             ' A connect timeout of 0 makes SqlClient wait without limit.
             constr = String.Concat("Data Source=", sqlInstanceName, ";Initial Catalog=", DBName, ";connect timeout=0;Integrated Security=True")
-            docsIndexer = New ServiceProcess.ServiceController("DocsvaultOCRPro")
+            docsIndexer = New ServiceProcess.ServiceController("MelranexOCRPro")
 
-            Dim strBackupLoc As String = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("Full_backuplocation")
-            Dim strscheckflag As String = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("backupflag")
+            Dim strBackupLoc As String = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("Full_backuplocation")
+            Dim strscheckflag As String = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("backupflag")
 
-            strBackupLocation = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("schBackupLocation")
-            strBackupFileName = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("schBackupFileName")
+            strBackupLocation = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("schBackupLocation")
+            strBackupFileName = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("schBackupFileName")
 
             ' The first argument selects the run: "\F" full, "\I" incremental; any other value
             ' does no backup.
@@ -125,10 +125,10 @@ Module main_module
                 End If
                 ' "sch" makes the next "\I" run add an increment inside this set instead of
                 ' starting a new full set.
-                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("backupflag", "sch")
-                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("scheduleBackupLocation", full_path)
-                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("incrementalPathlocation", full_path_temp)
-                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("incrementalCreatedate", full_lastbackupdate)
+                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("backupflag", "sch")
+                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("scheduleBackupLocation", full_path)
+                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("incrementalPathlocation", full_path_temp)
+                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("incrementalCreatedate", full_lastbackupdate)
                 exception_flag = False
                 SendEmailAlert4Backup(True)
                 Exit Sub
@@ -157,17 +157,17 @@ Module main_module
                         Else
                             WriteLogServer("Backup completed successfully.")
                         End If
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("backupflag", "sch")
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("scheduleBackupLocation", full_path)
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("incrementalPathlocation", full_path_temp)
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("incrementalCreatedate", full_lastbackupdate)
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("backupflag", "sch")
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("scheduleBackupLocation", full_path)
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("incrementalPathlocation", full_path_temp)
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("incrementalCreatedate", full_lastbackupdate)
                         exception_flag = False
                     Else
-                        get_full_path = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("scheduleBackupLocation")
+                        get_full_path = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("scheduleBackupLocation")
                         ' Increments are nested inside the folder of the last scheduled full set.
                         incremental_folderpath = get_full_path & "\" & incrementMainfoldername & Format(Now, "dd-MMM-yyyy HH.mm")
                         Directory.CreateDirectory(incremental_folderpath + "\" + documentFolderName)
-                        check_creationtime = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("incrementalCreatedate")
+                        check_creationtime = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("incrementalCreatedate")
                         ' A SQL Server differential holds the changes since the most recent full
                         ' backup of the database.
                         backupdb1(incremental_folderpath, "Diff")
@@ -178,13 +178,13 @@ Module main_module
                         Else
                             WriteLogServer("Backup completed successfully.")
                         End If
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("lastIncrementalfolderpath", incremental_folderpath)
-                        lastincremental_folderpath = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("lastIncrementalfolderpath")
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("lastIncrementalfolderpath", incremental_folderpath)
+                        lastincremental_folderpath = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("lastIncrementalfolderpath")
                         ' The folder was created before the copy began, so its creation time is
                         ' earlier than any change made during the copy, and such files are picked
                         ' up again by the next incremental run.
                         lastincremental_backupdate = Directory.GetCreationTime(lastincremental_folderpath)
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("incrementalCreatedate", lastincremental_backupdate)
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("incrementalCreatedate", lastincremental_backupdate)
                         exception_flag = False
                     End If
                     SendEmailAlert4Backup(True)
@@ -194,11 +194,11 @@ Module main_module
                         MessageBox.Show(ex.ToString)
                     End If
                     Dim strsc_checkflag As String
-                    strsc_checkflag = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", False).GetValue("backupflag")
+                    strsc_checkflag = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("backupflag")
                     ' The folder deleted on failure depends on the backupflag value as it stands
                     ' in the registry at this point.
                     If strsc_checkflag = "manual" Then
-                        full_path = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("scheduleBackupLocation")
+                        full_path = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("scheduleBackupLocation")
                         Directory.Delete(full_path, True)
                     Else
                         Directory.Delete(incremental_folderpath, True)
@@ -418,7 +418,7 @@ Module main_module
         Try
             Dim Server As Microsoft.SqlServer.Management.Smo.Server
             Dim db As Microsoft.SqlServer.Management.Smo.Database
-            Dim cnn1 As New System.Data.SqlClient.SqlConnection("Data Source=" & sqlInstanceName & ";Initial Catalog=" & DBName & ";Integrated Security=True;Connect Timeout=0")
+            Dim cnn1 As New Microsoft.Data.SqlClient.SqlConnection("Data Source=" & sqlInstanceName & ";Initial Catalog=" & DBName & ";Integrated Security=True;Connect Timeout=0")
             Dim sdbm As New Microsoft.SqlServer.Management.Common.ServerConnection(cnn1)
 
             Server = New Microsoft.SqlServer.Management.Smo.Server(sdbm)

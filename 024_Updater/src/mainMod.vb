@@ -8,22 +8,22 @@ Module mainMod
     Public newImage As System.Drawing.Icon
     Private WaitDlgForm As DevExpress.Utils.WaitDialogForm
     Public msgForm As DevExpress.XtraEditors.XtraMessageBox
-    Public conn As System.Data.SqlClient.SqlConnection
+    Public conn As Microsoft.Data.SqlClient.SqlConnection
     Public connectionString As String
-    Public cmd As System.Data.SqlClient.SqlCommand
+    Public cmd As Microsoft.Data.SqlClient.SqlCommand
 
     ''' <summary>
     ''' These registry values are read when the module is first used. A missing key makes OpenSubKey
     ''' return Nothing, and GetValue then throws.
     ''' </summary>
-    Public InstanceName As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("SQLInstanceName"), String)
-    Private strDocsLocation As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DocsLocation"), String)
+    Public InstanceName As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("SQLInstanceName"), String)
+    Private strDocsLocation As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation"), String)
     ''' <summary>
     ''' A missing value converts to False.
     ''' </summary>
-    Private blnInstallDBbyUs As Boolean = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("InstallDBbyUs"), Boolean)
-    Private DBName As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DBName"), String)
-    Private strSoftVersion As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("version"), String)
+    Private blnInstallDBbyUs As Boolean = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("InstallDBbyUs"), Boolean)
+    Private DBName As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBName"), String)
+    Private strSoftVersion As String = CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version"), String)
 
     Private dbVersion As String
 
@@ -43,8 +43,8 @@ Module mainMod
             WaitDlgForm = New DevExpress.Utils.WaitDialogForm("", infromtext_Renamed & vbCr & vbLf & "Please wait...", New Size(infromtext_Renamed.Length + 200, 75))
 
             ' Deleting the log first means it holds only this run's entries.
-            If File.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log") Then
-                File.Delete(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log")
+            If File.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log") Then
+                File.Delete(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log")
             End If
 
             newImage = New System.Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(GetType(mainMod), "AppIcon.ico"))
@@ -58,7 +58,7 @@ Module mainMod
             End If
             WriteLogServer("Database connection established successfully")
 
-            cmd = New System.Data.SqlClient.SqlCommand
+            cmd = New Microsoft.Data.SqlClient.SqlCommand
             cmd.CommandText = "SELECT DBVERSION FROM SETTING"
             cmd.Connection = conn
             dbVersion = cmd.ExecuteScalar()
@@ -95,7 +95,7 @@ Module mainMod
 
     Private Sub AddXMLTag(ByVal ver As String, ByRef xmlUserSetting As System.Xml.XmlDocument)
         Try
-            Dim j As Xml.XmlElement
+            Dim j As System.Xml.XmlElement
             Select Case ver
                 Case "4.0.1325"
                     '----------------sysidle
@@ -135,7 +135,7 @@ Module mainMod
     Sub editXml(ByVal tagname As String, ByVal text As String, ByRef xmlUserSetting As System.Xml.XmlDocument)
         Try
             ' Tag names are lower-cased, so stored elements must use lower-case names.
-            Dim j As Xml.XmlNodeList = xmlUserSetting.GetElementsByTagName(tagname.ToLower())
+            Dim j As System.Xml.XmlNodeList = xmlUserSetting.GetElementsByTagName(tagname.ToLower())
             j.Item(0).InnerText = text
         Catch ex As Exception
             WriteLogServer("Error editing userxml-Tag:" & vbCrLf & ex.ToString())
@@ -151,18 +151,18 @@ Module mainMod
 
         Try
             ' get all users xmlsettings
-            cmd = New SqlClient.SqlCommand
+            cmd = New Microsoft.Data.SqlClient.SqlCommand
             ' User rows are read before the system setting changes. That way each user's original
             ' bytes are what get migrated.
             cmd.CommandText = "Select USERID,USERSETTING from USERMASTER"
             cmd.Connection = conn
-            Dim adp = New SqlClient.SqlDataAdapter(cmd)
+            Dim adp = New Microsoft.Data.SqlClient.SqlDataAdapter(cmd)
             adp.Fill(dt)
             adp.Dispose()
             cmd.Dispose()
 
             ' get system xmlsetting and update xml with new tag content
-            cmd = New SqlClient.SqlCommand
+            cmd = New Microsoft.Data.SqlClient.SqlCommand
             cmd.CommandText = "select usersetting from setting"
             cmd.Connection = conn
             BinaryArray = cmd.ExecuteScalar()
@@ -185,7 +185,7 @@ Module mainMod
             BinaryArray = objMemoryStream.ToArray
 
             ' update system xmlsetting
-            cmd = New SqlClient.SqlCommand
+            cmd = New Microsoft.Data.SqlClient.SqlCommand
             ' This has no WHERE, so every row of SETTING is overwritten.
             cmd.CommandText = "update setting set usersetting=@xmlSetting"
             cmd.Connection = conn
@@ -200,7 +200,7 @@ Module mainMod
                 ' Users with no settings get a copy of the system setting. It was updated just
                 ' above, so the copy already holds the new tags.
                 If (IsDBNull(dt.Rows(i)("USERSETTING")) OrElse CType(dt.Rows(i)("USERSETTING"), Byte()).Length = 0) Then
-                    cmd = New SqlClient.SqlCommand
+                    cmd = New Microsoft.Data.SqlClient.SqlCommand
                     cmd.CommandText = "update usermaster set usersetting=(select usersetting from setting) where userid=@userId"
                     cmd.Connection = conn
                     cmd.Parameters.AddWithValue("@userId", dt.Rows(i)("USERID"))
@@ -227,7 +227,7 @@ Module mainMod
                     BinaryArray = objMemoryStream.ToArray
 
                     ' update user xmlsetting
-                    cmd = New SqlClient.SqlCommand
+                    cmd = New Microsoft.Data.SqlClient.SqlCommand
                     cmd.CommandText = "update usermaster set usersetting=@xmlSetting where userid=@userId"
                     cmd.Connection = conn
                     cmd.Parameters.Add("@xmlSetting", SqlDbType.VarBinary, BinaryArray.Length).Value = BinaryArray
@@ -313,7 +313,7 @@ Module mainMod
             ' This uses Windows authentication, so the current account needs rights to upgrade the
             ' database.
             connectionString = "Data Source=" & InstanceName & ";Initial Catalog=" & DBName & ";Integrated Security=True"
-            conn = New System.Data.SqlClient.SqlConnection(connectionString)
+            conn = New Microsoft.Data.SqlClient.SqlConnection(connectionString)
             conn.Open()
             Return True
         Catch ex As Exception
@@ -452,20 +452,20 @@ Module mainMod
     Public Sub WriteLogServer(ByVal action As String)
         Try
             Dim logfile As StreamWriter
-            If Not File.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log") Then
-                logfile = File.CreateText(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log")
+            If Not File.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log") Then
+                logfile = File.CreateText(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log")
                 ' Every new log file starts with a header line giving the installed software
                 ' version.
-                logfile.WriteLine("[" & Now & "]" & "  Software version " & Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("version").ToString & "-----")
+                logfile.WriteLine("[" & Now & "]" & "  Software version " & Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version").ToString & "-----")
             Else
-                Dim fileinfo As FileInfo = New FileInfo(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log")
+                Dim fileinfo As FileInfo = New FileInfo(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log")
                 ' The log is recreated once it passes 10,000,000 bytes.
                 If fileinfo.Length > 10000000 Then
-                    File.Delete(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log")
-                    logfile = File.CreateText(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log")
-                    logfile.WriteLine("[" & Now & "]" & "  Software version " & Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("version").ToString & "-----")
+                    File.Delete(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log")
+                    logfile = File.CreateText(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log")
+                    logfile.WriteLine("[" & Now & "]" & "  Software version " & Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version").ToString & "-----")
                 Else
-                    logfile = File.AppendText(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Docsvault\Update_Log.log")
+                    logfile = File.AppendText(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Melranex\Update_Log.log")
                 End If
             End If
 

@@ -1,0 +1,3 @@
+-- Database update to v4.0.1231: the repository records its new version.
+UPDATE SETTING SET DBVERSION = '4.0.1231'
+GO

@@ -1,0 +1,91 @@
+Imports System.Net
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports Xunit
+Imports DBOperation
+
+' The repository picker, called the way the client calls it (frmPdfExtract, frmScanner: "SCAN"):
+' New frmOpenvault(user, "SCAN", "", False, "*.msg", "DV", False), ShowDialog, then arrIDPath / arrNamePath /
+' LastID. It reads DVPro.FDB made by install.sh (registry HKLM Software\Melranex\DVPro). The modal form is
+' driven from a WinForms timer in its own message loop (Xvfb display).
+Public Class OpenVaultTests
+
+    Private Shared Function OpenDb() As clsDBOperation
+        Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+        Return New clsDBOperation("Server=" & Dns.GetHostName() & ";Database=" & CStr(key.GetValue("DocsLocation")) &
+                                  "Tab/DVPro.FDB;User=SYSDBA;Password=masterkey")
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+        Return DirectCast(frm.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal method As String)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function ShowPicker(ByVal act As Action(Of Form)) As OpenVault.frmOpenvault
+        Dim frm As New OpenVault.frmOpenvault("UR0001", "SCAN", "", False, "*.msg", "DV", False)
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick, Sub()
+                                 If Not frm.Visible Then Return
+                                 tmr.Stop()
+                                 Try
+                                     act(frm)
+                                 Finally
+                                     If frm.Visible Then frm.Close()
+                                 End Try
+                             End Sub
+        tmr.Start()
+        frm.ShowDialog()
+        tmr.Dispose()
+        Return frm
+    End Function
+
+    Private Shared Sub Choose(ByVal lv As ListView, ByVal text As String)
+        For Each it As ListViewItem In lv.Items
+            it.Selected = (it.Text = text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PickerListsCabinetsAndFoldersAndReturnsTheChosenFolder()
+        ' A folder made for the try in the cabinet "Accounts Payable", through the client's NEWFOLDER procedure.
+        Dim db As clsDBOperation = OpenDb()
+        Dim cabinetFolder As String = CStr(db.cmdExecuteScalar("select folderid from drawer where drawername = 'Accounts Payable'"))
+        Dim cabinets As New List(Of String)
+        Using rd = db.cmdExecuteReader("select drawername from drawer order by upper(drawername)")
+            While rd.Read : cabinets.Add(rd.GetString(0)) : End While
+        End Using
+        Dim fid As String = "FD9" & New Random().Next(1000000, 9999999).ToString()
+        Dim fname As String = "Invoices " & fid
+        db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
+                                  New ArrayList From {0, 0, 1, "UR0001", fid, cabinetFolder, fname, "N", "made for the try"})
+        Try
+            Dim listedCabinets As New List(Of String)
+            Dim listedFolders As New List(Of String)
+            Dim frm = ShowPicker(Sub(f)
+                                     Dim lv As ListView = Find(Of ListView)(f, "lvdrfl")
+                                     For Each it As ListViewItem In lv.Items : listedCabinets.Add(it.Text) : Next
+                                     Choose(lv, "Accounts Payable")
+                                     Raise(lv, "OnDoubleClick")
+                                     For Each it As ListViewItem In lv.Items : listedFolders.Add(it.Text) : Next
+                                     Choose(lv, fname)
+                                     Raise(Find(Of Control)(f, "btnOk"), "OnClick")
+                                 End Sub)
+
+            Assert.Equal(cabinets, listedCabinets)
+            Assert.Contains(fname, listedFolders)
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+            Assert.Equal("\" & cabinetFolder & "\" & fid, CStr(frm.arrIDPath(0)))
+            Assert.Equal("Melranex\Accounts Payable\" & fname, CStr(frm.arrNamePath(0)))
+            Assert.Equal(fid, frm.LastID)
+        Finally
+            db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.closeConnection()
+        End Try
+    End Sub
+
+End Class
