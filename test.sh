@@ -7,7 +7,7 @@ rm -f tests/counts.txt tests/TestResults.xml
 dotnet msbuild build.proj -restore -m -v:m -nologo
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 rc=0
-(cd tests/bin/Debug && mono "$runner" Tests.dll -noshadow -parallel none -xml ../../TestResults.xml) || rc=$?
+(cd tests/bin/Debug && timeout 1800 mono "$runner" Tests.dll -noshadow -parallel none -xml ../../TestResults.xml) || rc=$?
 python3 - <<'PY'
 import xml.etree.ElementTree as E
 a = E.parse('tests/TestResults.xml').getroot().find('assembly')

@@ -53,6 +53,10 @@ Public Class ValreZaTests
         Finally
             If Not service.HasExited Then service.Kill()
             service.WaitForExit()
+            Using con As FbConnection = Connect()
+                Scalar(con, "delete from CONTAINER where FILEID = 'FL90000001'")
+                Scalar(con, "delete from FOLDERSTRUCTURE where FOLDERID = 'FD90000001'")
+            End Using
         End Try
         Assert.Equal("Y", flag)
 

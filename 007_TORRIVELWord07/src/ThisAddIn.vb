@@ -412,7 +412,7 @@ Public NotInheritable Class ThisAddIn
 
     End Function
 #End Region
-    Private Sub Application_DocumentBeforeClose(ByVal Doc As Microsoft.Office.Interop.Word.Document, ByRef Cancel As Boolean)
+    Private Sub Application_DocumentBeforeClose(ByVal Doc As Microsoft.Office.Interop.Word.Document, ByRef Cancel As Boolean) Handles Application.DocumentBeforeClose
         Try
 
             ' A user closing a checked-out document starts a check-in instead. The original close
@@ -445,7 +445,7 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
 
-    Private Sub Application_WindowActivate(ByVal Doc As Microsoft.Office.Interop.Word.Document, ByVal Wn As Microsoft.Office.Interop.Word.Window)
+    Private Sub Application_WindowActivate(ByVal Doc As Microsoft.Office.Interop.Word.Document, ByVal Wn As Microsoft.Office.Interop.Word.Window) Handles Application.WindowActivate
         If Application.Documents.Count > 0 Then Globals.Ribbons.RibbonCtrl.btnSave.Enabled = True
 
         ' A checked-out document offers check-in, undo and save-as-new, and disables plain save.
@@ -465,7 +465,7 @@ Public NotInheritable Class ThisAddIn
 
     End Sub
 
-    Private Sub Application_DocumentOpen(ByVal Doc As Microsoft.Office.Interop.Word.Document)
+    Private Sub Application_DocumentOpen(ByVal Doc As Microsoft.Office.Interop.Word.Document) Handles Application.DocumentOpen
         Dim en As String = Doc.FullName()
         Try
             ' BlnCon is True so opening a document never prompts or blocks. When the system is not

@@ -430,7 +430,7 @@ Imports DevExpress.XtraEditors
             ' This sets strDBLocation, which IsCheckOut reuses, so this check must run before
             ' any check-out lookup. DocsLocation is joined without a separator and must end in
             ' a backslash: "D:\Vault\" gives "D:\Vault\Tab\DVPro.fdb".
-            strDBLocation = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro").GetValue("DocsLocation") & "Tab\DVPro.fdb"
+            strDBLocation = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation") & "Tab\DVPro.fdb"
             Dim fireConnection As New FirebirdSql.Data.FirebirdClient.FbConnection( _
                 "Server=" & strName & ";Database=" & strDBLocation & ";User=SYSDBA;Password=" & dbPwd)
             fireConnection.Open()
@@ -459,7 +459,7 @@ Imports DevExpress.XtraEditors
             Dim obj As Microsoft.Win32.RegistryKey
             check_DV_Before = False
             If (objDV.DOCSVAULT_exists) Then
-                obj = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+                obj = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
                 strValue = obj.GetValue("DVHandle")
                 ' The DVHandle value is used as the client's window handle.
                 ShowWindow(strValue, SW_SHOWMAXIMIZED)
@@ -468,7 +468,7 @@ Imports DevExpress.XtraEditors
                 If MsgBox("The Docsvault Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Docsvault") = MsgBoxResult.Yes Then
                     Dim Key As Microsoft.Win32.RegistryKey
 
-                    Key = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+                    Key = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
                     ' AppPath is joined without a separator and must end in a backslash.
                     Process.Start(Key.GetValue("AppPath").ToString() & "DVPro.exe", "A")
@@ -551,7 +551,7 @@ Imports DevExpress.XtraEditors
                 End If
                 Dim objReg As Microsoft.Win32.RegistryKey
                 Dim tempPath As String
-                objReg = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+                objReg = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
                 frm = New Openvault.frmOpenvault(objReg.GetValue("UserId").ToString(), "ADDINS", applicationObject.activeworkbook.Name, False, "*.msg", "DV", False)
                 If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
@@ -664,7 +664,7 @@ Imports DevExpress.XtraEditors
                     Exit Sub
                 End If
                 Dim objReg As Microsoft.Win32.RegistryKey
-                objReg = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+                objReg = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
                 frm = New Openvault.frmOpenvault(objReg.GetValue("UserId").ToString(), "ADDINS", applicationObject.activedocument.Name, False, "*.msg", "DV", False)
 
@@ -741,7 +741,7 @@ Imports DevExpress.XtraEditors
                     Exit Sub
                 End If
                 Dim objReg As Microsoft.Win32.RegistryKey
-                objReg = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+                objReg = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
                 frm = New Openvault.frmOpenvault(objReg.GetValue("UserId").ToString(), "ADDINS", applicationObject.activepresentation.Name, False, "*.msg", "DV", False)
 
@@ -930,7 +930,7 @@ Imports DevExpress.XtraEditors
 
 
             Dim key As Microsoft.Win32.RegistryKey
-            key = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+            key = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
             Dim itmCounter As Integer = applicationObject.ActiveExplorer.Selection.Count
             selectedFolder = "Docsvault"
 
@@ -1123,7 +1123,7 @@ Imports DevExpress.XtraEditors
             End If
 
             Dim key As Microsoft.Win32.RegistryKey
-            key = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+            key = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
             selectedFolder = "Docsvault"
             frm = New Openvault.frmOpenvault(key.GetValue("UserId").ToString(), "SCAN", selectedFolder, True, "*.msg", "DV", True)
@@ -1253,7 +1253,7 @@ Imports DevExpress.XtraEditors
                 Exit Sub
             End If
 
-            myKey = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+            myKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
             Try
                 ' chkDoubleClick first holds the selection size and later serves as the loop
                 ' index. If the explorer fails with any other error text, it stays 0 and the
@@ -1483,7 +1483,7 @@ Imports DevExpress.XtraEditors
             strFileName = changeString(strFileName)
             Dim frm As Openvault.frmOpenvault
             Dim myKey As Microsoft.Win32.RegistryKey
-            myKey = Registry.CurrentUser.OpenSubKey("Software\Docsvault\DVPro", True)
+            myKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
             frm = New Openvault.frmOpenvault(myKey.GetValue("UserId").ToString(), "ADDINS_O", strFileName & ".msg", False, getExtensionString(applicationObject.activeInspector.currentItem), "DV", False)
 
             If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then

@@ -23,7 +23,7 @@ Module Main
     ''' Read when Main is first used. If the registry key is missing, every member of Main fails to
     ''' initialize. These Decrypt arguments must match the ones used to encrypt the stored value.
     ''' </summary>
-    Public dbPwd As String = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "INIT_VECTOR_16CH", 192)
+    Public dbPwd As String = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
 
     ''' <summary>
     ''' The value is joined without a separator, so it must end in "\": "C:\Docs\" gives

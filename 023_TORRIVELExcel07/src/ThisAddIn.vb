@@ -172,11 +172,11 @@ Public NotInheritable Class ThisAddIn
             ' Excel's UI thread is held the whole time, and DoEvents runs once per pass. Only
             ' "True" ends the wait with True, and "2" ends it with False. If the key is missing,
             ' OpenSubKey returns Nothing, so the catch runs and the function returns False.
-            While Not Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "True"
+            While Not Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True"
 
                 System.Windows.Forms.Application.DoEvents()
 
-                If Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "2" Then
+                If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "2" Then
                     manual_IsLoggedIn = False
                     Exit Function
                 End If
@@ -211,8 +211,8 @@ Public NotInheritable Class ThisAddIn
             If BlnCon Then
 
 
-                If clsSendDVIPC.DOCSVAULT_exists("DOCSVAULT_IDENTITY_PRO_V4") Then
-                    If Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "True" Then
+                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                    If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         check_DV_Before = True
                     Else
                         Return False
@@ -223,15 +223,15 @@ Public NotInheritable Class ThisAddIn
                 End If
             Else
 
-                If clsSendDVIPC.DOCSVAULT_exists("DOCSVAULT_IDENTITY_PRO_V4") Then
+                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
 
-                    If Not Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "True" Then
+                    If Not Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         ' The window handle is read from the client's DVHandle registry value.
-                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Docsvault\DVPRO", True).GetValue("DVHandle"), 1)
+                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), 1)
                         ' Sets the login value back to "False" before waiting, so a leftover "2"
                         ' cannot end the wait at once. This needs write access to HKLM; if the
                         ' write fails, the check returns False.
-                        Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", True).SetValue("LIn", "False")
+                        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", True).SetValue("LIn", "False")
                     End If
                     check_DV_Before = manual_IsLoggedIn()
 
@@ -240,7 +240,7 @@ Public NotInheritable Class ThisAddIn
                     If MsgBox("The Docsvault Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, strDVTitleClient) = MsgBoxResult.Yes Then
                         Dim areg As RegistryKey
 
-                        areg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Docsvault\DVPRO", True)
+                        areg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
 
                         ' AppPath is joined directly to the file name, so it must end with a path
                         ' separator.
@@ -282,8 +282,8 @@ Public NotInheritable Class ThisAddIn
             ' user's temp folder, so the client gets a real file.
             If Application.ActiveWorkbook.Path = "" Then
                 If strFileSavePath = "" Then
-                    IO.Directory.CreateDirectory(IO.Path.GetTempPath() & "Docsvault\Addins\Src")
-                    strFileSavePath = IO.Path.GetTempPath() & "Docsvault\Addins\Src\" & Application.ActiveWorkbook.Name
+                    IO.Directory.CreateDirectory(IO.Path.GetTempPath() & "Melranex\Addins\Src")
+                    strFileSavePath = IO.Path.GetTempPath() & "Melranex\Addins\Src\" & Application.ActiveWorkbook.Name
 
                     ' Excel 12 and later get .xlsx, older versions get .xls. For example, with
                     ' appVersion "12", "Book1" is saved as "...\Addins\Src\Book1.xlsx".
@@ -312,7 +312,7 @@ Public NotInheritable Class ThisAddIn
 
             ' Fields are separated by "?", which Windows file names cannot contain. The fields are
             ' command, path, version, param, and the reply identity.
-            clsSendDVIPC.setAndSendMessage("ADSV?" & strFileSavePath & "?" & appVersion & "?" & param & "?" & "ZENVAVAN_TO_EXCEL", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSV?" & strFileSavePath & "?" & appVersion & "?" & param & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
             Globals.Ribbons.RibbonCtrl.btnSaveasNew.Enabled = True
             SavetoDocsvault = True
         Catch ex As Exception
@@ -352,7 +352,7 @@ Public NotInheritable Class ThisAddIn
             ' Reset after Close so the next close of a checked-out workbook by the user runs a
             ' check-in again.
             blnCheckinClose = False
-            clsSendDVIPC.setAndSendMessage("ADCI?" & strdoclpath & "?" & strdvid & "?SV?" & "ZENVAVAN_TO_EXCEL", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADCI?" & strdoclpath & "?" & strdvid & "?SV?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
             CheckInFile = True
         Catch ex As Exception
             CheckInFile = False
@@ -375,7 +375,7 @@ Public NotInheritable Class ThisAddIn
             ' save is made, so edits are dropped.
             blnCheckinClose = True
             Application.ActiveWorkbook.Close()
-            clsSendDVIPC.setAndSendMessage("ADUC?" & strdoclpath & "?" & strdvid & "?" & "ZENVAVAN_TO_EXCEL", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADUC?" & strdoclpath & "?" & strdvid & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
             UndoCheckoutFile = True
         Catch ex As Exception
             UndoCheckoutFile = False
@@ -421,7 +421,7 @@ Public NotInheritable Class ThisAddIn
             ElseIf ArrCheckOutDocument.ContainsKey(Application.ActiveWorkbook.FullName) = True Then
                 strdvid = "0"
                 strdoclpath = ""
-            ElseIf Application.ActiveWorkbook.FullName.ToString.Contains(IO.Path.GetTempPath() & "Docsvault") Then
+            ElseIf Application.ActiveWorkbook.FullName.ToString.Contains(IO.Path.GetTempPath() & "Melranex") Then
                 strdvid = ArrOpenDocument.Item(Application.ActiveWorkbook.FullName)
                 strdoclpath = Application.ActiveWorkbook.FullName
             Else
@@ -437,7 +437,7 @@ Public NotInheritable Class ThisAddIn
 
 
             ' The second field is fixed text, not a path. The id and path follow the version.
-            clsSendDVIPC.setAndSendMessage("ADCO?Check out File Path?" & appVersion & "?" & strdvid & "?" & strdoclpath & "?" & "ZENVAVAN_TO_EXCEL", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADCO?Check out File Path?" & appVersion & "?" & strdvid & "?" & strdoclpath & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
             CheckOutToEdit = True
         Catch ex As Exception
             CheckOutToEdit = False
@@ -453,7 +453,7 @@ Public NotInheritable Class ThisAddIn
             If check_DV_Before() = False Then
                 Return False
             End If
-            clsSendDVIPC.setAndSendMessage("ADVF?View File Path?" & appVersion & "?" & "ZENVAVAN_TO_EXCEL", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADVF?View File Path?" & appVersion & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
             ViewFile = True
         Catch ex As Exception
             ViewFile = False

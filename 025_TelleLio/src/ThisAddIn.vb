@@ -8,7 +8,7 @@ Imports Office = Microsoft.Office.Core
 Imports Outlook = Microsoft.Office.Interop.Outlook
 <Microsoft.VisualStudio.Tools.Applications.Runtime.StartupObjectAttribute(0), _
  System.Security.Permissions.PermissionSetAttribute(System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
-Public NotInheritable Class ThisAddIn
+Partial Public NotInheritable Class ThisAddIn
     Inherits Microsoft.Office.Tools.Outlook.OutlookAddIn
     Friend WithEvents CustomTaskPanes As Microsoft.Office.Tools.CustomTaskPaneCollection
     <System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "9.0.0.0")> _
@@ -157,7 +157,7 @@ Public NotInheritable Class ThisAddIn
             CreateMenuItem()
         End If
     End Sub
-    Private Sub Application_ItemContextMenuDisplay(ByVal CommandBar As Microsoft.Office.Core.CommandBar, ByVal Selection As Microsoft.Office.Interop.Outlook.Selection)
+    Private Sub Application_ItemContextMenuDisplay(ByVal CommandBar As Microsoft.Office.Core.CommandBar, ByVal Selection As Microsoft.Office.Interop.Outlook.Selection) Handles Application.ItemContextMenuDisplay
         Dim objTextBox As Office.CommandBarPopup
         Dim objItem As Object
         Try
@@ -213,7 +213,7 @@ Public NotInheritable Class ThisAddIn
             If show_error = True Then MsgBox(ex.ToString)
         End Try
     End Sub
-    Private Sub Application_AttachmentContextMenuDisplay(ByVal CommandBar As Microsoft.Office.Core.CommandBar, ByVal Attachments As Microsoft.Office.Interop.Outlook.AttachmentSelection)
+    Private Sub Application_AttachmentContextMenuDisplay(ByVal CommandBar As Microsoft.Office.Core.CommandBar, ByVal Attachments As Microsoft.Office.Interop.Outlook.AttachmentSelection) Handles Application.AttachmentContextMenuDisplay
         Try
             PopUPAttachment = CommandBar.Controls.Add(Type:=Microsoft.Office.Core.MsoControlType.msoControlButton, Before:=3, Temporary:=True)
             With PopUPAttachment
@@ -280,7 +280,7 @@ Public NotInheritable Class ThisAddIn
         End Try
     End Sub
     'Add-in menu when Item selected
-    Private Sub MnuBtnSavemail_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles PopUpSaveMail.Click
+    Private Sub MnuBtnSavemail_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles PopUpSaveMail.Click, TlbPopUpSaveMail.Click
         Dim tmpItemList As ArrayList
         Dim DVCount As Integer
         Try
@@ -298,7 +298,7 @@ Public NotInheritable Class ThisAddIn
             tmpItemList = Nothing
         End Try
     End Sub
-    Private Sub MnuBtnSaveAttachments_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles PopUpSaveAttachments.Click
+    Private Sub MnuBtnSaveAttachments_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles PopUpSaveAttachments.Click, TlbPopUpSaveAttachments.Click
         Dim tmpItemList As ArrayList
         Dim DVCount As Integer
         Try
@@ -361,7 +361,7 @@ Public NotInheritable Class ThisAddIn
             ' received times, reply identity. Names and times are each "<"-terminated and kept in
             ' the same order, so the n-th time belongs to the n-th file. Msg is never filled here,
             ' so the fourth field is empty.
-            clsSendDVIPC.setAndSendMessage("ADSO?" & TrgtPath & "?" & str & "?" & Msg & "?" & AttcStr & "?" & "ZENVAVAN_TO_OUTLOOK", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSO?" & TrgtPath & "?" & str & "?" & Msg & "?" & AttcStr & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
             ' This is cleared only after a successful send; on failure the attachment selection is
             ' kept.
             ArrAttchment = Nothing
@@ -511,7 +511,7 @@ Public NotInheritable Class ThisAddIn
                 StrFileName = StrFileName & tmpFileNameList.Item(DVMailcount) & ".msg<"
             Next
             ExtnToStore = "*.msg"
-            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpStoreDir & "?" & StrFileName & "?" & ExtnToStore & "?" & FileNameAttch & "?" & "ZENVAVAN_TO_OUTLOOK", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpStoreDir & "?" & StrFileName & "?" & ExtnToStore & "?" & FileNameAttch & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then MsgBox(ex.ToString)
@@ -523,9 +523,9 @@ Public NotInheritable Class ThisAddIn
             ' (returns False). Any other or missing value keeps it waiting. DoEvents keeps Outlook
             ' responsive meanwhile. If the key itself is missing, OpenSubKey gives Nothing, the
             ' call throws and the function returns False.
-            While Not (Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "True")
+            While Not (Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True")
                 System.Windows.Forms.Application.DoEvents()
-                If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "2" Then
+                If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "2" Then
                     Return False
                 End If
                 System.Threading.Thread.Sleep(5000)
@@ -547,8 +547,8 @@ Public NotInheritable Class ThisAddIn
         Try
             check_DV_Before = False
             If BlnCon = True Then
-                If clsSendDVIPC.DOCSVAULT_exists("DOCSVAULT_IDENTITY_PRO_V4") Then
-                    If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "True" Then
+                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                    If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         Return True
                     Else
                         Return False
@@ -557,18 +557,18 @@ Public NotInheritable Class ThisAddIn
                     Return False
                 End If
             End If
-            If clsSendDVIPC.DOCSVAULT_exists("DOCSVAULT_IDENTITY_PRO_V4") Then
-                If Not (Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", False).GetValue("LIn") = "True") Then
-                    ShowWindow(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Docsvault\DVPRO", True).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
+            If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                If Not (Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True") Then
+                    ShowWindow(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
                     ' This sets "False" before waiting, so a leftover "2" from an earlier wait
                     ' does not end the wait below at once. Writing under HKLM needs write access
                     ' to the key. If that fails, the exception handler leaves the result False.
-                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPRO", True).SetValue("LIn", "False")
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", True).SetValue("LIn", "False")
                 End If
                 Return manual_IsLoggedIn()
             Else
                 If MsgBox("The Docsvault Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, strDVTitleClient) = MsgBoxResult.Yes Then
-                    Dim tmpReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Docsvault\DVPRO", True)
+                    Dim tmpReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
                     ' AppPath is joined straight to "dvPro.exe", so the stored path must end in a
                     ' backslash. "A" is passed as the command-line argument, and the wait starts
                     ' right after launch.
@@ -587,7 +587,7 @@ Public NotInheritable Class ThisAddIn
         Try
             ' The "ADAF" request is sent only once the application is running and signed in.
             If check_DV_Before() = False Then Exit Function
-            clsSendDVIPC.setAndSendMessage("ADAF?ZENVAVAN_TO_OUTLOOK", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADAF?ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
 
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -646,7 +646,7 @@ Public NotInheritable Class ThisAddIn
                 StrFileName = StrFileName & tmpFilenameList.Item(AttachmentsCount) & "<"
             Next
             strFilter = "*.*"
-            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpPath & "?" & StrFileName & "?" & strFilter & "?" & FileNamestr & "?" & "ZENVAVAN_TO_OUTLOOK", "DOCSVAULT_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpPath & "?" & StrFileName & "?" & strFilter & "?" & FileNamestr & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
 
         Catch ex As Exception
             WriteLog(ex.ToString)

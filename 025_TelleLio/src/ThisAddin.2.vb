@@ -4,7 +4,7 @@ Imports System.Environment
 Imports NorlaRelIPC.ExchangeHandler.Server
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
-Public Class ThisAddIn
+Partial Public Class ThisAddIn
     Private WithEvents apo As Outlook.Application
     Private nms As Outlook.NameSpace
     Private explorer As Outlook.Explorer

@@ -1,0 +1,61 @@
+// Shared part of the Word, Excel and PowerPoint stand-ins: an open file held in memory. Open reads
+// the file, SaveAs/Save write its bytes to disk, so the add-ins hand real files to the client.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+
+namespace OfficeStandIn
+{
+    public abstract class HostFile
+    {
+        string fullName;
+        protected HostFile(string fullName, string untitledName)
+        {
+            this.fullName = fullName;
+            Name = fullName == null ? untitledName : System.IO.Path.GetFileName(fullName);
+            if (fullName != null && File.Exists(fullName)) Content = File.ReadAllBytes(fullName);
+        }
+        public byte[] Content { get; set; } = new byte[0];
+        public bool Saved { get; set; } = true;
+        public bool ReadOnly { get; set; }
+        public string Name { get; protected set; }
+        public string Path => fullName == null ? "" : System.IO.Path.GetDirectoryName(fullName);
+        public string FullName => fullName ?? Name;
+        protected void WriteTo(string file)
+        {
+            File.WriteAllBytes(file, Content);
+            fullName = System.IO.Path.GetFullPath(file);
+            Name = System.IO.Path.GetFileName(fullName);
+            Saved = true;
+        }
+        public void Save()
+        {
+            if (fullName == null) throw new InvalidOperationException("The file has never been saved: use SaveAs.");
+            WriteTo(fullName);
+        }
+    }
+
+    public class HostFiles<T> : IEnumerable where T : HostFile
+    {
+        internal readonly List<T> Items = new List<T>();
+        internal T Active;
+        public int Count => Items.Count;
+        [System.Runtime.CompilerServices.IndexerName("_Default")]
+        public T this[object Index] => Item(Index);
+        public T Item(object Index) => Index is string s ? Items.Find(f => f.Name == s || f.FullName == s) : Items[Convert.ToInt32(Index) - 1];
+        public IEnumerator GetEnumerator() => Items.GetEnumerator();
+        internal int untitled;
+        internal void Drop(T f)
+        {
+            Items.Remove(f);
+            if (Active == f) Active = Items.Count > 0 ? Items[Items.Count - 1] : null;
+        }
+    }
+
+    static class Opt
+    {
+        public static bool Given(object o) => o != null && o != Type.Missing;
+        public static bool True(object o) => Given(o) && Convert.ToInt32(o) != 0;
+    }
+}

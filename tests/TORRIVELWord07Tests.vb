@@ -1,0 +1,35 @@
+Imports Xunit
+Imports OfficeStandIn
+Imports Word = Microsoft.Office.Interop.Word
+
+Public Class TORRIVELWord07Tests
+    ' Word loads the add-in; the client answers a check-out (DVCO): the add-in opens the checked-out
+    ' document in Word, and the ribbon turns to Check in / Undo check-out / Save as new; a repeated
+    ' answer for a document already open ("ALLREADYCHECKOUT") opens no second copy; the client's undo
+    ' (DVUC) turns the ribbon back to Save.
+    <Fact>
+    Public Sub CheckOutReplyOpensTheDocumentAndTurnsTheRibbon()
+        Dim app As New Word.Application()
+        Dim addIn As New TORRIVELWord07.ThisAddIn()
+        VstoRuntime.Load(addIn, app)
+        Dim ribbon As New TORRIVELWord07.RibbonCtrl()
+        ribbon.OnLoad()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "TORRIVELWord07Tests", "Plan.docx")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
+        IO.File.WriteAllText(file, "plan")
+
+        WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & file & "|DV000002|0||NEW")
+        Assert.Equal(file, app.ActiveDocument.FullName)
+        Assert.Equal("btnSave- btnCheckin+ btnUndochkout+ btnSaveasNew+ btnCheckout+ btnView+", State(ribbon))
+        WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & file & "|DV000002|0||ALLREADYCHECKOUT")
+        Assert.Equal(1, app.Documents.Count)
+
+        WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVUC|1|" & file)
+        Assert.Equal("btnSave+ btnCheckin- btnUndochkout- btnSaveasNew+ btnCheckout+ btnView+", State(ribbon))
+        VstoRuntime.Unload(addIn)
+    End Sub
+
+    Private Shared Function State(ByVal ribbon As Microsoft.Office.Tools.Ribbon.OfficeRibbon) As String
+        Return String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-")))
+    End Function
+End Class
