@@ -20,13 +20,18 @@ Public Class CustomLayoutControlTests
         Return ds
     End Function
 
-    <Fact>
-    Public Sub ViewerShowsTheDocumentsPagesAndMovesThroughThem()
+    Private Shared Function Viewer() As DVViewer
         Dim dv As New DVViewer With {.Dock = DockStyle.Fill}
         dv.MasterTableName = "Master" : dv.ChildTableName = "Child"
         dv.MasterTablePKName = "DocId" : dv.ChildTablePKName = "PageId"
         dv.PageOrderFieldName = "OrderId" : dv.DocOrderFieldName = "OrderId"
         dv.DocFieldName = "DocName" : dv.ImageFieldName = "img" : dv.MaxThumbnailSize = 200
+        Return dv
+    End Function
+
+    <Fact>
+    Public Sub ViewerShowsTheDocumentsPagesAndMovesThroughThem()
+        Dim dv As DVViewer = Viewer()
         Using frm As New Form
             frm.Controls.Add(dv)
             frm.Show()
@@ -42,6 +47,33 @@ Public Class CustomLayoutControlTests
             ' At the first page MovePrevious stays there, as MoveNext stays on the last.
             dv.MovePosition(DVViewer.MoveTo.MovePrevious)
             Assert.Equal(11, CInt(dv.GetFocusedPageInfo("PageId")))
+        End Using
+    End Sub
+
+    ' Merging moves the focused document's pages behind the previous document's last page; the first
+    ' document has no previous one and stays as it is.
+    <Fact>
+    Public Sub MergeIntoThePreviousDocumentAppendsThePages()
+        Dim ds As DataSet = Pages()
+        ds.Tables("Master").Rows.Add(2, "Receipt", 2)
+        ds.Tables("Child").Rows.Add(21, 2, 1, New Bitmap(40, 52), "r1.tif")
+        Dim dv As DVViewer = Viewer()
+        Using frm As New Form
+            frm.Controls.Add(dv)
+            frm.Show()
+            dv.Databind(ds, True)
+            Application.DoEvents()
+
+            dv.SetPageFocus(1, 11)
+            dv.MergeDocument(DVViewer.MergeTo.MovePrevious)
+            Assert.Equal(4, ds.Tables("Child").Rows.Count)
+
+            dv.SetPageFocus(2, 21)
+            dv.MergeDocument(DVViewer.MergeTo.MovePrevious)
+            Dim merged = ds.Tables("Child").Select("DocId = 1", "OrderId")
+            Assert.Equal(New Integer() {11, 12, 13, 21}, merged.Select(Function(r) CInt(r("PageId"))).ToArray())
+            Assert.Equal(4, CInt(merged(3)("OrderId")))
+            Assert.Empty(ds.Tables("Child").Select("DocId = 2"))
         End Using
     End Sub
 

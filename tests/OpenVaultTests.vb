@@ -60,6 +60,8 @@ Public Class OpenVaultTests
         End Using
         Dim fid As String = "FD9" & New Random().Next(1000000, 9999999).ToString()
         Dim fname As String = "Invoices " & fid
+        ' The picker stores the folder it was closed in (HKLM ...\DVPro OpenVault); the try puts the value back.
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
         db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
                                   New ArrayList From {0, 0, 1, "UR0001", fid, cabinetFolder, fname, "N", "made for the try"})
         Try
@@ -85,6 +87,26 @@ Public Class OpenVaultTests
             db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
             db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
             db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
+    ' OK at the root with nothing chosen is no choice: the picker stays open and hands back no path.
+    <Fact>
+    Public Sub OkAtTheRootWithoutAChoiceReturnsNothing()
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        Dim stillOpen As Boolean
+        Try
+            Dim frm = ShowPicker(Sub(f)
+                                     Find(Of ListView)(f, "lvdrfl").SelectedItems.Clear()
+                                     Raise(Find(Of Control)(f, "btnOk"), "OnClick")
+                                     stillOpen = f.Visible
+                                 End Sub)
+            Assert.True(stillOpen)
+            Assert.Empty(frm.arrIDPath)
+            Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+        Finally
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
         End Try
     End Sub
 

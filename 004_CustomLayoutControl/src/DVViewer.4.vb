@@ -87,7 +87,9 @@ Partial Public Class DVViewer
             ' physical memory but does not reduce allocations.
             SetProcessWorkingSetSize(MyProc.Handle, -1, -1)
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            ' Without kernel32 (Mono) the trim is skipped: logged like the other helpers, not a box per call.
+            WriteLog(ex.ToString)
+            If show_error Then MsgBox(ex.ToString)
         End Try
     End Sub
 #End Region

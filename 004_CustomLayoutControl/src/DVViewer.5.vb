@@ -146,8 +146,6 @@ Partial Public Class DVViewer
             Me.titleColor2_unselected = element.Color.GetBackColor2
             strKey = CommonSkins.SkinForm
             element = currentSkin(strKey)
-            ' titleFont_Unselected must already exist, otherwise this line throws and the error is
-            ' logged.
             Me.titleFont_Unselected.Color = element.Color.GetForeColor
 
         Catch ex As Exception

@@ -5,6 +5,16 @@ Imports DevExpress.XtraGrid.Views.Layout
 
 Partial Public Class DVViewer
 
+    Public Sub New()
+        InitializeComponent()
+        ' The pens and brushes the paint handlers draw with: the focused document's border, the
+        ' selected page's frame, the drop-position separator and the veil over cut documents.
+        pnDoc = New Pen(Color.Orange, 2)
+        pnPage = New Pen(Color.Orange, 2)
+        brSeparator = New SolidBrush(Color.Orange)
+        brCut = New SolidBrush(Color.FromArgb(128, Color.White))
+    End Sub
+
     ''' <summary>
     ''' The drag cursor: the dragged page image, with the copy mark (a plus sign in the lower right
     ''' corner) when the drop copies instead of moving.

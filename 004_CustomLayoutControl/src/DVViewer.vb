@@ -169,10 +169,10 @@ Partial Public Class DVViewer
     Friend WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
 
     Private ds As DataSet
-    Private dtCopyPaste As DataTable
-    Dim GridLevelNode1 As DevExpress.XtraGrid.GridLevelNode
+    Private dtCopyPaste As New DataTable
+    Dim GridLevelNode1 As New DevExpress.XtraGrid.GridLevelNode
     Dim mainImagid As Integer
-    Dim pic As DevExpress.XtraEditors.Repository.RepositoryItemPictureEdit
+    Dim pic As New DevExpress.XtraEditors.Repository.RepositoryItemPictureEdit
 
     Private downhitInfo As DevExpress.XtraGrid.Views.Layout.ViewInfo.LayoutViewHitInfo
     Private downHitView As DevExpress.XtraGrid.Views.Layout.LayoutView
@@ -194,7 +194,7 @@ Partial Public Class DVViewer
     Private pnPage As Pen
     Private titleColor_unselected As Color
     Private titleColor2_unselected As Color
-    Private titleFont_Unselected As SolidBrush
+    Private titleFont_Unselected As New SolidBrush(Color.Black)
     Private brCut As Brush
 
     Private blnStartDrag As Boolean

@@ -23,6 +23,7 @@ Partial Public Class frmAdvSetting
     Dim restore_pathlocation As String
     Dim srv As Server
     Dim showpicture As displaypicture
+    Delegate Sub displaypicture(ByVal type As String, ByVal blnStartStop As Boolean)
 
     ''' <summary>
     ''' Full manual backup of the database plus a copy of the document folder into
@@ -105,7 +106,7 @@ Partial Public Class frmAdvSetting
 
             ' Connect Timeout=0 makes the connection wait without limit.
             Dim con1 As New SqlConnection("Data Source=" & sqlInstanceName & ";Initial Catalog=" & dbName & ";Integrated Security=True;Connect Timeout=0")
-            Dim objDVProServerMethod As New ServerConnection(con1)
+            Dim objDVProServerMethod As New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(con1.ConnectionString))
             srv = New Server(objDVProServerMethod)
 
             Dim db As Database

@@ -71,7 +71,7 @@ Module Module_AdvSetting
     Public strConnectMode As String
     Private curCursor As Cursor
 
-    Public xmldoc As New Xml.XmlDocument
+    Public xmldoc As New System.Xml.XmlDocument
 
     Public msgForm As XtraMessageBox
     Public newImage As System.Drawing.Icon
@@ -87,10 +87,10 @@ Module Module_AdvSetting
 
     Public blnCopyRepException As Boolean
     Public main_Process As Process
-    Public xmlMessage As New Xml.XmlDocument
+    Public xmlMessage As New System.Xml.XmlDocument
     Public blnScheduleProcess As Boolean = False
 
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" (
+    Public Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" (
    ByVal procHandle As IntPtr,
    ByVal min As Int32,
    ByVal max As Int32) As Boolean
@@ -548,7 +548,7 @@ Module Module_AdvSetting
                 End If
                 Return False
             End Try
-            srvConn = New ServerConnection(connForAtach)
+            srvConn = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(connForAtach.ConnectionString))
             srv = New Server(srvConn)
 
 
@@ -780,7 +780,7 @@ Module Module_AdvSetting
             If objDB.blnConOpen Then
 
                 Try
-                    sock = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                    sock = New Socket(AddressFamily.InterNetwork, SocketType.Stream, Sockets.ProtocolType.Tcp)
                     port = New IPEndPoint(Dns.Resolve("localhost").AddressList(0), _
                         CInt(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("portno")))
                     sock.Connect(port)
@@ -818,7 +818,7 @@ Module Module_AdvSetting
 
             Else
                 Try
-                    sock = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                    sock = New Socket(AddressFamily.InterNetwork, SocketType.Stream, Sockets.ProtocolType.Tcp)
                     port = New IPEndPoint(Dns.Resolve("localhost").AddressList(0), _
                         CInt(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("portno")))
                     sock.Connect(port)
@@ -897,7 +897,7 @@ Module Module_AdvSetting
             Next
             If i > retry Then
                 XtraMessageBox.Show(Message("SR11"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                End
+                Return String.Empty
             End If
 
         Catch ex As Exception

@@ -198,7 +198,7 @@ Public Class frmActivation
                 Select Case "OCR"
 
                     Case "OCR"
-                        strEncryptedKey = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DVPKEY")
+                        strEncryptedKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DVPKEY")
                         strSerKey = Decrypt(strEncryptedKey, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
 
                         userFirstName = txtFirst.Text.Trim & " " & txtLast.Text.Trim
@@ -222,7 +222,7 @@ Public Class frmActivation
                         Select Case wsStatus
                             Case 1
                                 strEncryptedKey = Encrypt(strKey, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
-                                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRKEY", strEncryptedKey)
+                                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRKEY", strEncryptedKey)
 
                                 strExpiredDate = Encrypt("THREE", "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
                                 Registry.LocalMachine.CreateSubKey("Software\SYSDK").SetValue("OFLAG", strExpiredDate)
@@ -256,10 +256,10 @@ Public Class frmActivation
 
                     Case "ADD"
                         strKey = strSerialKeys(0).Trim & strSerialKeys(1).Trim & strSerialKeys(2).Trim & strSerialKeys(3).Trim & strSerialKeys(4).Trim
-                        strKeyCount = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("Key#")
+                        strKeyCount = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("Key#")
 
                         For i = 1 To strKeyCount - 1
-                            strEncryptedKey = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DVPro" & i)
+                            strEncryptedKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DVPro" & i)
                             strValueKey = Decrypt(strEncryptedKey, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
                             If strValueKey.Trim = strKey.Trim Then
                                 XtraMessageBox.Show(Me, Message("LC3"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -270,7 +270,7 @@ Public Class frmActivation
                         ValueSPosition = Val(Chr(Asc(Mid(strSerialKeys(4), 4, 1)) - 20))
                         ValueSPosition = ValueSPosition * 1000 + 100 * Val(Chr(Asc(Mid(strSerialKeys(3), 4, 1)) - 20)) + 10 * Val(Chr(Asc(Mid(strSerialKeys(1), 5, 1)) - 20)) + Val(Chr(Asc(Mid(strSerialKeys(0), 4, 1)) - 20))
 
-                        strEncryptedKey = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DVPKEY")
+                        strEncryptedKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DVPKEY")
                         strSerKey = Decrypt(strEncryptedKey, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
                         userFirstName = txtFirst.Text.Trim & " " & txtLast.Text.Trim
                         strWsRequest = " " & "**" & userFirstName & "** ** ** ** **" & strKey & "**" & strSerKey & "**" & GetMACAddress() & "**SA"
@@ -291,12 +291,12 @@ Public Class frmActivation
                         Select Case wsStatus
                             Case 1
                                 strKey = strSerialKeys(0).Trim & strSerialKeys(1).Trim & strSerialKeys(2).Trim & strSerialKeys(3).Trim & strSerialKeys(4).Trim
-                                strKeyCount = Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("KEY#")
+                                strKeyCount = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("KEY#")
                                 strKeyNo = "DVPro" & strKeyCount
                                 strEncryptedKey = Encrypt(strKey, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
-                                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue(strKeyNo, strEncryptedKey)
+                                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue(strKeyNo, strEncryptedKey)
 
-                                Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("KEY#", strKeyCount + 1)
+                                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("KEY#", strKeyCount + 1)
 
                                 strExpiredDate = Encrypt(Format(Today, "MM/dd/yyyy"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
                                 Registry.LocalMachine.CreateSubKey("Software\SYSDK").SetValue("INSTALLDATE", strExpiredDate)
@@ -354,9 +354,9 @@ Public Class frmActivation
                         If StrOption = "S" Then
                             Application.DoEvents()
                             strEncryptedKey = Encrypt(strKey, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
-                            Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("DVPKEY", strEncryptedKey)
+                            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVPKEY", strEncryptedKey)
                             strEncryptedReg = Encrypt(txtLicenceto.Text.Trim, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
-                            Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("DVPREG", strEncryptedReg)
+                            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVPREG", strEncryptedReg)
                             strExpiredDate = Encrypt(Format(Today, "MM/dd/yyyy"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
                             Registry.LocalMachine.CreateSubKey("Software\SYSDK").SetValue("INSTALLDATE", strExpiredDate)
                             strExpiredDate = Encrypt("FALSE", "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)

@@ -10,12 +10,9 @@ Imports Microsoft.Win32
 Imports System.ServiceProcess
 Imports System.Globalization
 Imports System.Runtime.InteropServices
-Imports MelraNexV2.Full_Text
 Imports System.Timers
 Imports DevExpress.Utils.Menu
-Imports DVPipeLibrary
 Imports DevExpress.XtraTreeList
-Imports DVPeriodicImportActivate
 Imports System.DirectoryServices.AccountManagement
 Imports GalbeRio
 
@@ -318,7 +315,7 @@ Partial Public Class frmAdvSetting
             Dim aryFi As IO.FileInfo() = di.GetFiles
             srvconnection()
             Dim sConnect As New SqlConnection("Data Source=" & sqlInstanceName & ";Integrated Security=True")
-            Dim sConnection As New ServerConnection(sConnect)
+            Dim sConnection As New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(sConnect.ConnectionString))
             Dim sserver As New Server(sConnection)
             rs = New Restore
             rs.NoRecovery = False
@@ -464,7 +461,7 @@ Partial Public Class frmAdvSetting
 
 
         Dim sConnect As New SqlConnection("Data Source=" & sqlInstanceName & ";Integrated Security=True")
-        Dim sConnection As New ServerConnection(sConnect)
+        Dim sConnection As New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(sConnect.ConnectionString))
         Dim sserver As Server
         Try
             sserver = New Server(sConnection)

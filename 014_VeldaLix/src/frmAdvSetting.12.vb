@@ -5,14 +5,12 @@ Imports System.IO
 Imports GalbeRio
 Imports System.Data
 Imports System.Data.SqlClient
-Imports DBOperation.Module1
 Imports System.Management
 Imports TaskScheduler
 Imports DevExpress.XtraEditors.Controls
 Imports System.Text.RegularExpressions
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraGrid.Views.Grid.ViewInfo
-Imports DVPROFILE
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors.Repository
 Imports System.ServiceProcess
@@ -26,7 +24,6 @@ Partial Public Class frmAdvSetting
     Dim strdocslocation_drive As String
     Private connWait As WaitDialogForm 'Variable used at the time of connection establishment
 
-    Private WithEvents clickTimer As Timer
 
 #End Region
 
@@ -35,7 +32,7 @@ Partial Public Class frmAdvSetting
     Private Sub fulldbrestore(ByVal dirname As String)
         Try
             Dim dvcon As SqlConnection = New SqlConnection("Data Source=" & sqlInstanceName & ";Integrated Security=True")
-            Dim svrConnectionDocsDb As ServerConnection = New ServerConnection(dvcon)
+            Dim svrConnectionDocsDb As ServerConnection = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(dvcon.ConnectionString))
             srv = New Server(svrConnectionDocsDb)
             ' Ending every connection to the database lets the restore take exclusive access. A
             ' failure here is ignored, for example when the database does not exist yet.
@@ -220,7 +217,7 @@ Partial Public Class frmAdvSetting
                 'create new database script and attach the physical files
 
 
-                Dim svrConnectionDocsDb As ServerConnection = New ServerConnection(dvconnct)
+                Dim svrConnectionDocsDb As ServerConnection = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(dvconnct.ConnectionString))
                 srv = New Server(svrConnectionDocsDb)
 
                 Dim files As New System.Collections.Specialized.StringCollection
@@ -316,7 +313,7 @@ Partial Public Class frmAdvSetting
     Private Sub srvconnection()
         Try
             Dim dvcon As SqlConnection = New SqlConnection("Data Source=" & sqlInstanceName & ";Initial Catalog=" & dbName & ";Integrated Security=True")
-            Dim svrConnectionDocsDb As ServerConnection = New ServerConnection(dvcon)
+            Dim svrConnectionDocsDb As ServerConnection = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(dvcon.ConnectionString))
             srv = New Server(svrConnectionDocsDb)
             ' Ending every connection to the database lets the detach that follows succeed. Errors
             ' here are only logged.
@@ -601,6 +598,11 @@ Partial Public Class frmAdvSetting
 
     Private Sub lblHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblHelp.Click
 
+    End Sub
+
+    Private Sub clickTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles clickTimer.Tick
+        clickTimer.Stop()
+        clickHappened = False
     End Sub
 
     Private Sub PictureEdit1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureEdit1.Click

@@ -2,7 +2,6 @@ Imports DevExpress.XtraBars
 Imports DevExpress.XtraTreeList
 Imports System.Management
 Imports System.Data.SqlClient
-Imports RevTfsDll
 Imports System.Security.AccessControl
 Imports DevExpress.XtraTreeList.Nodes
 Imports Microsoft.Win32

@@ -2,6 +2,8 @@ Partial Class frmAdvSetting
     Inherits DevExpress.XtraEditors.XtraForm
 #Region " Windows Form Designer generated code "
 
+    Private components As System.ComponentModel.IContainer
+
     Friend WithEvents cmbOptInterval As DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cbxOptimize As DevExpress.XtraEditors.CheckEdit
     Friend WithEvents lblOptimization As System.Windows.Forms.Label

@@ -88,7 +88,6 @@ Partial Public Class frmAdvSetting
     Friend WithEvents tpRepository As DevExpress.XtraTab.XtraTabPage
     Friend WithEvents gbxOptimization As DevExpress.XtraEditors.GroupControl
     Friend WithEvents cmdOptimize As DevExpress.XtraEditors.SimpleButton
-    Private dvpNotifyIcon As New NotifyIcon
     Dim RenameSafeFolder As String = "DVPro Data_temp"
     Dim dtPathLong As New DataTable
     Public Sub New()
@@ -160,6 +159,6 @@ Partial Public Class frmAdvSetting
     Private SERVICE_AUTO_START As Integer = &H2
 
     Private clickHappened As Boolean = False
-    Private clickTimer As New System.Windows.Forms.Timer
+    Private WithEvents clickTimer As New System.Windows.Forms.Timer
 
 End Class

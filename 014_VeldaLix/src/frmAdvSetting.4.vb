@@ -6,7 +6,6 @@ Imports System.Security.Cryptography
 Imports DevExpress
 Imports DevExpress.XtraTreeList
 Imports DevExpress.XtraEditors
-Imports DocsVaultData.DBOperations
 Imports System.Data
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Grid
@@ -23,13 +22,12 @@ Imports DevExpress.XtraBars
 Imports DevExpress.Utils
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraEditors.Repository
-Imports DocsVaultData.DBConstants
 Imports OpenVault
 Imports GalbeRio.ModMain
 
 Partial Public Class frmAdvSetting
     Inherits DevExpress.XtraEditors.XtraForm
-    Friend WithEvents dvpNotifyIcon As NotifyIcon
+    Friend WithEvents dvpNotifyIcon As New NotifyIcon
     Dim blnFormLoad As Boolean
     Dim blnExit As Boolean
 
@@ -61,9 +59,9 @@ Partial Public Class frmAdvSetting
             End If
             ' Every later step of the load runs only if this key can be read. Any exception ends
             ' the load here, leaving the remaining controls unset.
-            Dim version As String = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("Version")
+            Dim version As String = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("Version")
             lblAbout.Text = "<B> ZenvaVan – Server v" + version + " </B> " + vbCrLf + vbCrLf + "<I> Northwind Systems. All rights reserved. </I> " + vbCrLf + vbCrLf + "Warning: This computer program is protected by copyright laws and international treaties. Unauthorized reproduction or distribution of this program, or any portion of it, is strictly prohibited. " + vbCrLf + vbCrLf + "DOCSVAULT™ and the DOCSVAULT™ logo are trademarks of Northwind Systems LLC and may be registered in certain jurisdictions. All other names and marks are property of their respective owners."
-            Dim strName As String = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("DVPREG")
+            Dim strName As String = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DVPREG")
             Dim decValue As String
             ' The flag is cleared before the call so that the check below reflects only this
             ' decryption.
@@ -283,7 +281,7 @@ Partial Public Class frmAdvSetting
                 Case ("TWO")
                     Return "Trial Expired"
                 Case ("THREE")
-                    key3 = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro").GetValue("OCRKey")
+                    key3 = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRKey")
                     ' The OCR key is decrypted with this machine's CPU id as the passphrase, so
                     ' the result depends on the processor this runs on.
                     key3 = Decrypt(key3, CpuId, "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
@@ -301,7 +299,7 @@ Partial Public Class frmAdvSetting
     Public Sub Enable_OCRService()
         Try
             Dim objWMIServMan As ManagementObject
-            objWMIServMan = New ManagementObject("Win32_Service.Name='DocsvaultOCRPro'")
+            objWMIServMan = New ManagementObject("Win32_Service.Name='MelranexOCRPro'")
             objWMIServMan.Get()
             ' Only a Disabled service gets a new start mode. A Manual service stays Manual and is
             ' still started below.
@@ -325,7 +323,7 @@ Partial Public Class frmAdvSetting
             ' The service is stopped whether or not its start mode is changed below.
             Stop_OCRService()
             Dim objWMIServMan As ManagementObject
-            objWMIServMan = New ManagementObject("Win32_Service.Name='DocsvaultOCRPro'")
+            objWMIServMan = New ManagementObject("Win32_Service.Name='MelranexOCRPro'")
             objWMIServMan.Get()
             ' Win32_Service reports automatic start as "Auto", while ChangeStartMode takes
             ' "Automatic". Only an Auto service is disabled here, so a Manual service keeps its
@@ -376,14 +374,14 @@ Partial Public Class frmAdvSetting
             If rgOCRService.SelectedIndex = 0 Then
                 ' Index 0 means on and index 1 means off. The registry value is written before the
                 ' service is changed, so the setting is saved even when the service change fails.
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRService", "True")
+                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRService", "True")
                 Enable_OCRService()
                 ' The OCR options panel and its label are enabled only while the service is
                 ' switched on.
                 pnlP21.Enabled = True
                 lblP22.Enabled = True
             ElseIf rgOCRService.SelectedIndex = 1 Then
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRService", "False")
+                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRService", "False")
                 Disable_OCRService()
                 pnlP21.Enabled = False
                 lblP22.Enabled = False
@@ -398,9 +396,9 @@ Partial Public Class frmAdvSetting
             If ceOCRPDF.Checked = True Then
                 ' SetValue with a Boolean writes a string value, "True" or "False", the same form
                 ' used for OCRService.
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRPDFImports", True)
+                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRPDFImports", True)
             ElseIf ceOCRPDF.Checked = False Then
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRPDFImports", False)
+                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRPDFImports", False)
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString)
@@ -413,11 +411,11 @@ Partial Public Class frmAdvSetting
             ' as -1 when nothing is selected, writes nothing.
             Select Case rgOCRProcess.SelectedIndex
                 Case 0
-                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRRunMode", "1")
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRRunMode", "1")
                 Case 1
-                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRRunMode", "2")
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRRunMode", "2")
                 Case 2
-                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Docsvault\DVPro", True).SetValue("OCRRunMode", "3")
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRRunMode", "3")
             End Select
         Catch ex As Exception
             WriteLogServer(ex.ToString)

@@ -2,7 +2,6 @@ Imports DevExpress.XtraTreeList
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Grid
-Imports NorlaRelDAL
 Imports System.Runtime.InteropServices
 Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraTreeList.Nodes
@@ -23,19 +22,19 @@ Partial Public Class frmAdvSetting
     ''' are not treated as user actions. A checked box means indexing is off: checking it removes
     ''' the index and sets DonotPromptIdx, and unchecking it creates the index and clears the flag.
     ''' </summary>
-    Private Sub chkDocIndex_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkDocIndex_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDocIndex.CheckStateChanged
         Try
             If blnFormLoad = False Then
                 Dim idx As New ClsIndexing
                 If chkDocIndex.CheckState = CheckState.Checked Then
                     XtraMessageBox.Show(Message("IN2"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     idx.RemoveIndexing(strDocsLocation + "\Docs")
-                    Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True).SetValue("DonotPromptIdx", True)
+                    Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DonotPromptIdx", True)
                     btnIndex.Enabled = False
                 ElseIf chkDocIndex.CheckState = CheckState.Unchecked Then
                     ' Indexing cannot be turned back on when DocsLocation_Local is True and
                     ' CheckOsVersion returns 1. The box is then set back to Checked.
-                    If Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel").GetValue("DocsLocation_Local") = True AndAlso _
+                    If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation_Local") = True AndAlso _
                    CheckOsVersion() = 1 Then
                         XtraMessageBox.Show(Message("IN8"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         ' The flag is raised before the box is re-checked, so the change event
@@ -49,7 +48,7 @@ Partial Public Class frmAdvSetting
                     ' The index is built under the same Docs subfolder that RemoveIndexing clears,
                     ' so turning indexing off and on again acts on one path.
                     idx.CreateIndexing(strDocsLocation + "\Docs")
-                    Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True).SetValue("DonotPromptIdx", False)
+                    Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DonotPromptIdx", False)
                     btnIndex.Enabled = True
                     DefaultCursorSB()
                 End If
@@ -63,11 +62,11 @@ Partial Public Class frmAdvSetting
             If show_error = True Then MessageBox.Show(ex.ToString)
         End Try
     End Sub
-    Private Sub cmdNewWatchFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdNewWatchFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewWatchFolder.Click
 
     End Sub
 
-    Private Sub Services_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Services_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Services.Click
 
         'Install service on the machine using CreateService api
         'Start the service using StartService api
@@ -128,7 +127,7 @@ Partial Public Class frmAdvSetting
         End If
     End Function
 
-    Private Sub SimpleButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SimpleButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton4.Click
         UnInstallService("InstallService")
     End Sub
 
@@ -246,7 +245,7 @@ Partial Public Class frmAdvSetting
 
     End Function
 
-    Private Sub SimpleButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SimpleButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton5.Click
         changeServiceRecovery()
     End Sub
 
@@ -309,7 +308,7 @@ Partial Public Class frmAdvSetting
 
 
     Private Sub bleFileOCRed_OpenLink(ByVal sender As System.Object, _
-       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs)
+       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs) Handles hleFileOCRed.OpenLink
 
         Try
             ' Each OCR link opens the same summary form as a modal dialog, filtered by the OCRlist
@@ -323,7 +322,7 @@ Partial Public Class frmAdvSetting
     End Sub
 
     Private Sub hleNotmarkedOCR_OpenLink(ByVal sender As System.Object, _
-       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs)
+       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs) Handles hleNotmarkedOCR.OpenLink
         Try
             Dim objOCR As New frmOCRSummary(frmOCRSummary.OCRlist.NotMarkedOCR)
             objOCR.ShowDialog()
@@ -334,7 +333,7 @@ Partial Public Class frmAdvSetting
     End Sub
 
     Private Sub bleFailedOCR_OpenLink(ByVal sender As System.Object, _
-       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs)
+       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs) Handles hleFailedOCR.OpenLink
         Try
             Dim objOCR As New frmOCRSummary(frmOCRSummary.OCRlist.FailedOCRed)
             objOCR.ShowDialog()
@@ -345,7 +344,7 @@ Partial Public Class frmAdvSetting
     End Sub
 
     Private Sub hlePendingOCR_OpenLink(ByVal sender As System.Object, _
-       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs)
+       ByVal e As DevExpress.XtraEditors.Controls.OpenLinkEventArgs) Handles hlePendingOCR.OpenLink
         Try
             Dim objOCR As New frmOCRSummary(frmOCRSummary.OCRlist.PendingOCRed)
             objOCR.ShowDialog()
@@ -355,7 +354,7 @@ Partial Public Class frmAdvSetting
         End Try
     End Sub
 
-    Private Sub trvleft_FocusedNodeChanged(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.FocusedNodeChangedEventArgs)
+    Private Sub trvleft_FocusedNodeChanged(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.FocusedNodeChangedEventArgs) Handles trvleft.FocusedNodeChanged
         Try
 
 

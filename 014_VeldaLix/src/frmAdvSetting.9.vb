@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports galbeRio.ModMain
-Imports DVAudit
 Imports System.Threading
 Imports System.Data.SqlClient
 Imports System.Data

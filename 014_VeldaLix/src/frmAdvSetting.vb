@@ -18,7 +18,6 @@ Imports DevExpress.XtraTreeList.Columns
 Imports System.Drawing.Imaging
 Imports Microsoft.Search.Interop
 Imports System.Drawing.Printing.PrinterSettings
-Imports GalbeRio.Common
 Partial Public Class frmAdvSetting
     Inherits DevExpress.XtraEditors.XtraForm
 

@@ -2,7 +2,6 @@ Imports GalbeRio.ModMain
 Imports System.ServiceProcess
 Imports Microsoft.Win32
 Imports System.IO
-Imports TaskScheduler.clsDrive
 Imports DevExpress.LookAndFeel
 Imports DevExpress.XtraEditors
 Imports System.DirectoryServices
@@ -580,7 +579,7 @@ Public Class frmDocsChange
                 End If
                 Throw ex
             End Try
-            serverConn = New ServerConnection(sqlServerconn)
+            serverConn = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(sqlServerconn.ConnectionString))
             smoServer = New Server(serverConn)
 
             'Attaching Database

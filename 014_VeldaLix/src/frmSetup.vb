@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.String
 Imports System.Security.Cryptography
 Imports System.Text
 Imports Microsoft.Win32

@@ -208,7 +208,7 @@ Public Class setupStatus
             DBName = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("DBName")
 
             connection = New SqlClient.SqlConnection("Data Source=" + sqlInstanceName + ";Integrated Security=True")
-            Dim serverConnection As Microsoft.SqlServer.Management.Common.ServerConnection = New Microsoft.SqlServer.Management.Common.ServerConnection(connection)
+            Dim serverConnection As Microsoft.SqlServer.Management.Common.ServerConnection = New Microsoft.SqlServer.Management.Common.ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(connection.ConnectionString))
             server = New Microsoft.SqlServer.Management.Smo.Server(serverConnection)
 
             Try
@@ -326,7 +326,7 @@ Public Class setupStatus
                 Return False
             End Try
             Dim serverConnection As Microsoft.SqlServer.Management.Common.ServerConnection = _
-            New Microsoft.SqlServer.Management.Common.ServerConnection(connection)
+            New Microsoft.SqlServer.Management.Common.ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(connection.ConnectionString))
             Dim smoserver As Microsoft.SqlServer.Management.Smo.Server = New Microsoft.SqlServer.Management.Smo.Server(serverConnection)
             Dim filecoll As Specialized.StringCollection = New Specialized.StringCollection()
 
@@ -359,7 +359,7 @@ Public Class setupStatus
                 connection.Close()
                 connection.Dispose()
             Else
-                smoserver.AttachDatabase(DBName, filecoll, 4)
+                smoserver.AttachDatabase(DBName, filecoll, CType(4, Microsoft.SqlServer.Management.Smo.AttachOptions))
             End If
 
             Return True
@@ -386,7 +386,7 @@ Public Class setupStatus
                     End If
                     connectionString = "Data Source=" + InstanceName + ";Initial Catalog=master;Integrated Security=True"
                     conn = New SqlClient.SqlConnection(connectionString)
-                    sqlServer = New Microsoft.SqlServer.Management.Smo.Server(New Microsoft.SqlServer.Management.Common.ServerConnection(conn))
+                    sqlServer = New Microsoft.SqlServer.Management.Smo.Server(New Microsoft.SqlServer.Management.Common.ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(conn.ConnectionString)))
                     strComm = New System.IO.StreamReader(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType(), "DVSBDATABASE.sql"))
                     strSQL = strComm.ReadToEnd
                     strComm.Close()
@@ -402,7 +402,7 @@ Public Class setupStatus
                 ElseIf blnInstallDBbyUs = False Then
                     connectionString = "Data Source=" + InstanceName + ";Initial Catalog=" + DBName + ";Integrated Security=True"
                     conn = New SqlClient.SqlConnection(connectionString)
-                    sqlServer = New Microsoft.SqlServer.Management.Smo.Server(New Microsoft.SqlServer.Management.Common.ServerConnection(conn))
+                    sqlServer = New Microsoft.SqlServer.Management.Smo.Server(New Microsoft.SqlServer.Management.Common.ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(conn.ConnectionString)))
 
                     strComm = New System.IO.StreamReader(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType(), "DVSBTABLE_fun.sql"))
                     strSQL = strComm.ReadToEnd

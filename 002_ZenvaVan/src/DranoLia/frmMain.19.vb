@@ -233,7 +233,7 @@ Partial Public Class frmMain
             If trvExplorer.FocusedNode.Tag <> "" Then
                 ' Existence is checked on the last segment of the node's path. If it fails, the
                 ' warning is shown, and the Finally block still restores the focus to preNode.
-                If IsFileFolderExist(Path.GetFileName(trvExplorer.FocusedNode.Item(1))) = False Then
+                If IsFileFolderExist(IO.Path.GetFileName(trvExplorer.FocusedNode.Item(1))) = False Then
                     XtraMessageBox.Show(Message("A44"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
                 End If
@@ -247,7 +247,7 @@ Partial Public Class frmMain
                 strModule = "Search"
                 ' GetPath returns two parts joined by ">", which are swapped for the search form.
                 ' For example, "X>Y" becomes "Docsvault\Y>X".
-                Dim stAr() As String = GetPath(Path.GetFileName(trvExplorer.FocusedNode.Item(1)), "N").Split(">")
+                Dim stAr() As String = GetPath(IO.Path.GetFileName(trvExplorer.FocusedNode.Item(1)), "N").Split(">")
                 Dim frm As New frmSearch("Docsvault\" & stAr(1).ToString & ">" & stAr(0).ToString)
                 frm.Show()
             End If

@@ -299,7 +299,7 @@ Partial Public Class frmMain
                         ' ToUpper makes the extension check case-insensitive, so "a.pdf" and
                         ' "A.PDF" both enable the PDF options. A DBNull Name makes CStr throw, and
                         ' the Catch logs it.
-                        If Path.GetExtension(CStr(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, gvActiveView.Columns("Name")))).ToUpper = ".PDF" Then
+                        If IO.Path.GetExtension(CStr(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, gvActiveView.Columns("Name")))).ToUpper = ".PDF" Then
                             ' In states 1, 2 and 3 only viewing is left among the PDF
                             ' sub-commands. State 4 and all other values fall into the Else branch
                             ' and enable editing.

@@ -270,9 +270,9 @@ Partial Public Class frmMain
                             ' DV tabs are keyed by the file name of their Tag, while LC tabs are
                             ' keyed by the whole Tag. These keys must match the ones used by
                             ' AddHashTable further down.
-                            If htTabCollection.ContainsKey(Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String))) Then
-                                If htTabCollection(Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String))) = True Then
-                                    htTabCollection(Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String))) = "FALSE"
+                            If htTabCollection.ContainsKey(IO.Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String))) Then
+                                If htTabCollection(IO.Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String))) = True Then
+                                    htTabCollection(IO.Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String))) = "FALSE"
                                     DisposePicture()
                                     GoTo skip
                                 End If
@@ -310,7 +310,7 @@ skip:
                         ' tabs have a hashtable entry and a picture that must be released before
                         ' the tab is overwritten.
                         If Not tcMain.SelectedTabPage.Tag.ToString.StartsWith("<") Then
-                            RemoveHashTable(Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String)))
+                            RemoveHashTable(IO.Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String)))
                             DisposePicture()
                         End If
                     End If
@@ -366,7 +366,7 @@ skip:
                         Call objGrid.ThumbnailViewCreate()
                         objGrid = Nothing
                         DefaultCursorProf()
-                        AddHashTable(Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String)))
+                        AddHashTable(IO.Path.GetFileName(CType(tcMain.SelectedTabPage.Tag, String)))
                     Else
                         blnthumbnail = False
                         AddHashTable((tcMain.SelectedTabPage.Tag))

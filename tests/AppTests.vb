@@ -1,0 +1,105 @@
+Imports Xunit
+Imports Microsoft.Win32
+Imports DranoLia
+Imports DranoLia.MainModule
+Imports FirebirdSql.Data.FirebirdClient
+
+' 002 App, the Firebird client. Needs the install step (DVPro.FDB, the registry values an installer
+' writes), the Firebird server and a display (Xvfb).
+Public Class AppTests
+
+    ' C1: the start behind the licence check, as Sub Main runs it after ProductRegistration
+    ' (messages, settings file, ServerLogin, IsCorrectDB, the main window): the vault root of the
+    ' tree holds the cabinets of DVPro.FDB.
+    <Fact>
+    Public Sub StartBehindTheLicenceCheckShowsTheCabinetsOfTheVault()
+        xmldoc.Load(New IO.StreamReader(GetType(frmMain).Assembly.GetManifestResourceStream(GetType(MainModule), "message.xml")))
+        CheckXMLFile()
+        strSoftVersion = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")
+        Assert.True(ServerLogin(False, False))
+        ' IsCorrectDB is Private in MainModule: it ends the program when the database is of another version.
+        Assert.True(CBool(GetType(frmMain).Assembly.GetType("DranoLia.MainModule").GetMethod("IsCorrectDB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)))
+        InitializePrinter()
+        objMain = New frmMain
+        LoadImages(objMain)
+        objMain.Show()
+        Application.DoEvents()
+        Try
+            Dim expected As New List(Of String)
+            Using con As New FbConnection(connectionString)
+                con.Open()
+                Using cmd As New FbCommand("select DRAWERNAME from DRAWER", con)
+                    Using rd As FbDataReader = cmd.ExecuteReader()
+                        While rd.Read()
+                            expected.Add(CStr(rd(0)))
+                        End While
+                    End Using
+                End Using
+            End Using
+            Dim dvRoot As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+            For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In objMain.trvExplorer.Nodes
+                If CStr(n.Tag) = "DV" Then dvRoot = n
+            Next
+            Assert.NotNull(dvRoot)
+            Dim actual As New List(Of String)
+            For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In dvRoot.Nodes
+                Assert.StartsWith("DR", CStr(n.Tag))
+                actual.Add(CStr(n(0)))
+            Next
+            Assert.NotEmpty(expected)
+            expected.Sort()
+            actual.Sort()
+            Assert.Equal(expected, actual)
+            ' The first tab lists the vault root: its grid rows are the same cabinets.
+            Dim gridNames As New List(Of String)
+            For intRow As Integer = 0 To objMain.gvActiveView.RowCount - 1
+                gridNames.Add(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "Name")))
+            Next
+            gridNames.Sort()
+            Assert.Equal(expected, gridNames)
+
+            ' A cabinet opened in the tree lists its folders in the grid; the folder is made the way
+            ' frmNewCabinetFolder makes one (NEWFOLDER).
+            Dim cabinet As DevExpress.XtraTreeList.Nodes.TreeListNode = dvRoot.Nodes(0)
+            Dim folderName As String = "Folder " & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Dim names As New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"}
+            Dim values As New ArrayList From {"1", "1", "1", strUserId, GetMaxNo("", "", "FD", 10), CStr(cabinet("Path")), folderName, "0", ""}
+            objDB.storeProcedureNonQuery("NEWFOLDER", names, values)
+            objMain.trvExplorer.SetFocusedNode(cabinet)
+            objMain.FillTabPage()
+            Application.DoEvents()
+            Dim folderNames As New List(Of String)
+            For intRow As Integer = 0 To objMain.gvActiveView.RowCount - 1
+                folderNames.Add(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "Name")))
+            Next
+            Assert.Contains(folderName, folderNames)
+        Finally
+            objMain.Hide()
+            objMain.Dispose()
+        End Try
+    End Sub
+
+    ' frmUser's phone, mobile and fax boxes take digits and the signs of a phone number; the
+    ' filter swallows every other key (e.Handled = IsPhoneNumber(e.KeyChar)).
+    <Fact>
+    Public Sub PhoneNumberFilterSwallowsLettersOnly()
+        For Each ch As Char In "0123456789+-() " & ChrW(8)
+            Assert.False(IsPhoneNumber(ch))
+        Next
+        For Each ch As Char In "aZ#*."
+            Assert.True(IsPhoneNumber(ch))
+        Next
+    End Sub
+
+    ' New cabinet, folder and file ids (frmNewCabinetFolder, import): the prefix and the next value
+    ' of the generator, padded to the id length; each call gives a new id.
+    <Fact>
+    Public Sub NewIdsArePrefixedPaddedAndIncreasing()
+        If objDB Is Nothing Then Assert.True(ServerLogin(False, False))
+        Dim first As String = GetMaxNo("", "", "DR", 10)
+        Dim second As String = GetMaxNo("", "", "DR", 10)
+        Assert.Matches("^DR\d{8}$", first)
+        Assert.Equal(CLng(first.Substring(2)) + 1, CLng(second.Substring(2)))
+        Assert.Matches("^UR\d{4}$", GetMaxNo("", "", "UR", 6))
+    End Sub
+End Class

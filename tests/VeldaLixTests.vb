@@ -1,0 +1,83 @@
+Imports Xunit
+Imports Microsoft.Win32
+Imports VeldaLix
+
+' 014 VeldaLix, the server manager. Needs the install step's registry key HKLM Software\Melranex\DVPro
+' and a display (Xvfb). Its SQL Server jobs are followed through the code, not run here.
+Public Class VeldaLixTests
+
+    ' The program's own message boxes (no WMI under Mono, licence notices) are closed as they open.
+    Private Shared WithEvents closer As New Timer With {.Interval = 200}
+    Private Shared Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then f.Close()
+        Next
+    End Sub
+
+    Shared Sub New()
+        closer.Start()
+    End Sub
+
+    Private Shared Function DVPro(Optional ByVal writable As Boolean = False) As RegistryKey
+        Return Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", writable)
+    End Function
+
+    ' Start: Sub main loads the embedded messages and icon, reads the skin and builds the manager
+    ' window before it looks at the mode (an argument no mode takes stops there).
+    <Fact>
+    Public Sub StartLoadsTheMessagesAndBuildsTheManagerWindow()
+        Module_AdvSetting.main(New String() {"-"})
+        Assert.Equal("Your trial period has expired. Please activate Melranex.", Module_AdvSetting.Message("LC9"))
+        Assert.NotNull(Module_AdvSetting.newImage)
+        Assert.NotNull(Module_AdvSetting.objSerMan)
+    End Sub
+
+    ' Licence: with no activation the trial of this machine counts as over, and keys that break
+    ' the key rules are refused.
+    <Fact>
+    Public Sub TheTrialIsOverAndMadeUpKeysAreRefused()
+        Assert.True(Module_AdvSetting.IsTrialPeriodExpired())
+        Assert.False(Module_AdvSetting.ValidateKeyDranoLia("ABCDE", "FGHIJ", "KLMNO", "PQRST", "UVWXY"))
+        Assert.False(Module_AdvSetting.ValidateKeyDranoLia("ABCD", "FGHIJ", "KLMNO", "PQRST", "UVWXY"))
+        Assert.False(Module_AdvSetting.ValidateKeyDranoLia("", "", "", "", ""))
+    End Sub
+
+    ' Services tab: the list names the file server and the OCR service; with no such services on
+    ' this machine both show as stopped, and no SQL Server row without an instance of its own.
+    <Fact>
+    Public Sub TheServicesListShowsFileServerAndOcrServiceStopped()
+        Module_AdvSetting.blnSQLhandleByUS = False
+        Using frm As New frmAdvSetting()
+            Dim t As DataTable = frm.TableService()
+            Assert.Equal(New String() {"Melranex File Server", "OCR Service"}, t.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray())
+            Assert.All(t.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("Stopped", CStr(r("Status"))))
+        End Using
+    End Sub
+
+    ' OCR settings: the "OCR imported PDF files" switch is kept in the registry value the OCR
+    ' service and the summary read.
+    <Fact>
+    Public Sub TheOcrPdfSwitchIsSavedInTheRegistry()
+        Dim before As Object = DVPro().GetValue("OCRPDFImports")
+        Try
+            Using frm As New frmAdvSetting()
+                frm.ceOCRPDF.Checked = True
+                Assert.Equal("True", CStr(DVPro().GetValue("OCRPDFImports")))
+                frm.ceOCRPDF.Checked = False
+                Assert.Equal("False", CStr(DVPro().GetValue("OCRPDFImports")))
+            End Using
+        Finally
+            If before Is Nothing Then DVPro(True).DeleteValue("OCRPDFImports", False) Else DVPro(True).SetValue("OCRPDFImports", before)
+        End Try
+    End Sub
+
+    ' OCR summary from the registry: with no OCR activation on this machine the status reads as
+    ' a trial.
+    <Fact>
+    Public Sub TheOcrSummaryShowsTheTrialStatus()
+        Using frm As New frmAdvSetting()
+            frm.Display_OCR()
+            Assert.StartsWith("Trial", frm.OCRStatus.Text)
+        End Using
+    End Sub
+End Class
