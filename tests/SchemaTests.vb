@@ -56,12 +56,13 @@ Public Class SchemaTests
         Try
             Assert.Equal(CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")), CStr(db.cmdExecuteScalar("Select dbversion from setting where SR_NO = 1", False)))
             Assert.Equal("1", CStr(db.cmdExecuteScalar("select delflag from usermaster where userid = 'UR0001'")))
-            Dim ds As DataSet = db.cmdDataset("select d.drawerid, f.folderheader from drawer d left join folderstructure f on f.folderid = d.folderid")
+            ' Other tests may add cabinets of their own: the seeded twelve come first.
+            Dim ds As DataSet = db.cmdDataset("select first 12 d.drawerid, f.folderheader from drawer d left join folderstructure f on f.folderid = d.folderid order by d.drawerid")
             Assert.Equal(12, ds.Tables(0).Rows.Count)
             For Each r As DataRow In ds.Tables(0).Rows
                 Assert.Equal(CStr(r(0)), CStr(r(1)))
             Next
-            Assert.Equal(12L, CLng(db.cmdExecuteScalar("select gen_id(NEW_FOLDER, 0) from rdb$database")))
+            Assert.True(CLng(db.cmdExecuteScalar("select gen_id(NEW_FOLDER, 0) from rdb$database")) >= 12L)
             Assert.Equal("YYYNNNNNN", CStr(db.cmdExecuteScalar("select rightflag from folderright where folderid = 'FD00000001' and userid = 'GR02'")))
         Finally
             db.closeConnection()
