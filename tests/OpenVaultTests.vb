@@ -63,7 +63,7 @@ Public Class OpenVaultTests
         ' The picker stores the folder it was closed in (HKLM ...\DVPro OpenVault); the try puts the value back.
         Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
         db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
-                                  New ArrayList From {0, 0, 1, "UR0001", fid, cabinetFolder, fname, "N", "made for the try"})
+                                  New ArrayList From {2, 2, 1, "UR0001", fid, cabinetFolder, fname, "N", "made for the try"})
         Try
             Dim listedCabinets As New List(Of String)
             Dim listedFolders As New List(Of String)
