@@ -55,7 +55,12 @@ mkdir -p "${DATA}Docs" "${DATA}Idx Data" "${DATA}Tab"
 chmod 0777 "${DATA}Docs" "${DATA}Idx Data"
 chown firebird:firebird "${DATA}Tab"
 DB="${DATA}Tab/DVPro.FDB"
-if [ "${DVPRO_RECREATE:-0}" = 1 ] && [ -e "$DB" ]; then rm -f "$DB"; fi
+if [ "${DVPRO_RECREATE:-0}" = 1 ] && [ -e "$DB" ]; then
+    # No attachment may keep the old file: the server is restarted before it is removed.
+    service firebird3.0 restart >/dev/null 2>&1 || true
+    for i in $(seq 1 50); do (exec 3<>/dev/tcp/127.0.0.1/3050) 2>/dev/null && break; sleep 0.2; done
+    rm -f "$DB"
+fi
 if [ ! -e "$DB" ]; then
     sql_as "$PW" "" "create database 'localhost:$DB' default character set UTF8;" >/dev/null
     OUT="$(isql-fb -q -bail -user SYSDBA -password "$PW" -i "$SCRIPT" "localhost:$DB" 2>&1)" || {
