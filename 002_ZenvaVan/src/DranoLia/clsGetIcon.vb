@@ -160,7 +160,13 @@ Public Class clsGetIcon
             Return Img
 
         Catch ex As Exception
-
+            ' Without the Windows shell (shell32) the plain application icon stands in, so the
+            ' grid still gets an icon for every file.
+            If TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException Then
+                If flgMode = 0 Then Return SystemIcons.Application
+                If flgMode = 3 Then Return GetLinkImage(SystemIcons.Application)
+                Return CustomizeImage(SystemIcons.Application, flgMode)
+            End If
         End Try
     End Function
 

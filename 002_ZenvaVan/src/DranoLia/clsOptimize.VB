@@ -172,7 +172,7 @@ Public Class clsOptimize
             bak.ConnectionString = connectionString
             bak.Verbose = True
             bak.Options = FbBackupFlags.IgnoreLimbo
-            bak.BackupFiles.Add(New FbBackupFile(Path.GetTempPath() & "Melranex\DVPro.gbk", FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
+            bak.BackupFiles.Add(New FbBackupFile((Path.GetTempPath() & "Melranex\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
             bak.Execute()
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -208,7 +208,7 @@ Public Class clsOptimize
             Dim bakRes As New FbRestore
             bakRes.Options = FbRestoreFlags.Create Or FbRestoreFlags.Replace
             bakRes.PageSize = 4096
-            bakRes.BackupFiles.Add(New FbBackupFile(Path.GetTempPath() & "Melranex\DVPro.gbk", FileLen(Path.GetTempPath() & "Melranex\DVPro.gbk")))
+            bakRes.BackupFiles.Add(New FbBackupFile((Path.GetTempPath() & "Melranex\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileLen(Path.GetTempPath() & "Melranex\DVPro.gbk")))
             bakRes.Verbose = True
             bakRes.ConnectionString = connectionString
 

@@ -22,7 +22,7 @@ Public Class frmAbout
             LoadApplicationIcon(Me)
             ' If the registry key is missing, OpenSubKey returns Nothing and GetValue throws; the
             ' Catch logs it and the labels keep their designer text.
-            Me.lblAbout.Text = vbCrLf & "Melranex Professional Edition – V " & Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("Version") & vbCrLf & vbCrLf & "Fabrikam Systems. All rights reserved." & vbCrLf & vbCrLf & "Warning: This computer program is protected by copyright laws and international treaties. " & vbCrLf & "Unauthorized reproduction or distribution of this program, or any portion of it, is strictly prohibited. " & vbCrLf & vbCrLf & "MELRANEX™ and the MELRANEX™ logo are trademarks of Fabrikam Systems LLC and " & vbCrLf & "may be registered in certain jurisdictions. All other names and marks are property of their respective owners."
+            Me.lblAbout.Text = vbCrLf & "Melranex Professional Edition – V " & Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version") & vbCrLf & vbCrLf & "Fabrikam Systems. All rights reserved." & vbCrLf & vbCrLf & "Warning: This computer program is protected by copyright laws and international treaties. " & vbCrLf & "Unauthorized reproduction or distribution of this program, or any portion of it, is strictly prohibited. " & vbCrLf & vbCrLf & "MELRANEX™ and the MELRANEX™ logo are trademarks of Fabrikam Systems LLC and " & vbCrLf & "may be registered in certain jurisdictions. All other names and marks are property of their respective owners."
             If blnRegister = True Then
                 Me.lblKey.Text = strDecryptedKey
                 Me.lbllicenseTo.Text = StrCompanyName

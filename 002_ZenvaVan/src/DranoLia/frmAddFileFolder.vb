@@ -102,6 +102,10 @@ Public Class frmAddFileFolder
             If arrFilesPath Is Nothing Then
                 Exit Sub
             End If
+            ' The picker answers in the platform's separator; this form cuts paths at "\".
+            For intLoop = 0 To arrFilesPath.Count - 1
+                arrFilesPath(intLoop) = arrFilesPath(intLoop).ToString.Replace(IO.Path.DirectorySeparatorChar, "\"c)
+            Next
             ' AddRange copies the elements, so clearing arrFilesPath in Finally leaves them here.
             ' This list is not cleared anywhere in this form and grows with every selection.
             arrImpFilesFolders.AddRange(arrFilesPath)
@@ -203,6 +207,9 @@ Public Class frmAddFileFolder
             ' This folder is skipped by name, together with everything below it.
             If Not IO.Path.GetFileName(strFolderPath) = "System Volume Information" Then
                 arrEnt = IO.Directory.GetFileSystemEntries(strFolderPath)
+                For intLoop = 0 To arrEnt.Length - 1
+                    arrEnt(intLoop) = arrEnt(intLoop).Replace(IO.Path.DirectorySeparatorChar, "\"c)
+                Next
                 ' An empty folder gets its own row with empty item text. Other handlers use that
                 ' empty text to tell folder rows from file rows, for example when adjusting the
                 ' counts on removal and when choosing which FillContainer branch applies.
@@ -471,11 +478,9 @@ Public Class frmAddFileFolder
                     If lstFileFolder.Items(intLoop).Text <> "" And lstFileFolder.Items(intLoop).SubItems(0).Text <> "\File" Then
 
 
-                        ' ListViewItem.ToString gives "ListViewItem: {" + Text + "}", so this
-                        ' takes the text after the last backslash and drops one character, the
-                        ' closing brace. For "ListViewItem: {C:\Data\a.txt}" the tail is "a.txt}",
-                        ' 6 characters, and the first 5 are kept as "a.txt".
-                        drwContainer(dsFile.Tables("Container").Columns("FILENAME")) = lstFileFolder.Items(intLoop).ToString.Substring(lstFileFolder.Items(intLoop).ToString.Trim.LastIndexOf("\") + 1, lstFileFolder.Items(intLoop).ToString.Substring(lstFileFolder.Items(intLoop).ToString.Trim.LastIndexOf("\") + 1).Length - 1)
+                        ' The name is the text after the last backslash: "a.txt" for
+                        ' "C:\Data\a.txt".
+                        drwContainer(dsFile.Tables("Container").Columns("FILENAME")) = lstFileFolder.Items(intLoop).Text.Substring(lstFileFolder.Items(intLoop).Text.LastIndexOf("\") + 1)
                         drwContainer(dsFile.Tables("Container").Columns("fileSize")) = FileLen(lstFileFolder.Items(intLoop).Text)
                         drwContainer(dsFile.Tables("Container").Columns("OCR_FLAG")) = 0
                     Else
@@ -504,7 +509,7 @@ Public Class frmAddFileFolder
                     drwContainer(dsFile.Tables("Container").Columns("FILEID")) = intLoop
                     drwContainer(dsFile.Tables("Container").Columns("FolderID")) = strFolderHeader
                     If lstFileFolder.Items(intLoop).Text <> "" And lstFileFolder.Items(intLoop).SubItems(0).Text <> "\File" Then
-                        drwContainer(dsFile.Tables("Container").Columns("FILENAME")) = lstFileFolder.Items(intLoop).ToString.Substring(lstFileFolder.Items(intLoop).ToString.Trim.LastIndexOf("\") + 1, lstFileFolder.Items(intLoop).ToString.Substring(lstFileFolder.Items(intLoop).ToString.Trim.LastIndexOf("\") + 1).Length - 1)
+                        drwContainer(dsFile.Tables("Container").Columns("FILENAME")) = lstFileFolder.Items(intLoop).Text.Substring(lstFileFolder.Items(intLoop).Text.LastIndexOf("\") + 1)
                         drwContainer(dsFile.Tables("Container").Columns("OCR_FLAG")) = 0
 
                         If IsFileFolderPhysicallyExist(lstFileFolder.Items(intLoop).ToString) Then

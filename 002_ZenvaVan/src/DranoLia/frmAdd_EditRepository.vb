@@ -95,7 +95,7 @@ Public Class frmAdd_EditRepository
         Try
             Try
 
-                fbConnString = New FbConnectionStringBuilder("Local Server=" & Environment.MachineName & ";Database=" & strPath & "\Tab\DVPro.FDB;User=SYSDBA;Password=" & dbPwd)
+                fbConnString = New FbConnectionStringBuilder("Server=" & Environment.MachineName & ";Database=" & strPath & "\Tab\DVPro.FDB;User=SYSDBA;Password=" & dbPwd)
 
                 'Clear file if already exists
                 If File.Exists(fbConnString.Database) Then

@@ -141,7 +141,7 @@ Partial Public Class frmBackupRestore
 
             strPath(0) = ""
             strPath(1) = ""
-            If IO.Directory.Exists(IO.Path.GetDirectoryName(strDocsLocation) & "\" & "Idx data") Then
+            If IO.Directory.Exists(IO.Path.GetDirectoryName(strDocsLocation) & "\" & "Idx Data") Then
                 BackUpIndex()
             End If
 
@@ -319,7 +319,7 @@ Partial Public Class frmBackupRestore
             ' down to index 0. Entries are listed in the order the config file holds them.
             For i As Int16 = cmbBackupIncrements.SelectedIndex To 0 Step -1
                 strRestoreSubDirectory = txtRestorePath.Text & "\" & cmbBackupIncrements.Properties.Items(i)
-                RestoreDocs(strRestoreSubDirectory & "\" & "docs")
+                RestoreDocs(strRestoreSubDirectory & "\" & "Docs")
             Next
 
             ' The index and the database come only from the selected entry. They are not layered
@@ -458,16 +458,23 @@ Partial Public Class frmBackupRestore
 
             If Not strRestoreSubDirectory.StartsWith("\\") Then
                 Dim drv As String = strRestoreSubDirectory.Substring(0, 2)
-                objHdd = New System.Management.ManagementObject(("win32_logicaldisk.deviceid='" & drv & "'"))
-                objHdd.Get()
+                Try
+                    objHdd = New System.Management.ManagementObject(("win32_logicaldisk.deviceid='" & drv & "'"))
+                    objHdd.Get()
+                Catch ex As Exception
+                    ' Without WMI (not to be had under Mono) the drive type is unknown: the backup
+                    ' is restored from a copy in the temp folder, as for a network drive.
+                    WriteLog(ex.ToString)
+                    objHdd = Nothing
+                End Try
             End If
 
             ' OrElse matters here. For a UNC path objHdd is never set, and the drive-type lookup
             ' must not run. DriveType 4 is a network drive in Win32_LogicalDisk, so those backups
             ' are restored from a copy in the local temp folder.
-            If strRestoreSubDirectory.StartsWith("\\") OrElse objHdd("DriveType").ToString = 4 Then 'Network path or mapped drive
+            If strRestoreSubDirectory.StartsWith("\\") OrElse objHdd Is Nothing OrElse objHdd("DriveType").ToString = 4 Then 'Network path or mapped drive
                 IO.File.Copy(strRestoreSubDirectory & "\" & "DVPro.gbk", IO.Path.GetTempPath() & "\" & "DVPro.gbk", True)
-                restoreInstance.BackupFiles.Add(New FbBackupFile(System.IO.Path.GetTempPath() & "\" & "DVPro.gbk", FileLen(IO.Path.GetTempPath() & "\" & "DVPro.gbk")))
+                restoreInstance.BackupFiles.Add(New FbBackupFile((System.IO.Path.GetTempPath() & "\" & "DVPro.gbk").Replace("\", IO.Path.DirectorySeparatorChar), FileLen(IO.Path.GetTempPath() & "\" & "DVPro.gbk")))
             Else
                 restoreInstance.BackupFiles.Add(New FbBackupFile(strRestoreSubDirectory & "\" & "DVPro.gbk", FileLen(strRestoreSubDirectory & "\" & "DVPro.gbk")))
             End If

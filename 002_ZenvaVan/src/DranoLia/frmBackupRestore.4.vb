@@ -51,7 +51,7 @@ Partial Public Class frmBackupRestore
 
             ' The index and database are restored only from the first disc's folder, and before
             ' any documents.
-            If Directory.Exists(strRestoreSubDirectory & "\Idx data") Then
+            If Directory.Exists(strRestoreSubDirectory & "\Idx Data") Then
                 RestoreIndex()
             End If
 

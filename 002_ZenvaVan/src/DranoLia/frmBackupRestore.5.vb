@@ -10,6 +10,16 @@ Partial Public Class frmBackupRestore
         MyBase.New()
         InitializeComponent()
         blnBackup = blnBackupMode
+        ' The worker threads update the form through these (Invoke), as frmBurnToCD does.
+        wl = New dlg(AddressOf dlgWriteLabel)
+        hp = New dlg(AddressOf dlgHidePicture)
+        cbc = New dlg(AddressOf dlgChangeButtonCaption)
+        ip = New dlg(AddressOf dlgInitializeProgressbar)
+        up = New dlg(AddressOf dlgUpdateProgressbar)
+        rmDrives = New ArrayList
+        ' The characters CheckData refuses in a backup name (its message lists them).
+        restrictedChars = "\/:*?<>|""".ToCharArray
+        ReDim strPath(1)
     End Sub
 
     Private components As System.ComponentModel.IContainer

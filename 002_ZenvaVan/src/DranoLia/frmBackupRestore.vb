@@ -228,7 +228,7 @@ Partial Public Class frmBackupRestore
             ' Remove keeps the path from the last segment of strDocsLocation down. For example,
             ' strDocsLocation "D:\DV\Docs" and dirName "D:\DV\Docs\A" give "Docs\A", so the backup
             ' mirrors the tree under that folder name.
-            Directory.CreateDirectory(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1))
+            Directory.CreateDirectory(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1))
             dirs = info.GetDirectories()
             files = info.GetFiles()
             Dim zip As ZipArchive
@@ -247,11 +247,11 @@ Partial Public Class frmBackupRestore
                         If rbtnFullIncremental.SelectedIndex = IncrementalBackupType.FullBackup OrElse dtLastBackupRun = Nothing Then
                             ' Each file gets its own archive, named after it plus ".zip".
                             ' FileMode.Create overwrites an existing one.
-                            zip = New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip", System.IO.FileMode.Create)
+                            zip = New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip", System.IO.FileMode.Create)
                             zip.Add(files(i).FullName, False)
                             zip.Close()
                         ElseIf files(i).CreationTime >= dtLastBackupRun OrElse files(i).LastWriteTime >= dtLastBackupRun Then
-                            zip = New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip", System.IO.FileMode.Create)
+                            zip = New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip", System.IO.FileMode.Create)
                             zip.Add(files(i).FullName, False)
                             zip.Close()
                         End If
@@ -270,15 +270,15 @@ Partial Public Class frmBackupRestore
                             strPath(1) = files(i).FullName
                         End If
 
-                        zip = New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip", System.IO.FileMode.Create)
+                        zip = New ZipArchive(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip", System.IO.FileMode.Create)
                         zip.Add(files(i).FullName, False)
                         zip.Close()
-                        filesize += FileLen(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip")
+                        filesize += FileLen(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip")
                         ' filesize is a running total kept across directories and recursive calls.
                         ' Once it passes splitSize, the current file moves to the next split
                         ' folder and the total restarts from 0.
                         If filesize > splitSize Then
-                            If FileLen(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip") > splitSize Then
+                            If FileLen(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip") > splitSize Then
                                 If rbtnDiskType.SelectedIndex = 0 Then
                                     XtraMessageBox.Show(Message("A229"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
@@ -288,7 +288,7 @@ Partial Public Class frmBackupRestore
                                 ' splitSize would be retried in every new split with no end.
                                 Throw New Exception("File Size Exception")
                             End If
-                            File.Delete(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1) & "\" & files(i).Name & ".zip")
+                            File.Delete(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1) & "\" & files(i).Name & ".zip")
                             splits += 1
                             ' With a base of "E:\Bk", splits reaching 2 appends "1" to give
                             ' "E:\Bk1". At 3 the last character is replaced, giving "E:\Bk2".
@@ -297,7 +297,7 @@ Partial Public Class frmBackupRestore
                             Else
                                 strBackupSubDirectory = strBackupSubDirectory & CStr(splits - 1)
                             End If
-                            Directory.CreateDirectory(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf("\") + 1))
+                            Directory.CreateDirectory(strBackupSubDirectory & "\" & dirName.Remove(0, strDocsLocation.LastIndexOf(Path.DirectorySeparatorChar) + 1))
                             filesize = 0
                             ' Stepping i back makes the loop retry the same file, which was just
                             ' deleted, so it is zipped again into the new split folder.
@@ -332,14 +332,14 @@ Partial Public Class frmBackupRestore
             stop_indexing()
             ' The index folder sits beside strDocsLocation, so "D:\DV\Docs" gives "D:\DV\Idx
             ' data". Only its top-level files are backed up.
-            Dim dirInfo As New IO.DirectoryInfo(IO.Path.GetDirectoryName(strDocsLocation) & "\Idx data")
-            Directory.CreateDirectory(strBackupSubDirectory & "\Idx data")
+            Dim dirInfo As New IO.DirectoryInfo(IO.Path.GetDirectoryName(strDocsLocation) & "\Idx Data")
+            Directory.CreateDirectory(strBackupSubDirectory & "\Idx Data")
             Dim files As IO.FileInfo() = dirInfo.GetFiles()
             Dim i As Short
             For i = 0 To files.Length - 1
                 ' CreateNew throws if the archive already exists, unlike the Create used for
                 ' documents.
-                Dim zip As New ZipArchive(strBackupSubDirectory & "\Idx data\" & files(i).Name & ".zip", IO.FileMode.CreateNew)
+                Dim zip As New ZipArchive(strBackupSubDirectory & "\Idx Data\" & files(i).Name & ".zip", IO.FileMode.CreateNew)
                 zip.Add(files(i).FullName)
                 zip.Close()
                 ' The uncompressed file length is added here, not the zip size as for documents,
@@ -365,8 +365,15 @@ Partial Public Class frmBackupRestore
                 ' The first two characters, e.g. "D:" from "D:\Backup", select the
                 ' Win32_LogicalDisk entry.
                 Dim sDriveRoot As String = txtBackupLocation.Text.Substring(0, 2)
-                DeviceInfo = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & sDriveRoot & "'")
-                DeviceInfo.Get()
+                Try
+                    DeviceInfo = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & sDriveRoot & "'")
+                    DeviceInfo.Get()
+                Catch ex As Exception
+                    ' Without WMI (not to be had under Mono) the drive type is unknown: the backup
+                    ' goes through the temp folder, as for a network drive.
+                    WriteLog(ex.ToString)
+                    DeviceInfo = Nothing
+                End Try
             End If
             With bkp
                 .ConnectionString = connectionString
@@ -376,9 +383,9 @@ Partial Public Class frmBackupRestore
             ' OrElse keeps DeviceInfo from being read for a UNC path, where it is never set.
             ' DriveType 4 is a network drive in Win32_LogicalDisk. In both network cases the
             ' backup is written to the local temp folder first and copied afterwards.
-            If txtBackupLocation.Text.StartsWith("\\") OrElse DeviceInfo("DriveType").ToString() = 4 Then
+            If txtBackupLocation.Text.StartsWith("\\") OrElse DeviceInfo Is Nothing OrElse DeviceInfo("DriveType").ToString() = 4 Then
                 ' The length of DVPro.FDB is passed as the backup file's length.
-                bkp.BackupFiles.Add(New FbBackupFile(IO.Path.GetTempPath() & "\DVPro.gbk", FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
+                bkp.BackupFiles.Add(New FbBackupFile((IO.Path.GetTempPath() & "\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
                 bkp.Execute()
                 File.Copy(IO.Path.GetTempPath() & "DVPro.gbk", strBackupSubDirectory & "\DVPro.gbk")
                 Application.DoEvents()
@@ -535,8 +542,14 @@ Partial Public Class frmBackupRestore
                     Return True
                 End If
                 sDriveRoot = txtBackupLocation.Text.Substring(0, 2)
-                DeviceInfo = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & sDriveRoot & "'")
-                DeviceInfo.Get()
+                Try
+                    DeviceInfo = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & sDriveRoot & "'")
+                    DeviceInfo.Get()
+                Catch ex As Exception
+                    ' Without WMI (not to be had under Mono) the free space is unknown: the check is skipped.
+                    WriteLog(ex.ToString)
+                    Return True
+                End Try
                 If CLng(CULng(DeviceInfo("FreeSpace")).ToString) > backupsize() Then
                     Return True
                 Else
@@ -584,12 +597,12 @@ Partial Public Class frmBackupRestore
     End Function
     ''' <summary>
     ''' Sum of the uncompressed sizes of the documents, the index folder and the Tab folder holding
-    ''' DVPro.FDB. For "D:\DV\Docs" that is "D:\DV\Docs", "D:\DV\Idx data" and "D:\DV\Tab".
+    ''' DVPro.FDB. For "D:\DV\Docs" that is "D:\DV\Docs", "D:\DV\Idx Data" and "D:\DV\Tab".
     ''' </summary>
     Private Function backupsize() As Long
         Try
             Dim fsize As Long = GetFolderSize(strDocsLocation)
-            fsize += GetFolderSize((IO.Path.GetDirectoryName(strDocsLocation) & "\Idx data"))
+            fsize += GetFolderSize((IO.Path.GetDirectoryName(strDocsLocation) & "\Idx Data"))
             fsize += GetFolderSize((IO.Path.GetDirectoryName(strDocsLocation) & "\Tab"))
             Return fsize
         Catch ex As Exception

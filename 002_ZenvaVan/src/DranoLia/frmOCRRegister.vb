@@ -11,7 +11,7 @@ Public Class frmOCRRegister
             ' With UAC on (EnableLUA = 1), a user who is not an administrator is stopped before
             ' any work, because the later steps write under HKEY_LOCAL_MACHINE.
             Dim objRegANDUser As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\system")
-            If (Not objRegANDUser.GetValue("EnableLUA") Is Nothing) Then
+            If objRegANDUser IsNot Nothing AndAlso (Not objRegANDUser.GetValue("EnableLUA") Is Nothing) Then
                 If objRegANDUser.GetValue("EnableLUA").ToString = "1" Then
                     Dim identity As System.Security.Principal.WindowsIdentity = System.Security.Principal.WindowsIdentity.GetCurrent()
                     Dim principal As System.Security.Principal.WindowsPrincipal = New System.Security.Principal.WindowsPrincipal(identity)

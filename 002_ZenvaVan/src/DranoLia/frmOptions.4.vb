@@ -84,7 +84,7 @@ Partial Public Class frmOptions
                 lblIcon.Image = imglstOption.Images(0)
                 tcOptions.SelectedTabPageIndex = 0
 
-                cbxStartMelranex.Focus()
+                cbxStartDocsvault.Focus()
 
             ElseIf strOption = "Group/User" Then
                 lblSelectedBar.Text = "Group/User"

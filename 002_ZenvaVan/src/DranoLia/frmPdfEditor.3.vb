@@ -231,6 +231,9 @@ Partial Public Class frmPdfEditor
    
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
+            ' The page dialogs (delete, reorder, find, go to, properties) work on frmobjpdfeditor,
+            ' also when the editor is opened from the grid's "Edit PDF".
+            frmobjpdfeditor = Me
             AxVSPDFEdit1.setActivationCode("YOUR_ACTIVATION_CODE", "licensee@mail.example")
 
             ' Each placeholder is filled once, when the window loads. Stamps placed later show the

@@ -296,6 +296,15 @@ Partial Public Class frmPreviewPdf
             If Show_Error Then MsgBox(ex.ToString)
         End Try
     End Sub
+    Private Sub pbxpreview_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxpreview.MouseDown
+        Try
+            ' The point the drag starts from; MouseUp scrolls the panel by the distance moved.
+            If (e.Button = Windows.Forms.MouseButtons.Left) Then PanStartPt = e.Location
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error Then MsgBox(ex.ToString)
+        End Try
+    End Sub
     Private Sub pbxpreview_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxpreview.MouseUp
         Try
             If (e.Button = Windows.Forms.MouseButtons.Left) Then

@@ -52,7 +52,7 @@ Public Class frmPurgeFiles
                         If FileDetail(0) <> "False" Then
                             Call DeleteFileVersion(CStr(ds.Tables(0).Rows(iCounter)("FILEID")), Path.GetExtension(CStr(ds.Tables(0).Rows(iCounter)("FILENAME"))))
                             objDB.cmdExecuteNonQuery(CStr("delete from container where fileid ='" & ds.Tables(0).Rows(iCounter)("FILEID") & "'"), Nothing, Nothing)
-                            If File.Exists(strDocsLocation & "docs\" & FileDetail(0) & Path.GetExtension(FileDetail(1))) Then File.Delete(strDocsLocation & "docs\" & FileDetail(0) & Path.GetExtension(FileDetail(1)))
+                            If File.Exists(strDocsLocation & "Docs\" & FileDetail(0) & Path.GetExtension(FileDetail(1))) Then File.Delete(strDocsLocation & "Docs\" & FileDetail(0) & Path.GetExtension(FileDetail(1)))
                         End If
                     Catch ex As Exception
                         WriteLog(ex.ToString)

@@ -575,6 +575,17 @@ Partial Public Class frmScanner
             End If
         End Try
     End Sub
+    Private Sub pbxImagePreview_MouseDown(sender As Object, e As MouseEventArgs) Handles pbxImagePreview.MouseDown
+        Try
+            ' The point the drag starts from; MouseUp scrolls the panel by the distance moved.
+            If e.Button = MouseButtons.Left Then PanStartPt = e.Location
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error Then
+                MsgBox(ex.ToString)
+            End If
+        End Try
+    End Sub
     Private Sub pbxImagePreview_MouseUp(sender As Object, e As MouseEventArgs) Handles pbxImagePreview.MouseUp
         Try
             ''this event is to drag the image preview using left mouse pointer

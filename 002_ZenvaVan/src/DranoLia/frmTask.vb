@@ -345,6 +345,86 @@ Public Class frmTask
         End Try
     End Sub
 
+    Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        Dim param, value As ArrayList
+        Try
+            If txtTaskTitle.Text.Trim.Length = 0 Then
+                XtraMessageBox.Show(Message("A151"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                txtTaskTitle.Focus()
+                Exit Sub
+            End If
+            If blnNewTask Then
+                If strTaskType = "Task Out" Then
+                    strTaskId = GetMaxNo("", "", "TR", 10)
+                Else
+                    strTaskId = GetMaxNo("", "", "TK", 10)
+                End If
+            End If
+            param = New ArrayList
+            value = New ArrayList
+            param.Add("command")
+            value.Add(IIf(blnNewTask, "INSERT", "UPDATE"))
+            param.Add("tasktype")
+            value.Add(strTaskType)
+            param.Add("taskid")
+            value.Add(strTaskId.Trim)
+            param.Add("tasktitle")
+            value.Add(txtTaskTitle.Text.Trim)
+            param.Add("duedate")
+            If dtpDueDate.EditValue Is Nothing Then
+                value.Add(DBNull.Value)
+            Else
+                value.Add(CDate(dtpDueDate.EditValue).Date)
+            End If
+            param.Add("priority")
+            value.Add(IIf(rbtnPriority.SelectedIndex = 0, "H", "N"))
+            param.Add("reminderdate")
+            param.Add("remindertime")
+            If cbxReminder.Checked Then
+                value.Add(CDate(dtpReminderDate.EditValue).Date)
+                value.Add(Format(dtpReminderTime.EditValue, "HH:mm"))
+            Else
+                value.Add(DBNull.Value)
+                value.Add(DBNull.Value)
+            End If
+            param.Add("recurrence")
+            If cbxRepeatTask.Checked And rbtnTaskRecurrence.SelectedIndex >= 0 Then
+                value.Add(rbtnTaskRecurrence.Properties.Items(rbtnTaskRecurrence.SelectedIndex).Description.Substring(0, 1))
+            Else
+                value.Add(DBNull.Value)
+            End If
+            param.Add("ownerid")
+            value.Add(strUserId)
+            param.Add("memberid")
+            value.Add(DBNull.Value)
+            param.Add("fileid")
+            value.Add(DBNull.Value)
+            param.Add("status")
+            value.Add(IIf(cbxDone.Checked, "D", "C"))
+            objDB.storeProcedureNonQuery("TASKMANIPULATION", param, value)
+            ' The attached documents: one TASKDOCUMENTS row per file id (last segment of the id path).
+            param = New ArrayList
+            value = New ArrayList
+            param.Add("TASKID")
+            value.Add(strTaskId.Trim)
+            objDB.cmdExecuteNonQuery("delete from TASKDOCUMENTS where TASKID = @TASKID", param, value)
+            param.Add("FILEID")
+            For Each strDoc As String In documents
+                value = New ArrayList
+                value.Add(strTaskId.Trim)
+                value.Add(strDoc.Substring(strDoc.LastIndexOf("\") + 1))
+                objDB.cmdExecuteNonQuery("insert into TASKDOCUMENTS (TASKID, FILEID) values (@TASKID, @FILEID)", param, value)
+            Next
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.Close()
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error = True Then
+                MessageBox.Show(ex.ToString)
+            End If
+        End Try
+    End Sub
+
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Try
             Me.Close()

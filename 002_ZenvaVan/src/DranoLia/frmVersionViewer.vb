@@ -309,7 +309,7 @@ Public Class frmVersionViewer
             End If
             'Move container file to new versionid
             Dim verid As String
-            verid = verfileobj.Addversion(filepath.Substring(filepath.LastIndexOf("\") + 1), strpath + filepath.Substring(filepath.LastIndexOf("\") + 1), CDbl(prevsize), prevCreateDate, False, "", "")
+            verid = verfileobj.Addversion(filepath.Substring(filepath.LastIndexOf("\") + 1), strpath + "\" + filepath.Substring(filepath.LastIndexOf("\") + 1), CDbl(prevsize), prevCreateDate, False, "", "")
             Dim newSize As Double
             newSize = CDbl(objDB.cmdExecuteScalar("select filesize from fileversion where fileid=" & QuoteText(verFileid)))
             Dim frmSave As New frmSaveSearch(1)

@@ -165,6 +165,8 @@ Namespace DranoLia
             WMIQry = New System.Management.ManagementObject _
              ("win32_logicaldisk.deviceid=""" & DriveLetter & """")
             WMIQry.Get()
+            ' Without WMI (Mono) a rooted local path stands for a fixed drive.
+            If Err.Number <> 0 Then Return IO.Path.IsPathRooted(DriveLetter) AndAlso Not DriveLetter.StartsWith("\")
 
             Select Case WMIQry("DriveType").ToString
                 Case "0"                 'Unknown

@@ -303,7 +303,7 @@ namespace DevExpress.XtraBars
                     }
                 }
             }
-            if (link.Width > 0 && v.Kind != BarViewKind.Menu) { t.AutoSize = false; t.Width = link.Width; }
+            if (link.Width > 0 && v.Kind != BarViewKind.Menu && !(this is BarStaticItem) && !(t is ToolStripControlHost)) { t.AutoSize = false; t.Width = link.Width; }
             if (link.Alignment() == ToolStripItemAlignment.Right) t.Alignment = ToolStripItemAlignment.Right;
             if (!Appearance.ForeColor.IsEmpty) t.ForeColor = Appearance.ForeColor;
             if (!Appearance.BackColor.IsEmpty) t.BackColor = Appearance.BackColor;

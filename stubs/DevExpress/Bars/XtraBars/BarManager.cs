@@ -186,7 +186,20 @@ namespace DevExpress.XtraBars
         public int Add(BarDockControl c) { return List.Contains(c) ? List.IndexOf(c) : List.Add(c); }
         public void AddRange(BarDockControl[] cs) { foreach (var c in cs) Add(c); }
         public void Remove(BarDockControl c) { if (List.Contains(c)) List.Remove(c); }
-        protected override void OnInsertComplete(int index, object value) { ((BarDockControl)value).Manager = manager; }
+        protected override void OnInsertComplete(int index, object value)
+        {
+            var c = (BarDockControl)value;
+            c.Manager = manager;
+            // The designer adds the four dock controls in the order top, bottom, left, right without docking
+            // them: each takes the first side no other dock control of the manager has.
+            if (c.Dock != DockStyle.None || c is StandaloneBarDockControl) return;
+            foreach (var side in new[] { DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right })
+            {
+                bool taken = false;
+                foreach (BarDockControl o in List) if (o != c && !(o is StandaloneBarDockControl) && o.Dock == side) taken = true;
+                if (!taken) { c.Dock = side; c.Size = System.Drawing.Size.Empty; return; }
+            }
+        }
     }
 
     /// <summary>Holds the strips of the bars docked on one side of the form.</summary>
@@ -198,14 +211,28 @@ namespace DevExpress.XtraBars
         public bool IsVertical { get { return Dock == DockStyle.Left || Dock == DockStyle.Right; } }
 
         /// <summary>Sizes the control to the strips of its visible bars (0 when it has none).</summary>
+        bool sizing;
+        protected override void OnParentChanged(EventArgs e) { base.OnParentChanged(e); UpdateSize(); }
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); UpdateSize(); }
+        protected override void OnSizeChanged(EventArgs e) { base.OnSizeChanged(e); UpdateSize(); }
         internal virtual void UpdateSize()
+        {
+            if (sizing || Controls.Count == 0 && (IsVertical ? Width : Height) == 0) return;
+            sizing = true;
+            try { UpdateSizeCore(); } finally { sizing = false; }
+        }
+        void UpdateSizeCore()
         {
             int total = 0;
             foreach (Control c in Controls)
             {
                 var bar = c.Tag as Bar;
                 if (bar != null && (!bar.Visible || bar.OptionsBar.Hidden)) continue;
-                total += IsVertical ? c.PreferredSize.Width : c.PreferredSize.Height;
+                // Measured at the width (height) of the form side, so that a strip not laid out yet does not wrap.
+                var along = Parent != null ? (IsVertical ? Parent.ClientSize.Height : Parent.ClientSize.Width) : 0;
+                along = Math.Max(along, IsVertical ? Height : Width);
+                if (c is StatusStrip) { total += IsVertical ? c.Width : c.Height; continue; }
+                total += IsVertical ? c.GetPreferredSize(new Size(0, Math.Max(along, 1))).Width : c.GetPreferredSize(new Size(Math.Max(along, 1), 0)).Height;
             }
             if (IsVertical) Width = total; else Height = total;
         }
@@ -219,7 +246,7 @@ namespace DevExpress.XtraBars
         public bool IsVerticalStandalone { get; set; }
         internal override void UpdateSize()
         {
-            if (Dock == DockStyle.Fill) return;
+            if (Dock == DockStyle.Fill || Dock == DockStyle.None) return;
             base.UpdateSize();
         }
     }
@@ -321,6 +348,8 @@ namespace DevExpress.XtraBars
             if (!Appearance.BackColor.IsEmpty) strip.BackColor = Appearance.BackColor;
             if (!Appearance.ForeColor.IsEmpty) strip.ForeColor = Appearance.ForeColor;
             if (ItemLinks.Cast<BarItemLink>().Any(l => l.Item is BarLargeButtonItem)) strip.ImageScalingSize = new Size(32, 32);
+            // A status strip keeps one row: its spring panes would otherwise keep a height from an early, narrow layout.
+            if (kind == BarViewKind.Status) { strip.AutoSize = false; strip.Height = Math.Max(22, strip.Font.Height + 10); }
             FillStrip();
             strip.Visible = visible && !OptionsBar.Hidden;
 

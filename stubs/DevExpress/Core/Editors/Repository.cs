@@ -475,8 +475,10 @@ namespace DevExpress.XtraEditors.Repository
     }
 
     [TypeConverter(typeof(ExpandableObjectConverter))]
-    public class VistaTimeProperties
+    public class VistaTimeProperties : ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public VistaTimeProperties() { Buttons = new EditorButtonCollection(); Mask = new DevExpress.XtraEditors.Mask.MaskProperties(); DisplayFormat = new FormatInfo(); EditFormat = new FormatInfo(); }
         public EditorButtonCollection Buttons { get; private set; }
         public DevExpress.XtraEditors.Mask.MaskProperties Mask { get; private set; }

@@ -1,0 +1,35 @@
+Namespace DranoLia
+' The main menu File > Backup/Restore items, which had no handler: they open the backup and
+' restore wizard as frmOptions' Backup and Restore buttons do.
+Partial Public Class frmMain
+
+    Private Sub mnuBackup_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuBackup.ItemClick
+        Try
+            blnBackupRestoreRunning = True
+            Dim objBackupRestore As New frmBackupRestore(True)
+            objBackupRestore.ShowDialog(Me)
+            objBackupRestore.Dispose()
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error Then MsgBox(ex.ToString)
+        Finally
+            blnBackupRestoreRunning = False
+        End Try
+    End Sub
+
+    Private Sub mnuRestore_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuRestore.ItemClick
+        Try
+            blnBackupRestoreRunning = True
+            Dim objBackupRestore As New frmBackupRestore(False)
+            objBackupRestore.ShowDialog(Me)
+            objBackupRestore.Dispose()
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error Then MsgBox(ex.ToString)
+        Finally
+            blnBackupRestoreRunning = False
+        End Try
+    End Sub
+
+End Class
+End Namespace
