@@ -66,12 +66,14 @@ if [ ! -e "$DB" ]; then
     OUT="$(isql-fb -q -bail -user SYSDBA -password "$PW" -i "$SCRIPT" "localhost:$DB" 2>&1)" || {
         echo "$OUT" >&2; rm -f "$DB"; echo "install.sh: the schema script failed" >&2; exit 1; }
 fi
-# The client names the database <DocsLocation>Tab\DVPro.FDB with a backslash (MainModule.3.vb
-# ServerLogin), and the server, which sees no MONO_IOMAP, takes that as a file name in the data
-# folder: a link of that name leads it to Tab/DVPro.FDB.
-ln -sfn "Tab/DVPro.FDB" "${DATA}Tab\\DVPro.FDB"
-# 009, 015 and 020 spell it DVPro.fdb.
-ln -sfn "Tab/DVPro.FDB" "${DATA}Tab\\DVPro.fdb"
+# The programs name the database <DocsLocation>Tab\DVPro.FDB with a backslash (MainModule.3.vb
+# ServerLogin; 009, 015 and 020 spell it .fdb), and the server, which sees no MONO_IOMAP, takes that
+# as a file name: entries of those names in databases.conf lead it to
+# Tab/DVPro.FDB. Links of that name, which an older install step made, go.
+rm -f "${DATA}Tab\\DVPro.FDB" "${DATA}Tab\\DVPro.fdb"
+grep -vF "${DATA}Tab\\DVPro." "$FBCONF/databases.conf" > "$FBCONF/databases.conf.new" || true
+for ext in FDB fdb; do echo "${DATA}Tab\\DVPro.$ext = $DB" >> "$FBCONF/databases.conf.new"; done
+cat "$FBCONF/databases.conf.new" > "$FBCONF/databases.conf" && rm -f "$FBCONF/databases.conf.new"
 
 # The log folders the programs write into (%ProgramData%\Melranex, %AppData%\Melranex under Mono).
 mkdir -p /usr/share/Melranex "${HOME}/.config/Melranex"

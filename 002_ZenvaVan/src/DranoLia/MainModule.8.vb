@@ -395,7 +395,8 @@ Partial Module MainModule
 
             Try
                 objDB.Dispose()
-
+                ' Pooled connections stay attached where the database service is not restarted (Mono).
+                FirebirdSql.Data.FirebirdClient.FbConnection.ClearAllPools()
             Catch ex As Exception
 
             End Try
