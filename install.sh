@@ -113,6 +113,13 @@ write_key "$HKCU" \
     "schBackupFileName=Melranex Backup" "UserID=UR0001" "BurningDevice=-1" "FinalizeDisk=false" \
     "CDWriteSpeed=" "DVDWriteSpeed=" "OpenVault=Melranex" "FirstRun=True" "ShowOpenDV=1" "SP=" \
     "step=0" "OCRService=False" "InstallByUs=False" "DonotPromptIdx=False" "DocsLocation=$DATA"
+# Keys every Windows machine has, which the programs read: Explorer's "Hidden" setting, the UAC policy
+# (no UAC here) and the per-user Run key.
+W=/etc/mono/registry/LocalMachine/software/microsoft/windows/currentversion
+[ -e "$W/explorer/advanced/values.xml" ] || write_key "$W/explorer/advanced" "Hidden=2"
+[ -e "$W/policies/system/values.xml" ] || write_key "$W/policies/system" "EnableLUA=0"
+R="$USERHOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run"
+[ -e "$R/values.xml" ] || { mkdir -p "$R"; echo "<values></values>" > "$R/values.xml"; }
 if [ -n "${SUDO_USER:-}" ] && [ "$SUDO_USER" != root ]; then chown -R "$SUDO_USER" "$USERHOME/.mono"; fi
 
 echo "install.sh: Firebird SYSDBA/$PW, database ${DB}, DVPRO_DATA=${DATA}"

@@ -6,6 +6,7 @@ Imports FirebirdSql.Data.FirebirdClient
 
 ' 002 App, the Firebird client. Needs the install step (DVPro.FDB, the registry values an installer
 ' writes), the Firebird server and a display (Xvfb).
+<Collection("DVPro client")>
 Public Class AppTests
 
     ' C1: the start behind the licence check, as Sub Main runs it after ProductRegistration

@@ -1,0 +1,424 @@
+Imports Xunit
+Imports Microsoft.Win32
+Imports DranoLia
+Imports DranoLia.MainModule
+
+' 002 App: tasks and reminders (C10), options: groups and users (C11), the licence screens (C21),
+' through the client's own forms and classes on DVPro.FDB, behind the licence check.
+' Every test names its rows uniquely and removes them at the end.
+<Collection("DVPro client")>
+Public Class AppTasksOptionsTests
+
+    ' Runs action while a timer answers the modal forms the code opens: a form of type T is handed
+    ' once to drive (which may itself open message boxes), any other modal form (message box) is
+    ' recorded and closed. Returns the texts of the closed message boxes.
+    Private Shared Function Driving(Of T As Form)(action As Action, drive As Action(Of T)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim driven As New HashSet(Of Form)
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                    If drive IsNot Nothing AndAlso TypeOf f Is T Then
+                                        ' Driven outside the tick, so the timer still answers the message boxes it opens.
+                                        Dim target As T = CType(f, T)
+                                        If driven.Add(f) Then f.BeginInvoke(New MethodInvoker(Sub() drive(target)))
+                                    ElseIf f.Modal AndAlso Not f.IsDisposed Then
+                                        Dim fld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                        seen.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
+                                        f.DialogResult = DialogResult.OK
+                                        f.Close()
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            action()
+        Finally
+            tm.Stop()
+            tm.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function Task(Optional taskType As String = Nothing) As clsTaskManipulation
+        Return New clsTaskManipulation(taskType)
+    End Function
+
+    Private Shared Sub FocusTask(taskId As String)
+        ShowTasks()
+        For i As Integer = 0 To objMain.gvTasks.RowCount - 1
+            If CStr(objMain.gvTasks.GetRowCellValue(i, "TASKID")).Trim = taskId Then
+                objMain.gvTasks.FocusedRowHandle = i
+                Return
+            End If
+        Next
+        Assert.Fail("task " & taskId & " is not in the task list")
+    End Sub
+
+    ' C10: two personal tasks made with New Task (frmTask, Save; once with an empty title, which
+    ' it refuses), then priority, mark done, edit and delete on the focused task of the list.
+    <Fact>
+    Public Sub TasksAreMadeChangedAndDeletedThroughTheTaskForm()
+        AppDocumentsTests.Start()
+        Dim stamp As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim titles() As String = {"Task A " & stamp, "Task B " & stamp}
+        Dim ids As New List(Of String)
+        Try
+            For Each title As String In titles
+                Dim seen As List(Of String) = Driving(Of frmTask)(Sub() Task("Personal").AddTask(),
+                    Sub(f)
+                        Handler(f, "cmdSave_Click")
+                        f.txtTaskTitle.Text = title
+                        f.rbtnPriority.SelectedIndex = 1
+                        Handler(f, "cmdSave_Click")
+                    End Sub)
+                Assert.Equal({Message("A151")}, seen.ToArray())
+                ids.Add(CStr(AppDocumentsTests.Scalar("select TASKID from TASK where TASKTITLE = @p0 and OWNERID = @p1 and TASKTYPE = 'Personal' and STATUS = 'C' and PRIORITY = 'N'", title, strUserId)))
+                Assert.Matches("^TK\d{8}$", ids.Last())
+            Next
+
+            FocusTask(ids(0))
+            Task().SetPriority("H"c)
+            Assert.Equal("H", AppDocumentsTests.Scalar("select PRIORITY from TASK where TASKID = @p0", ids(0)))
+            FocusTask(ids(0))
+            Task().setstatus("D"c)
+            Assert.Equal("D", AppDocumentsTests.Scalar("select STATUS from TASK where TASKID = @p0", ids(0)))
+
+            FocusTask(ids(1))
+            Dim loaded As String = Nothing
+            Driving(Of frmTask)(Sub() Task().EditTask("C"c),
+                Sub(f)
+                    loaded = f.txtTaskTitle.Text
+                    f.txtTaskTitle.Text = titles(1) & " edited"
+                    Handler(f, "cmdSave_Click")
+                End Sub)
+            Assert.Equal(titles(1), loaded)
+            Assert.Equal(titles(1) & " edited", AppDocumentsTests.Scalar("select TASKTITLE from TASK where TASKID = @p0", ids(1)))
+
+            FocusTask(ids(1))
+            Task().DeleteTask(False)
+            Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", ids(1))))
+        Finally
+            For Each id As String In ids
+                AppDocumentsTests.Exec("delete from TASK where TASKID = @p0", id)
+            Next
+        End Try
+    End Sub
+
+    ' C10: a reminder as tmrReminder_Tick shows it (frmReminder): snoozing makes the snooze entry
+    ' (RD id) once and then moves it (UPDATESNOOZEREMINDER); Mark Done sets the task done and
+    ' removes its snooze entry.
+    <Fact>
+    Public Sub ReminderSnoozesThenMarksTheTaskDone()
+        AppDocumentsTests.Start()
+        Dim title As String = "Reminder " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim taskId As String = GetMaxNo("", "", "TK", 10)
+        Dim snoozeId As String = taskId.Replace("TK", "RD")
+        Try
+            objDB.storeProcedureNonQuery("TASKMANIPULATION",
+                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
+                New ArrayList From {"INSERT", "Personal", taskId, title, Today, "N", Today, Format(Now, "HH:mm"), DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C"})
+            For Each snooze As String In {"5 Mins", "2 Hrs"}
+                Dim f As New frmReminder(If(snooze = "5 Mins", taskId, snoozeId), title, Today)
+                f.Show()
+                f.rbtnMarkDone.SelectedIndex = 1
+                f.cmbSnooze.Text = snooze
+                Dim expected As Date = If(snooze = "5 Mins", Now.AddMinutes(5), Now.AddHours(2))
+                Handler(f, "cmdClose_Click")
+                f.Dispose()
+                Assert.Equal(Format(expected, "HH:mm"), CStr(AppDocumentsTests.Scalar("select REMINDERTIME from TASK where TASKID = @p0", snoozeId)))
+            Next
+            Assert.Equal(2, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKTITLE = @p0", title)))
+
+            Dim done As New frmReminder(snoozeId, title, Today)
+            done.Show()
+            done.rbtnMarkDone.SelectedIndex = 0
+            Handler(done, "cmdClose_Click")
+            done.Dispose()
+            Assert.Equal("D", AppDocumentsTests.Scalar("select STATUS from TASK where TASKID = @p0", taskId))
+            Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", snoozeId)))
+        Finally
+            AppDocumentsTests.Exec("delete from TASK where TASKTITLE = @p0", title)
+        End Try
+    End Sub
+
+    ' C10: a task another user routes to this one raises the new-task alert on the next tick of
+    ' the task timer (CHECK_NEW_TASK_AND_NOTES): the TaskNotify tray icon shows and the counter
+    ' counts it.
+    <Fact>
+    Public Sub RoutedTaskRaisesTheNewTaskAlert()
+        AppDocumentsTests.Start()
+        Dim title As String = "Routed " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim taskId As String = GetMaxNo("", "", "TR", 10)
+        Dim counted As Integer = CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKTYPE = 'Task Out' and MEMBERID = @p0 and NEWTASKFLAG = 'Y'", strUserId))
+        Try
+            objMain.TaskNotify.Visible = False
+            objDB.storeProcedureNonQuery("TASKMANIPULATION",
+                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
+                New ArrayList From {"INSERT", "Task Out", taskId, title, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, "UR9999", strUserId, DBNull.Value, "C"})
+            objMain.tmrCheckForNewTasks_Tick(objMain, EventArgs.Empty)
+            Assert.True(objMain.TaskNotify.Visible)
+            Assert.Equal(counted + 1, CInt(NewTasksIn))
+        Finally
+            AppDocumentsTests.Exec("delete from TASK where TASKID = @p0", taskId)
+            objMain.TaskNotify.Visible = False
+        End Try
+    End Sub
+
+    ' C11: two groups made with frmGroup (UPDATEGROUP), after an empty and a taken name; the
+    ' rights string holds one Y/N a file right; a group edited to another group's name is refused.
+    <Fact>
+    Public Sub GroupsAreMadeWithTheirRightsAndNamesStayUnique()
+        AppDocumentsTests.Start()
+        Dim stamp As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim names() As String = {"Group A " & stamp, "Group B " & stamp}
+        Dim ids As New List(Of String)
+        Try
+            For Each name As String In names
+                Dim f As New frmGroup(1, "")
+                f.Show()
+                Dim seen As List(Of String) = Driving(Of Form)(
+                    Sub()
+                        Handler(f, "cmdSave_Click")
+                        f.txtName.Text = "users"
+                        Handler(f, "cmdSave_Click")
+                        f.txtName.Text = name
+                        f.clbxFileRight.Items(0).CheckState = CheckState.Checked
+                        f.clbxFileRight.Items(2).CheckState = CheckState.Checked
+                        Handler(f, "cmdSave_Click")
+                    End Sub, Nothing)
+                Assert.Equal({Message("A50"), Message("A51")}, seen.ToArray())
+                ids.Add(f.grId)
+                f.Dispose()
+                Assert.Equal("YNYNNNNNN", AppDocumentsTests.Scalar("select GROUPRIGHT from GROUPMASTER where GROUPID = @p0 and GROUPNAME = @p1", ids.Last(), name))
+            Next
+            Assert.NotEqual(ids(0), ids(1))
+
+            Dim edit As New frmGroup(2, ids(1))
+            edit.Show()
+            Assert.Equal(names(1), edit.txtName.Text)
+            edit.txtName.Text = names(0).ToUpper()
+            Dim refused As List(Of String) = Driving(Of Form)(Sub() Handler(edit, "cmdSave_Click"), Nothing)
+            Assert.Equal({Message("A51")}, refused.ToArray())
+            edit.Dispose()
+            Assert.Equal(names(1), AppDocumentsTests.Scalar("select GROUPNAME from GROUPMASTER where GROUPID = @p0", ids(1)))
+        Finally
+            For Each id As String In ids
+                objDB.storeProcedureNonQuery("DELGROUP", New ArrayList From {"gid"}, New ArrayList From {id})
+            Next
+        End Try
+        For Each id As String In ids
+            Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from GROUPMASTER where GROUPID = @p0", id)))
+        Next
+    End Sub
+
+    ' C11: two users made with frmUser (UPDATEUSER) in the Users group, after an empty name, a
+    ' password its confirmation does not match and a taken name; DELUSER removes them.
+    <Fact>
+    Public Sub UsersAreMadeInTheirGroupsAfterTheChecksAndDeleted()
+        AppDocumentsTests.Start()
+        Dim stamp As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim names() As String = {"ua" & stamp, "ub" & stamp}
+        Dim ids As New List(Of String)
+        Try
+            For Each name As String In names
+                Dim f As New frmUser(1, "")
+                f.Show()
+                Dim seen As List(Of String) = Driving(Of Form)(
+                    Sub()
+                        Handler(f, "cmdSave_Click")
+                        f.txtUser.Text = "ADMIN"
+                        f.txtPwd.Text = "secret"
+                        f.txtConPwd.Text = "other"
+                        Handler(f, "cmdSave_Click")
+                        f.txtConPwd.Text = "secret"
+                        Handler(f, "cmdSave_Click")
+                        f.txtUser.Text = name
+                        f.txtName.Text = "Name " & name
+                        Handler(f, "cmdSave_Click")
+                    End Sub, Nothing)
+                Assert.Equal({Message("A52"), Message("A55"), Message("A53")}, seen.ToArray())
+                ids.Add(f.urId)
+                f.Dispose()
+                Assert.Matches("^UR\d{4}$", ids.Last())
+                Assert.Equal(name, AppDocumentsTests.Scalar("select USERNAME from USERMASTER where USERID = @p0 and DELFLAG = '1' and FULLNAME = @p1", ids.Last(), "Name " & name))
+                Assert.Equal("GR02", AppDocumentsTests.Scalar("select list(GROUPID) from USERGROUP where USERID = @p0", ids.Last()))
+            Next
+            For Each id As String In ids
+                objDB.storeProcedureNonQuery("DELUSER", New ArrayList From {"uid", "intid"}, New ArrayList From {id, "2"})
+                Assert.Equal("0", AppDocumentsTests.Scalar("select DELFLAG from USERMASTER where USERID = @p0", id))
+                Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from USERGROUP where USERID = @p0", id)))
+            Next
+        Finally
+            For Each id As String In ids
+                AppDocumentsTests.Exec("delete from USERGROUP where USERID = @p0", id)
+                AppDocumentsTests.Exec("delete from USERMASTER where USERID = @p0", id)
+            Next
+        End Try
+    End Sub
+
+    ' C11: Options from the Tools menu: "start with Windows" writes the Run value with the S
+    ' argument and clearing it empties the value.
+    <Fact>
+    Public Sub OptionsStartWithWindowsWritesTheRunValue()
+        AppDocumentsTests.Start()
+        ' Every Windows has this key; Mono's registry starts without it.
+        Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
+        Dim before As Object = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("DVPro")
+        Try
+            For Each start As Boolean In {True, False}
+                Dim shown As Boolean
+                Dim seen As List(Of String) = Driving(Of frmOptions)(Sub() Handler(objMain, "mnuOptions_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+                    Sub(f)
+                        shown = f.cbxStartDocsvault.Checked
+                        f.cbxStartDocsvault.Checked = start
+                        Handler(f, "cmdOk_Click")
+                    End Sub)
+                Assert.Empty(seen)
+                Assert.Equal(CStr(before) <> "", shown)
+                Dim run As String = CStr(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("DVPro"))
+                Assert.Equal(If(start, Chr(34) & Application.StartupPath & "\DVPro.exe"" ""S""", ""), run)
+                before = run
+            Next
+        Finally
+            Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).SetValue("DVPro", "")
+        End Try
+    End Sub
+
+    ' C11: two text properties made with frmAddProperties (NEWPROPERTY) after an empty and a taken
+    ' name, then a profile holding both (frmAddProfile: ADDPROFILE, PROFILEPROPERTIES) after an
+    ' empty name and an empty property list.
+    <Fact>
+    Public Sub ProfileIsMadeFromNewProperties()
+        AppDocumentsTests.Start()
+        Dim stamp As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim names() As String = {"Prop A " & stamp, "Prop B " & stamp}
+        Dim profile As String = "Profile " & stamp
+        Dim propIds As New List(Of String)
+        Try
+            For Each name As String In names
+                Dim f As New frmAddProperties()
+                f.Show()
+                Dim seen As List(Of String) = Driving(Of Form)(
+                    Sub()
+                        Handler(f, "cmdSave_Click")
+                        f.txtProperty.Text = names(0).ToLower()
+                        If name = names(1) Then Handler(f, "cmdSave_Click")
+                        f.txtProperty.Text = name
+                        f.cmbData.Text = "Text"
+                        Handler(f, "cmdSave_Click")
+                    End Sub, Nothing)
+                Assert.Equal(If(name = names(0), {Message("A8")}, {Message("A8"), Message("A10")}), seen.ToArray())
+                f.Dispose()
+                propIds.Add(CStr(AppDocumentsTests.Scalar("select PROPERTYID from PROPERTIES where PROPERTYNAME = @p0 and DATATYPE = 'Text'", name)))
+                Assert.Matches("^PR\d{4}$", propIds.Last())
+            Next
+
+            Dim p As New frmAddProfile()
+            p.Show()
+            Dim refused As List(Of String) = Driving(Of Form)(
+                Sub()
+                    Handler(p, "cmdSave_Click")
+                    p.txtProfile.Text = profile
+                    Handler(p, "cmdSave_Click")
+                    p.gvAvailProp.ClearSelection()
+                    For i As Integer = 0 To p.gvAvailProp.RowCount - 1
+                        If propIds.Contains(CStr(p.gvAvailProp.GetRowCellValue(i, "PROPERTYID"))) Then p.gvAvailProp.SelectRow(i)
+                    Next
+                    Handler(p, "cmdAdd_Click")
+                    Handler(p, "cmdSave_Click")
+                End Sub, Nothing)
+            p.Dispose()
+            Assert.Equal({Message("A12"), Message("A13")}, refused.ToArray())
+            Dim profId As String = CStr(AppDocumentsTests.Scalar("select PROFILEID from PROFILE where PROFILENAME = @p0", profile))
+            Assert.NotNull(profId)
+            Assert.Equal(2, CInt(AppDocumentsTests.Scalar("select count(*) from PROFILEPROPERTIES where PROFILEID = @p0 and PROPERTYID in (@p1, @p2)", profId, propIds(0), propIds(1))))
+        Finally
+            AppDocumentsTests.Exec("delete from PROFILEPROPERTIES where PROFILEID in (select PROFILEID from PROFILE where PROFILENAME = @p0)", profile)
+            AppDocumentsTests.Exec("delete from PROFILE where PROFILENAME = @p0", profile)
+            For Each name As String In names
+                AppDocumentsTests.Exec("delete from PROPERTIES where PROPERTYNAME = @p0", name)
+            Next
+        End Try
+    End Sub
+
+    ' C11: the change-password form refuses an empty or wrong old password and leaves the stored
+    ' one as it was.
+    <Fact>
+    Public Sub ChangePasswordRefusesAWrongOldPassword()
+        AppDocumentsTests.Start()
+        Dim before As Object = AppDocumentsTests.Scalar("select PASSWARD from USERMASTER where USERID = @p0", strUserId)
+        Dim f As New frmChangePassword(strUserId)
+        f.Show()
+        Dim seen As List(Of String) = Driving(Of Form)(
+            Sub()
+                Handler(f, "cmdOk_Click")
+                f.txtPass.Text = "not the password " & Guid.NewGuid().ToString("N")
+                f.txtNew.Text = "n1"
+                f.txtCon.Text = "n1"
+                Handler(f, "cmdOk_Click")
+            End Sub, Nothing)
+        f.Dispose()
+        Assert.Equal({Message("A3"), Message("A5")}, seen.ToArray())
+        Assert.Equal(before, AppDocumentsTests.Scalar("select PASSWARD from USERMASTER where USERID = @p0", strUserId))
+    End Sub
+
+    ' C21: Activate Melranex OCR from the Help menu opens the OCR registration; a key of the wrong
+    ' form or failing the checks is refused before any request, and no OCR key is written.
+    <Fact>
+    Public Sub OcrActivationRefusesKeysThatFailTheChecks()
+        AppDocumentsTests.Start()
+        Dim before As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRKEY")
+        Dim keys() As String = {"", "ABCDE-12345", "AAAAA-BBBBB-CCCCC-DDDDD-EEEEE"}
+        Dim seen As List(Of String) = Driving(Of frmOCRRegister)(Sub() Handler(objMain, "mnuActivateMelranexOCR_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+            Sub(f)
+                For Each key As String In keys
+                    f.txtOCR.Text = key
+                    Handler(f, "btnActivate_Click")
+                Next
+                f.Close()
+            End Sub)
+        Assert.Equal({"Invalid License Key", "Invalid License Key", "Invalid License Key"}, seen.ToArray())
+        Assert.Equal(before, Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRKEY"))
+    End Sub
+
+    ' C21: About from the Help menu names the installed version and, behind the licence check,
+    ' shows the copy and its OCR as unregistered.
+    <Fact>
+    Public Sub AboutShowsTheVersionAndAnUnregisteredCopy()
+        AppDocumentsTests.Start()
+        Dim texts As New List(Of String)
+        Dim seen As List(Of String) = Driving(Of frmAbout)(Sub() Handler(objMain, "mnuAbout_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+            Sub(f)
+                texts.AddRange({f.lblAbout.Text, f.lblKey.Text, f.lbllicenseTo.Text, f.lblOCRkEy.Text})
+                Handler(f, "cmdClose_Click")
+            End Sub)
+        Assert.Empty(seen)
+        Assert.Contains("Edition – V " & CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")), texts(0))
+        Assert.Equal({"Unregistered", "Unregistered", "Unregistered"}, texts.Skip(1).ToArray())
+    End Sub
+
+    ' C23: the Firebird password prompt (frmDBpwd) asks for the Firebird folder, refuses a folder
+    ' without the server and stores no password.
+    <Fact>
+    Public Sub FirebirdPasswordPromptChecksTheFirebirdFolder()
+        AppDocumentsTests.Start()
+        Dim before As Object = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd")
+        Dim f As New frmDBpwd()
+        f.Show()
+        Dim seen As List(Of String) = Driving(Of Form)(
+            Sub()
+                Handler(f, "cmdOK_Click")
+                f.txtFirePath.Text = IO.Path.GetTempPath()
+                f.txtpwd.Text = "masterkey"
+                Handler(f, "cmdOK_Click")
+            End Sub, Nothing)
+        f.Dispose()
+        Assert.Equal({"Please specify the Firebird folder path", "Please specify the correct Firebird folder path"}, seen.ToArray())
+        Assert.Equal(before, Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"))
+    End Sub
+
+    Private Shared Sub Handler(target As Object, name As String, Optional e As EventArgs = Nothing)
+        AppDocumentsTests.Handler(target, name, e)
+    End Sub
+End Class
