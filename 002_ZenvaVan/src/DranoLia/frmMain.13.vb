@@ -379,7 +379,7 @@ Partial Public Class frmMain
             If Not gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, gvActiveView.Columns("PageCount")) Is DBNull.Value Then pcount = CType(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, gvActiveView.Columns("PageCount")), Integer)
 
 
-            frmOpVault = New Openvault.frmOpenvault(strUserId, "LINK", "", False, "*.msg", "DV", False)
+            frmOpVault = New Openvault.frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False)
             If frmOpVault.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 ' LastID is the folder chosen in the dialog, and the first entry of arrNamePath is

@@ -116,7 +116,7 @@ Partial Public Class frmOptions
             If dirName <> DocFolderPath Then
                 ' Stored folders are named by FolderID. A folder with no FolderStructure row is
                 ' skipped together with everything below it.
-                ro = dtFolder.Rows.Find((dirName.Substring(dirName.LastIndexOf("\") + 1)))
+                ro = dtFolder.Rows.Find(IO.Path.GetFileName(dirName))
                 If ro IsNot Nothing Then
                     ao = ao & "\" & ro.Item("foldername")
                 Else : Exit Sub
