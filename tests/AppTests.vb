@@ -14,17 +14,12 @@ Public Class AppTests
     ' tree holds the cabinets of DVPro.FDB.
     <Fact>
     Public Sub StartBehindTheLicenceCheckShowsTheCabinetsOfTheVault()
-        xmldoc.Load(New IO.StreamReader(GetType(frmMain).Assembly.GetManifestResourceStream(GetType(MainModule), "message.xml")))
-        CheckXMLFile()
-        strSoftVersion = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")
-        Assert.True(ServerLogin(False, False))
+        ' The program makes one main window a process (its datasets are the module's): the tests of
+        ' the client share it (AppDocumentsTests.Start runs the same steps).
+        AppDocumentsTests.Start()
         ' IsCorrectDB is Private in MainModule: it ends the program when the database is of another version.
         Assert.True(CBool(GetType(frmMain).Assembly.GetType("DranoLia.MainModule").GetMethod("IsCorrectDB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)))
-        InitializePrinter()
-        objMain = New frmMain
-        LoadImages(objMain)
-        objMain.Show()
-        Application.DoEvents()
+        Dim folderId As String = Nothing
         Try
             Dim expected As New List(Of String)
             Using con As New FbConnection(connectionString)
@@ -64,7 +59,8 @@ Public Class AppTests
             Dim cabinet As DevExpress.XtraTreeList.Nodes.TreeListNode = dvRoot.Nodes(0)
             Dim folderName As String = "Folder " & Guid.NewGuid().ToString("N").Substring(0, 8)
             Dim names As New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"}
-            Dim values As New ArrayList From {"1", "1", "1", strUserId, GetMaxNo("", "", "FD", 10), CStr(cabinet("Path")), folderName, "0", ""}
+            folderId = GetMaxNo("", "", "FD", 10)
+            Dim values As New ArrayList From {"1", "1", "1", strUserId, folderId, CStr(cabinet("Path")), folderName, "0", ""}
             objDB.storeProcedureNonQuery("NEWFOLDER", names, values)
             objMain.trvExplorer.SetFocusedNode(cabinet)
             objMain.FillTabPage()
@@ -75,8 +71,11 @@ Public Class AppTests
             Next
             Assert.Contains(folderName, folderNames)
         Finally
-            objMain.Hide()
-            objMain.Dispose()
+            If folderId IsNot Nothing Then
+                For Each table As String In New String() {"FOLDERSETTING", "FOLDERRIGHT", "FOLDERSTRUCTURE"}
+                    objDB.cmdExecuteNonQuery("delete from " & table & " where FOLDERID = '" & folderId & "'")
+                Next
+            End If
         End Try
     End Sub
 

@@ -5,17 +5,23 @@ Imports VeldaLix
 ' 014 VeldaLix, the server manager. Needs the install step's registry key HKLM Software\Melranex\DVPro
 ' and a display (Xvfb). Its SQL Server jobs are followed through the code, not run here.
 Public Class VeldaLixTests
+    Implements IDisposable
 
-    ' The program's own message boxes (no WMI under Mono, licence notices) are closed as they open.
-    Private Shared WithEvents closer As New Timer With {.Interval = 200}
-    Private Shared Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
+    ' The program's own message boxes (no WMI under Mono, licence notices) are closed as they open,
+    ' while a test of this class runs.
+    Private WithEvents closer As New Timer With {.Interval = 200}
+    Private Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then f.Close()
         Next
     End Sub
 
-    Shared Sub New()
+    Public Sub New()
         closer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        closer.Dispose()
     End Sub
 
     Private Shared Function DVPro(Optional ByVal writable As Boolean = False) As RegistryKey
