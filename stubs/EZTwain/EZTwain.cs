@@ -297,6 +297,8 @@ public static class EZTwain
             page.Height = XUnit.FromPoint(img.PointHeight);
             using (var g = XGraphics.FromPdfPage(page)) g.DrawImage(img, 0, 0, img.PointWidth, img.PointHeight);
         }
+        // Files this toolkit writes name it as their producer (the client checks that before it appends scans).
+        doc.Info.Elements.SetString("/Producer", "EZTwain Pro");
         if (doc.PageCount > 0) doc.Save(path);
         doc.Dispose();
     }

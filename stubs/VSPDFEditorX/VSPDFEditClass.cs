@@ -273,7 +273,8 @@ namespace VSPDFEditorX
         /// <summary>Draws page PageNumber (plain) on a device context, scaled by em11/em22 and moved by dx/dy.</summary>
         public virtual void paintPageToDc(int DC, double em11, double em12, double em21, double em22, double dx, double dy, int PageNumber)
         {
-            if (DC == 0) return;
+            // A handle cut to 32 bits by a 64-bit caller can't be drawn on: the page stays unpainted.
+            if (DC == 0 || IntPtr.Size != 4) return;
             double w, h;
             getPageSize(PageNumber, out w, out h);
             using (Graphics g = Graphics.FromHdc(new IntPtr(DC)))

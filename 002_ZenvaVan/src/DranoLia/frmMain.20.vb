@@ -164,7 +164,7 @@ Partial Public Class frmMain
             If strDVPath.Split(">") Is "False" Then Exit Sub
             strValues = strDVPath.Split(">")
             ' Unlike the scan action, preview does not check the row type first.
-            frmPrev = New frmPreviewPdf(strValues(1), 0, False)
+            frmPrev = New frmPreviewPdf(strDocsPath & "\" & strValues(0) & IO.Path.GetExtension(strValues(1)), 0, False)
             frmPrev.ShowDialog()
             frmPrev.Dispose()
         Catch ex As Exception

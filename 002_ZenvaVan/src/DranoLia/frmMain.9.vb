@@ -414,7 +414,7 @@ Partial Public Class frmMain
                     ' argument and part 1 as the folder argument.
                     strParts = strPath1.Split(">")
                     ' A first part equal to False ends the handler without opening the scanner.
-                    If strParts(0) = False Then
+                    If strParts(0) = "False" Then
                         Exit Sub
                     End If
                     frmScan = New frmScanner(strParts(0), strParts(1), False)

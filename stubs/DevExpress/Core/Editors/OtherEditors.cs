@@ -112,6 +112,9 @@ namespace DevExpress.XtraEditors
                 panel.ResumeLayout();
             }
             finally { building = false; }
+            // As DevExpress does, the item whose value equals EditValue shows chosen: with no value set,
+            // the first item whose value is Nothing.
+            if (selectedIndex < 0) selectedIndex = Properties.Items.GetItemIndexByValue(EditValue);
             ApplyAppearance();
             RefreshDisplay();
         }

@@ -1,0 +1,414 @@
+Imports Xunit
+Imports Microsoft.Win32
+Imports DranoLia
+Imports DranoLia.MainModule
+Imports FirebirdSql.Data.FirebirdClient
+Imports PdfSharp.Pdf
+Imports PdfSharp.Pdf.IO
+
+' 002 App, jobs C4 (preview), C16 (PDF editing) and C17 (scanning). Needs the install step, the
+' Firebird server and a display (Xvfb). The program's modal dialogs are answered by a timer.
+Public Class AppPdfTests
+
+    ' Answers the modal forms the program opens: each open form of a listed type is handled once.
+    Private Class Answerer
+        Implements IDisposable
+        Private ReadOnly tmr As New Timer With {.Interval = 100}
+        Private ReadOnly handlers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+        Private ReadOnly done As New HashSet(Of Form)
+        Public ReadOnly Errors As New List(Of Exception)
+        Public Sub New()
+            AddHandler tmr.Tick, AddressOf Tick
+            tmr.Start()
+        End Sub
+        Public Sub Add(ByVal match As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
+            handlers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(match, answer))
+        End Sub
+        Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If done.Contains(f) OrElse Not f.Visible Then Continue For
+                For Each h In handlers
+                    If h.Key(f) Then
+                        done.Add(f)
+                        ' Run after the tick, so that the timer ticks on inside the dialogs it opens.
+                        Dim answer As Action(Of Form) = h.Value
+                        f.BeginInvoke(New MethodInvoker(Sub()
+                                                            Try
+                                                                answer.Invoke(f)
+                                                            Catch ex As Exception
+                                                                Errors.Add(ex)
+                                                            End Try
+                                                        End Sub))
+                        Exit For
+                    End If
+                Next
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            tmr.Stop()
+            tmr.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
+        Return o.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.IgnoreCase).GetValue(o)
+    End Function
+
+    Private Shared Sub SetField(ByVal o As Object, ByVal name As String, ByVal value As Object)
+        o.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.IgnoreCase).SetValue(o, value)
+    End Sub
+
+    Private Shared Sub Invoke(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object)
+        o.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.IgnoreCase).Invoke(o, args)
+    End Sub
+
+    ' A PDF whose pages are told apart by their widths (points).
+    Private Shared Sub MakePdf(ByVal file As String, ByVal ParamArray widths() As Integer)
+        Using doc As New PdfDocument()
+            For Each w As Integer In widths
+                Dim pg As PdfPage = doc.AddPage()
+                pg.Width = PdfSharp.Drawing.XUnit.FromPoint(w)
+                pg.Height = PdfSharp.Drawing.XUnit.FromPoint(800)
+            Next
+            doc.Save(file)
+        End Using
+    End Sub
+
+    Private Shared Function Widths(ByVal file As String) As List(Of Integer)
+        Dim l As New List(Of Integer)
+        Using doc As PdfDocument = PdfReader.Open(file, PdfDocumentOpenMode.Import)
+            For Each pg As PdfPage In doc.Pages
+                l.Add(CInt(Math.Round(pg.Width.Point)))
+            Next
+        End Using
+        Return l
+    End Function
+
+    Private Shared Sub StartBehindTheLicenceCheck()
+        xmldoc.Load(New System.IO.StreamReader(GetType(frmMain).Assembly.GetManifestResourceStream(GetType(MainModule), "message.xml")))
+        CheckXMLFile()
+        strSoftVersion = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")
+        Assert.True(ServerLogin(False, False))
+        InitializePrinter()
+        objMain = New frmMain
+        LoadImages(objMain)
+        objMain.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
+        Using con As New FbConnection(connectionString)
+            con.Open()
+            Using cmd As New FbCommand(sql, con)
+                For i As Integer = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ' A new folder (NEWFOLDER, as the new-folder dialog writes it) in the first cabinet; returns its id.
+    Private Shared Function NewFolder() As String
+        Dim dvRoot As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In objMain.trvExplorer.Nodes
+            If CStr(n.Tag) = "DV" Then dvRoot = n
+        Next
+        Dim cabinet As DevExpress.XtraTreeList.Nodes.TreeListNode = dvRoot.Nodes(0)
+        Dim folderId As String = GetMaxNo("", "", "FD", 10)
+        Dim names As New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"}
+        Dim values As New ArrayList From {"1", "1", "1", strUserId, folderId, CStr(cabinet("Path")), "Pdf " & folderId, "0", ""}
+        objDB.storeProcedureNonQuery("NEWFOLDER", names, values)
+        ' The folder's profile, as the new-folder dialog assigns one.
+        Scalar("insert into FOLDERPROFILE (FOLDERID, PROFILEID, DEFAULTPROFILE) select first 1 @p0, PROFILEID, 'Y' from PROFILE order by PROFILEID", folderId)
+        Return folderId
+    End Function
+
+    ' The try's file: a row of CONTAINER (NEWFILE, as the import writes it) and its store file.
+    Private Shared Function NewPdfInFolder(ByVal folderId As String, ByVal name As String, ByVal ParamArray pageWidths() As Integer) As String
+        Dim fileId As String = GetMaxNo("", "", "FL", 10)
+        Dim names As New ArrayList From {"FID", "FLID", "FNAME", "FDESC", "FSIZE", "UID", "VERNOTE", "THUMBNAIL", "NOTES", "LINKTO", "PAGECOUNT", "OCRFLAG"}
+        Dim values As New ArrayList From {fileId, folderId, name, "", 1, strUserId, "", Nothing, Nothing, Nothing, pageWidths.Length, 0}
+        objDB.storeProcedureNonQuery("NEWFILE", names, values)
+        Dim store As String = strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf"
+        System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(store.Replace("\", "/")))
+        MakePdf(store.Replace("\", "/"), pageWidths)
+        Return fileId
+    End Function
+
+    ' Shows the folder in the grid (tree node focused, FillTabPage) and focuses the file's row.
+    Private Shared Sub FocusFileRow(ByVal folderId As String, ByVal fileId As String)
+        Dim folderNode As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
+        For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In objMain.trvExplorer.Nodes
+            If CStr(n.Tag) = "DV" Then
+                n.Nodes(0).Expanded = True
+                objMain.RefreshTree(n.Nodes(0))
+                For Each c As DevExpress.XtraTreeList.Nodes.TreeListNode In n.Nodes(0).Nodes
+                    If CStr(c.Tag) = folderId Then folderNode = c
+                Next
+            End If
+        Next
+        Assert.NotNull(folderNode)
+        EditHashTable(folderId, True)
+        objMain.trvExplorer.SetFocusedNode(folderNode)
+        objMain.FillTabPage()
+        Application.DoEvents()
+        For intRow As Integer = 0 To objMain.gvActiveView.RowCount - 1
+            If Convert.ToString(objMain.gvActiveView.GetRowCellValue(intRow, "ID")) = fileId Then
+                objMain.gvActiveView.FocusedRowHandle = intRow
+                objMain.gvActiveView.ClearSelection()
+                objMain.gvActiveView.SelectRow(intRow)
+            End If
+        Next
+        Assert.Equal(fileId, CStr(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "ID")))
+        blnClickOnGrid = True
+    End Sub
+
+    Private Shared Sub RemoveTryData(ByVal folderId As String)
+        Dim dir As String = (strDocsPath & "\" & GetPath(folderId, "N").Split(">"c)(0)).Replace("\", "/")
+        If GetPath(folderId, "N").StartsWith("FD") AndAlso System.IO.Directory.Exists(dir) Then System.IO.Directory.Delete(dir, True)
+        Using con As New FbConnection(connectionString)
+            con.Open()
+            For Each sql As String In {"delete from FILEVERSION where exists (select 1 from CONTAINER c where c.FOLDERID = @p and FILEVERSION.FILEID starting with c.FILEID)",
+                                       "delete from AUDITEVENT where exists (select 1 from CONTAINER c where c.FOLDERID = @p and AUDITEVENT.FILEID starting with c.FILEID)",
+                                       "delete from AUDITTRAIL where FOLDERID = @p or FILEID = @p",
+                                       "delete from FILEPROFILE where exists (select 1 from CONTAINER c where c.FOLDERID = @p and FILEPROFILE.FILEID = c.FILEID)",
+                                       "delete from CONTAINER where FOLDERID = @p",
+                                       "delete from FOLDERPROFILE where FOLDERID = @p",
+                                       "delete from FOLDERSTRUCTURE where FOLDERID = @p"}
+                Try
+                    Using cmd As New FbCommand(sql, con)
+                        cmd.Parameters.AddWithValue("@p", folderId)
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Catch
+                End Try
+            Next
+        End Using
+    End Sub
+
+    ' C16: the grid's "Edit PDF" opens the checked-out copy in frmPdfEditor; another PDF is merged
+    ' at the end, the current page deleted, a page moved, the last page split off into a new file of
+    ' the folder, and "Check in" stores a new version (FILEVERSION row, CONTAINER page count, the
+    ' store file) whose pages are the edited ones.
+    <Fact>
+    Public Sub EditedPdfIsCheckedInAsANewVersion()
+        StartBehindTheLicenceCheck()
+        Dim folderId As String = Nothing
+        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        Dim oldCheckout As String = getXml("CheckoutPath")
+        Try
+            System.IO.Directory.CreateDirectory(checkoutDir)
+            editXml("CheckoutPath", checkoutDir & "\")
+            folderId = NewFolder()
+            Dim fileId As String = NewPdfInFolder(folderId, "try.pdf", 301, 302, 303)
+            Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
+            MakePdf(other, 401, 402)
+            FocusFileRow(folderId, fileId)
+            Dim versionsBefore As Integer = CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId))
+
+            Using ans As New Answerer()
+                ' The editor: merge, delete the current page, move a page, check in.
+                ans.Add(Function(f) TypeOf f Is frmPdfEditor,
+                        Sub(f)
+                            Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
+                            Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
+                            Invoke(ed, "btnMerge_ItemClick", Nothing, Nothing)
+                            Assert.Equal(5, ed.AxVSPDFEdit1.pageCount)
+                            ed.AxVSPDFEdit1.CurrentPage = 2
+                            Invoke(ed, "btndeletepg_ItemClick", Nothing, Nothing)
+                            Assert.Equal(4, ed.AxVSPDFEdit1.pageCount)
+                            Invoke(ed, "btnreorder_ItemClick", Nothing, Nothing)
+                            Invoke(ed, "btnSpltfl_ItemClick", Nothing, Nothing)
+                            Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
+                            Invoke(ed, "tbtnCheckin_Click", Nothing, Nothing)
+                        End Sub)
+                ' The merge dialog: the other PDF as the vault picker hands it on, all pages, at the end.
+                ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                        Sub(f)
+                            Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                            m.strfladrs = other
+                            SetField(m, "p", 2)
+                            m.btnfilename.Text = "Accounts Payable\other.pdf"
+                            m.RdgPgRng.SelectedIndex = 0
+                            m.radgrpPos.SelectedIndex = 0
+                            m.btnOk.PerformClick()
+                        End Sub)
+                ans.Add(Function(f) TypeOf f Is frmPdfDelete,
+                        Sub(f)
+                            Dim d As frmPdfDelete = DirectCast(f, frmPdfDelete)
+                            d.rdgrpDelete.SelectedIndex = 0
+                            d.btnOk.PerformClick()
+                        End Sub)
+                ' Moves the first page to the last place.
+                ans.Add(Function(f) TypeOf f Is frmPdfReorder,
+                        Sub(f)
+                            Dim r As frmPdfReorder = DirectCast(f, frmPdfReorder)
+                            r.spnFrom.EditValue = 1
+                            r.spnto.EditValue = 4
+                            r.btnok.PerformClick()
+                        End Sub)
+                ' Split at page 4 into "part.pdf" of the same folder, as the vault picker names it.
+                ans.Add(Function(f) TypeOf f Is frmPdfExtract,
+                        Sub(f)
+                            Dim x As frmPdfExtract = DirectCast(f, frmPdfExtract)
+                            x.rdgSplt.SelectedIndex = 1
+                            x.spnSplit.EditValue = 4
+                            x.txtFileName.Text = "part"
+                            x.btnsave.Text = "Accounts Payable\Pdf " & folderId
+                            x.strfldrnm = GetPath(folderId, "N").Split(">"c)(0)
+                            x.btnOk.PerformClick()
+                        End Sub)
+                ans.Add(Function(f) TypeOf f Is frmAddFileFolder,
+                        Sub(f) DirectCast(f, frmAddFileFolder).cmdImport.PerformClick())
+                ans.Add(Function(f) TypeOf f Is frmCheckin_new,
+                        Sub(f)
+                            Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
+                            c.chkNewVersion.Checked = True
+                            c.chkCheckout.Checked = False
+                            c.btnOk.PerformClick()
+                        End Sub)
+                ' The questions (delete the page? ...) are answered Yes.
+                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
+                Assert.Empty(ans.Errors)
+            End Using
+
+            Assert.Equal(versionsBefore + 1, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+            Assert.Equal(3, CInt(Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
+            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
+            ' Pages 301, 303, 401, 402 after the delete; page 1 (301) moved to the end, then split off.
+            Assert.Equal(New List(Of Integer) From {303, 401, 402}, Widths(store))
+            Dim partId As String = Convert.ToString(Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
+            Assert.NotEqual("", partId)
+            Assert.Equal(New List(Of Integer) From {301}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
+            ' The old version stays in the store as <file id><version> (FILEVERSION.FILEID), three pages.
+            Dim verId As String = CStr(Scalar("select first 1 FILEID from FILEVERSION where FILEID starting with @p0 order by VERSION desc", fileId))
+            Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(store), verId & ".pdf")))
+            Assert.Equal("0", CStr(Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
+        Finally
+            editXml("CheckoutPath", oldCheckout)
+            If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
+            If folderId IsNot Nothing Then RemoveTryData(folderId)
+            objMain.Hide()
+            objMain.Dispose()
+        End Try
+    End Sub
+    ' C16 from the grid's menu: "Append PDF" puts the pages of another PDF after the last page of the
+    ' focused file in the main window's PDF control and checks it in as a new version.
+    <Fact>
+    Public Sub AppendFromTheGridMenuMakesANewVersion()
+        StartBehindTheLicenceCheck()
+        Dim folderId As String = Nothing
+        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        Dim oldCheckout As String = getXml("CheckoutPath")
+        Try
+            System.IO.Directory.CreateDirectory(checkoutDir)
+            editXml("CheckoutPath", checkoutDir & "\")
+            folderId = NewFolder()
+            Dim fileId As String = NewPdfInFolder(folderId, "grid.pdf", 301, 302, 303)
+            Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
+            MakePdf(other, 401, 402)
+            FocusFileRow(folderId, fileId)
+            Using ans As New Answerer()
+                ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                        Sub(f)
+                            Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                            m.strfladrs = other
+                            SetField(m, "p", 2)
+                            m.btnfilename.Text = "Accounts Payable\other.pdf"
+                            m.RdgPgRng.SelectedIndex = 0
+                            m.radgrpPos.SelectedIndex = 1
+                            m.btnOk.PerformClick()
+                        End Sub)
+                ans.Add(Function(f) TypeOf f Is frmCheckin_new,
+                        Sub(f)
+                            Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
+                            c.chkNewVersion.Checked = True
+                            c.chkCheckout.Checked = False
+                            c.btnOk.PerformClick()
+                        End Sub)
+                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                Invoke(objMain, "popmnuApndPdf_ItemClick", Nothing, Nothing)
+                Assert.Empty(ans.Errors)
+            End Using
+            Assert.Equal(1, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+            Assert.Equal(5, CInt(Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
+            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
+            Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
+        Finally
+            editXml("CheckoutPath", oldCheckout)
+            If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
+            If folderId IsNot Nothing Then RemoveTryData(folderId)
+            objMain.Hide()
+            objMain.Dispose()
+        End Try
+    End Sub
+
+    ' C17: "Scan documents" on a folder of the tree opens frmScanner for it; the stand-in device yields a page,
+    ' and Save files it as a new PDF in that folder (CONTAINER row with the OCR flag, store file).
+    <Fact>
+    Public Sub ScannedPageBecomesANewFileInTheChosenFolder()
+        StartBehindTheLicenceCheck()
+        Dim folderId As String = Nothing
+        Try
+            folderId = NewFolder()
+            Dim dummy As String = NewPdfInFolder(folderId, "seed.pdf", 300)
+            FocusFileRow(folderId, dummy)
+            blnClickOnGrid = False
+            Dim name As String = "scan" & folderId
+            Using ans As New Answerer()
+                ' Once its Load has run (Load lets messages through while it fills the form).
+                ans.Add(Function(f) TypeOf f Is frmScanner AndAlso DirectCast(f, frmScanner).cmdSaveTo.Text <> "",
+                        Sub(f)
+                            Dim sc As frmScanner = DirectCast(f, frmScanner)
+                            sc.txtflname.Text = name
+                            sc.chkOCR.Checked = True
+                            Invoke(sc, "cmdScan_Click", Nothing, EventArgs.Empty)
+                            Invoke(sc, "cmdSave_Click", Nothing, EventArgs.Empty)
+                            sc.Close()
+                        End Sub)
+                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                Invoke(objMain, "popScanDocsGrid_ItemClick", Nothing, Nothing)
+                Assert.Empty(ans.Errors)
+            End Using
+            Dim fileId As String = Convert.ToString(Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME starting with @p1", folderId, name))
+            Assert.NotEqual("", fileId)
+            Assert.Equal(1, CInt(Scalar("select OCR_FLAG from CONTAINER where FILEID = @p0", fileId)))
+            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & System.IO.Path.GetExtension(CStr(Scalar("select FILENAME from CONTAINER where FILEID = @p0", fileId)))).Replace("\", "/")
+            Assert.True(System.IO.File.Exists(store), store)
+        Finally
+            If folderId IsNot Nothing Then RemoveTryData(folderId)
+            objMain.Hide()
+            objMain.Dispose()
+        End Try
+    End Sub
+
+    ' C4: the preview of a stored PDF (the store path the grid's open hands to frmPreviewPdf) opens
+    ' on its first page and counts the pages of the file.
+    <Fact>
+    Public Sub PreviewOpensOnTheStoredPdf()
+        StartBehindTheLicenceCheck()
+        Dim folderId As String = Nothing
+        Try
+            folderId = NewFolder()
+            Dim fileId As String = NewPdfInFolder(folderId, "seen.pdf", 310, 320, 330)
+            FocusFileRow(folderId, fileId)
+            Dim arrStr() As String = GetPath(fileId, "N").Split(">"c)
+            Using prev As New frmPreviewPdf(strDocsPath & "\" & arrStr(0) & System.IO.Path.GetExtension(arrStr(1)), 0, False)
+                prev.Show()
+                Application.DoEvents()
+                Assert.True(prev.Visible)
+                Assert.Equal(3, CInt(Field(prev, "ipgcnt")))
+                Assert.True(prev.AxVSPDFEditViewer.Visible)
+                Assert.Equal(1, prev.AxVSPDFEditViewer.CurrentPage)
+                Assert.Equal("Page: 1 of 3", prev.tbstNoOfPage.Caption)
+                prev.Close()
+            End Using
+        Finally
+            If folderId IsNot Nothing Then RemoveTryData(folderId)
+            objMain.Hide()
+            objMain.Dispose()
+        End Try
+    End Sub
+End Class
