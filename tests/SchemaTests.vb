@@ -131,6 +131,9 @@ Public Class SchemaTests
             db.cmdExecuteNonQuery("update container set filedeleteflag = 'Y' where fileid = 'FL99999901'")
             Assert.Equal(1, FoldersFiles(db, "FD99999901", "N").Count)
             Assert.Equal(2, FoldersFiles(db, "FD99999901", "Y").Count)
+            ' GETPATH does not check the item itself (the recycle bin restores through its path); with
+            ' STATE 'N' a deleted folder above it ends the path.
+            db.cmdExecuteNonQuery("update folderstructure set folderdeleteflag = 'Y' where folderid = 'FD99999902'")
             Assert.Equal("", CStr(db.storeProcedureDataset("GETPATH", Params("FID", "STATE"), Params("FL99999901", "N")).Tables(0).Rows(0)(0)))
             Assert.Equal("FD99999901\FD99999902\FL99999901>Test Cabinet\Invoices\a.pdf",
                          CStr(db.storeProcedureDataset("GETPATH", Params("FID", "STATE"), Params("FL99999901", "Y")).Tables(0).Rows(0)(0)))
