@@ -5,7 +5,8 @@ Imports DranoLia.MainModule
 Imports FirebirdSql.Data.FirebirdClient
 
 ' 002 App: the document jobs C2, C3, C5, C6, C14, C15 through the client's own forms and classes,
-' on DVPro.FDB and the store (<DocsLocation>Docs). Needs the install step, Firebird and Xvfb.
+' on DVPro.FDB and the store (<DocsLocation>Docs). Needs the install step, Firebird, Xvfb,
+' MONO_IOMAP=all, and the schema's ADDAUDITTRAIL, RECYCLEBIN.NAMEPATH and GETPATH of a deleted item.
 ' Every test makes its own cabinet (unique name) and removes its rows and files at the end.
 <Collection("DVPro client")>
 Public Class AppDocumentsTests
@@ -206,16 +207,21 @@ Public Class AppDocumentsTests
         Throw New Xunit.Sdk.XunitException("no grid row for " & id)
     End Function
 
-    ' The id path of a cabinet or folder as the main window's tree holds it (column Path).
-    Friend Shared Function TreePath(id As String) As String
+    ' The main window's tree node of a cabinet or folder.
+    Friend Shared Function TreeNode(id As String) As DevExpress.XtraTreeList.Nodes.TreeListNode
         For Each n As DevExpress.XtraTreeList.Nodes.TreeListNode In objMain.trvExplorer.Nodes
             If CStr(n.Tag) = "DV" Then
                 objMain.RefreshTree(n)
                 Dim node = Find(n, id)
-                If node IsNot Nothing Then Return CStr(node("Path"))
+                If node IsNot Nothing Then Return node
             End If
         Next
         Return Nothing
+    End Function
+
+    ' The id path of a cabinet or folder as the main window's tree holds it (column Path).
+    Friend Shared Function TreePath(id As String) As String
+        Return CStr(TreeNode(id)("Path"))
     End Function
 
     Private Shared Function Find(n As DevExpress.XtraTreeList.Nodes.TreeListNode, id As String) As DevExpress.XtraTreeList.Nodes.TreeListNode
@@ -297,6 +303,23 @@ Public Class AppDocumentsTests
             ef.Dispose()
             Assert.Equal(renamed, CStr(Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", ids(0))))
 
+            ' Customise fields (main window) on the second folder: frmEditCabinetFolder's columns,
+            ' "customize" ticked and a file property added.
+            objMain.trvExplorer.SetFocusedNode(TreeNode(ids(1)))
+            Handler(objMain, "mnuCustomizeFields_ItemClick")
+            Dim ce As frmEditCabinetFolder = DirectCast(hstfrmedit(ids(1)), frmEditCabinetFolder)
+            ce.ChkPropertyDisplay.Checked = True
+            Handler(ce, "gdAvailProp_Click")
+            ce.gvAvailProp.ClearSelection()
+            ce.gvAvailProp.FocusedRowHandle = 0
+            ce.gvAvailProp.SelectRow(0)
+            Dim prop As String = CStr(ce.gvAvailProp.GetRowCellValue(0, ce.gvAvailProp.Columns(0)))
+            Handler(ce, "cmdAddProperty_Click")
+            Dim order As Integer = ce.gvAssgProp.RowCount
+            Assert.Empty(Answering(Sub() Handler(ce, "cmdOk_Click")))
+            ce.Dispose()
+            Assert.Equal(order, CInt(Scalar("select ORDERID from FOLDERSETTING where FOLDERID = @p0 and PROPERTYID = @p1 and USERID = @p2", ids(1), prop, strUserId)))
+
             ' Delete the second folder to the recycle bin.
             Dim del As New clsDeleteFileFolders
             del.Delete(ids(1))
@@ -306,6 +329,7 @@ Public Class AppDocumentsTests
             If cab IsNot Nothing Then RemoveCabinet(cab(0))
         End Try
     End Sub
+
     ' Source files for an import: two files and a folder holding a third one, under a new temp
     ' folder; returns the paths the picker would return.
     Friend Shared Function SourceFiles(dir As String) As ArrayList
@@ -317,8 +341,8 @@ Public Class AppDocumentsTests
     End Function
 
     ' The import of frmAddFileFolder: Add opens 003's picker (clsOpenDialog) on the folder, the
-    ' given paths are chosen in it, then Import.
-    Friend Shared Sub ImportInto(folderId As String, paths As ArrayList)
+    ' given paths are chosen in it, before gets the form (profile properties), then Import.
+    Friend Shared Sub ImportInto(folderId As String, paths As ArrayList, Optional before As Action(Of frmAddFileFolder) = Nothing)
         Dim f As New frmAddFileFolder(folderId, False)
         f.Show()
         Dim dir As String = IO.Path.GetDirectoryName(CStr(paths(0)))
@@ -344,6 +368,7 @@ Public Class AppDocumentsTests
         t.Dispose()
         Assert.True(picked)
         Assert.True(f.cmdImport.Enabled)
+        If before IsNot Nothing Then before(f)
         Answering(Sub() f.cmdImport_Click(Nothing, EventArgs.Empty))
         f.Dispose()
     End Sub
@@ -358,16 +383,26 @@ Public Class AppDocumentsTests
         Return If(found.Length = 1, found(0), Nothing)
     End Function
 
-    ' C3: two files and a folder (with a file in it) imported into a new cabinet: CONTAINER rows
-    ' (NEWFILE), the sub-folder, the copies in the store; a shortcut alone leaves Import disabled.
+    ' C3: two files and a folder (with a file in it) imported into a new cabinet with profile
+    ' properties: CONTAINER rows (NEWFILE), the sub-folder, the copies in the store, FILEPROFILE;
+    ' a required property left empty is refused; a shortcut alone leaves Import disabled.
     <Fact>
     Public Sub ImportFilesAndFolders()
         Start()
         Dim cab() As String = Nothing
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c3" & Guid.NewGuid().ToString("N"))
+        Dim author As String = Unique("C3 author"), subject As String = Unique("C3 subject")
         Try
             cab = NewCabinet(Unique("C3 cabinet"))
-            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            ' The profile's properties: a required one left empty is refused first (nothing is
+            ' imported), then filled in.
+            ImportInto(TreePath(cab(1)), SourceFiles(dir), Sub(af)
+                                                               af.gvProp.SetRowCellValue(1, "REQUIREDFIELD", 1)
+                                                               Assert.Single(Answering(Sub() af.cmdImport_Click(Nothing, EventArgs.Empty)))
+                                                               Assert.Equal(0, CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0", cab(1))))
+                                                               af.gvProp.SetRowCellValue(0, "DEFAULTVALUE", author)
+                                                               af.gvProp.SetRowCellValue(1, "DEFAULTVALUE", subject)
+                                                           End Sub)
             For Each n As String In {"one.txt", "two.txt"}
                 Dim id As String = FileId(cab(1), n)
                 Assert.NotNull(id)
@@ -376,7 +411,12 @@ Public Class AppDocumentsTests
             Next
             Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
             Assert.NotNull(subId)
-            Assert.Equal("third", IO.File.ReadAllText(StoredFile(FileId(subId, "three.txt"))))
+            Dim three As String = FileId(subId, "three.txt")
+            Assert.Equal("third", IO.File.ReadAllText(StoredFile(three)))
+            For Each id As String In {FileId(cab(1), "one.txt"), three}
+                Assert.Equal(author, CStr(Scalar("select PROPERTYVALUE from FILEPROFILE where FILEID = @p0 and PROPERTYID = 'PR0001'", id)))
+                Assert.Equal(subject, CStr(Scalar("select PROPERTYVALUE from FILEPROFILE where FILEID = @p0 and PROPERTYID = 'PR0002'", id)))
+            Next
 
             ' A shortcut is never listed: nothing to import.
             IO.File.WriteAllText(IO.Path.Combine(dir, "x.lnk"), "")
@@ -387,9 +427,11 @@ Public Class AppDocumentsTests
             f.Dispose()
         Finally
             If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            Exec("delete from PROPERTYVALUE where PROPERTYVALUE in (@p0, @p1)", author, subject)
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
+
     ' Runs action while a timer drives the first visible form of type formName with act (the
     ' user's answer to a modal dialog the code opens); message boxes met on the way are answered OK.
     Friend Shared Function Driving(formName As String, act As Action(Of Form), action As Action) As Boolean
@@ -518,6 +560,7 @@ Public Class AppDocumentsTests
             Next
         End Try
     End Sub
+
     ' A new version of file id as the user makes one: check out from the grid, edit the copy,
     ' check in with "new version" and a note (C5's path).
     Friend Shared Sub NewVersion(folderId As String, id As String, outDir As String, content As String, note As String)
@@ -608,11 +651,13 @@ Public Class AppDocumentsTests
             Exec("update CONTAINER set CHECKOUTFLG = '0', CHECKOUTBY = null where FILEID = @p0", one)
             v.Dispose()
 
-            ' Purge: this cabinet's files dated 1990 (every other file is newer), purged before 1991.
+            ' Purge: the files of the cabinet's root folder dated 1990 (every other file is newer),
+            ' purged before 1991.
             Exec("update CONTAINER set FILECREATEDDATE = '1990-06-01' where FOLDERID = @p0", cab(1))
             Dim oldVersions As String() = IO.Directory.GetFiles(strDocsPath, one & "*", IO.SearchOption.AllDirectories)
             Assert.True(oldVersions.Length > 1)
-            Dim others As Integer = CInt(Scalar("select count(*) from CONTAINER where FOLDERID <> @p0", cab(1)))
+            ' three.txt (in Sub) keeps today's date.
+            Dim three As String = FileId(CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1))), "three.txt")
             purged.AddRange({one, two})
             Dim pf As New frmPurgeFiles
             pf.Show()
@@ -621,7 +666,8 @@ Public Class AppDocumentsTests
             pf.Dispose()
             Assert.Equal(0, CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0", cab(1))))
             Assert.Equal(0, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", one)))
-            Assert.Equal(others, CInt(Scalar("select count(*) from CONTAINER where FOLDERID <> @p0", cab(1))))
+            Assert.Equal(1, CInt(Scalar("select count(*) from CONTAINER where FILEID = @p0", three)))
+            Assert.Equal("third", IO.File.ReadAllText(StoredFile(three)))
             For Each f As String In oldVersions
                 Assert.False(IO.File.Exists(f), f)
             Next
@@ -636,6 +682,7 @@ Public Class AppDocumentsTests
             Next
         End Try
     End Sub
+
     Private Shared Sub SelectBinRows(b As frmRecyclebin, ParamArray ids() As String)
         b.gvRecyclebin.ClearSelection()
         For h As Integer = 0 To b.gvRecyclebin.RowCount - 1
@@ -708,6 +755,7 @@ Public Class AppDocumentsTests
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
+
     Private Shared Function Events(id As String, Optional type As Integer = -1) As Integer
         Return CInt(Scalar("select count(*) from AUDITEVENT where FILEID = @p0 and (EVENT = @p1 or @p1 = -1)", id, type))
     End Function
@@ -760,6 +808,16 @@ Public Class AppDocumentsTests
                 If CStr(f.gvEvents.GetRowCellValue(h, "FILENAME")) = "one.txt" Then viewed += 1
             Next
             Assert.True(viewed >= 2)
+            ' "Version Changed" (index 12; the list has no Routed) finds the version event.
+            AddEvent(one, AuditEvent.VersionChanged)
+            f.cmbEvents.SelectedIndex = 12
+            Handler(f, "cmdView_Click")
+            Dim changed As Integer = 0
+            For h As Integer = 0 To f.gvEvents.RowCount - 1
+                Assert.Equal("Version Changed", CStr(f.gvEvents.GetRowCellValue(h, "EVENT")).Trim())
+                If CStr(f.gvEvents.GetRowCellValue(h, "FILENAME")) = "one.txt" Then changed += 1
+            Next
+            Assert.True(changed >= 1)
             ' Print: the preview of the event log opens.
             Handler(f, "cmdPrint_Click")
             Dim preview As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.Text.EndsWith(" - Event Log"))

@@ -72,10 +72,11 @@ Public Class frmAuditevents
 
                     ' The list leaves out codes 1 and 2, so Created at index 1 sends code 0 and
                     ' later items send index plus 1. For example, Checked In at index 2 sends code
-                    ' 3. The mapping depends on the item order in cmbEvents.
-                    If cmbEvents.SelectedIndex - 1 >= 1 And cmbEvents.SelectedIndex - 1 <= 12 Then
+                    ' 3. It leaves out code 12 too, so from Create(Scanned) at index 11 on items
+                    ' send index plus 2. The mapping depends on the item order in cmbEvents.
+                    If cmbEvents.SelectedIndex - 1 >= 1 And cmbEvents.SelectedIndex - 1 < 10 Then
                         sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex + 2 - 1 & "' "
-                    ElseIf cmbEvents.SelectedIndex - 1 >= 12 Then
+                    ElseIf cmbEvents.SelectedIndex - 1 >= 10 Then
                         sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex + 3 - 1 & "' "
                     Else
                         sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex - 1 & "' "
@@ -185,9 +186,9 @@ Public Class frmAuditevents
                     sqlFilterUser = " and u.username = '" & Replace(cmbUserName.Text, "'", "''") & "' "
                 End If
                 If cmbEvents.Text <> "" Then
-                    If cmbEvents.SelectedIndex - 1 >= 1 And cmbEvents.SelectedIndex - 1 < 12 Then
+                    If cmbEvents.SelectedIndex - 1 >= 1 And cmbEvents.SelectedIndex - 1 < 10 Then
                         sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex + 2 - 1 & "' "
-                    ElseIf cmbEvents.SelectedIndex - 1 >= 12 Then
+                    ElseIf cmbEvents.SelectedIndex - 1 >= 10 Then
                         sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex + 3 - 1 & "' "
                     Else
                         sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex - 1 & "' "
@@ -289,9 +290,9 @@ Public Class frmAuditevents
                 sqlFilterUser = " and u.username = '" & Replace(cmbUserName.Text, "'", "''") & "' "
             End If
             If cmbEvents.Text <> "" Then
-                If cmbEvents.SelectedIndex - 1 >= 1 And cmbEvents.SelectedIndex - 1 < 12 Then
+                If cmbEvents.SelectedIndex - 1 >= 1 And cmbEvents.SelectedIndex - 1 < 10 Then
                     sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex + 2 - 1 & "' "
-                ElseIf cmbEvents.SelectedIndex - 1 >= 12 Then
+                ElseIf cmbEvents.SelectedIndex - 1 >= 10 Then
                     sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex + 3 - 1 & "' "
                 Else
                     sqlFilterEvent = " and e.event ='" & cmbEvents.SelectedIndex - 1 & "' "
