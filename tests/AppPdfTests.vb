@@ -8,6 +8,7 @@ Imports PdfSharp.Pdf.IO
 
 ' 002 App, jobs C4 (preview), C16 (PDF editing) and C17 (scanning). Needs the install step, the
 ' Firebird server and a display (Xvfb). The program's modal dialogs are answered by a timer.
+<Collection("DVPro client")>
 Public Class AppPdfTests
 
     ' Answers the modal forms the program opens: each open form of a listed type is handled once.
@@ -84,16 +85,10 @@ Public Class AppPdfTests
         Return l
     End Function
 
+    ' The program makes one main window a process (its datasets are the module's): the client's
+    ' tests share it.
     Private Shared Sub StartBehindTheLicenceCheck()
-        xmldoc.Load(New System.IO.StreamReader(GetType(frmMain).Assembly.GetManifestResourceStream(GetType(MainModule), "message.xml")))
-        CheckXMLFile()
-        strSoftVersion = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")
-        Assert.True(ServerLogin(False, False))
-        InitializePrinter()
-        objMain = New frmMain
-        LoadImages(objMain)
-        objMain.Show()
-        Application.DoEvents()
+        AppDocumentsTests.Start()
     End Sub
 
     Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
@@ -290,8 +285,6 @@ Public Class AppPdfTests
             editXml("CheckoutPath", oldCheckout)
             If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
             If folderId IsNot Nothing Then RemoveTryData(folderId)
-            objMain.Hide()
-            objMain.Dispose()
         End Try
     End Sub
     ' C16 from the grid's menu: "Append PDF" puts the pages of another PDF after the last page of the
@@ -340,8 +333,6 @@ Public Class AppPdfTests
             editXml("CheckoutPath", oldCheckout)
             If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
             If folderId IsNot Nothing Then RemoveTryData(folderId)
-            objMain.Hide()
-            objMain.Dispose()
         End Try
     End Sub
 
@@ -379,8 +370,6 @@ Public Class AppPdfTests
             Assert.True(System.IO.File.Exists(store), store)
         Finally
             If folderId IsNot Nothing Then RemoveTryData(folderId)
-            objMain.Hide()
-            objMain.Dispose()
         End Try
     End Sub
 
@@ -407,8 +396,6 @@ Public Class AppPdfTests
             End Using
         Finally
             If folderId IsNot Nothing Then RemoveTryData(folderId)
-            objMain.Hide()
-            objMain.Dispose()
         End Try
     End Sub
 End Class
