@@ -55,6 +55,25 @@ namespace Microsoft.Office.Interop.Outlook
             return bar;
         }
         public void CloseContextMenu(OlContextMenu menu) => ContextMenuClose?.Invoke(menu);
+        public object CreateItem(OlItemType itemType)
+        {
+            switch (itemType)
+            {
+                case OlItemType.olAppointmentItem: return new AppointmentItem();
+                case OlItemType.olContactItem: return new ContactItem();
+                case OlItemType.olTaskItem: return new TaskItem();
+                default: return new MailItem();
+            }
+        }
+    }
+
+    public enum OlItemType { olMailItem = 0, olAppointmentItem = 1, olContactItem = 2, olTaskItem = 3 }
+
+    /// <summary>What a program that starts Outlook itself gets: Outlook is not installed on this machine,
+    /// so the constructor fails as a missing Outlook does (class not registered).</summary>
+    public class ApplicationClass : Application
+    {
+        public ApplicationClass() { throw new System.Runtime.InteropServices.COMException("Outlook is not installed on this machine.", unchecked((int)0x80040154)); }
     }
 
     public class NameSpace
