@@ -257,10 +257,10 @@ Partial Public Class frmMain
                     Else
                         ' When the internal cut/copy list is empty, file-drop data on the Windows
                         ' clipboard still enables paste. For example, files copied in Explorer can
-                        ' be pasted here.
+                        ' be pasted here. An empty clipboard gives Nothing under Mono.
                         dataobjSelFiles = New DataObject
                         dataobjSelFiles = Clipboard.GetDataObject
-                        If dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
+                        If dataobjSelFiles IsNot Nothing AndAlso dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
                             tbtnPaste.Enabled = True
                             mnuPaste.Enabled = True
                         Else
@@ -393,7 +393,7 @@ Partial Public Class frmMain
                     Else
                         dataobjSelFiles = New DataObject
                         dataobjSelFiles = Clipboard.GetDataObject
-                        If dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
+                        If dataobjSelFiles IsNot Nothing AndAlso dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
                             tbtnPaste.Enabled = True
                             mnuPaste.Enabled = True
                         Else
@@ -489,7 +489,7 @@ Partial Public Class frmMain
                     Else
                         dataobjSelFiles = New DataObject
                         dataobjSelFiles = Clipboard.GetDataObject
-                        If dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
+                        If dataobjSelFiles IsNot Nothing AndAlso dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
                             tbtnPaste.Enabled = True
                             mnuPaste.Enabled = True
                         Else
@@ -563,7 +563,7 @@ Partial Public Class frmMain
                     Else
                         dataobjSelFiles = New DataObject
                         dataobjSelFiles = Clipboard.GetDataObject
-                        If dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
+                        If dataobjSelFiles IsNot Nothing AndAlso dataobjSelFiles.GetDataPresent(DataFormats.FileDrop) Then
                             tbtnPaste.Enabled = True
                             mnuPaste.Enabled = True
                         Else
