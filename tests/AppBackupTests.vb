@@ -70,15 +70,6 @@ Public Class AppBackupTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Scalar(ByVal sql As String) As Object
-        Using con As New FbConnection(connectionString)
-            con.Open()
-            Using cmd As New FbCommand(sql, con)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ' A data folder of its own holding a document, an index file and a copy of the install's
     ' database; the globals name it as ServerLogin names the install's one.
     Private Shared Function Scratch(ByVal tag As String) As String
@@ -103,7 +94,7 @@ Public Class AppBackupTests
         File.Delete(gbk)
         strDocsLocation = root
         connectionString = "Server=localhost;Database=" & root & "Tab/DVPro.FDB;User=SYSDBA;Password=masterkey;Pooling=false"
-        strDBVersion = CStr(Scalar("select dbversion from setting where SR_NO = 1"))
+        strDBVersion = CStr(AppDocumentsTests.Scalar("select dbversion from setting where SR_NO = 1"))
         strSoftVersion = strDBVersion
         objDB = New clsDBOperation(connectionString)
         Return root
@@ -129,7 +120,7 @@ Public Class AppBackupTests
         Dim target As String = Path.Combine(Path.GetTempPath(), "C12Backups" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(target)
         Try
-            Dim drawers As Object = Scalar("select count(*) from DRAWER")
+            Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
             Dim frm As New frmBackupRestore(True)
             frm.Show()
             Application.DoEvents()
@@ -169,8 +160,8 @@ Public Class AppBackupTests
 
             Assert.Equal("C12 document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
             Assert.True(File.Exists(root & "Idx Data/C12.idx"))
-            Assert.Equal(drawers, Scalar("select count(*) from DRAWER"))
-            Assert.Equal(0, CInt(Scalar("select count(*) from RDB$RELATIONS where RDB$RELATION_NAME = 'C12MARK'")))
+            Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
+            Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from RDB$RELATIONS where RDB$RELATION_NAME = 'C12MARK'")))
         Finally
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()
             dvKey.SetValue("BackupLocation", oldBackup)
@@ -225,7 +216,7 @@ Public Class AppBackupTests
         Directory.CreateDirectory(notBackup)
         File.WriteAllText(Path.Combine(notBackup, "DVbackconf.dvf"), "not a backup" & vbCrLf)
         Try
-            Dim drawers As Object = Scalar("select count(*) from DRAWER")
+            Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
             Dim rst As New frmBackupRestore(False)
             rst.Show()
             Application.DoEvents()
@@ -238,7 +229,7 @@ Public Class AppBackupTests
             WaitForWorker(rst)
             Assert.Equal("Restore failed due to errors.", rst.lblMessage.Text)
             rst.Dispose()
-            Assert.Equal(drawers, Scalar("select count(*) from DRAWER"))
+            Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
             Assert.Equal("C12 document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
         Finally
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()
@@ -301,13 +292,13 @@ Public Class AppBackupTests
         Dim oldMask As Integer = umask(0)
         Dim root As String = Scratch("C13Data")
         Try
-            Dim drawers As Object = Scalar("select count(*) from DRAWER")
+            Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
             Dim before As Date = File.GetLastWriteTime(root & "Tab/DVPro.FDB")
             Threading.Thread.Sleep(1100)
             Assert.True(New clsOptimize(True).Optimize(False))
             Assert.True(File.GetLastWriteTime(root & "Tab/DVPro.FDB") > before)
             Assert.False(Directory.Exists(root & "Tab1"))
-            Assert.Equal(drawers, Scalar("select count(*) from DRAWER"))
+            Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
         Finally
             umask(oldMask)
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()

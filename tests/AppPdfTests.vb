@@ -85,24 +85,6 @@ Public Class AppPdfTests
         Return l
     End Function
 
-    ' The program makes one main window a process (its datasets are the module's): the client's
-    ' tests share it.
-    Private Shared Sub StartBehindTheLicenceCheck()
-        AppDocumentsTests.Start()
-    End Sub
-
-    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
-        Using con As New FbConnection(connectionString)
-            con.Open()
-            Using cmd As New FbCommand(sql, con)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ' A new folder (NEWFOLDER, as the new-folder dialog writes it) in the first cabinet; returns its id.
     Private Shared Function NewFolder() As String
         Dim dvRoot As DevExpress.XtraTreeList.Nodes.TreeListNode = Nothing
@@ -115,7 +97,7 @@ Public Class AppPdfTests
         Dim values As New ArrayList From {"1", "1", "1", strUserId, folderId, CStr(cabinet("Path")), "Pdf " & folderId, "0", ""}
         objDB.storeProcedureNonQuery("NEWFOLDER", names, values)
         ' The folder's profile, as the new-folder dialog assigns one.
-        Scalar("insert into FOLDERPROFILE (FOLDERID, PROFILEID, DEFAULTPROFILE) select first 1 @p0, PROFILEID, 'Y' from PROFILE order by PROFILEID", folderId)
+        AppDocumentsTests.Scalar("insert into FOLDERPROFILE (FOLDERID, PROFILEID, DEFAULTPROFILE) select first 1 @p0, PROFILEID, 'Y' from PROFILE order by PROFILEID", folderId)
         Return folderId
     End Function
 
@@ -188,7 +170,7 @@ Public Class AppPdfTests
     ' store file) whose pages are the edited ones.
     <Fact>
     Public Sub EditedPdfIsCheckedInAsANewVersion()
-        StartBehindTheLicenceCheck()
+        AppDocumentsTests.Start()
         Dim folderId As String = Nothing
         Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
         Dim oldCheckout As String = getXml("CheckoutPath")
@@ -200,7 +182,7 @@ Public Class AppPdfTests
             Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
             MakePdf(other, 401, 402)
             FocusFileRow(folderId, fileId)
-            Dim versionsBefore As Integer = CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId))
+            Dim versionsBefore As Integer = CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId))
 
             Using ans As New Answerer()
                 ' The editor: merge, delete the current page, move a page, check in.
@@ -269,18 +251,18 @@ Public Class AppPdfTests
                 Assert.Empty(ans.Errors)
             End Using
 
-            Assert.Equal(versionsBefore + 1, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
-            Assert.Equal(3, CInt(Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
+            Assert.Equal(versionsBefore + 1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+            Assert.Equal(3, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
             Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
             ' Pages 301, 303, 401, 402 after the delete; page 1 (301) moved to the end, then split off.
             Assert.Equal(New List(Of Integer) From {303, 401, 402}, Widths(store))
-            Dim partId As String = Convert.ToString(Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
+            Dim partId As String = Convert.ToString(AppDocumentsTests.Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
             Assert.NotEqual("", partId)
             Assert.Equal(New List(Of Integer) From {301}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
             ' The old version stays in the store as <file id><version> (FILEVERSION.FILEID), three pages.
-            Dim verId As String = CStr(Scalar("select first 1 FILEID from FILEVERSION where FILEID starting with @p0 order by VERSION desc", fileId))
+            Dim verId As String = CStr(AppDocumentsTests.Scalar("select first 1 FILEID from FILEVERSION where FILEID starting with @p0 order by VERSION desc", fileId))
             Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(store), verId & ".pdf")))
-            Assert.Equal("0", CStr(Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
+            Assert.Equal("0", CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
         Finally
             editXml("CheckoutPath", oldCheckout)
             If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
@@ -291,7 +273,7 @@ Public Class AppPdfTests
     ' focused file in the main window's PDF control and checks it in as a new version.
     <Fact>
     Public Sub AppendFromTheGridMenuMakesANewVersion()
-        StartBehindTheLicenceCheck()
+        AppDocumentsTests.Start()
         Dim folderId As String = Nothing
         Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
         Dim oldCheckout As String = getXml("CheckoutPath")
@@ -325,8 +307,8 @@ Public Class AppPdfTests
                 Invoke(objMain, "popmnuApndPdf_ItemClick", Nothing, Nothing)
                 Assert.Empty(ans.Errors)
             End Using
-            Assert.Equal(1, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
-            Assert.Equal(5, CInt(Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
+            Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+            Assert.Equal(5, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
             Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
             Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
         Finally
@@ -340,7 +322,7 @@ Public Class AppPdfTests
     ' and Save files it as a new PDF in that folder (CONTAINER row with the OCR flag, store file).
     <Fact>
     Public Sub ScannedPageBecomesANewFileInTheChosenFolder()
-        StartBehindTheLicenceCheck()
+        AppDocumentsTests.Start()
         Dim folderId As String = Nothing
         Try
             folderId = NewFolder()
@@ -363,10 +345,10 @@ Public Class AppPdfTests
                 Invoke(objMain, "popScanDocsGrid_ItemClick", Nothing, Nothing)
                 Assert.Empty(ans.Errors)
             End Using
-            Dim fileId As String = Convert.ToString(Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME starting with @p1", folderId, name))
+            Dim fileId As String = Convert.ToString(AppDocumentsTests.Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME starting with @p1", folderId, name))
             Assert.NotEqual("", fileId)
-            Assert.Equal(1, CInt(Scalar("select OCR_FLAG from CONTAINER where FILEID = @p0", fileId)))
-            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & System.IO.Path.GetExtension(CStr(Scalar("select FILENAME from CONTAINER where FILEID = @p0", fileId)))).Replace("\", "/")
+            Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select OCR_FLAG from CONTAINER where FILEID = @p0", fileId)))
+            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & System.IO.Path.GetExtension(CStr(AppDocumentsTests.Scalar("select FILENAME from CONTAINER where FILEID = @p0", fileId)))).Replace("\", "/")
             Assert.True(System.IO.File.Exists(store), store)
         Finally
             If folderId IsNot Nothing Then RemoveTryData(folderId)
@@ -377,7 +359,7 @@ Public Class AppPdfTests
     ' on its first page and counts the pages of the file.
     <Fact>
     Public Sub PreviewOpensOnTheStoredPdf()
-        StartBehindTheLicenceCheck()
+        AppDocumentsTests.Start()
         Dim folderId As String = Nothing
         Try
             folderId = NewFolder()

@@ -67,10 +67,10 @@ Public Class AppTasksOptionsTests
             For Each title As String In titles
                 Dim seen As List(Of String) = Driving(Of frmTask)(Sub() Task("Personal").AddTask(),
                     Sub(f)
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtTaskTitle.Text = title
                         f.rbtnPriority.SelectedIndex = 1
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                     End Sub)
                 Assert.Equal({Message("A151")}, seen.ToArray())
                 ids.Add(CStr(AppDocumentsTests.Scalar("select TASKID from TASK where TASKTITLE = @p0 and OWNERID = @p1 and TASKTYPE = 'Personal' and STATUS = 'C' and PRIORITY = 'N'", title, strUserId)))
@@ -90,7 +90,7 @@ Public Class AppTasksOptionsTests
                 Sub(f)
                     loaded = f.txtTaskTitle.Text
                     f.txtTaskTitle.Text = titles(1) & " edited"
-                    Handler(f, "cmdSave_Click")
+                    AppDocumentsTests.Handler(f, "cmdSave_Click")
                 End Sub)
             Assert.Equal(titles(1), loaded)
             Assert.Equal(titles(1) & " edited", AppDocumentsTests.Scalar("select TASKTITLE from TASK where TASKID = @p0", ids(1)))
@@ -124,7 +124,7 @@ Public Class AppTasksOptionsTests
                 f.rbtnMarkDone.SelectedIndex = 1
                 f.cmbSnooze.Text = snooze
                 Dim expected As Date = If(snooze = "5 Mins", Now.AddMinutes(5), Now.AddHours(2))
-                Handler(f, "cmdClose_Click")
+                AppDocumentsTests.Handler(f, "cmdClose_Click")
                 f.Dispose()
                 Assert.Equal(Format(expected, "HH:mm"), CStr(AppDocumentsTests.Scalar("select REMINDERTIME from TASK where TASKID = @p0", snoozeId)))
             Next
@@ -133,7 +133,7 @@ Public Class AppTasksOptionsTests
             Dim done As New frmReminder(snoozeId, title, Today)
             done.Show()
             done.rbtnMarkDone.SelectedIndex = 0
-            Handler(done, "cmdClose_Click")
+            AppDocumentsTests.Handler(done, "cmdClose_Click")
             done.Dispose()
             Assert.Equal("D", AppDocumentsTests.Scalar("select STATUS from TASK where TASKID = @p0", taskId))
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", snoozeId)))
@@ -179,13 +179,13 @@ Public Class AppTasksOptionsTests
                 f.Show()
                 Dim seen As List(Of String) = Driving(Of Form)(
                     Sub()
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtName.Text = "users"
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtName.Text = name
                         f.clbxFileRight.Items(0).CheckState = CheckState.Checked
                         f.clbxFileRight.Items(2).CheckState = CheckState.Checked
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                     End Sub, Nothing)
                 Assert.Equal({Message("A50"), Message("A51")}, seen.ToArray())
                 ids.Add(f.grId)
@@ -198,7 +198,7 @@ Public Class AppTasksOptionsTests
             edit.Show()
             Assert.Equal(names(1), edit.txtName.Text)
             edit.txtName.Text = names(0).ToUpper()
-            Dim refused As List(Of String) = Driving(Of Form)(Sub() Handler(edit, "cmdSave_Click"), Nothing)
+            Dim refused As List(Of String) = Driving(Of Form)(Sub() AppDocumentsTests.Handler(edit, "cmdSave_Click"), Nothing)
             Assert.Equal({Message("A51")}, refused.ToArray())
             edit.Dispose()
             Assert.Equal(names(1), AppDocumentsTests.Scalar("select GROUPNAME from GROUPMASTER where GROUPID = @p0", ids(1)))
@@ -226,16 +226,16 @@ Public Class AppTasksOptionsTests
                 f.Show()
                 Dim seen As List(Of String) = Driving(Of Form)(
                     Sub()
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtUser.Text = "ADMIN"
                         f.txtPwd.Text = "secret"
                         f.txtConPwd.Text = "other"
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtConPwd.Text = "secret"
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtUser.Text = name
                         f.txtName.Text = "Name " & name
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                     End Sub, Nothing)
                 Assert.Equal({Message("A52"), Message("A55"), Message("A53")}, seen.ToArray())
                 ids.Add(f.urId)
@@ -268,11 +268,11 @@ Public Class AppTasksOptionsTests
         Try
             For Each start As Boolean In {True, False}
                 Dim shown As Boolean
-                Dim seen As List(Of String) = Driving(Of frmOptions)(Sub() Handler(objMain, "mnuOptions_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+                Dim seen As List(Of String) = Driving(Of frmOptions)(Sub() AppDocumentsTests.Handler(objMain, "mnuOptions_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
                     Sub(f)
                         shown = f.cbxStartDocsvault.Checked
                         f.cbxStartDocsvault.Checked = start
-                        Handler(f, "cmdOk_Click")
+                        AppDocumentsTests.Handler(f, "cmdOk_Click")
                     End Sub)
                 Assert.Empty(seen)
                 Assert.Equal(CStr(before) <> "", shown)
@@ -301,12 +301,12 @@ Public Class AppTasksOptionsTests
                 f.Show()
                 Dim seen As List(Of String) = Driving(Of Form)(
                     Sub()
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtProperty.Text = names(0).ToLower()
-                        If name = names(1) Then Handler(f, "cmdSave_Click")
+                        If name = names(1) Then AppDocumentsTests.Handler(f, "cmdSave_Click")
                         f.txtProperty.Text = name
                         f.cmbData.Text = "Text"
-                        Handler(f, "cmdSave_Click")
+                        AppDocumentsTests.Handler(f, "cmdSave_Click")
                     End Sub, Nothing)
                 Assert.Equal(If(name = names(0), {Message("A8")}, {Message("A8"), Message("A10")}), seen.ToArray())
                 f.Dispose()
@@ -318,15 +318,15 @@ Public Class AppTasksOptionsTests
             p.Show()
             Dim refused As List(Of String) = Driving(Of Form)(
                 Sub()
-                    Handler(p, "cmdSave_Click")
+                    AppDocumentsTests.Handler(p, "cmdSave_Click")
                     p.txtProfile.Text = profile
-                    Handler(p, "cmdSave_Click")
+                    AppDocumentsTests.Handler(p, "cmdSave_Click")
                     p.gvAvailProp.ClearSelection()
                     For i As Integer = 0 To p.gvAvailProp.RowCount - 1
                         If propIds.Contains(CStr(p.gvAvailProp.GetRowCellValue(i, "PROPERTYID"))) Then p.gvAvailProp.SelectRow(i)
                     Next
-                    Handler(p, "cmdAdd_Click")
-                    Handler(p, "cmdSave_Click")
+                    AppDocumentsTests.Handler(p, "cmdAdd_Click")
+                    AppDocumentsTests.Handler(p, "cmdSave_Click")
                 End Sub, Nothing)
             p.Dispose()
             Assert.Equal({Message("A12"), Message("A13")}, refused.ToArray())
@@ -352,11 +352,11 @@ Public Class AppTasksOptionsTests
         f.Show()
         Dim seen As List(Of String) = Driving(Of Form)(
             Sub()
-                Handler(f, "cmdOk_Click")
+                AppDocumentsTests.Handler(f, "cmdOk_Click")
                 f.txtPass.Text = "not the password " & Guid.NewGuid().ToString("N")
                 f.txtNew.Text = "n1"
                 f.txtCon.Text = "n1"
-                Handler(f, "cmdOk_Click")
+                AppDocumentsTests.Handler(f, "cmdOk_Click")
             End Sub, Nothing)
         f.Dispose()
         Assert.Equal({Message("A3"), Message("A5")}, seen.ToArray())
@@ -370,11 +370,11 @@ Public Class AppTasksOptionsTests
         AppDocumentsTests.Start()
         Dim before As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRKEY")
         Dim keys() As String = {"", "ABCDE-12345", "AAAAA-BBBBB-CCCCC-DDDDD-EEEEE"}
-        Dim seen As List(Of String) = Driving(Of frmOCRRegister)(Sub() Handler(objMain, "mnuActivateMelranexOCR_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+        Dim seen As List(Of String) = Driving(Of frmOCRRegister)(Sub() AppDocumentsTests.Handler(objMain, "mnuActivateMelranexOCR_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
             Sub(f)
                 For Each key As String In keys
                     f.txtOCR.Text = key
-                    Handler(f, "btnActivate_Click")
+                    AppDocumentsTests.Handler(f, "btnActivate_Click")
                 Next
                 f.Close()
             End Sub)
@@ -388,10 +388,10 @@ Public Class AppTasksOptionsTests
     Public Sub AboutShowsTheVersionAndAnUnregisteredCopy()
         AppDocumentsTests.Start()
         Dim texts As New List(Of String)
-        Dim seen As List(Of String) = Driving(Of frmAbout)(Sub() Handler(objMain, "mnuAbout_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+        Dim seen As List(Of String) = Driving(Of frmAbout)(Sub() AppDocumentsTests.Handler(objMain, "mnuAbout_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
             Sub(f)
                 texts.AddRange({f.lblAbout.Text, f.lblKey.Text, f.lbllicenseTo.Text, f.lblOCRkEy.Text})
-                Handler(f, "cmdClose_Click")
+                AppDocumentsTests.Handler(f, "cmdClose_Click")
             End Sub)
         Assert.Empty(seen)
         Assert.Contains("Edition – V " & CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("version")), texts(0))
@@ -408,17 +408,14 @@ Public Class AppTasksOptionsTests
         f.Show()
         Dim seen As List(Of String) = Driving(Of Form)(
             Sub()
-                Handler(f, "cmdOK_Click")
+                AppDocumentsTests.Handler(f, "cmdOK_Click")
                 f.txtFirePath.Text = IO.Path.GetTempPath()
                 f.txtpwd.Text = "masterkey"
-                Handler(f, "cmdOK_Click")
+                AppDocumentsTests.Handler(f, "cmdOK_Click")
             End Sub, Nothing)
         f.Dispose()
         Assert.Equal({"Please specify the Firebird folder path", "Please specify the correct Firebird folder path"}, seen.ToArray())
         Assert.Equal(before, Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"))
     End Sub
 
-    Private Shared Sub Handler(target As Object, name As String, Optional e As EventArgs = Nothing)
-        AppDocumentsTests.Handler(target, name, e)
-    End Sub
 End Class

@@ -3,24 +3,11 @@ Namespace DranoLia
 ' restore wizard as frmOptions' Backup and Restore buttons do.
 Partial Public Class frmMain
 
-    Private Sub mnuBackup_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuBackup.ItemClick
+    Private Sub mnuBackup_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuBackup.ItemClick, mnuRestore.ItemClick
         Try
             blnBackupRestoreRunning = True
-            Dim objBackupRestore As New frmBackupRestore(True)
-            objBackupRestore.ShowDialog(Me)
-            objBackupRestore.Dispose()
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If Show_Error Then MsgBox(ex.ToString)
-        Finally
-            blnBackupRestoreRunning = False
-        End Try
-    End Sub
-
-    Private Sub mnuRestore_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuRestore.ItemClick
-        Try
-            blnBackupRestoreRunning = True
-            Dim objBackupRestore As New frmBackupRestore(False)
+            ' True opens the wizard on backup, False on restore.
+            Dim objBackupRestore As New frmBackupRestore(e.Item Is mnuBackup)
             objBackupRestore.ShowDialog(Me)
             objBackupRestore.Dispose()
         Catch ex As Exception
