@@ -68,9 +68,7 @@ if [ ! -e "$DB" ]; then
 fi
 # The programs name the database <DocsLocation>Tab\DVPro.FDB with a backslash (MainModule.3.vb
 # ServerLogin; 009, 015 and 020 spell it .fdb), and the server, which sees no MONO_IOMAP, takes that
-# as a file name: entries of those names in databases.conf lead it to
-# Tab/DVPro.FDB. Links of that name, which an older install step made, go.
-rm -f "${DATA}Tab\\DVPro.FDB" "${DATA}Tab\\DVPro.fdb"
+# as a file name: entries of those names in databases.conf lead it to Tab/DVPro.FDB.
 grep -vF "${DATA}Tab\\DVPro." "$FBCONF/databases.conf" > "$FBCONF/databases.conf.new" || true
 for ext in FDB fdb; do echo "${DATA}Tab\\DVPro.$ext = $DB" >> "$FBCONF/databases.conf.new"; done
 cat "$FBCONF/databases.conf.new" > "$FBCONF/databases.conf" && rm -f "$FBCONF/databases.conf.new"
