@@ -1,5 +1,5 @@
 #!/bin/bash
-# Install step of the Firebird client (part 002, App.exe) and the parts that share its database.
+# Install step of the Firebird client (part 002, DVPro.exe) and the parts that share its database.
 # Run as root after apt installed firebird3.0-server and mono-complete:   sudo bash install.sh
 # Idempotent: a second run keeps an existing DVPro.FDB (DVPRO_RECREATE=1 makes a new one).
 #  - Firebird 3 server: SYSDBA password "masterkey" (also in /etc/firebird/3.0/SYSDBA.password), started.
