@@ -187,8 +187,18 @@ namespace DevExpress.XtraEditors
         public LabelAutoSizeMode AutoSizeMode
         {
             get { return autoSizeMode; }
-            set { autoSizeMode = value; AutoSize = value == LabelAutoSizeMode.Default || value == LabelAutoSizeMode.Horizontal; }
+            set { autoSizeMode = value; AutoSize = value == LabelAutoSizeMode.Default || value == LabelAutoSizeMode.Horizontal; FitHeight(); }
         }
+        /// <summary>Vertical: the width stays, the text wraps and the height follows it.</summary>
+        void FitHeight()
+        {
+            if (autoSizeMode != LabelAutoSizeMode.Vertical || Width <= Padding.Horizontal) return;
+            int h = TextRenderer.MeasureText(Text, Font, new Size(Width - Padding.Horizontal, int.MaxValue), TextFormatFlags.WordBreak).Height + Padding.Vertical;
+            if (h != Height) Height = h;
+        }
+        protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); FitHeight(); }
+        protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); FitHeight(); }
+        protected override void OnSizeChanged(EventArgs e) { base.OnSizeChanged(e); FitHeight(); }
         public new BorderStyles BorderStyle
         {
             get { return borderStyle; }
@@ -234,6 +244,7 @@ namespace DevExpress.XtraEditors
             if (appearance.Options.UseTextOptions && appearance.TextOptions.HAlignment != HorzAlignment.Default) TextAlign = appearance.TextOptions.ToContentAlignment();
         }
         public BorderStyles ButtonStyle { get; set; }
+        public BorderStyles BorderStyle { get; set; }
         public bool AllowFocus { get { return GetStyle(ControlStyles.Selectable); } set { SetStyle(ControlStyles.Selectable, value); TabStop = value && TabStop; } }
         public bool AllowHtmlDraw { get; set; }
         public bool ShowFocusRectangle { get; set; }
@@ -269,6 +280,22 @@ namespace DevExpress.XtraEditors
         public SuperToolTip SuperTip { get; set; }
         public ToolTipController ToolTipController { get { return toolTipController; } set { toolTipController = value; if (toolTip != null && value != null) value.SetToolTip(this, toolTip); } }
         public object StyleController { get; set; }
+        /// <summary>Mono's Button draws its caption only where a line fits in the client area less 4 px a side, so on the
+        /// 20-21 px high buttons of DevExpress designs it draws none: the caption is drawn here then.</summary>
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (string.IsNullOrEmpty(Text) || TextRenderer.MeasureText(e.Graphics, Text, Font).Height <= ClientSize.Height - 8) return;
+            var r = Rectangle.Inflate(ClientRectangle, -4, 0);
+            var img = Image;
+            if (img != null && TextImageRelation == TextImageRelation.ImageBeforeText) { r.X += img.Width + 4; r.Width -= img.Width + 4; }
+            else if (img != null && TextImageRelation == TextImageRelation.TextBeforeImage) r.Width -= img.Width + 4;
+            int a = (int)TextAlign;
+            var flags = (a & 0x111) != 0 ? TextFormatFlags.Left : (a & 0x444) != 0 ? TextFormatFlags.Right : TextFormatFlags.HorizontalCenter;
+            flags |= (a & 0x007) != 0 ? TextFormatFlags.Top : (a & 0x700) != 0 ? TextFormatFlags.Bottom : TextFormatFlags.VerticalCenter;
+            if (!ShowKeyboardCues) flags |= TextFormatFlags.HidePrefix;
+            TextRenderer.DrawText(e.Graphics, Text, Font, r, Enabled ? ForeColor : SystemColors.GrayText, flags | TextFormatFlags.SingleLine | TextFormatFlags.EndEllipsis);
+        }
     }
 
     /// <summary>A toggle button: Checked flips on click.</summary>
