@@ -192,9 +192,10 @@ namespace DevExpress.XtraEditors
         /// <summary>Vertical: the width stays, the text wraps and the height follows it.</summary>
         void FitHeight()
         {
-            if (autoSizeMode != LabelAutoSizeMode.Vertical || Width <= Padding.Horizontal) return;
-            int h = TextRenderer.MeasureText(Text, Font, new Size(Width - Padding.Horizontal, int.MaxValue), TextFormatFlags.WordBreak).Height + Padding.Vertical;
-            if (h != Height) Height = h;
+            if (autoSizeMode != LabelAutoSizeMode.Vertical || ClientSize.Width <= Padding.Horizontal) return;
+            int h = TextRenderer.MeasureText(Text, Font, new Size(ClientSize.Width - Padding.Horizontal, int.MaxValue), TextFormatFlags.WordBreak).Height;
+            if (Image != null) h = Math.Max(h, Image.Height);
+            if (h + Padding.Vertical != ClientSize.Height) ClientSize = new Size(ClientSize.Width, h + Padding.Vertical);
         }
         protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); FitHeight(); }
         protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); FitHeight(); }
