@@ -169,6 +169,10 @@ namespace GdPicture
     /// <summary>The viewer control; showing a document is plain.</summary>
     public class GdViewer : System.Windows.Forms.Control
     {
+        public delegate void PageDisplayedEventHandler();
+        public delegate void PdfPasswordRequestEventHandler(ref string PassWord);
+        public event PageDisplayedEventHandler PageDisplayed;
+        public event PdfPasswordRequestEventHandler PdfPasswordRequest;
         PdfDocument pdf;
         public bool PDFShowDialogForPassword { get; set; }
         public bool SilentMode { get; set; }

@@ -49,11 +49,6 @@ Partial Public Class frmScanSettings
     ''' code assigns it.
     ''' </summary>
     Private blncustomfilename As Boolean
-    ''' <summary>
-    ''' One WithEvents declaration covers all three repository items, so each can appear in a
-    ''' Handles clause.
-    ''' </summary>
-    Friend WithEvents repPicImg, repPicEdit, repPicDel As DevExpress.XtraEditors.Repository.RepositoryItemPictureEdit
     Private drLkpup As DataRow
     Private iflnmcntr As Integer
     Private intFlSepr As Integer   ''flag for file separator ADR/Barcode
