@@ -1,7 +1,8 @@
-// Stand-in for GdPicture.NET (imaging and PDF viewer toolkit), written from the members 012_ValreZa and
-// 014_VeldaLix call. Images are System.Drawing bitmaps behind integer ids; TIFF files are read and written
-// through System.Drawing, PDF files are opened and counted through PDFsharp. Rendering a PDF page is plain
-// (no renderer here: a white page of the right size) and no text is read from PDF pages.
+// Stand-in for GdPicture.NET (imaging and PDF viewer toolkit), written from the members 012_ValreZa,
+// 014_VeldaLix and 002's frmPDFViewer, frmNewADR call. Images are System.Drawing bitmaps behind integer ids;
+// TIFF files are read and written through System.Drawing, PDF files are opened and counted through PDFsharp.
+// Rendering a PDF page is plain (no renderer here: a white page of the right size) and no text is read from
+// PDF pages. The TWAIN scanner is a device that is not to be had here: it yields one plain white page.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -15,6 +16,14 @@ namespace GdPicture
     public enum GdPictureStatus { OK = 0, GenericError = 1, InvalidParameter = 2, FileNotFound = 10, UnsupportedFormat = 11 }
 
     public enum TiffCompression { TiffCompressionAUTO = 65536, TiffCompressionNONE = 1, TiffCompressionCCITT4 = 4, TiffCompressionLZW = 5 }
+
+    public enum ViewerZoomMode { Custom, ActualSize, FitPage, FitWidth }
+    public enum ViewerMouseMode { Thumbnail }
+    public enum ViewerMouseWheelMode { Zoom, Scroll }
+    public enum DisplayQuality { High }
+    public enum ViewerDocumentAlignment { Center }
+    public enum ViewerDocumentPosition { Top }
+    public enum MouseButton { Left }
 
     internal static class Store
     {
@@ -131,6 +140,45 @@ namespace GdPicture
 
         public void PdfReaderCloseDocument(int pdf) { Store.ClosePdf(pdf); }
 
+        /// <summary>The selected page as a plain white image at the given resolution (no renderer here).</summary>
+        public int PdfReaderRenderPageToGdPictureImage(int pdf, int dpi, bool renderFormFields)
+        {
+            var page = SelectedPage(pdf);
+            return page == null ? 0 : Store.Add(Store.BlankPage(page, dpi));
+        }
+
+        public GdPictureStatus SaveAsTIFF(int id, string path, TiffCompression compression)
+        {
+            var i = Store.Get(id);
+            if (i == null) return GdPictureStatus.InvalidParameter;
+            var codec = Array.Find(ImageCodecInfo.GetImageEncoders(), c => c.MimeType == "image/tiff");
+            var ps = new EncoderParameters(1);
+            ps.Param[0] = new EncoderParameter(Encoder.Compression, (long)(compression == TiffCompression.TiffCompressionNONE ? EncoderValue.CompressionNone
+                : compression == TiffCompression.TiffCompressionCCITT4 ? EncoderValue.CompressionCCITT4 : EncoderValue.CompressionLZW));
+            try { using (var b = new Bitmap(i)) b.Save(path, codec, ps); return GdPictureStatus.OK; }
+            catch (Exception) { return GdPictureStatus.GenericError; }
+        }
+
+        // ---- TWAIN: the scanner is a device stand-in ----
+        bool twainOpen;
+        public bool TwainOpenDefaultSource(IntPtr hwnd) { twainOpen = true; return true; }
+        public bool TwainSetHideUI(bool hide) => twainOpen;
+        public bool TwainSetAutomaticDeskew(bool deskew) => twainOpen;
+        public bool TwainSetMultiTransfer(bool multi) => twainOpen;
+
+        /// <summary>One plain white letter-size page at 200 dpi from the open source; 0 when no source is open.</summary>
+        public int TwainAcquireToGdPictureImage(IntPtr hwnd)
+        {
+            if (!twainOpen) return 0;
+            var b = new Bitmap(1700, 2200, PixelFormat.Format24bppRgb);
+            using (var g = Graphics.FromImage(b)) g.Clear(Color.White);
+            b.SetResolution(200, 200);
+            return Store.Add(b);
+        }
+
+        public bool TwainCloseSource() { bool was = twainOpen; twainOpen = false; return was; }
+        public bool TwainCloseSourceManager(IntPtr hwnd) { twainOpen = false; return true; }
+
         // ---- multipage TIFF writing ----
         public GdPictureStatus TiffSaveAsMultiPageFile(int id, string path, TiffCompression compression)
         {
@@ -166,38 +214,122 @@ namespace GdPicture
         }
     }
 
-    /// <summary>The viewer control; showing a document is plain.</summary>
+    /// <summary>The viewer control: shows one page of an image or PDF document, scaled by the zoom mode and
+    /// rotated as asked; a PDF page shows as a plain white page of its size (no renderer here).</summary>
     public class GdViewer : System.Windows.Forms.Control
     {
         public delegate void PageDisplayedEventHandler();
         public delegate void PdfPasswordRequestEventHandler(ref string PassWord);
         public event PageDisplayedEventHandler PageDisplayed;
         public event PdfPasswordRequestEventHandler PdfPasswordRequest;
+
         PdfDocument pdf;
+        Image image;
+        bool ownImage;
+        int current;
+        readonly Dictionary<int, List<RotateFlipType>> rotations = new Dictionary<int, List<RotateFlipType>>();
+        ViewerZoomMode zoomMode = ViewerZoomMode.FitPage;
+        double zoom = 1;
+
         public bool PDFShowDialogForPassword { get; set; }
         public bool SilentMode { get; set; }
-        public int PageCount => pdf?.PageCount ?? (shown != 0 ? 1 : 0);
-        int shown;
+        public bool AnimateGIF { get; set; }
+        public bool ContinuousViewMode { get; set; }
+        public DisplayQuality DisplayQuality { get; set; }
+        public bool DisplayQualityAuto { get; set; }
+        public ViewerDocumentAlignment DocumentAlignment { get; set; }
+        public ViewerDocumentPosition DocumentPosition { get; set; }
+        public bool EnableMenu { get; set; }
+        public bool EnableMouseWheel { get; set; }
+        public bool ForceScrollBars { get; set; }
+        public bool ForceTemporaryModeForImage { get; set; }
+        public bool ForceTemporaryModeForPDF { get; set; }
+        public float Gamma { get; set; }
+        public bool IgnoreDocumentResolution { get; set; }
+        public bool KeepDocumentPosition { get; set; }
+        public bool LockViewer { get; set; }
+        public MouseButton MouseButtonForMouseMode { get; set; }
+        public ViewerMouseMode MouseMode { get; set; }
+        public ViewerMouseWheelMode MouseWheelMode { get; set; }
+        public bool OptimizeDrawingSpeed { get; set; }
+        public bool PdfDisplayFormField { get; set; }
+        public bool PdfEnableLinks { get; set; }
+        public Color RectBorderColor { get; set; }
+        public int RectBorderSize { get; set; }
+        public bool RectIsEditable { get; set; }
+        public bool RegionsAreEditable { get; set; }
+        public bool ScrollBars { get; set; }
+        public short ScrollLargeChange { get; set; }
+        public short ScrollSmallChange { get; set; }
+        public bool ZoomCenterAtMousePosition { get; set; }
+        /// <summary>Percent added or taken away by ZoomIN and ZoomOUT.</summary>
+        public int ZoomStep { get; set; } = 25;
+
+        /// <summary>An image handed in by id shows its active page only; an image file shows all its pages.</summary>
+        public int PageCount => pdf?.PageCount ?? (image == null ? 0 : ownImage ? image.GetFrameCount(FrameDimension.Page) : 1);
+        public int CurrentPage => PageCount == 0 ? 0 : current;
+
+        /// <summary>Size in pixels of the shown page (PDF pages at 96 dpi), after rotation.</summary>
+        public int PageWidth { get { using (var b = PageBitmap(current)) return b?.Width ?? 0; } }
+        public int PageHeight { get { using (var b = PageBitmap(current)) return b?.Height ?? 0; } }
+
+        public ViewerZoomMode ZoomMode { get => zoomMode; set { zoomMode = value; Invalidate(); } }
+        public double Zoom { get => zoom; set { if (value > 0) { zoom = value; zoomMode = ViewerZoomMode.Custom; Invalidate(); } } }
 
         public void SetLicenseNumber(string key) { }
 
         public GdPictureStatus DisplayFromGdPictureImage(int id)
         {
-            if (Store.Get(id) == null) return GdPictureStatus.InvalidParameter;
-            pdf = null; shown = id;
-            return GdPictureStatus.OK;
+            var i = Store.Get(id);
+            if (i == null) return GdPictureStatus.InvalidParameter;
+            CloseDocument();
+            image = i;
+            return Shown();
         }
 
         public GdPictureStatus DisplayFromFile(string path)
         {
-            try { pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import); return GdPictureStatus.OK; }
-            catch (Exception) { return GdPictureStatus.GenericError; }
+            if (!File.Exists(path)) return GdPictureStatus.FileNotFound;
+            CloseDocument();
+            if (Path.GetExtension(path).ToLowerInvariant() == ".pdf")
+            {
+                try
+                {
+                    pdf = PdfReader.Open(path, PdfDocumentOpenMode.Import, args =>
+                    {
+                        string pw = "";
+                        PdfPasswordRequest?.Invoke(ref pw);
+                        args.Password = pw;
+                        args.Abort = string.IsNullOrEmpty(pw);
+                    });
+                }
+                catch (Exception) { return GdPictureStatus.GenericError; }
+            }
+            else
+            {
+                // Read from a copy of the bytes: the file stays free and a multipage TIFF keeps its pages.
+                try { image = Image.FromStream(new MemoryStream(File.ReadAllBytes(path))); }
+                catch (Exception) { return GdPictureStatus.UnsupportedFormat; }
+                ownImage = true;
+            }
+            return Shown();
         }
 
         public GdPictureStatus DisplayFromPDFHandle(int pdfId)
         {
-            pdf = Store.Pdf(pdfId);
-            return pdf == null ? GdPictureStatus.GenericError : GdPictureStatus.OK;
+            var d = Store.Pdf(pdfId);
+            if (d == null) return GdPictureStatus.GenericError;
+            CloseDocument();
+            pdf = d;
+            return Shown();
+        }
+
+        GdPictureStatus Shown()
+        {
+            current = 1;
+            Invalidate();
+            PageDisplayed?.Invoke();
+            return GdPictureStatus.OK;
         }
 
         /// <summary>A white page of the page's size at the given resolution (no renderer here).</summary>
@@ -207,6 +339,139 @@ namespace GdPicture
             return Store.Add(Store.BlankPage(pdf.Pages[page - 1], dpi));
         }
 
-        public void CloseDocument() { pdf = null; shown = 0; }
+        public void CloseDocument()
+        {
+            if (ownImage) image?.Dispose();
+            pdf = null; image = null; ownImage = false; current = 0;
+            rotations.Clear();
+            Invalidate();
+        }
+
+        // ---- pages ----
+        public GdPictureStatus DisplayPage(int page)
+        {
+            if (page < 1 || page > PageCount) return GdPictureStatus.InvalidParameter;
+            current = page;
+            if (!LockViewer) Invalidate();
+            PageDisplayed?.Invoke();
+            return GdPictureStatus.OK;
+        }
+
+        public GdPictureStatus DisplayFirstPage() => DisplayPage(1);
+        public GdPictureStatus DisplayLastPage() => DisplayPage(PageCount);
+        public GdPictureStatus DisplayNextPage() => DisplayPage(current + 1);
+        public GdPictureStatus DisplayPreviousPage() => DisplayPage(current - 1);
+
+        /// <summary>Rotates or flips the shown page.</summary>
+        public void Rotate(RotateFlipType rotation)
+        {
+            if (CurrentPage == 0) return;
+            if (!rotations.TryGetValue(current, out var list)) rotations[current] = list = new List<RotateFlipType>();
+            list.Add(rotation);
+            Invalidate();
+            PageDisplayed?.Invoke();
+        }
+
+        /// <summary>The page as a new bitmap (PDF pages white at 96 dpi), with its rotations; null when there is no such page.</summary>
+        Bitmap PageBitmap(int page)
+        {
+            if (page < 1 || page > PageCount) return null;
+            Bitmap b;
+            if (pdf != null) b = Store.BlankPage(pdf.Pages[page - 1], 96);
+            else
+            {
+                if (ownImage && PageCount > 1) image.SelectActiveFrame(FrameDimension.Page, page - 1);
+                b = new Bitmap(image);
+            }
+            if (rotations.TryGetValue(page, out var list)) foreach (var r in list) b.RotateFlip(r);
+            return b;
+        }
+
+        // ---- zoom ----
+        double FitScale(Size page)
+        {
+            if (page.Width == 0 || page.Height == 0) return 1;
+            switch (zoomMode)
+            {
+                case ViewerZoomMode.FitPage: return Math.Min((double)ClientSize.Width / page.Width, (double)ClientSize.Height / page.Height);
+                case ViewerZoomMode.FitWidth: return (double)ClientSize.Width / page.Width;
+                case ViewerZoomMode.ActualSize: return 1;
+                default: return zoom;
+            }
+        }
+
+        public void ZoomIN() { ZoomBy(1 + ZoomStep / 100.0); }
+        public void ZoomOUT() { ZoomBy(1 / (1 + ZoomStep / 100.0)); }
+
+        void ZoomBy(double factor)
+        {
+            using (var b = PageBitmap(current)) if (b != null) zoom = FitScale(b.Size);
+            Zoom = zoom * factor;
+        }
+
+        protected override void OnResize(EventArgs e) { base.OnResize(e); Invalidate(); }
+
+        protected override void OnPaint(System.Windows.Forms.PaintEventArgs e)
+        {
+            e.Graphics.Clear(BackColor);
+            using (var b = PageBitmap(current))
+            {
+                if (b == null) return;
+                double scale = FitScale(b.Size);
+                int w = Math.Max(1, (int)(b.Width * scale)), h = Math.Max(1, (int)(b.Height * scale));
+                var r = new Rectangle(Math.Max(0, (ClientSize.Width - w) / 2), 0, w, h);
+                e.Graphics.DrawImage(b, r);
+                e.Graphics.DrawRectangle(Pens.Black, r);
+            }
+        }
+
+        // ---- thumbnails and images ----
+        /// <summary>A thumbnail of the page, fitted into width x height on the background colour.</summary>
+        public int GetPageThumbnail(int width, int height, int page, Color background)
+        {
+            using (var b = PageBitmap(page))
+            {
+                if (b == null) return 0;
+                double scale = Math.Min((double)width / b.Width, (double)height / b.Height);
+                int w = Math.Max(1, (int)(b.Width * scale)), h = Math.Max(1, (int)(b.Height * scale));
+                var t = new Bitmap(width, height, PixelFormat.Format32bppArgb);
+                using (var g = Graphics.FromImage(t))
+                {
+                    g.Clear(background);
+                    g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
+                    g.DrawImage(b, (width - w) / 2, (height - h) / 2, w, h);
+                }
+                return Store.Add(t);
+            }
+        }
+
+        public void ReleaseGdPictureImage(int id) { Store.Release(id); }
+
+        // ---- printing ----
+        string printName = "";
+        public void PrintSetDocumentName(string name) { printName = name ?? ""; }
+
+        /// <summary>Asks for a printer and prints every page fitted to the printable area.</summary>
+        public void PrintDialogFit(System.Windows.Forms.IWin32Window owner)
+        {
+            if (PageCount == 0) return;
+            using (var doc = new System.Drawing.Printing.PrintDocument { DocumentName = printName })
+            using (var dlg = new System.Windows.Forms.PrintDialog { Document = doc, UseEXDialog = true })
+            {
+                int next = 1;
+                doc.BeginPrint += (s, e) => next = 1;
+                doc.PrintPage += (s, e) =>
+                {
+                    using (var b = PageBitmap(next))
+                    {
+                        var m = e.MarginBounds;
+                        double scale = Math.Min((double)m.Width / b.Width, (double)m.Height / b.Height);
+                        e.Graphics.DrawImage(b, m.X, m.Y, (int)(b.Width * scale), (int)(b.Height * scale));
+                    }
+                    e.HasMorePages = ++next <= PageCount;
+                };
+                if (dlg.ShowDialog(owner) == System.Windows.Forms.DialogResult.OK) doc.Print();
+            }
+        }
     }
 }
