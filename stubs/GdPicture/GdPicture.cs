@@ -24,6 +24,7 @@ namespace GdPicture
     public enum ViewerDocumentAlignment { Center }
     public enum ViewerDocumentPosition { Top }
     public enum MouseButton { Left }
+    public enum ForegroundMixMode { ForegroundMixModeMASKPEN }
 
     internal static class Store
     {
@@ -342,7 +343,8 @@ namespace GdPicture
         public void CloseDocument()
         {
             if (ownImage) image?.Dispose();
-            pdf = null; image = null; ownImage = false; current = 0;
+            pdf = null; image = null; ownImage = false; current = 0; scroll = Point.Empty;
+            regions.Clear();
             rotations.Clear();
             Invalidate();
         }
@@ -419,11 +421,38 @@ namespace GdPicture
                 if (b == null) return;
                 double scale = FitScale(b.Size);
                 int w = Math.Max(1, (int)(b.Width * scale)), h = Math.Max(1, (int)(b.Height * scale));
-                var r = new Rectangle(Math.Max(0, (ClientSize.Width - w) / 2), 0, w, h);
+                var r = new Rectangle(Math.Max(0, (ClientSize.Width - w) / 2) - scroll.X, -scroll.Y, w, h);
                 e.Graphics.DrawImage(b, r);
                 e.Graphics.DrawRectangle(Pens.Black, r);
+                foreach (var (rect, color) in regions)
+                    using (var brush = new SolidBrush(color))
+                        e.Graphics.FillRectangle(brush, r.X + (int)(rect.X * scale), r.Y + (int)(rect.Y * scale), (int)(rect.Width * scale), (int)(rect.Height * scale));
             }
         }
+
+        // ---- search and regions (frmpdfFind) ----
+        readonly List<(Rectangle rect, Color color)> regions = new List<(Rectangle, Color)>();
+        Point scroll;
+
+        /// <summary>No text layer is read from PDF pages here, so no occurrence is ever found.</summary>
+        public bool PdfSearchText(string text, int occurrence, bool caseSensitive) => false;
+
+        /// <summary>The area selected on the document: none here (no selection is made without a found text).</summary>
+        public void GetRectCoordinatesOnDocument(ref int left, ref int top, ref int width, ref int height) { left = top = width = height = 0; }
+
+        public int ARGB(int alpha, int red, int green, int blue) => Color.FromArgb(alpha, red, green, blue).ToArgb();
+
+        /// <summary>A highlighted rectangle in page pixels, drawn over the page.</summary>
+        public int AddRegion(string name, int left, int top, int width, int height, ForegroundMixMode mode, int color)
+        {
+            regions.Add((new Rectangle(left, top, width, height), Color.FromArgb(96, Color.FromArgb(color))));
+            Invalidate();
+            return regions.Count;
+        }
+
+        public void RemoveAllRegions() { regions.Clear(); Invalidate(); }
+        public void SetVScrollBarPosition(int position) { scroll.Y = Math.Max(0, position); Invalidate(); }
+        public void SetHScrollBarPosition(int position) { scroll.X = Math.Max(0, position); Invalidate(); }
 
         // ---- thumbnails and images ----
         /// <summary>A thumbnail of the page, fitted into width x height on the background colour.</summary>

@@ -961,7 +961,7 @@ Public Class frmPDFViewer
             objRow("Name") = strflname.Substring(strflname.LastIndexOf("\") + 1)
 
             Dim objCheckout As New clsCheckInCheckout
-            objCheckout.SetCheckoutParameter()
+            objCheckout.SetCheckoutParameter(False, False)
             If objCheckout.Checkout(objRow) Then
                 ' Checked after Checkout returns True; when False no editor is requested.
                 If Not blnGlbCheckRights Then

@@ -68,5 +68,31 @@ Partial Public Class frmScanSettings
     Private strBarcdSel As String
     Private x, y As Integer
 
+    ''' <summary>
+    ''' Barcode type ids stored in the file-separator option: the 1D reader type values the scanner
+    ''' compares read barcodes against (setBarcode in frmScanSettings.4 reads the same ids back).
+    ''' </summary>
+    Private Enum SetBarcodeType
+        NO_BARCODE = 0
+        INDUSTRIAL_2_OF_5 = 1
+        INVERTED_2_OF_5 = 2
+        INTERLEAVED_2_OF_5 = 4
+        IATA_2_OF_5 = 8
+        MATRIX_2_OF_5 = 16
+        Code_39 = 32
+        CODEBAR = 64
+        BCD_MATRIX = 128
+        DATALOGIC_2_OF_5 = 256
+        CODE_128 = 4096
+        EAN_128 = 8192
+        Code_93 = 16384
+        EAN_13 = 32768
+        UPC_VERSION_A = 65536
+        EAN_8 = 131072
+        UPC_VERSION_B = 262144
+        ADD_5 = 524288
+        ADD_2 = 1048576
+    End Enum
+
 End Class
 End Namespace
