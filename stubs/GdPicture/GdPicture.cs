@@ -385,7 +385,14 @@ namespace GdPicture
                 if (ownImage && PageCount > 1) image.SelectActiveFrame(FrameDimension.Page, page - 1);
                 b = new Bitmap(image);
             }
-            if (rotations.TryGetValue(page, out var list)) foreach (var r in list) b.RotateFlip(r);
+            if (rotations.TryGetValue(page, out var list))
+            {
+                // Turned as a 32-bit copy: libgdiplus fails on RotateFlip of some 24-bit bitmaps.
+                var c = new Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb);
+                using (var g = Graphics.FromImage(c)) g.DrawImage(b, 0, 0, b.Width, b.Height);
+                b.Dispose(); b = c;
+                foreach (var r in list) b.RotateFlip(r);
+            }
             return b;
         }
 
