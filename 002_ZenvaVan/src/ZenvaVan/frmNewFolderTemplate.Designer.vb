@@ -83,6 +83,12 @@ Partial Class frmNewFolderTemplate
         Me.gvAssgProp = New DevExpress.XtraGrid.Views.Grid.GridView
         Me.gdDefCol = New DevExpress.XtraGrid.GridControl
         Me.gvDefCol = New DevExpress.XtraGrid.Views.Grid.GridView
+        Me.cmdAddProperty = New DevExpress.XtraEditors.SimpleButton
+        Me.cmdAddAll = New DevExpress.XtraEditors.SimpleButton
+        Me.cmdRemoveProperty = New DevExpress.XtraEditors.SimpleButton
+        Me.cmdRemoveAll = New DevExpress.XtraEditors.SimpleButton
+        Me.cmdUp = New DevExpress.XtraEditors.SimpleButton
+        Me.cmdDown = New DevExpress.XtraEditors.SimpleButton
         Me.cmdApplySubFolderColumns = New DevExpress.XtraEditors.SimpleButton
         Me.tabProperty = New DevExpress.XtraTab.XtraTabPage
         Me.ProfileProperties1 = New ZenvaVan.ProfileProperties
@@ -566,7 +572,13 @@ Partial Class frmNewFolderTemplate
         'tabColumnChoser
         '
         Me.tabColumnChoser.Controls.Add(Me.gdAvailProp)
+        Me.tabColumnChoser.Controls.Add(Me.cmdAddProperty)
+        Me.tabColumnChoser.Controls.Add(Me.cmdAddAll)
+        Me.tabColumnChoser.Controls.Add(Me.cmdRemoveProperty)
+        Me.tabColumnChoser.Controls.Add(Me.cmdRemoveAll)
         Me.tabColumnChoser.Controls.Add(Me.gdAssgProp)
+        Me.tabColumnChoser.Controls.Add(Me.cmdUp)
+        Me.tabColumnChoser.Controls.Add(Me.cmdDown)
         Me.tabColumnChoser.Controls.Add(Me.gdDefCol)
         Me.tabColumnChoser.Controls.Add(Me.cmdApplySubFolderColumns)
         Me.tabColumnChoser.Name = "tabColumnChoser"
@@ -577,7 +589,7 @@ Partial Class frmNewFolderTemplate
         '
         Me.gdAvailProp.Location = New System.Drawing.Point(5, 5)
         Me.gdAvailProp.Name = "gdAvailProp"
-        Me.gdAvailProp.Size = New System.Drawing.Size(230, 180)
+        Me.gdAvailProp.Size = New System.Drawing.Size(200, 180)
         Me.gdAvailProp.MainView = Me.gvAvailProp
         Me.gdAvailProp.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvAvailProp})
         '
@@ -587,11 +599,39 @@ Partial Class frmNewFolderTemplate
         Me.gvAvailProp.Name = "gvAvailProp"
         Me.gvAvailProp.OptionsView.ShowGroupPanel = False
         '
+        'cmdAddProperty
+        '
+        Me.cmdAddProperty.Location = New System.Drawing.Point(210, 20)
+        Me.cmdAddProperty.Name = "cmdAddProperty"
+        Me.cmdAddProperty.Size = New System.Drawing.Size(30, 23)
+        Me.cmdAddProperty.Text = ">"
+        '
+        'cmdAddAll
+        '
+        Me.cmdAddAll.Location = New System.Drawing.Point(210, 50)
+        Me.cmdAddAll.Name = "cmdAddAll"
+        Me.cmdAddAll.Size = New System.Drawing.Size(30, 23)
+        Me.cmdAddAll.Text = ">>"
+        '
+        'cmdRemoveProperty
+        '
+        Me.cmdRemoveProperty.Location = New System.Drawing.Point(210, 80)
+        Me.cmdRemoveProperty.Name = "cmdRemoveProperty"
+        Me.cmdRemoveProperty.Size = New System.Drawing.Size(30, 23)
+        Me.cmdRemoveProperty.Text = "<"
+        '
+        'cmdRemoveAll
+        '
+        Me.cmdRemoveAll.Location = New System.Drawing.Point(210, 110)
+        Me.cmdRemoveAll.Name = "cmdRemoveAll"
+        Me.cmdRemoveAll.Size = New System.Drawing.Size(30, 23)
+        Me.cmdRemoveAll.Text = "<<"
+        '
         'gdAssgProp
         '
         Me.gdAssgProp.Location = New System.Drawing.Point(245, 5)
         Me.gdAssgProp.Name = "gdAssgProp"
-        Me.gdAssgProp.Size = New System.Drawing.Size(230, 180)
+        Me.gdAssgProp.Size = New System.Drawing.Size(195, 180)
         Me.gdAssgProp.MainView = Me.gvAssgProp
         Me.gdAssgProp.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvAssgProp})
         '
@@ -600,6 +640,20 @@ Partial Class frmNewFolderTemplate
         Me.gvAssgProp.GridControl = Me.gdAssgProp
         Me.gvAssgProp.Name = "gvAssgProp"
         Me.gvAssgProp.OptionsView.ShowGroupPanel = False
+        '
+        'cmdUp
+        '
+        Me.cmdUp.Location = New System.Drawing.Point(445, 50)
+        Me.cmdUp.Name = "cmdUp"
+        Me.cmdUp.Size = New System.Drawing.Size(30, 23)
+        Me.cmdUp.Text = "Up"
+        '
+        'cmdDown
+        '
+        Me.cmdDown.Location = New System.Drawing.Point(445, 80)
+        Me.cmdDown.Name = "cmdDown"
+        Me.cmdDown.Size = New System.Drawing.Size(30, 23)
+        Me.cmdDown.Text = "Down"
         '
         'gdDefCol
         '
