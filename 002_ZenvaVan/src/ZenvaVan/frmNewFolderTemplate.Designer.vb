@@ -631,7 +631,7 @@ Partial Class frmNewFolderTemplate
         '
         Me.gdAssgProp.Location = New System.Drawing.Point(245, 5)
         Me.gdAssgProp.Name = "gdAssgProp"
-        Me.gdAssgProp.Size = New System.Drawing.Size(195, 180)
+        Me.gdAssgProp.Size = New System.Drawing.Size(185, 180)
         Me.gdAssgProp.MainView = Me.gvAssgProp
         Me.gdAssgProp.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvAssgProp})
         '
@@ -643,16 +643,16 @@ Partial Class frmNewFolderTemplate
         '
         'cmdUp
         '
-        Me.cmdUp.Location = New System.Drawing.Point(445, 50)
+        Me.cmdUp.Location = New System.Drawing.Point(435, 50)
         Me.cmdUp.Name = "cmdUp"
-        Me.cmdUp.Size = New System.Drawing.Size(30, 23)
+        Me.cmdUp.Size = New System.Drawing.Size(40, 23)
         Me.cmdUp.Text = "Up"
         '
         'cmdDown
         '
-        Me.cmdDown.Location = New System.Drawing.Point(445, 80)
+        Me.cmdDown.Location = New System.Drawing.Point(435, 80)
         Me.cmdDown.Name = "cmdDown"
-        Me.cmdDown.Size = New System.Drawing.Size(30, 23)
+        Me.cmdDown.Size = New System.Drawing.Size(40, 23)
         Me.cmdDown.Text = "Down"
         '
         'gdDefCol
