@@ -25,6 +25,10 @@ Partial Public Class DVViewer
         CaptureSuite = 1
         Assembly = 2
         PDFEditor = 3
+        ' The names the ZenvaVan screens use: assembly, the PDF editor's page reorder, viewing.
+        DocumentAssembly = Assembly
+        Reorder = PDFEditor
+        View = SimpleScan
     End Enum
 
     Public Enum ActionViewMode
@@ -35,6 +39,7 @@ Partial Public Class DVViewer
     Public Enum CutCopyPasteOperationMode
         Cut = 0
         Copy = 1
+        CutMode = Cut
     End Enum
 
 #End Region

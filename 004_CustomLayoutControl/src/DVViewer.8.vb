@@ -14,10 +14,17 @@ Partial Public Class DVViewer
         MoveLast = 1
         MovePrevious = 2
         MoveNext = 3
+        ' The names XtraForm3 uses.
+        First = MoveFirst
+        Last = MoveLast
+        Previous = MovePrevious
+        [Next] = MoveNext
     End Enum
     Public Enum MergeTo
         MovePrevious = 0
         MoveNext = 1
+        PreviousDocument = MovePrevious
+        NextDocument = MoveNext
     End Enum
 
     Public Enum SelectionOn

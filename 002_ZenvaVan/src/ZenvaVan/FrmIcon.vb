@@ -116,7 +116,7 @@ Public Class FrmIcon
                 dsIcon.Tables(0).Rows.Add(dtrFolder)
                 ' The new image's index is Count - 1 after the add. It serves as both image index
                 ' and value of the combo item, and IconArrayMain keeps the ids in the same order.
-                objMain.imglstMain.AddImage(imageNew)
+                objMain.imglstMain.Images.Add(imageNew)
                 iconCombo.Items.AddRange(New Object() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", objMain.imglstMain.Images.Count - 1, objMain.imglstMain.Images.Count - 1)})
                 IconArrayMain.Add(intValue)
                 ' dtFolder is reused for each file, so the returned id is cleared before the next

@@ -11,7 +11,7 @@ Namespace ZenvaVan
 Public Class FrmSecurity
     Private tblRight As DataTable
     Private dsUser As DataSet
-    Private frm As ZenvaVan.MainModule.Security
+    Private frm As SQLModule.Security
     Private strNewEdit As String
     Private drSelectedRow As DataRow
     Private blnFirst As Boolean

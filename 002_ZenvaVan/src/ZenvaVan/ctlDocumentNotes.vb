@@ -127,11 +127,11 @@ Public Class ctlDocumentNotes
         Try
             If FileFolderId = "-1" Then Return
             ' Opening the editor requires preview rights. On refusal only a warning is shown.
-            If Not FileFolderRight(SecurityID, OWNERID, RIGHT.PREVIEW, Nothing, Nothing) Then
+            If Not FileFolderRight(SecurityID, OWNERID, SQLModule.RIGHT.PREVIEW, Nothing, Nothing) Then
                 XtraMessageBox.Show(Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
-            Dim frm As New frmNotes(FileFolderId, SecurityID, OWNERID)
+            Dim frm As New frmNotes
             frm.txtNotes.Text = Notes
             frm.ShowDialog()
             ' The text is read back before Dispose, however the dialog was closed. NoteChanged

@@ -67,7 +67,6 @@ Partial Public Class frmCabinetWizard
 
             RdoSectype.SelectedIndex = 0
 
-            MainModule.RefreshEmailAlertFlags()
             tabbctrlNew.TabPages(0).Focus()
             ' Focus ends on the name box, the first value the user must enter.
             txtName.Focus()

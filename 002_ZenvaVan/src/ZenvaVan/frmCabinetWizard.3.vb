@@ -19,9 +19,9 @@ Partial Public Class frmCabinetWizard
     Private Sub layoutIcon_CustomDrawCardFieldValue(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles layoutIcon.CustomDrawCardFieldValue
         Try
             If layoutIcon.IsRowSelected(e.RowHandle) Then
-                Dim Pic As Drawing.Graphics = e.Graphics
-                Dim borderPen As New Drawing.Pen(Drawing.Color.Blue, 2)
-                Dim RectA As New Drawing.Rectangle(e.Bounds.X - 2, e.Bounds.Y - 2, e.Bounds.Width + 4, e.Bounds.Height + 4)
+                Dim Pic As System.Drawing.Graphics = e.Graphics
+                Dim borderPen As New System.Drawing.Pen(System.Drawing.Color.Blue, 2)
+                Dim RectA As New System.Drawing.Rectangle(e.Bounds.X - 2, e.Bounds.Y - 2, e.Bounds.Width + 4, e.Bounds.Height + 4)
                 Pic.DrawRectangle(borderPen, RectA)
             End If
         Catch ex As Exception

@@ -16,8 +16,6 @@ Partial Public Class frmCabinetWizard
 
 #Region "Variable Declarations"
 
-    Dim CurrentColorIndex As Int16 = 0
-
 #End Region
 
 #Region "Methods"

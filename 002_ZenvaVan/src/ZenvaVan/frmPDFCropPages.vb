@@ -48,6 +48,66 @@ Partial Public Class frmPDFCropPages
         End If
         AddHandler Me.Load, AddressOf frmPDFCropPages_Load
     End Sub
+    ''' <summary>
+    ''' Shows the current page dimmed on the canvas (AutoSize: the canvas takes the page's size in
+    ''' pixels), the crop frame over the whole page; the factors turn canvas pixels into points.
+    ''' </summary>
+    Private Sub frmPDFCropPages_Load(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            LoadApplicationIcon(Me)
+            Dim w, h As Double
+            PDFViewer.getPageSize(PDFViewer.CurrentPage, w, h)
+            blnLandscape = w > h
+            PreviImage = CreateThumbnailFromVisage(PDFViewer, PDFViewer.CurrentPage, PDFViewer.PointsToPixels(w), PDFViewer.PointsToPixels(h), 0, 0)
+            picCanvas.Image = ImageTransp(PreviImage)
+            wFactor = w / PreviImage.Width
+            hFactor = h / PreviImage.Height
+            CropRect = New Rectangle(0, 0, picCanvas.Width - 2, picCanvas.Height - 2)
+            Reset()
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' False (after a message) for a page range with a character other than digits, "," and "-",
+    ''' a leading "-" or ",", two commas in a row or two hyphens in one piece.
+    ''' </summary>
+    Private Function chk_pg_range(ByVal strPg As String) As Boolean
+        Dim blncomma, blnhypen As Boolean
+        Try
+            If strPg.StartsWith("-") Then
+                XtraMessageBox.Show(Message("A200"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                txtPages.Focus()
+                Return False
+            End If
+            If strPg.StartsWith(",") Then
+                XtraMessageBox.Show("," & Message("A203"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                txtPages.Focus()
+                Return False
+            End If
+            For Each i As Char In strPg
+                If Not Char.IsDigit(i) And i <> "," And i <> "-" Then
+                    XtraMessageBox.Show(i & Message("A196"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    txtPages.Focus()
+                    Return False
+                End If
+                If (i = "," And blncomma) Or (i = "-" And blnhypen) Then
+                    XtraMessageBox.Show("Invalid page range", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Return False
+                End If
+                If i = "," Then blncomma = True : blnhypen = False
+                If i = "-" Then blnhypen = True
+                If Char.IsDigit(i) Then blncomma = False
+            Next
+            Return True
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then MsgBox(ex.ToString)
+        End Try
+    End Function
+
     Private Function ImageTransp(ByVal _gImage As Bitmap) As Bitmap
         Try
             Dim img As System.Drawing.Bitmap

@@ -171,7 +171,7 @@ Public Class frmQuickEmail
                     arrFileList.Add(dt.Rows(f).Item("FilePath").ToString)
                 Next
 
-                WaitDialogFrm("Sending email...", Me)
+                WaitDialogFrm("Sending email...")
 
                 ' The body is sent as HTML from the rich editor. CC is trimmed but To is passed as
                 ' typed.

@@ -27,8 +27,7 @@ Public Class frmTempForm
         MainModule.frmImport = New frmAddFileFolder("FD00000001", False) : MainModule.frmImport.ShowInTaskbar = False
         Dim arrfiles As New ArrayList
         arrfiles.Add("C:\Temp\call me.png")
-        MainModule.frmImport.GET_PROFILE_SECTION()
-        MainModule.frmImport.AddFileFolder(arrfiles, Nothing)
+        MainModule.frmImport.AddFileFolder(arrfiles)
         MainModule.frmImport.ShowDialog()
     End Sub
 

@@ -18,6 +18,8 @@ namespace DevExpress.XtraRichEdit
         public RichEditViewType ActiveViewType { get; set; }
         public Document Document { get; private set; }
         public string RtfText { get { return Rtf; } set { Rtf = value; } }
+        /// <summary>The text as an HTML document (lines as &lt;br&gt;).</summary>
+        public string HtmlText { get { return "<html><body>" + System.Net.WebUtility.HtmlEncode(Text).Replace("\n", "<br>") + "</body></html>"; } }
         public DevExpress.Utils.DefaultBoolean ShowCaretInReadOnly { get; set; }
 
         public void LoadDocument(string fileName) { LoadDocument(fileName, Path.GetExtension(fileName).Equals(".rtf", StringComparison.OrdinalIgnoreCase) ? DocumentFormat.Rtf : DocumentFormat.PlainText); }

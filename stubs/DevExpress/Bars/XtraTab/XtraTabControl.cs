@@ -121,6 +121,12 @@ namespace DevExpress.XtraTab
         public new DefaultBoolean Multiline { get { return base.Multiline ? DefaultBoolean.True : DefaultBoolean.Default; } set { base.Multiline = value == DefaultBoolean.True; } }
         public string PaintStyleName { get; set; }
         public TabPageImagePosition PageImagePosition { get; set; }
+        /// <summary>A fixed width of the page headers (0: each header as wide as its text).</summary>
+        public int TabPageWidth
+        {
+            get { return SizeMode == TabSizeMode.Fixed ? ItemSize.Width : 0; }
+            set { SizeMode = value > 0 ? TabSizeMode.Fixed : TabSizeMode.Normal; if (value > 0) ItemSize = new Size(value, ItemSize.Height > 0 ? ItemSize.Height : 18); }
+        }
 
         public DefaultBoolean ShowTabHeader
         {

@@ -627,6 +627,8 @@ namespace DevExpress.XtraEditors.Repository
         public Image PictureChecked { get; set; }
         public Image PictureUnchecked { get; set; }
         public Image PictureGrayed { get; set; }
+        public object Images { get; set; }
+        public int ImageIndexChecked { get; set; }
         public int RadioGroupIndex { get; set; }
         public bool FullFocusRect { get; set; }
         public event EventHandler CheckedChanged;
