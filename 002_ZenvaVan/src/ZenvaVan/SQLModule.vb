@@ -198,6 +198,73 @@ Module SQLModule
         Return ver.Addversion(destFileid, destFilepath, If(fi.Exists, fi.Length, 0), If(fi.Exists, fi.LastWriteTime, Now))
     End Function
 
+    ' Barcode types of the scan settings, stored as their numbers in a setting's barcode list.
+    Public Enum SetBarcodeType
+        NO_BARCODE = 0
+        Code_39
+        Code_93
+        CODE_128
+        CODEBAR
+        EAN_8
+        EAN_13
+        EAN_128
+        UPC_VERSION_A
+        UPC_VERSION_B
+        ADD_2
+        ADD_5
+        INDUSTRIAL_2_OF_5
+        INTERLEAVED_2_OF_5
+        INVERTED_2_OF_5
+        MATRIX_2_OF_5
+        DATALOGIC_2_OF_5
+        IATA_2_OF_5
+        BCD_MATRIX
+    End Enum
+
+    ' Cleared by the SQL edition's check-out when a right is missing; the client's check-out
+    ' checks rights itself, so it stays True.
+    Public blnGlbCheckRights As Boolean = True
+
+    ' A worker thread's forms take the skin of the main window.
+    Public Sub SetThreadSkin()
+        Try
+            DevExpress.LookAndFeel.UserLookAndFeel.Default.SkinName = objMain.DefaultLookAndFeel_Skins.LookAndFeel.SkinName
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+        End Try
+    End Sub
+
+    ' The check-out folder strPath, ending in "\" and made when missing; "" when there is none or
+    ' it cannot be made.
+    Public Function SetChekoutPath(ByVal strPath As String) As String
+        Try
+            If strPath Is Nothing OrElse strPath.Trim = "" Then Return ""
+            If Not strPath.EndsWith("\") Then strPath &= "\"
+            IO.Directory.CreateDirectory(strPath)
+            Return strPath
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            Return ""
+        End Try
+    End Function
+
+    ' SetCheckoutParameter of the SQL edition, without arguments: the caller opens the checked-out
+    ' file itself.
+    <Extension()>
+    Public Sub SetCheckoutParameter(ByVal ck As clsCheckInCheckout)
+        ck.SetCheckoutParameter(False, False)
+    End Sub
+
+    ' DownloadFile of the SQL edition: the stored file strSourcePhysicalPath copied into the
+    ' temporary Melranex folder as strFileNamePath, where the viewer opens it.
+    <Extension()>
+    Public Function DownloadFile(ByVal sock As clsClientSocket) As Boolean
+        Dim strTarget As String = IO.Path.GetTempPath & "Melranex\" & sock.strFileNamePath
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(strTarget))
+        IO.File.Copy(strDocsPath & "\" & sock.strSourcePhysicalPath, strTarget, True)
+        Return True
+    End Function
+
     ' cmdExecuteNonQuery of the SQL edition: text, parameters, values, then their types and sizes.
     <Extension()>
     Public Sub cmdExecuteNonQuery(ByVal db As clsDBOperation, ByVal cmdText As String, ByVal arrayParam As ArrayList, ByVal arrayValue As ArrayList, ByVal arrayType As ArrayList, ByVal arraySize As ArrayList)

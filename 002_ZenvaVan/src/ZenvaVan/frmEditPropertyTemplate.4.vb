@@ -458,5 +458,75 @@ Partial Public Class frmEditPropertyTemplate
             End If
         End Try
     End Sub
+    ''' <summary>
+    ''' Shared handler of the audit event boxes: chkAll follows whether every box is on,
+    ''' blnAlertSettingCheck whether any is on (the save needs one); a box whose editor Tag is "I"
+    ''' carries chkAdd's state to chkScanned.
+    ''' </summary>
+    Private Sub ChkAudit_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkAudit.CheckedChanged, chkAdd.CheckedChanged, chkChangedOwner.CheckedChanged, chkCheckedin.CheckedChanged, chkCheckedout.CheckedChanged, chkCopy.CheckedChanged, chkMove.CheckedChanged, chkMoved2Trash.CheckedChanged, chkPerDeleted.CheckedChanged, chkProfile.CheckedChanged, chkRename.CheckedChanged, chkRestore.CheckedChanged, chkVersion.CheckedChanged, chkView.CheckedChanged, chkSecurity.CheckedChanged, chkRoute.CheckedChanged, chkExport.CheckedChanged, chkOverWrite.CheckedChanged, chkPrint.CheckedChanged, chkNotes.CheckedChanged
+        Try
+            Dim boxes() As DevExpress.XtraEditors.CheckEdit = {chkAdd, ChkAudit, chkCheckedin, chkCheckedout, chkCopy, chkMove, chkMoved2Trash, chkPerDeleted, chkProfile, chkRename, chkRestore, chkVersion, chkView, chkSecurity, chkChangedOwner, chkRoute, chkExport, chkOverWrite, chkPrint, chkNotes}
+            chkAll.Checked = boxes.All(Function(c) c.Checked)
+            blnAlertSettingCheck = boxes.Any(Function(c) c.Checked)
+            If CType(sender, DevExpress.XtraEditors.CheckEdit).Properties.Tag = "I" Then
+                chkScanned.Checked = chkAdd.Checked
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    ' Adds a user or group with its rights (FrmSecurity) to the security template's grid.
+    Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        Try
+            Dim drRight As DataRow = dtRight.NewRow
+            Using frmSec As New FrmSecurity(Security.Newcabinet, dtRight, "A", drRight, True)
+                If frmSec.ShowDialog() = DialogResult.OK Then
+                    dtRight.Rows.Add(drRight)
+                    dtRight.AcceptChanges()
+                    gdRight.DataSource = dsFileright.Tables(0)
+                    dtRight.DefaultView.Sort = "GUID,User"
+                    SecurityGridSetting(gvRight)
+                End If
+            End Using
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    ' Changes the rights of the first selected user or group; Cancel takes the changes back.
+    Private Sub cmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEdit.Click
+        Try
+            If gvRight.GetSelectedRows.Count = 0 Then Exit Sub
+            dtRight.AcceptChanges()
+            Dim drRight() As DataRow = dtRight.Select("GUID = '" & gvRight.GetRowCellValue(gvRight.GetSelectedRows(0), "GUID").ToString.Replace("'", "''") & "'")
+            Using frmSec As New FrmSecurity(Security.Newcabinet, dtRight, "E", drRight(0), True)
+                If frmSec.ShowDialog() = DialogResult.OK Then
+                    dtRight.DefaultView.Sort = "GUID,User"
+                Else
+                    dtRight.RejectChanges()
+                End If
+            End Using
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error Then MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
+        gvRight.DeleteSelectedRows()
+        dtRight.AcceptChanges()
+    End Sub
+
+    ' The User column shows the user (image 0) or group (image 1) icon before the name.
+    Private Sub gvRight_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles gvRight.CustomDrawCell
+        If e.Column.Name <> "colUser" Then Exit Sub
+        Dim sf As New StringFormat With {.FormatFlags = StringFormatFlags.NoWrap, .Trimming = StringTrimming.EllipsisCharacter}
+        e.Graphics.DrawImage(imgUser.Images(If(gvRight.GetRowCellValue(e.RowHandle, "GUID").ToString.StartsWith("UR"), 0, 1)), New Rectangle(e.Bounds.X, e.Bounds.Y, 16, 16))
+        e.Graphics.DrawString(e.DisplayText, e.Appearance.Font, Brushes.Black, New RectangleF(e.Bounds.X + 16, e.Bounds.Y, e.Bounds.Width - 16, e.Bounds.Height), sf)
+        e.Handled = True
+    End Sub
 End Class
 End Namespace

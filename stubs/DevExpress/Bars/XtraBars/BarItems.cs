@@ -36,6 +36,9 @@ namespace DevExpress.XtraBars
         public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, string caption, bool beginGroup, bool mostRecentlyUsed, bool visible, int width, Image glyph, BarItemPaintStyle paintStyle)
             : this(userDefine, item, caption, beginGroup, mostRecentlyUsed, visible, width)
         { UserGlyph = glyph; UserPaintStyle = paintStyle; }
+        /// <summary>The same with the link's key tips (ribbon keyboard hints, not shown here).</summary>
+        public LinkPersistInfo(BarLinkUserDefines userDefine, BarItem item, string caption, bool beginGroup, bool mostRecentlyUsed, bool visible, int width, Image glyph, BarItemPaintStyle paintStyle, string keyTip, string dropDownKeyTip)
+            : this(userDefine, item, caption, beginGroup, mostRecentlyUsed, visible, width, glyph, paintStyle) { }
 
         public BarItem Item { get; set; }
         public bool BeginGroup { get; set; }

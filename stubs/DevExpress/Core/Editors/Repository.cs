@@ -686,6 +686,7 @@ namespace DevExpress.XtraEditors.Repository
         public PictureSizeMode SizeMode { get { return sizeMode; } set { sizeMode = value; OnPropertiesChanged(); } }
         public PictureStoreMode PictureStoreMode { get; set; }
         public bool ShowMenu { get; set; }
+        public int CustomHeight { get; set; }
         public ContentAlignment PictureAlignment { get; set; }
         public Image ErrorImage { get; set; }
         public Image InitialImage { get; set; }
