@@ -121,7 +121,7 @@ Partial Public Class frmNewFolderTemplate
         End Try
     End Sub
 
-    Private Sub rpiDefault_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub rpiDefault_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rpiDefault.CheckStateChanged
         Dim blnIsDefault As Boolean
         Dim shtI As Short
         Dim shtIndex As Short
@@ -158,7 +158,7 @@ Partial Public Class frmNewFolderTemplate
         End Try
     End Sub
 
-    Private Sub rpiChkReq_QueryCheckStateByValue(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.QueryCheckStateByValueEventArgs)
+    Private Sub rpiChkReq_QueryCheckStateByValue(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.QueryCheckStateByValueEventArgs) Handles rpiChkReq.QueryCheckStateByValue
         Try
             Dim ValueStr As String = CType(e.Value, Object).ToString
             'e.Value could be string, boolean, int, etc.
@@ -179,7 +179,7 @@ Partial Public Class frmNewFolderTemplate
         End Try
     End Sub
 
-    Private Sub rpiChkReq_QueryValueByCheckState(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.QueryValueByCheckStateEventArgs)
+    Private Sub rpiChkReq_QueryValueByCheckState(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.QueryValueByCheckStateEventArgs) Handles rpiChkReq.QueryValueByCheckState
         Try
             Dim Checked As DevExpress.XtraEditors.CheckEdit = sender
             Dim currentValue As Object = Checked.EditValue
