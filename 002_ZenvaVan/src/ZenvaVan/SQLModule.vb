@@ -3,9 +3,10 @@ Imports FirebirdSql.Data.FirebirdClient
 
 Namespace ZenvaVan
 ''' <summary>
-''' The members of the SQL edition's module that its screens call (FrmSecurity names it
-''' ZenvaVan.MainModule; a module of that name would hide DranoLia.MainModule from the ZenvaVan
-''' classes that name it), written over the client's module, database and file store.
+''' The members of the SQL edition's module that its screens call, written over the client's
+''' module, database and file store. The SQL edition calls its module MainModule; a module of that
+''' name in Namespace ZenvaVan would hide DranoLia.MainModule from the ZenvaVan classes that write
+''' MainModule.objDB, MainModule.Message ..., hence SQLModule (FrmSecurity names SQLModule.Security).
 ''' </summary>
 Module SQLModule
 
