@@ -15,7 +15,6 @@ Partial Public Class frmgdpict_scanner
 
 #Region "Declarations"
 
-    Private Property profpropbat As ProfileProperties
 #End Region
 
     ''' <summary>
