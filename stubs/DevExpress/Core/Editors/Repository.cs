@@ -627,6 +627,8 @@ namespace DevExpress.XtraEditors.Repository
         public Image PictureChecked { get; set; }
         public Image PictureUnchecked { get; set; }
         public Image PictureGrayed { get; set; }
+        public object Images { get; set; }
+        public int ImageIndexChecked { get; set; }
         public int RadioGroupIndex { get; set; }
         public bool FullFocusRect { get; set; }
         public event EventHandler CheckedChanged;
@@ -684,6 +686,7 @@ namespace DevExpress.XtraEditors.Repository
         public PictureSizeMode SizeMode { get { return sizeMode; } set { sizeMode = value; OnPropertiesChanged(); } }
         public PictureStoreMode PictureStoreMode { get; set; }
         public bool ShowMenu { get; set; }
+        public int CustomHeight { get; set; }
         public ContentAlignment PictureAlignment { get; set; }
         public Image ErrorImage { get; set; }
         public Image InitialImage { get; set; }
