@@ -45,6 +45,7 @@ Namespace DranoLia
             Scan = Scanned
             FileVersion = NewVersion
             OPEN = Viewed
+            PrintPreview = Viewed
             OPEN_FILE = Viewed
             VersionView = Viewed
             ObjectsRenamed = Renamed

@@ -6,6 +6,10 @@ Public Class frmpdfFind
     Public blnCase As Boolean
     Private blnfoundstr As Boolean
     Dim frmobjPrev As frmPreviewPdf
+    ' The GdPicture viewer of frmPDFViewer, when that form opened this dialog.
+    Dim frmobjViewer As frmPDFViewer
+    ' 1-based index of the next match to ask the viewer for on its current page.
+    Private Occurrence As Integer = 1
     Dim blnFromViewer As Boolean = False
     Dim blnstrFirst As Boolean
     Private Sub frmFind_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -17,7 +21,9 @@ Public Class frmpdfFind
             blnCase = chkCase.Checked
 
             ' Clears the open-dialog flag on whichever form opened this dialog.
-            If blnFromViewer Then
+            If frmobjViewer IsNot Nothing Then
+                frmobjViewer.blnfrmfind = False
+            ElseIf blnFromViewer Then
                 frmobjPrev.blnfrmfind = False
             Else
                 frmobjpdfeditor.blnfrmfind = False
@@ -55,7 +61,9 @@ Public Class frmpdfFind
             End If
 
 
-            If blnFromViewer Then
+            If frmobjViewer IsNot Nothing Then
+                blnfoundstr = FindInViewer()
+            ElseIf blnFromViewer Then
                 blnfoundstr = frmobjPrev.AxVSPDFEditViewer.findText(mruFind.EditValue.trim(), chkCase.Checked, blnbottom)
             Else
                 blnfoundstr = frmobjpdfeditor.AxVSPDFEdit1.findText(mruFind.EditValue.Trim(), chkCase.Checked, blnbottom)
@@ -95,6 +103,43 @@ Public Class frmpdfFind
     Public Sub New()
         InitializeComponent()
     End Sub
+    ''' <summary>
+    ''' Searches the viewer page by page from the current one, marks the match found and scrolls
+    ''' it to the middle of the view. The search stops on the last page and never wraps.
+    ''' </summary>
+    Private Function FindInViewer() As Boolean
+        Dim x As Integer, y As Integer, X1 As Integer, Y1 As Integer
+        Dim viewer As GdPicture.GdViewer = frmobjViewer.GdViewer1
+        viewer.RemoveAllRegions()
+        Do
+            If viewer.PdfSearchText(mruFind.EditValue.trim, Occurrence, chkCase.Checked) Then
+                viewer.GetRectCoordinatesOnDocument(X1, Y1, x, y)
+                viewer.AddRegion("Region" & Str(Occurrence), X1, Y1, x, y, GdPicture.ForegroundMixMode.ForegroundMixModeMASKPEN, viewer.ARGB(255, 255, 255, 0))
+                Occurrence += 1
+                If viewer.LockViewer Then
+                    viewer.LockViewer = False
+                    viewer.DisplayPage(viewer.CurrentPage)
+                End If
+                viewer.SetVScrollBarPosition(Y1 - viewer.Height / 2)
+                viewer.SetHScrollBarPosition(X1 - viewer.Width / 2)
+                Return True
+            End If
+            Occurrence = 1
+            If viewer.CurrentPage >= viewer.PageCount Then
+                viewer.LockViewer = False
+                Return False
+            End If
+            viewer.LockViewer = True
+            viewer.DisplayPage(viewer.CurrentPage + 1)
+        Loop
+    End Function
+
+    Public Sub New(ByVal blnfrom As Boolean, ByRef frmObj As frmPDFViewer)
+        InitializeComponent()
+        frmobjViewer = frmObj
+        blnFromViewer = blnfrom
+    End Sub
+
     ''' <summary>
     ''' frmObj is used only when blnfrom is True. Otherwise the search goes to frmobjpdfeditor.
     ''' </summary>

@@ -102,7 +102,7 @@ Public Class frmNewADR
             WaitCursor()
             If validations() = False Then Exit Sub
 
-            Dim newAD As String = GETMAXNO("ADR", "AD", 6)
+            Dim newAD As String = GETMAXNO("ADRID", "ADR", "AD", 6)
 
             drow = dtADR.NewRow
             drow(0) = False

@@ -2,15 +2,6 @@ Namespace ZenvaVan
 Partial Class frmNewFolderTemplate
     Inherits DevExpress.XtraEditors.XtraForm
 
-    ''' <summary>
-    ''' blnNew True opens an empty template; False opens the template strTemplateID for editing.
-    ''' </summary>
-    Public Sub New(ByVal blnNew As Boolean, ByVal strTemplateID As String)
-        InitializeComponent()
-        strFormMode = IIf(blnNew, "New", "Edit")
-        TemplateID = strTemplateID
-    End Sub
-
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.

@@ -510,7 +510,7 @@ Public Class frmPDFViewer
             Dim strflid As String
             strflid = strflid1
             OptimizeMemory()
-            If FileFolderRight(arrSecurityID(ipic), arrOwnerID(ipic), RIGHT.READ) = True Then
+            If FileFolderRight(arrSecurityID(ipic), arrOwnerID(ipic), SQLModule.RIGHT.READ) = True Then
                 If IsFileFolderExist(strflid.Substring(0)) Then
 
                     ' Part 0 is the stored path and part 1 the file name; the extension is taken
@@ -1131,7 +1131,7 @@ Public Class frmPDFViewer
     Private Sub cmdEditProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditProfile.Click
         Try
             ' Editing a profile needs the create-version right on this file.
-            If FileFolderRight("", "", RIGHT.CREATEVERSION, strFileId) Then
+            If FileFolderRight("", "", SQLModule.RIGHT.CREATEVERSION, strFileId) Then
                 ProfileProperties1.Show_lkpProfile = True
                 ProfileProperties1.AllowEdit = True
                 btnSaveProfile.Visible = True

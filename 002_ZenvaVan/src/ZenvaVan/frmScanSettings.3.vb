@@ -142,7 +142,7 @@ Partial Public Class frmScanSettings
             sColumns.Add("SLCK")
             sColumns.Add("SOWNER")
             If scanid = "-1" Then
-                drscansetting("Scan_Setting_ID") = GETMAXNO("SCANSETTING", "SC", 6)
+                drscansetting("Scan_Setting_ID") = GETMAXNO("Scan_Setting_ID", "SCANSETTING", "SC", 6)
                 drscansetting("ScanSettingName") = txtScanSetting.Text
             Else
                 drscansetting("Scan_Setting_ID") = lkpscansettings.EditValue
