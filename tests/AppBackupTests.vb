@@ -116,6 +116,7 @@ Public Class AppBackupTests
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
         Dim dvKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
         Dim oldBackup As Object = dvKey.GetValue("BackupLocation"), oldRestore As Object = dvKey.GetValue("RestoreLocation")
+        Dim oldMask As Integer = umask(0)
         Dim root As String = Scratch("C12Data")
         Dim target As String = Path.Combine(Path.GetTempPath(), "C12Backups" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(target)
@@ -163,6 +164,7 @@ Public Class AppBackupTests
             Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from RDB$RELATIONS where RDB$RELATION_NAME = 'C12MARK'")))
         Finally
+            umask(oldMask)
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()
             dvKey.SetValue("BackupLocation", oldBackup)
             dvKey.SetValue("RestoreLocation", If(oldRestore, ""))
@@ -207,7 +209,8 @@ Public Class AppBackupTests
         End Try
     End Sub
 
-    ' A restore from a folder that holds no backup fails, says so, and leaves the database working.
+    ' A restore from a folder that holds a document but no backup of the index and database fails,
+    ' says so, and puts the documents and the database back from its safe point.
     <Fact>
     Public Sub RestoreFromAFolderThatIsNotABackupFailsAndKeepsTheDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
@@ -215,6 +218,11 @@ Public Class AppBackupTests
         Dim notBackup As String = Path.Combine(Path.GetTempPath(), "C12NotBackup" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(notBackup)
         File.WriteAllText(Path.Combine(notBackup, "DVbackconf.dvf"), "not a backup" & vbCrLf)
+        Directory.CreateDirectory(Path.Combine(notBackup, "Full 01-Jan-2026 10.00/Docs/FD99999912"))
+        File.WriteAllText(Path.Combine(notBackup, "FL99999912.txt"), "not this one")
+        Dim zip As New DevelopDotNet.Compression.ZipArchive(Path.Combine(notBackup, "Full 01-Jan-2026 10.00/Docs/FD99999912/FL99999912.txt.zip"), FileMode.CreateNew)
+        zip.Add(Path.Combine(notBackup, "FL99999912.txt"))
+        zip.Close()
         Try
             Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
             Dim rst As New frmBackupRestore(False)
@@ -285,10 +293,15 @@ Public Class AppBackupTests
     End Sub
 
     ' C13: optimising (Options > Optimize, or frmOptimize at start) backs the database up and
-    ' restores it through Firebird's services: a new database file with the same data, no safe point left.
+    ' restores it through Firebird's services: a new database file with the same data, no safe point
+    ' left, only the program's new connection attached; the temp folder Melranex, made as the e-mail
+    ' export makes it, is not writable for the database server.
     <Fact>
     Public Sub OptimiseBacksUpAndRestoresTheDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
+        RemoveFolder(Path.GetTempPath() & "Melranex")
+        Directory.CreateDirectory(Path.GetTempPath() & "Melranex")
+        Process.Start("chmod", "755 " & Path.GetTempPath() & "Melranex").WaitForExit()
         Dim oldMask As Integer = umask(0)
         Dim root As String = Scratch("C13Data")
         Try
@@ -299,6 +312,7 @@ Public Class AppBackupTests
             Assert.True(File.GetLastWriteTime(root & "Tab/DVPro.FDB") > before)
             Assert.False(Directory.Exists(root & "Tab1"))
             Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
+            Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from MON$ATTACHMENTS where MON$SYSTEM_FLAG = 0 and MON$ATTACHMENT_ID <> current_connection")))
         Finally
             umask(oldMask)
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()

@@ -377,6 +377,8 @@ Partial Module MainModule
 
             Start_Service()
 
+            ' The connection being replaced is closed, so it holds the database no longer.
+            objDB.Dispose()
             objDB = New clsDBOperation(connectionString)
 
         Catch ex As Exception

@@ -165,15 +165,18 @@ Public Class clsOptimize
     End Function
 
     Private Sub BackUpDB()
-        Dim bak As New FbBackup
+        Dim bak As New FbStreamingBackup
         Try
 
             Directory.CreateDirectory(Path.GetTempPath() & "Melranex")
             bak.ConnectionString = connectionString
-            bak.Verbose = True
             bak.Options = FbBackupFlags.IgnoreLimbo
-            bak.BackupFiles.Add(New FbBackupFile((Path.GetTempPath() & "Melranex\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileLen(Path.GetDirectoryName(strDocsLocation) & "\Tab\DVPro.FDB")))
-            bak.Execute()
+            ' The backup streams through this process, which writes DVPro.gbk: the temp folder need
+            ' not be writable for the database server, whoever made it.
+            Using gbk As New FileStream((Path.GetTempPath() & "Melranex\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileMode.Create)
+                bak.OutputStream = gbk
+                bak.Execute()
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
 
@@ -185,7 +188,6 @@ Public Class clsOptimize
             CreateSafePoint()
             RestoreDB()
             DeleteSafePoint()
-            Call OpenConnection()
         Catch ex As Exception
             WriteLog(ex.ToString)
 
@@ -205,14 +207,16 @@ Public Class clsOptimize
         Try
             Directory.CreateDirectory(Path.GetDirectoryName(strDocsLocation) & "\Tab")
 
-            Dim bakRes As New FbRestore
+            Dim bakRes As New FbStreamingRestore
             bakRes.Options = FbRestoreFlags.Create Or FbRestoreFlags.Replace
             bakRes.PageSize = 4096
-            bakRes.BackupFiles.Add(New FbBackupFile((Path.GetTempPath() & "Melranex\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileLen(Path.GetTempPath() & "Melranex\DVPro.gbk")))
             bakRes.Verbose = True
             bakRes.ConnectionString = connectionString
 
-            bakRes.Execute()
+            Using gbk As New FileStream((Path.GetTempPath() & "Melranex\DVPro.gbk").Replace("\", Path.DirectorySeparatorChar), FileMode.Open, FileAccess.Read)
+                bakRes.InputStream = gbk
+                bakRes.Execute()
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
 

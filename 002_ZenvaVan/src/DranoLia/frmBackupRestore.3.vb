@@ -86,8 +86,16 @@ Partial Public Class frmBackupRestore
                 strRestoreDBVer = sr.ReadLine
                 sr.Close()
             End If
-            objStorage = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & strDBLocation & "'")
-            objStorage.Get()
+            Try
+                objStorage = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & strDBLocation & "'")
+                objStorage.Get()
+            Catch ex As Exception
+                ' Without WMI (not to be had under Mono) the free space is unknown: the check is
+                ' skipped and a safe point is made.
+                WriteLog(ex.ToString)
+                blnCreateSafePoint = True
+                Return 0
+            End Try
 
             ' WMI reports FreeSpace as an unsigned 64-bit value, which is passed through a string
             ' to compare as Long. Result 0 means the backup fits beside the current data, and a
