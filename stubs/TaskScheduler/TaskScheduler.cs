@@ -96,8 +96,10 @@ namespace TaskScheduler
         public void Save()
         {
             Directory.CreateDirectory(ScheduledTasks.Folder);
+            // The program is saved under this machine's path form (callers join it with "\"), so the
+            // saved command runs as it stands and the program finds the libraries beside it.
             var x = new XElement("Task", new XAttribute("Name", Name),
-                new XElement("ApplicationName", ApplicationName ?? ""), new XElement("Parameters", Parameters ?? ""),
+                new XElement("ApplicationName", (ApplicationName ?? "").Replace('\\', Path.DirectorySeparatorChar)), new XElement("Parameters", Parameters ?? ""),
                 new XElement("WorkingDirectory", WorkingDirectory ?? ""), new XElement("AccountName", AccountName ?? ""));
             foreach (Trigger t in Triggers)
                 x.Add(new XElement("DailyTrigger", new XAttribute("Hour", t.StartHour), new XAttribute("Minute", t.StartMinute)));
