@@ -278,6 +278,168 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+#Region "Rename Treelist Node"
+
+    Private Sub trvExplorer_CellValueChanged(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CellValueChangedEventArgs) Handles trvExplorer.CellValueChanged
+        Try
+            If blnRename = True Then
+                Dim strmesg, ar_strmesg(), folderid, strParentPath As String
+                Dim i, j As Int16
+                Dim obj As Object
+
+                strmesg = tempnode.GetDisplayText(0)
+                If strmesg.Trim = "" Then
+                    trvExplorer.SetFocusedNode(tempnode)
+                    trvExplorer.FocusedNode.SetValue(0, strOldObjName)
+                    trvExplorer.OptionsBehavior.Editable = True
+                    trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
+                    trvExplorer.Columns(0).OptionsColumn.AllowEdit = True
+                    trvExplorer.OptionsSelection.InvertSelection = True
+                    Exit Sub
+                Else
+                    If Checkstring(strmesg.Trim, "/\" & ":" & "*" & "?" & "<" & ">|" & "" & """") Or strmesg.ToString.Trim.StartsWith(".") Then
+                        XtraMessageBox.Show(Message("A62") & vbCrLf & "\/:*?<>| ", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                        trvExplorer.SetFocusedNode(tempnode)
+                        trvExplorer.FocusedNode.SetValue(0, strOldObjName)
+                        trvExplorer.OptionsBehavior.Editable = True
+                        trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
+                        trvExplorer.Columns(0).OptionsColumn.AllowEdit = True
+                        trvExplorer.OptionsSelection.InvertSelection = True
+                        Exit Sub
+                    Else
+                        trvExplorer.SetFocusedNode(tempnode)
+                        trvExplorer.OptionsBehavior.Editable = True
+                        trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
+                        trvExplorer.Columns(0).OptionsColumn.AllowEdit = True
+                        trvExplorer.OptionsSelection.InvertSelection = True
+                        If strmesg.ToString.Trim.EndsWith(".") Then
+                            strmesg = strmesg.ToString.TrimEnd(".")
+                            trvExplorer.FocusedNode.SetValue(0, strmesg)
+                        End If
+                        obj = trvExplorer.FocusedNode.RootNode.Tag
+                        If obj = "DV" Then 'Not Local Drive
+                            If strOldObjName <> strmesg Then
+                                strParentPath = GetPath(System.IO.Path.GetFileNameWithoutExtension(tempnode.GetDisplayText(1)), "N")
+                                ar_strmesg = strParentPath.Split(">")
+                                If (System.IO.Path.GetDirectoryName(ar_strmesg(1)) & "\" & strmesg.ToString).ToString.Length > 256 Then
+                                    trvExplorer.SetFocusedNode(tempnode)
+                                    trvExplorer.FocusedNode.SetValue(0, strOldObjName)
+                                    trvExplorer.OptionsBehavior.Editable = True
+                                    XtraMessageBox.Show(Message("A99"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                                    Exit Sub
+                                End If
+                                If tempnode.GetDisplayText(1).Length = 10 Then 'Root Folder: a cabinet, named in DRAWER
+                                    If objDB.cmdExecuteScalar("SELECT COUNT(*) FROM DRAWER WHERE FOLDERID <> '" & tempnode.GetDisplayText(1).ToString & "' AND UPPER(DRAWERNAME) = '" & Trim(tempnode.GetDisplayText(0).Replace("'", "''").ToUpper) & "'", False) > 0 Then 'False:=Docsvault 4.0 connection
+                                        XtraMessageBox.Show(Message("A22") & tempnode.GetDisplayText(0) & " " & Message("A24"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                                        trvExplorer.SetFocusedNode(tempnode)
+                                        trvExplorer.FocusedNode.SetValue(0, strOldObjName)
+                                        trvExplorer.OptionsBehavior.Editable = True
+                                        Exit Sub
+                                    End If
+                                    trvExplorer.SetFocusedNode(tempnode)
+                                    trvExplorer.FocusedNode.SetValue(0, Trim(Replace(strmesg, "'", "''")))
+                                    trvExplorer.OptionsBehavior.Editable = False
+                                    trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
+                                    trvExplorer.Columns(0).OptionsColumn.AllowEdit = False
+                                    trvExplorer.OptionsSelection.InvertSelection = True
+                                    objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "' where FOLDERID='" & tempnode.GetDisplayText(1).ToString & "'", Nothing, Nothing)
+                                    objDB.cmdExecuteNonQuery("UPDATE DRAWER SET DRAWERNAME = @NAME WHERE FOLDERID = @FID", New ArrayList({"NAME", "FID"}), New ArrayList({Trim(strmesg), tempnode.GetDisplayText(1)}))
+                                    blnRename = False
+
+                                Else ' if child of root folder
+
+                                    folderid = tempnode.GetDisplayText(1).Substring(tempnode.GetDisplayText(1).LastIndexOf("\") - 10, 10)
+                                    If objDB.cmdExecuteScalar("Select count(*) from FOLDERSTRUCTURE where FOLDERHEADER='" & folderid.ToString & "' and UPPER(FOLDERNAME) ='" & Trim(tempnode.GetDisplayText(0).Replace("'", "''").ToUpper) & "' AND FOLDERDELETEFLAG ='N' and Folderid <> '" & System.IO.Path.GetFileName(tempnode.GetDisplayText(1)) & "'", False) > 0 Then 'False:=Docsvault 4.0 connection
+                                        XtraMessageBox.Show(Message("A23") & " " & tempnode.GetDisplayText(0) & " " & Message("A24"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                                        trvExplorer.SetFocusedNode(tempnode)
+                                        trvExplorer.FocusedNode.SetValue(0, Trim(Replace(strmesg, "'", "''")))
+                                        trvExplorer.OptionsBehavior.Editable = True
+                                        If blnthumbnail <> True Then
+                                            CType(objMain.gvActiveView, GridView).OptionsSelection.InvertSelection = True
+                                        End If
+                                        Exit Sub
+                                    End If
+                                    objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'  where FOLDERID='" & System.IO.Path.GetFileName(tempnode.GetDisplayText(1)) & "'", Nothing, Nothing)
+                                    blnRename = False
+                                End If
+
+                                For i = 0 To tcmain.TabPages.Count - 1
+                                    ' Rename tab Name              
+                                    If tcmain.TabPages.Item(i).Tag = tempnode.GetDisplayText(1) Then
+                                        tcmain.TabPages.Item(i).Text = strmesg
+                                    End If
+
+
+                                    If tcmain.TabPages.Item(i).Tag = System.IO.Path.GetDirectoryName(tempnode.GetDisplayText(0)) Then
+                                        EditHashTable(System.IO.Path.GetFileName(System.IO.Path.GetDirectoryName(tempnode.GetDisplayText(0))), True)
+                                    End If
+
+                                    ' Rename tab Path
+                                    If tcmain.TabPages.Item(i).Tag = "DV" Or tcmain.TabPages.Item(i).Tag = System.IO.Path.GetDirectoryName(tempnode.GetDisplayText(1)) Then
+                                        For j = 0 To gvActiveView.RowCount - 1
+                                            If Not IsDBNull(gvActiveView.GetRowCellValue(j, "Path")) Then
+                                                If gvActiveView.GetRowCellValue(j, "Path") = tempnode.GetDisplayText(1) Then
+                                                    gvActiveView.SetRowCellValue(j, "Name", Trim(Replace(strmesg, "'", "''")))
+                                                End If
+                                            End If
+                                        Next
+                                    End If
+                                Next
+
+                                EditHashTable(System.IO.Path.GetFileName(trvExplorer.FocusedNode.ParentNode.Item(1).ToString), True)
+                                trvExplorer.SetFocusedNode(preNode)
+                            End If
+                        ElseIf obj = "LC" Then
+                            Dim strOldpath, strNewPath As String
+                            strOldpath = trvExplorer.FocusedNode.Item("Path")
+                            strNewPath = System.IO.Path.GetDirectoryName(strOldpath) & "\" & strmesg
+                            System.IO.Directory.Move(strOldpath, strNewPath)
+                            trvExplorer.FocusedNode.Item("Path") = strNewPath
+                            RenameTreeListNodes(trvExplorer.FocusedNode, strOldpath, strNewPath)
+                            For i = 0 To tcmain.TabPages.Count - 1
+                                If tcmain.TabPages.Item(i).Tag.ToString.StartsWith("<") = False Then
+                                    If tcmain.TabPages.Item(i).Tag = strOldpath Then
+                                        tcmain.TabPages.Item(i).Text = Trim(Replace(strmesg, "'", "''"))
+                                        tcmain.TabPages.Item(i).Tag = strNewPath
+                                        Exit For
+                                    Else
+                                        If InStr(tcmain.TabPages.Item(i).Tag, strOldpath) > 0 Then tcmain.TabPages.Item(i).Tag = Replace(tcmain.TabPages.Item(i).Tag, strOldpath, strNewPath)
+                                    End If
+                                End If
+                            Next
+                            trvExplorer.FocusedNode.SetValue(0, Trim(Replace(strmesg, "'", "''")))
+                        End If
+                        trvExplorer.OptionsBehavior.Editable = False
+                        trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
+                        trvExplorer.Columns(0).OptionsColumn.AllowEdit = False
+                        trvExplorer.OptionsSelection.InvertSelection = True
+                    End If
+                End If
+            End If
+
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    'Rename Treelist nodes
+    Function RenameTreeListNodes(ByVal parentNode As TreeListNode, ByVal strOldPath As String, ByVal strNewPath As String)
+        Try
+            If parentNode Is Nothing = False Then
+                Dim childNode As TreeListNode
+                For Each childNode In parentNode.Nodes
+                    childNode.Item("Path") = Replace(childNode.Item("Path"), strOldPath, strNewPath)
+                    RenameTreeListNodes(childNode, strOldPath, strNewPath)
+                Next
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then MessageBox.Show(ex.ToString)
+        End Try
+    End Function
+#End Region
+
     Private Sub mnuMelranexonWeb_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuMelranexonWeb.ItemClick
         Try
             ' If the page cannot be opened, message A213 is shown instead of logging the

@@ -661,8 +661,13 @@ namespace DevExpress.XtraTreeList
 
         protected override void OnMouseDown(MouseEventArgs e)
         {
-            // A right click focuses the node under the mouse, as a click does.
-            if (e.Button == MouseButtons.Right) { var t = GetNodeAt(e.Location); if (t != null && SelectedNode != t) SelectedNode = t; }
+            // A press of either button on a node (not on its expand button) focuses it before the tree's mouse and click
+            // events, as in a DevExpress tree.
+            if (e.Button == MouseButtons.Right || e.Button == MouseButtons.Left)
+            {
+                var t = HitTest(e.Location);
+                if (t.Node != null && t.Location != TreeViewHitTestLocations.PlusMinus && SelectedNode != t.Node) SelectedNode = t.Node;
+            }
             base.OnMouseDown(e); owner.ForwardMouseDown(Translate(e));
         }
         MouseEventArgs Translate(MouseEventArgs e) { Point p = owner.PointToClient(PointToScreen(e.Location)); return new MouseEventArgs(e.Button, e.Clicks, p.X, p.Y, e.Delta); }
@@ -672,7 +677,13 @@ namespace DevExpress.XtraTreeList
         protected override void OnNodeMouseClick(TreeNodeMouseClickEventArgs e) { base.OnNodeMouseClick(e); }
         protected override void OnClick(EventArgs e) { base.OnClick(e); owner.ForwardClick(e); }
         protected override void OnDoubleClick(EventArgs e) { base.OnDoubleClick(e); owner.ForwardDoubleClick(e); }
-        protected override void OnKeyDown(KeyEventArgs e) { base.OnKeyDown(e); owner.ForwardKeyDown(e); }
+        protected override void OnKeyDown(KeyEventArgs e)
+        {
+            base.OnKeyDown(e);
+            owner.ForwardKeyDown(e);
+            // Enter opens the focused node's editor in an editable tree.
+            if (e.KeyData == Keys.Enter && owner.OptionsBehavior.Editable && !e.Handled) owner.ShowEditor();
+        }
         protected override void OnKeyUp(KeyEventArgs e) { base.OnKeyUp(e); owner.ForwardKeyUp(e); }
         protected override void OnKeyPress(KeyPressEventArgs e) { base.OnKeyPress(e); owner.ForwardKeyPress(e); }
         protected override void OnDragEnter(DragEventArgs e) { base.OnDragEnter(e); owner.ForwardDragEnter(e); }

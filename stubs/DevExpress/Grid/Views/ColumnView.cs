@@ -141,8 +141,10 @@ namespace DevExpress.XtraGrid.Views.Base
         public ShowButtonModeEnum ShowButtonMode { get; set; }
         public ScrollVisibility HorzScrollVisibility { get; set; }
         public ScrollVisibility VertScrollVisibility { get; set; }
-        public BaseEdit ActiveEditor { get { return null; } }
-        public bool IsEditing { get { return false; } }
+        internal BaseEdit activeEditor;
+        /// <summary>The in-place editor of the cell being edited (Nothing when no cell is).</summary>
+        public BaseEdit ActiveEditor { get { return activeEditor; } }
+        public bool IsEditing { get { return activeEditor != null; } }
         public int SourceRowHandle { get; internal set; } = GridControl.InvalidRowHandle;
         public object SourceRow { get { return ParentView is ColumnView p ? p.GetRow(SourceRowHandle) : null; } }
         internal abstract bool MultiSelectEnabled { get; }
@@ -515,7 +517,11 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool PostEditor() { return true; }
         public void CloseEditor() { }
         public void HideEditor() { }
-        public void ShowEditor() { var e = new CancelEventArgs(); ShowingEditor?.Invoke(this, e); if (!e.Cancel) ShownEditor?.Invoke(this, EventArgs.Empty); }
+        public void ShowEditor() { if (ShowEditorOnDisplay()) return; var e = new CancelEventArgs(); ShowingEditor?.Invoke(this, e); if (!e.Cancel) ShownEditor?.Invoke(this, EventArgs.Empty); }
+        /// <summary>Opens the focused cell's editor on a display that edits in place; false when the view has none.</summary>
+        internal virtual bool ShowEditorOnDisplay() { return false; }
+        internal void RaiseShownEditor() { ShownEditor?.Invoke(this, EventArgs.Empty); }
+        internal void RaiseHiddenEditor() { HiddenEditor?.Invoke(this, EventArgs.Empty); }
         internal bool RaiseShowingEditor() { var e = new CancelEventArgs(); ShowingEditor?.Invoke(this, e); return !e.Cancel; }
         public void CancelUpdateCurrentRow() { }
         public bool ValidateEditor() { return true; }
