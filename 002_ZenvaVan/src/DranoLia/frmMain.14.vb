@@ -163,16 +163,15 @@ Partial Public Class frmMain
                             Exit Sub
                         Else
                             strOldObjName = gvActiveView.GetFocusedRowCellValue("Name")
-                            ' All columns except Name are locked first, so the Enter key sent
-                            ' below can only open the Name cell's editor. SendKeys goes to
-                            ' whichever control holds focus, so focus must already be on the grid.
+                            ' All columns except Name are locked first, so the editor opened
+                            ' below can only be the Name cell's.
                             gvActiveView.FocusedColumn = gvActiveView.Columns.Item("Name")
                             gvActiveView.OptionsBehavior.Editable = True
                             For i = 0 To gvActiveView.Columns.Count - 1
                                 gvActiveView.Columns(i).OptionsColumn.AllowEdit = False
                             Next
                             gvActiveView.Columns.Item("Name").OptionsColumn.AllowEdit = True
-                            SendKeys.Send("{ENTER}")
+                            gvActiveView.ShowEditor()
                             Exit Sub
                         End If
                     End If
@@ -192,7 +191,7 @@ Partial Public Class frmMain
                         gvActiveView.Columns(i).OptionsColumn.AllowEdit = False
                     Next
                     gvActiveView.Columns.Item("Name").OptionsColumn.AllowEdit = True
-                    SendKeys.Send("{ENTER}")
+                    gvActiveView.ShowEditor()
             End Select
         Catch ex As Exception
             WriteLog(ex.ToString())
@@ -251,13 +250,13 @@ Partial Public Class frmMain
                     ' editing.
                     tempnode = trvExplorer.FocusedNode
                     trvExplorer.OptionsBehavior.Editable = True
-                    ' Only the Name column (index 0) is editable, so the Enter key opens its
-                    ' editor and not the Path column's.
+                    ' Only the Name column (index 0) is editable, so the editor opened below
+                    ' is its and not the Path column's.
                     trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
                     trvExplorer.Columns(0).OptionsColumn.AllowEdit = True
                     trvExplorer.OptionsSelection.InvertSelection = True
                     blnRename = True
-                    SendKeys.Send("{ENTER}")
+                    trvExplorer.ShowEditor()
                 Case "LC"
                     Select Case trvExplorer.FocusedNode.Tag
                         Case "LC"
@@ -280,7 +279,7 @@ Partial Public Class frmMain
                     trvExplorer.Columns(0).OptionsColumn.AllowEdit = True
                     trvExplorer.OptionsSelection.InvertSelection = True
                     blnRename = True
-                    SendKeys.Send("{ENTER}")
+                    trvExplorer.ShowEditor()
             End Select
 
         Catch ex As Exception

@@ -217,8 +217,8 @@ Public Class frmVersionViewer
     End Sub
 
     ''' <summary>
-    ''' Note editing unlocks only column 6, the version note. SendKeys ENTER opens the editor on the
-    ''' focused cell. Editing is switched off again when the value is saved or the focused row
+    ''' Note editing unlocks only column 6, the version note, and opens the editor on the focused
+    ''' cell. Editing is switched off again when the value is saved or the focused row
     ''' changes.
     ''' </summary>
     Private Sub popEditNotes_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popEditNotes.ItemClick
@@ -233,8 +233,8 @@ Public Class frmVersionViewer
             gvVersion.FocusedColumn = gvVersion.Columns(6)
             ' Holds the note as it was before editing.
             strcolname = CStr(gvVersion.GetRowCellValue(gvVersion.FocusedRowHandle, gvVersion.Columns(6)))
-            SendKeys.Send("{ENTER}")
             gdVersion.Focus()
+            gvVersion.ShowEditor()
             blnEditflag = True
         Catch ex As Exception
             WriteLog(ex.ToString())
