@@ -16,15 +16,24 @@ Public Class AppGridTests
         Return Nothing
     End Function
 
+    ' The start, with the vault's root shown (a folder an earlier test removed is not).
+    Private Shared Sub Start()
+        Docs.Start()
+        objMain.trvExplorer.SetFocusedNode(objMain.trvExplorer.Nodes(0))
+        objMain.FillTabPage()
+    End Sub
+
     ' Types text into the editor that has the focus in c and presses Enter there (the key goes
-    ' through the control's key processing as a pressed key does).
+    ' through the control's key processing, then to the control, as the message loop hands it on).
     Private Shared Sub Type(c As Control, text As String)
         Application.DoEvents()
         Dim box As Control = Focused(c)
         Assert.IsAssignableFrom(Of TextBoxBase)(box)
         box.Text = text
         Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(box.Handle, &H100, New IntPtr(CInt(Keys.Enter)), IntPtr.Zero)
-        box.PreProcessMessage(m)
+        If Not box.PreProcessMessage(m) Then
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, New Object() {m})
+        End If
         Application.DoEvents()
     End Sub
 
@@ -32,7 +41,7 @@ Public Class AppGridTests
     ' name typed there renames the folder.
     <Fact>
     Public Sub RenameInGrid()
-        Docs.Start()
+        Start()
         Dim cab() As String = Nothing
         Try
             cab = Docs.NewCabinet("C2 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
@@ -47,6 +56,25 @@ Public Class AppGridTests
             Docs.Handler(objMain, "mnuRename_ItemClick")
             Type(objMain.gvActiveView.GridControl, "New name")
             Assert.Equal("New name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+        End Try
+    End Sub
+
+    ' C2: Rename in the tree's menu on a folder node opens the node's editor; the name typed there
+    ' renames the folder (the main window's tree CellValueChanged).
+    <Fact>
+    Public Sub RenameInTree()
+        Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = Docs.NewCabinet("C2 tree " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
+            Dim id As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            objMain.trvExplorer.SetFocusedNode(Docs.TreeNode(id))
+            Docs.Handler(objMain, "popRenameTree_ItemClick")
+            Type(objMain.trvExplorer, "Tree name")
+            Assert.Equal("Tree name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
         Finally
             If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
         End Try
