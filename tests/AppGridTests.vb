@@ -23,6 +23,15 @@ Public Class AppGridTests
         objMain.FillTabPage()
     End Sub
 
+    ' Folder folderId open in the main window in the details view (the grid), item id focused.
+    Private Shared Sub Details(folderId As String, id As String)
+        Docs.OpenFolder(folderId, id)
+        If blnthumbnail Then
+            Docs.Handler(objMain, "tbtnThumbnail_ItemClick")
+            Docs.OpenFolder(folderId, id)
+        End If
+    End Sub
+
     ' Types text into the editor that has the focus in c and presses Enter there (the key goes
     ' through the control's key processing, then to the control, as the message loop hands it on).
     Private Shared Sub Type(c As Control, text As String)
@@ -47,11 +56,7 @@ Public Class AppGridTests
             cab = Docs.NewCabinet("C2 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
             Dim id As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
-            Docs.OpenFolder(cab(1), id)
-            If blnthumbnail Then
-                Docs.Handler(objMain, "tbtnThumbnail_ItemClick")
-                Docs.OpenFolder(cab(1), id)
-            End If
+            Details(cab(1), id)
             blnClickOnGrid = True
             Docs.Handler(objMain, "mnuRename_ItemClick")
             Type(objMain.gvActiveView.GridControl, "New name")
@@ -77,6 +82,34 @@ Public Class AppGridTests
             Assert.Equal("Tree name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
         Finally
             If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+        End Try
+    End Sub
+
+    ' C6: a file with a second version; in frmVersionViewer the notes menu opens version 1's note
+    ' editor and the note typed there is stored.
+    <Fact>
+    Public Sub VersionNote()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c6g" & Guid.NewGuid().ToString("N"))
+        Try
+            cab = Docs.NewCabinet("C6 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
+            Dim one As String = Docs.FileId(cab(1), "one.txt")
+            Docs.NewVersion(cab(1), one, dir & "out", "version two", "second")
+
+            Dim v As New frmVersionViewer(one)
+            v.Show()
+            Application.DoEvents()
+            v.gvVersion.FocusedRowHandle = v.gvVersion.LocateByValue("VERSION", 1)
+            Docs.Handler(v, "popEditNotes_ItemClick")
+            Type(v.gdVersion, "the first one")
+            v.Dispose()
+            Assert.Equal("the first one", CStr(Docs.Scalar("select VERSIONNOTE from FILEVERSION where FILEID starting with @p0 and VERSION = 1", one)))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+            If IO.Directory.Exists(dir & "out") Then IO.Directory.Delete(dir & "out", True)
         End Try
     End Sub
 End Class
