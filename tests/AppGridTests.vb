@@ -112,4 +112,33 @@ Public Class AppGridTests
             If IO.Directory.Exists(dir & "out") Then IO.Directory.Delete(dir & "out", True)
         End Try
     End Sub
+
+    ' Sends a window message to control c, as the message loop hands it on.
+    Private Shared Sub Send(c As Control, msg As Integer, wParam As Integer, lParam As Integer)
+        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(c.Handle, msg, New IntPtr(wParam), New IntPtr(lParam))
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {m})
+        Application.DoEvents()
+    End Sub
+
+    ' C11: in Options a click on a node of the left tree shows its page, and so does an arrow key.
+    <Fact>
+    Public Sub OptionsTreeSwitchesPage()
+        Start()
+        Dim f As New frmOptions
+        Try
+            f.Show()
+            Application.DoEvents()
+            Dim tv As TreeView = f.trvOptions.Controls.OfType(Of TreeView)().Single()
+            Dim tasks As TreeNode = tv.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Tasks")
+            Dim p As Point = New Point(tasks.Bounds.X + 5, tasks.Bounds.Y + tasks.Bounds.Height \ 2)
+            Send(tv, &H201, 1, (p.Y << 16) Or p.X)
+            Send(tv, &H202, 0, (p.Y << 16) Or p.X)
+            Assert.Equal(2, f.tcOptions.SelectedTabPageIndex)
+            Send(tv, &H100, Keys.Down, 0)
+            Send(tv, &H101, Keys.Down, 0)
+            Assert.Equal("Profiles/Properties", f.lblSelectedBar.Text)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
 End Class
