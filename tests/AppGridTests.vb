@@ -113,6 +113,33 @@ Public Class AppGridTests
         End Try
     End Sub
 
+    ' C3: in the import form a new value typed into a property's cell is shown there and stored
+    ' with the imported files.
+    <Fact>
+    Public Sub ImportPropertyValueTyped()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c3g" & Guid.NewGuid().ToString("N"))
+        Dim author As String = "Author " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim shown As String = Nothing
+        Try
+            cab = Docs.NewCabinet("C3 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir), Sub(af)
+                                                                             af.gvProp.FocusedRowHandle = af.gvProp.LocateByValue("PROPERTYNAME", "Author")
+                                                                             af.gvProp.FocusedColumn = af.gvProp.Columns("DEFAULTVALUE")
+                                                                             af.gvProp.ShowEditor()
+                                                                             Type(af.gdProp, author)
+                                                                             shown = CStr(af.gdProp.Controls.OfType(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of DataGridView)()).Single().CurrentCell.FormattedValue)
+                                                                         End Sub)
+            Assert.Equal(author, shown)
+            Assert.Equal(author, CStr(Docs.Scalar("select PROPERTYVALUE from FILEPROFILE where FILEID = @p0 and PROPERTYID = 'PR0001'", Docs.FileId(cab(1), "one.txt"))))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            Docs.Exec("delete from PROPERTYVALUE where PROPERTYVALUE = @p0", author)
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     ' Sends a window message to control c, as the message loop hands it on.
     Private Shared Sub Send(c As Control, msg As Integer, wParam As Integer, lParam As Integer)
         Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(c.Handle, msg, New IntPtr(wParam), New IntPtr(lParam))
