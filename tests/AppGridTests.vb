@@ -39,10 +39,15 @@ Public Class AppGridTests
         Dim box As Control = Focused(c)
         Assert.IsAssignableFrom(Of TextBoxBase)(box)
         box.Text = text
-        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(box.Handle, &H100, New IntPtr(CInt(Keys.Enter)), IntPtr.Zero)
-        If Not box.PreProcessMessage(m) Then
-            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, New Object() {m})
-        End If
+        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        If Not box.PreProcessMessage(m) Then Send(box, &H100, Keys.Enter, 0)
+        Application.DoEvents()
+    End Sub
+
+    ' Sends a window message to control c, as the message loop hands it on.
+    Private Shared Sub Send(c As Control, msg As Integer, wParam As Integer, lParam As Integer)
+        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(c.Handle, msg, New IntPtr(wParam), New IntPtr(lParam))
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {m})
         Application.DoEvents()
     End Sub
 
@@ -85,8 +90,8 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' C6: a file with a second version; in frmVersionViewer the notes menu opens version 1's note
-    ' editor and the note typed there is stored.
+    ' C6: a file with a second version (checked in); in frmVersionViewer the notes menu opens
+    ' version 1's note editor and the note typed there is stored.
     <Fact>
     Public Sub VersionNote()
         Start()
@@ -138,13 +143,6 @@ Public Class AppGridTests
             Docs.Exec("delete from PROPERTYVALUE where PROPERTYVALUE = @p0", author)
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
-    End Sub
-
-    ' Sends a window message to control c, as the message loop hands it on.
-    Private Shared Sub Send(c As Control, msg As Integer, wParam As Integer, lParam As Integer)
-        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(c.Handle, msg, New IntPtr(wParam), New IntPtr(lParam))
-        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {m})
-        Application.DoEvents()
     End Sub
 
     ' C11: in Options a click on a node of the left tree shows its page, and so does an arrow key.

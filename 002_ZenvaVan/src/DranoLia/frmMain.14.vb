@@ -251,7 +251,7 @@ Partial Public Class frmMain
                     tempnode = trvExplorer.FocusedNode
                     trvExplorer.OptionsBehavior.Editable = True
                     ' Only the Name column (index 0) is editable, so the editor opened below
-                    ' is its and not the Path column's.
+                    ' is the Name cell's, not the Path cell's.
                     trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
                     trvExplorer.Columns(0).OptionsColumn.AllowEdit = True
                     trvExplorer.OptionsSelection.InvertSelection = True
