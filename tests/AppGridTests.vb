@@ -1,0 +1,169 @@
+Imports Xunit
+Imports DranoLia
+Imports DranoLia.MainModule
+Imports Docs = Tests.AppDocumentsTests
+
+' 002 App: editing in place in the main window's tree and grid and in the forms' grids, driven as
+' the screen drives them (menu item, text typed into the editor that opens, Enter), on DVPro.FDB.
+<Collection("DVPro client")>
+Public Class AppGridTests
+
+    ' The control holding the keyboard focus inside c.
+    Private Shared Function Focused(c As Control) As Control
+        For Each ch As Control In c.Controls
+            If ch.ContainsFocus Then Return If(Focused(ch), ch)
+        Next
+        Return Nothing
+    End Function
+
+    ' The start, with the vault's root shown (a folder an earlier test removed is not).
+    Private Shared Sub Start()
+        Docs.Start()
+        objMain.trvExplorer.SetFocusedNode(objMain.trvExplorer.Nodes(0))
+        objMain.FillTabPage()
+    End Sub
+
+    ' Folder folderId open in the main window in the details view (the grid), item id focused.
+    Private Shared Sub Details(folderId As String, id As String)
+        Docs.OpenFolder(folderId, id)
+        If blnthumbnail Then
+            Docs.Handler(objMain, "tbtnThumbnail_ItemClick")
+            Docs.OpenFolder(folderId, id)
+        End If
+    End Sub
+
+    ' Types text into the editor that has the focus in c and presses Enter there (the key goes
+    ' through the control's key processing, then to the control, as the message loop hands it on).
+    Private Shared Sub Type(c As Control, text As String)
+        Application.DoEvents()
+        Dim box As Control = Focused(c)
+        Assert.IsAssignableFrom(Of TextBoxBase)(box)
+        box.Text = text
+        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        If Not box.PreProcessMessage(m) Then Send(box, &H100, Keys.Enter, 0)
+        Application.DoEvents()
+    End Sub
+
+    ' Sends a window message to control c, as the message loop hands it on.
+    Private Shared Sub Send(c As Control, msg As Integer, wParam As Integer, lParam As Integer)
+        Dim m As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(c.Handle, msg, New IntPtr(wParam), New IntPtr(lParam))
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {m})
+        Application.DoEvents()
+    End Sub
+
+    ' C2: Edit > Rename on a folder's grid row (details view) opens the Name cell's editor; the
+    ' name typed there renames the folder.
+    <Fact>
+    Public Sub RenameInGrid()
+        Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = Docs.NewCabinet("C2 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
+            Dim id As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            Details(cab(1), id)
+            blnClickOnGrid = True
+            Docs.Handler(objMain, "mnuRename_ItemClick")
+            Type(objMain.gvActiveView.GridControl, "New name")
+            Assert.Equal("New name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+        End Try
+    End Sub
+
+    ' C2: Rename in the tree's menu on a folder node opens the node's editor; the name typed there
+    ' renames the folder (the main window's tree CellValueChanged).
+    <Fact>
+    Public Sub RenameInTree()
+        Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = Docs.NewCabinet("C2 tree " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
+            Dim id As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            objMain.trvExplorer.SetFocusedNode(Docs.TreeNode(id))
+            Docs.Handler(objMain, "popRenameTree_ItemClick")
+            Type(objMain.trvExplorer, "Tree name")
+            Assert.Equal("Tree name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+        End Try
+    End Sub
+
+    ' C6: a file with a second version (checked in); in frmVersionViewer the notes menu opens
+    ' version 1's note editor and the note typed there is stored.
+    <Fact>
+    Public Sub VersionNote()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c6g" & Guid.NewGuid().ToString("N"))
+        Try
+            cab = Docs.NewCabinet("C6 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
+            Dim one As String = Docs.FileId(cab(1), "one.txt")
+            Docs.NewVersion(cab(1), one, dir & "out", "version two", "second")
+
+            Dim v As New frmVersionViewer(one)
+            v.Show()
+            Application.DoEvents()
+            v.gvVersion.FocusedRowHandle = v.gvVersion.LocateByValue("VERSION", 1)
+            Docs.Handler(v, "popEditNotes_ItemClick")
+            Type(v.gdVersion, "the first one")
+            v.Dispose()
+            Assert.Equal("the first one", CStr(Docs.Scalar("select VERSIONNOTE from FILEVERSION where FILEID starting with @p0 and VERSION = 1", one)))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+            If IO.Directory.Exists(dir & "out") Then IO.Directory.Delete(dir & "out", True)
+        End Try
+    End Sub
+
+    ' C3: in the import form a new value typed into a property's cell is shown there and stored
+    ' with the imported files.
+    <Fact>
+    Public Sub ImportPropertyValueTyped()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c3g" & Guid.NewGuid().ToString("N"))
+        Dim author As String = "Author " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim shown As String = Nothing
+        Try
+            cab = Docs.NewCabinet("C3 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir), Sub(af)
+                                                                             af.gvProp.FocusedRowHandle = af.gvProp.LocateByValue("PROPERTYNAME", "Author")
+                                                                             af.gvProp.FocusedColumn = af.gvProp.Columns("DEFAULTVALUE")
+                                                                             af.gvProp.ShowEditor()
+                                                                             Type(af.gdProp, author)
+                                                                             shown = CStr(af.gdProp.Controls.OfType(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of DataGridView)()).Single().CurrentCell.FormattedValue)
+                                                                         End Sub)
+            Assert.Equal(author, shown)
+            Assert.Equal(author, CStr(Docs.Scalar("select PROPERTYVALUE from FILEPROFILE where FILEID = @p0 and PROPERTYID = 'PR0001'", Docs.FileId(cab(1), "one.txt"))))
+        Finally
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            Docs.Exec("delete from PROPERTYVALUE where PROPERTYVALUE = @p0", author)
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ' C11: in Options a click on a node of the left tree shows its page, and so does an arrow key.
+    <Fact>
+    Public Sub OptionsTreeSwitchesPage()
+        Start()
+        Dim f As New frmOptions
+        Try
+            f.Show()
+            Application.DoEvents()
+            Dim tv As TreeView = f.trvOptions.Controls.OfType(Of TreeView)().Single()
+            Dim tasks As TreeNode = tv.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Tasks")
+            Dim p As Point = New Point(tasks.Bounds.X + 5, tasks.Bounds.Y + tasks.Bounds.Height \ 2)
+            Send(tv, &H201, 1, (p.Y << 16) Or p.X)
+            Send(tv, &H202, 0, (p.Y << 16) Or p.X)
+            Assert.Equal(2, f.tcOptions.SelectedTabPageIndex)
+            Send(tv, &H100, Keys.Down, 0)
+            Send(tv, &H101, Keys.Down, 0)
+            Assert.Equal("Profiles/Properties", f.lblSelectedBar.Text)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+End Class
