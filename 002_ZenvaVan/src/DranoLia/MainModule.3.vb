@@ -73,8 +73,11 @@ Partial Module MainModule
 
             If objDB.blnDBpwd Then
                 objDB = Nothing
-                Dim dbfrm As New frmDBpwd
-                dbfrm.ShowDialog()
+                Dim dbfrm As New frmDBpwd(strDocsLocation & "Tab")
+                ' Cancelled, there is no connection to go on with; saved, the login starts again
+                ' with the password saved.
+                If dbfrm.ShowDialog() <> DialogResult.OK Then End
+                Return ServerLogin(blnDontVisible, blnFromApp)
             End If
 
             If objDB.blnConOpen Then
@@ -152,6 +155,8 @@ Partial Module MainModule
                     End Try
                     ' This is True even when reading the settings failed in the inner catch.
                     ServerLogin = True
+                    ' The Office add-ins wait for this before they send to the client.
+                    Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("LIn", "True")
                 Case CStr(2)
                     ServerLogin = False
                 Case CStr(3)

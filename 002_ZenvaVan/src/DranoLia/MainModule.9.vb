@@ -248,7 +248,7 @@ Namespace DranoLia
             Dim fs As IO.FileStream
             Dim Ds As DataSet = New DataSet
             Try
-                fs = New IO.FileStream(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\Zenvavan.xml", IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+                fs = New IO.FileStream(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml", IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
 
                 ' A blob that is Nothing or shorter than 10 bytes is not written. The file is
                 ' deleted and CheckXMLFile is called in its place.
@@ -261,22 +261,23 @@ Namespace DranoLia
                     fs.Close()
                     Windows.Forms.Application.DoEvents()
                     Ds.ReadXml(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
-                    ' Columns.Add throws if the settings already contain this column. The catch
-                    ' then logs the error, and the database update below is skipped.
-                    Ds.Tables(0).Columns.Add("scannersize", Type.GetType("System.String"))
-                    Ds.Tables(0).Rows(0)("scannersize") = "750,679"
-                    Ds.Tables(0).Columns.Add("ondblclickcheckoutfile", Type.GetType("System.String"))
-                    Ds.Tables(0).Rows(0)("ondblclickcheckoutfile") = "False"
-                    ' The file name's casing differs across these calls. Windows paths ignore
-                    ' case, so all of them name one file.
-                    If IO.File.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\Zenvavan.xml") Then
-                        IO.File.Delete(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\Zenvavan.xml")
+                    ' Settings of an older version get the two newer settings with their defaults.
+                    If Not Ds.Tables(0).Columns.Contains("scannersize") Then
+                        Ds.Tables(0).Columns.Add("scannersize", Type.GetType("System.String"))
+                        Ds.Tables(0).Rows(0)("scannersize") = "750,679"
                     End If
-                    Ds.WriteXml(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\Zenvavan.xml")
+                    If Not Ds.Tables(0).Columns.Contains("ondblclickcheckoutfile") Then
+                        Ds.Tables(0).Columns.Add("ondblclickcheckoutfile", Type.GetType("System.String"))
+                        Ds.Tables(0).Rows(0)("ondblclickcheckoutfile") = "False"
+                    End If
+                    If IO.File.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml") Then
+                        IO.File.Delete(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
+                    End If
+                    Ds.WriteXml(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
                 End If
 
                 ' Read File and update the DataBase
-                fs = New IO.FileStream(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\Zenvavan.xml", IO.FileMode.Open)
+                fs = New IO.FileStream(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml", IO.FileMode.Open)
                 ' ReDim takes an upper bound, so bt holds Length + 1 bytes. That extra last byte
                 ' stays zero and is stored with the blob.
                 ReDim bt(CInt(fs.Length))

@@ -441,7 +441,7 @@ Partial Module MainModule
                 Try
                     strServerName = System.Net.Dns.GetHostName()
                     strDocsLocation = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DocsLocation")
-                    dbPwd = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_HERE", "SALT_VALUE_HERE", "MD5", 9, "IV16_PLACEHOLDER", 192)
+                    dbPwd = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
                     ' The server is the local host name, and strDocsLocation must end with a
                     ' separator. For example, "C:\Data\" gives "C:\Data\Tab\DVPro.FDB".
                     connectionString = _

@@ -72,7 +72,7 @@ Public Class frmDBpwd
                 objDB.closeConnection()
                 FbConnection.ClearPool(objDB.fbcon)
                 ' Whatever reads DBpwd back has to use these same Encrypt arguments.
-                strenPWD = Encrypt(dbpwd, "1m22vvv5", "s@1tValue", "MD5", 9, "@1B2c3D4e5F6g7H8", 192)
+                strenPWD = Encrypt(dbpwd, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
                 ' A missing key makes OpenSubKey return Nothing and the write throw. Earlier
                 ' writes stay and the dialog stays open.
                 Registry.CurrentUser.OpenSubKey("software\Melranex\DVPro", True).SetValue("DBpwd", strenPWD)

@@ -8,17 +8,17 @@ Public Class frmDeleteRecurrenceTask
 
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
         Try
-            ' Index 0 passes True (this occurrence only). Any other index, including no selection,
-            ' deletes the entire task.
+            ' Index 0 deletes this occurrence only (DELETETASK recurrence "F"). Any other index,
+            ' including no selection, deletes the entire task.
             If rbtnDeleteOptions.SelectedIndex = 0 Then
                 Dim objTask As New clsTaskManipulation()
 
-                objTask.DeleteTask(True)
+                objTask.DeleteTask(False)
                 objTask = Nothing
             Else
                 Dim objTask As New clsTaskManipulation()
 
-                objTask.DeleteTask(False)
+                objTask.DeleteTask(True)
                 objTask = Nothing
             End If
             Me.Close()

@@ -247,6 +247,11 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub gvTasks_DataSourceChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles gvTasks.DataSourceChanged
+        ' An empty task list raises no FocusedRowChanged: its toolbar (New Task) is set here.
+        If gdTasks.DataSource IsNot Nothing Then SetDocumentTaskToolbar()
+    End Sub
+
     Private Sub mnuSelectAll_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnuSelectAll.ItemClick
         Dim StartNo, StartNoRow, iNodeCount As Integer
         Try

@@ -363,6 +363,9 @@ Partial Public Class frmOptions
             alternateRow = chkEvenRows.Checked
             colorOddrows = chkOddRows.Checked
             useDVPDFView = chkPdfOpen.Checked
+            editXml("alternateRow", alternateRow.ToString, False)
+            editXml("colorOddrows", colorOddrows.ToString, False)
+            editXml("useDVPDFView", useDVPDFView.ToString, False)
             SetAppSkin()
             SkinSettings(strSkinID, objMain.DefaultLookAndFeel_Skins)
         Catch ex As Exception

@@ -493,6 +493,14 @@ Partial Public Class frmOptions
         End Try
     End Sub
 
+    Private Sub gdProfile_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gdProfile.MouseUp
+        pt = New Point(e.X, e.Y)
+    End Sub
+
+    Private Sub gdProperty_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gdProperty.MouseUp
+        pt = New Point(e.X, e.Y)
+    End Sub
+
     Private Sub gdProperty_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gdProperty.DoubleClick
         Try
             If Applicationright(APPRIGHT.CREATEPROFILEPROPERTY) Then

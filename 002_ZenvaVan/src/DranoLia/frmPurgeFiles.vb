@@ -20,6 +20,7 @@ Public Class frmPurgeFiles
         Dim iCounter As Integer
 
         Try
+            If Not Valid() Then Exit Sub
             intListIndex = cmbPurgeBy.SelectedIndex
             ' The cutoff is compared as a literal string in month-day-year order with 24-hour
             ' time, e.g. "03-05-..." is read as March, not May.

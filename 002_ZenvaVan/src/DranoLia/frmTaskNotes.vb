@@ -208,7 +208,7 @@ Public Class frmTaskNotes
             dtNotes.Rows(dtNotes.Rows.Count - 2).Item("usertype") = chUserType
             ' The server time is used so the new entry's timestamp comes from the same clock as
             ' the loaded ones.
-            dtNotes.Rows(dtNotes.Rows.Count - 2).Item("notetimestamp") = GetServerDateTime()
+            dtNotes.Rows(dtNotes.Rows.Count - 2).Item("notedate") = GetServerDateTime()
             If flip = False Then
                 dtNotes.Rows(dtNotes.Rows.Count - 2).Item("Note") = "..."
             Else
