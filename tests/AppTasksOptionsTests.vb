@@ -105,6 +105,80 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+    ' C10: a recurring task (frmDeleteRecurrenceTask, DELETETASK): "Delete this occurrence only"
+    ' removes the focused occurrence and keeps the other one of its number; "entire task" removes both.
+    <Fact>
+    Public Sub RecurringTaskDeletesOneOccurrenceOrAll()
+        AppDocumentsTests.Start()
+        Dim title As String = "Recurring " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim taskId As String = GetMaxNo("", "", "TK", 10)
+        Try
+            For Each choice As Integer In {0, 1}
+                For Each id As String In {taskId, taskId.Replace("TK", "RD")}
+                    If CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", id)) = 0 Then
+                        objDB.storeProcedureNonQuery("TASKMANIPULATION",
+                            New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
+                            New ArrayList From {"INSERT", "Personal", id, title, Today, "N", DBNull.Value, DBNull.Value, "D", strUserId, DBNull.Value, DBNull.Value, "C"})
+                    End If
+                Next
+                FocusTask(taskId)
+                Dim f As New frmDeleteRecurrenceTask
+                f.Show()
+                f.rbtnDeleteOptions.SelectedIndex = choice
+                AppDocumentsTests.Handler(f, "cmdDelete_Click")
+                f.Dispose()
+                Assert.Equal(If(choice = 0, 1, 0), CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKTITLE = @p0", title)))
+            Next
+        Finally
+            AppDocumentsTests.Exec("delete from TASK where TASKTITLE = @p0", title)
+        End Try
+    End Sub
+
+    ' C10: the Document Tasks panel offers New Task also while the user has no task (an empty
+    ' list raises no focused-row change).
+    <Fact>
+    Public Sub EmptyDocumentTaskListOffersNewTask()
+        AppDocumentsTests.Start()
+        Dim user As String = strUserId
+        Try
+            objMain.DisableTaskMenu()
+            strUserId = "UR9998"
+            ShowTasks()
+            Assert.Equal(0, objMain.gvTasks.RowCount)
+            Assert.True(objMain.picNewTask.Enabled)
+            Assert.False(objMain.picEditTask.Enabled)
+        Finally
+            strUserId = user
+            ShowTasks()
+        End Try
+    End Sub
+
+    ' C10: notes on a routed task (frmTaskNotes, Send): each note is stored (ADDTASKNOTE) and shown
+    ' as a header row with its date above its text.
+    <Fact>
+    Public Sub TaskNotesAreStoredAndShownWithTheirDate()
+        AppDocumentsTests.Start()
+        Dim taskId As String = GetMaxNo("", "", "TR", 10)
+        Try
+            objDB.storeProcedureNonQuery("TASKMANIPULATION",
+                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
+                New ArrayList From {"INSERT", "Task Out", taskId, "Notes " & taskId, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, "UR9999", DBNull.Value, "C"})
+            Dim f As New frmTaskNotes(taskId, "O"c, "Member", "C"c)
+            f.Show()
+            For Each note As String In {"first note", "second note"}
+                f.txtNote.Text = note
+                AppDocumentsTests.Handler(f, "cmdSend_Click")
+            Next
+            Assert.Equal({"first note", "second note"}, {CStr(f.gvNotes.GetRowCellValue(1, "NOTE")), CStr(f.gvNotes.GetRowCellValue(3, "NOTE"))})
+            Assert.IsType(Of Date)(f.gvNotes.GetRowCellValue(2, "NOTEDATE"))
+            f.Dispose()
+            Assert.Equal(2, CInt(AppDocumentsTests.Scalar("select count(*) from TASKNOTES where TASKID = @p0", taskId)))
+        Finally
+            AppDocumentsTests.Exec("delete from TASKNOTES where TASKID = @p0", taskId)
+            AppDocumentsTests.Exec("delete from TASK where TASKID = @p0", taskId)
+        End Try
+    End Sub
+
     ' C10: a reminder as tmrReminder_Tick shows it (frmReminder): snoozing makes the snooze entry
     ' (RD id) once and then moves it (UPDATESNOOZEREMINDER); Mark Done sets the task done and
     ' removes its snooze entry.
@@ -285,6 +359,55 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+    ' C11: Options, General: the row colours and the PDF viewer choice are written to the settings
+    ' the login reads them from.
+    <Fact>
+    Public Sub OptionsGeneralStoresRowColoursAndPdfViewer()
+        AppDocumentsTests.Start()
+        ' Every Windows has this key (GeneralSettings writes the Run value first); Mono's registry starts without it.
+        Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
+        Dim before() As String = {getXml("alternateRow"), getXml("useDVPDFView")}
+        Try
+            Driving(Of frmOptions)(Sub() AppDocumentsTests.Handler(objMain, "mnuOptions_ItemClick", New DevExpress.XtraBars.ItemClickEventArgs(Nothing, Nothing)),
+                Sub(f)
+                    f.chkEvenRows.Checked = Not CBool(before(0))
+                    f.chkPdfOpen.Checked = Not CBool(before(1))
+                    AppDocumentsTests.Handler(f, "cmdOk_Click")
+                End Sub)
+            Assert.Equal({(Not CBool(before(0))).ToString(), (Not CBool(before(1))).ToString()}, {getXml("alternateRow"), getXml("useDVPDFView")})
+        Finally
+            editXml("alternateRow", before(0))
+            editXml("useDVPDFView", before(1))
+            alternateRow = CBool(before(0))
+            useDVPDFView = CBool(before(1))
+        End Try
+    End Sub
+
+    ' C11: Options, Profiles: a double-click on a profile row or a property row opens it for editing.
+    <Fact>
+    Public Sub OptionsProfileAndPropertyOpenOnDoubleClick()
+        AppDocumentsTests.Start()
+        Dim f As New frmOptions
+        f.Show()
+        Dim opened As New List(Of String)
+        Try
+            f.trvOptions.FocusedNode = f.trvOptions.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode).First(Function(n) n.GetDisplayText(0) = "Profiles")
+            f.tcOptions.SelectedTabPageIndex = 3
+            For Each g As DevExpress.XtraGrid.GridControl In {f.gdProfile, f.gdProperty}
+                f.tcProfileProp.SelectedTabPageIndex = If(g Is f.gdProfile, 0, 1)
+                Application.DoEvents()
+                Dim v As DevExpress.XtraGrid.Views.Grid.GridView = CType(g.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                Dim y As Integer = Enumerable.Range(0, g.Height).First(Function(i) v.CalcHitInfo(New Point(g.Width \ 2, i)).HitTest.ToString() = "RowCell")
+                Dim raise = Sub(name As String, e As EventArgs) GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, New Object() {e})
+                raise("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, g.Width \ 2, y, 0))
+                opened.AddRange(Driving(Of Form)(Sub() raise("OnDoubleClick", EventArgs.Empty), Nothing))
+            Next
+        Finally
+            f.Dispose()
+        End Try
+        Assert.Equal({strDVTitle & " - Edit Profile", strDVTitle & " - Edit Properties"}, opened.ToArray())
+    End Sub
+
     ' C11: two text properties made with frmAddProperties (NEWPROPERTY) after an empty and a taken
     ' name, then a profile holding both (frmAddProfile: ADDPROFILE, PROFILEPROPERTIES) after an
     ' empty name and an empty property list.
@@ -363,6 +486,17 @@ Public Class AppTasksOptionsTests
         Assert.Equal(before, AppDocumentsTests.Scalar("select PASSWARD from USERMASTER where USERID = @p0", strUserId))
     End Sub
 
+    ' C6: Purge (Options, Others: frmPurgeFiles) asks for the date before anything is purged.
+    <Fact>
+    Public Sub PurgeAsksForTheDateFirst()
+        AppDocumentsTests.Start()
+        Dim f As New frmPurgeFiles
+        f.Show()
+        Dim seen As List(Of String) = Driving(Of Form)(Sub() AppDocumentsTests.Handler(f, "btnPurge_Click"), Nothing)
+        f.Dispose()
+        Assert.Equal({"Please specify date."}, seen.ToArray())
+    End Sub
+
     ' C21: Activate Melranex OCR from the Help menu opens the OCR registration; a key of the wrong
     ' form or failing the checks is refused before any request, and no OCR key is written.
     <Fact>
@@ -416,6 +550,49 @@ Public Class AppTasksOptionsTests
         f.Dispose()
         Assert.Equal({"Please specify the Firebird folder path", "Please specify the correct Firebird folder path"}, seen.ToArray())
         Assert.Equal(before, Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"))
+    End Sub
+
+    ' C23: the password saved in frmDBpwd (Firebird folder with bin\fbserver.exe and a database that
+    ' opens) is the one the login of the next start decrypts: it logs in without the prompt.
+    <Fact>
+    Public Sub FirebirdPasswordSavedInThePromptLogsInAtTheNextStart()
+        AppDocumentsTests.Start()
+        Dim key As String = "Software\Melranex\DVPro"
+        Dim before() As Object = {Registry.CurrentUser.OpenSubKey(key).GetValue("DBpwd"), Registry.LocalMachine.OpenSubKey(key).GetValue("DBpwd")}
+        Dim fbDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "fb" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        ' The server takes "<folder>\DVPro.fdb" as its file name.
+        Dim fbDb As String = "Server=" & strServerName & ";User=SYSDBA;Password=masterkey;Database=" & fbDir & "\DVPro.fdb"
+        Dim prompted As Boolean
+        Try
+            IO.Directory.CreateDirectory(IO.Path.Combine(fbDir, "bin"))
+            IO.File.WriteAllText(IO.Path.Combine(fbDir, "bin", "fbserver.exe"), "")
+            IO.File.WriteAllText(IO.Path.Combine(fbDir, "DVPro.fdb"), "")
+            FirebirdSql.Data.FirebirdClient.FbConnection.CreateDatabase(fbDb)
+            Dim f As New frmDBpwd(strDocsLocation & "Tab")
+            f.Show()
+            f.txtFirePath.Text = fbDir
+            f.txtpwd.Text = "masterkey"
+            AppDocumentsTests.Handler(f, "cmdOK_Click")
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            f.Dispose()
+            ' A prompt here would mean the saved password does not decrypt: the right one is put back to end it.
+            Driving(Of frmDBpwd)(Sub() Assert.True(ServerLogin(False, False)),
+                Sub(p)
+                    prompted = True
+                    Registry.CurrentUser.OpenSubKey(key, True).SetValue("DBpwd", before(0))
+                    p.DialogResult = DialogResult.OK
+                End Sub)
+            Assert.False(prompted)
+            Assert.True(objDB.blnConOpen)
+        Finally
+            Registry.CurrentUser.OpenSubKey(key, True).SetValue("DBpwd", before(0))
+            Registry.LocalMachine.OpenSubKey(key, True).SetValue("DBpwd", before(1))
+            Try
+                FirebirdSql.Data.FirebirdClient.FbConnection.DropDatabase(fbDb)
+            Catch ex As Exception
+            End Try
+            IO.Directory.Delete(fbDir, True)
+        End Try
     End Sub
 
 End Class

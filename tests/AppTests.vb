@@ -79,6 +79,26 @@ Public Class AppTests
         End Try
     End Sub
 
+    ' C23: a setting changed before exit (mnuExit: UpdateUserSetting) is stored with the user and
+    ' read back by the login of the next start, which also tells the Office add-ins it is logged in.
+    <Fact>
+    Public Sub SettingsSavedAtExitAreReadAtTheNextLogin()
+        AppDocumentsTests.Start()
+        Dim before As String = getXml("FileTaskDuration")
+        Try
+            editXml("FileTaskDuration", "13")
+            objMain.UpdateUserSetting()
+            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).DeleteValue("LIn", False)
+            Assert.True(ServerLogin(False, False))
+            Assert.Equal("13", getXml("FileTaskDuration"))
+            Assert.Equal("True", Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("LIn"))
+        Finally
+            editXml("FileTaskDuration", before)
+            objMain.UpdateUserSetting()
+            ServerLogin(False, False)
+        End Try
+    End Sub
+
     ' frmUser's phone, mobile and fax boxes take digits and the signs of a phone number; the
     ' filter swallows every other key (e.Handled = IsPhoneNumber(e.KeyChar)).
     <Fact>
