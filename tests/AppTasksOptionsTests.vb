@@ -141,6 +141,8 @@ Public Class AppTasksOptionsTests
         AppDocumentsTests.Start()
         Dim user As String = strUserId
         Try
+            ' The panel as the start leaves it (LoadMain): no list, its buttons off.
+            objMain.gdTasks.DataSource = Nothing
             objMain.DisableTaskMenu()
             strUserId = "UR9998"
             ShowTasks()
