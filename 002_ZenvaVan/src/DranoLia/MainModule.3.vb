@@ -155,8 +155,6 @@ Partial Module MainModule
                     End Try
                     ' This is True even when reading the settings failed in the inner catch.
                     ServerLogin = True
-                    ' The Office add-ins wait for this before they send to the client.
-                    Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("LIn", "True")
                 Case CStr(2)
                     ServerLogin = False
                 Case CStr(3)
@@ -173,6 +171,8 @@ Partial Module MainModule
             Dim strValue1 As String = getXml("spcLeftRight").ToString()
             Dim separators1() As Char = {","c}
             arrspcLeftRight = strValue1.Split(separators1)
+            ' The Office add-ins wait for this before they send to the client.
+            If ServerLogin Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("LIn", "True")
 
         Catch ex As Exception
             WriteLog(ex.ToString())

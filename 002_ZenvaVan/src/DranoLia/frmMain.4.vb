@@ -147,8 +147,6 @@ Partial Public Class frmMain
             ' If the key does not exist, OpenSubKey returns Nothing. The call then throws and the
             ' rest of LoadMain is skipped.
             Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
-            ' The Office add-ins show the client through this handle.
-            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
 
             ' Tray icon image index 0 is used here. Indexes 1 and 2 are used in connect modes 2
             ' and 3, and index 3 is used for tasks.
@@ -181,6 +179,8 @@ Partial Public Class frmMain
             MenuEnableDisable("DV", "S", "0", "0", "T", "E", "N")
             BarstaticOcr.Caption = "OCR trial pgs remaining: " & iOcrPg.ToString
             BarstaticOcr.Hint = "OCR trial pgs remaining: " & iOcrPg.ToString
+            ' The Office add-ins show the client through this handle.
+            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
 
         Catch ex As Exception
             WriteLog(ex.ToString)
