@@ -73,8 +73,11 @@ Partial Module MainModule
 
             If objDB.blnDBpwd Then
                 objDB = Nothing
-                Dim dbfrm As New frmDBpwd
-                dbfrm.ShowDialog()
+                Dim dbfrm As New frmDBpwd(strDocsLocation & "Tab")
+                ' Cancelled, there is no connection to go on with; saved, the login starts again
+                ' with the password saved.
+                If dbfrm.ShowDialog() <> DialogResult.OK Then End
+                Return ServerLogin(blnDontVisible, blnFromApp)
             End If
 
             If objDB.blnConOpen Then
@@ -168,6 +171,8 @@ Partial Module MainModule
             Dim strValue1 As String = getXml("spcLeftRight").ToString()
             Dim separators1() As Char = {","c}
             arrspcLeftRight = strValue1.Split(separators1)
+            ' The Office add-ins wait for this before they send to the client.
+            If ServerLogin Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("LIn", "True")
 
         Catch ex As Exception
             WriteLog(ex.ToString())

@@ -179,6 +179,8 @@ Partial Public Class frmMain
             MenuEnableDisable("DV", "S", "0", "0", "T", "E", "N")
             BarstaticOcr.Caption = "OCR trial pgs remaining: " & iOcrPg.ToString
             BarstaticOcr.Hint = "OCR trial pgs remaining: " & iOcrPg.ToString
+            ' The Office add-ins show the client through this handle.
+            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
 
         Catch ex As Exception
             WriteLog(ex.ToString)
