@@ -341,7 +341,8 @@ Public Class AppPdfTests
                             Invoke(sc, "cmdSave_Click", Nothing, EventArgs.Empty)
                             sc.Close()
                         End Sub)
-                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                ' "Scan another page?" is answered No, as a user ends the scan.
+                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = If(CStr(Field(f, "msgbox_text")) = Message("A39"), DialogResult.No, DialogResult.Yes))
                 Invoke(objMain, "popScanDocsGrid_ItemClick", Nothing, Nothing)
                 Assert.Empty(ans.Errors)
             End Using

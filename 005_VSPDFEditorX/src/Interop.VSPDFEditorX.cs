@@ -367,11 +367,11 @@ namespace VSPDFEditorX
         void setPageSize([In] int PageNumber, [In] double Width, [In] double Height);
 
         /// <summary>
-        /// This takes the same handle and transform arguments as paintToDC, plus the number of the
-        /// page to paint.
+        /// This takes the same transform arguments as paintToDC, plus the number of the page to
+        /// paint; its device context handle is pointer-sized.
         /// </summary>
         [DispId(310)]
-        void paintPageToDc([In] int DC, [In] double em11, [In] double em12, [In] double em21, [In] double em22, [In] double dx, [In] double dy, [In] int PageNumber);
+        void paintPageToDc([In] long DC, [In] double em11, [In] double em12, [In] double em21, [In] double em22, [In] double dx, [In] double dy, [In] int PageNumber);
 
         /// <summary>
         /// This works like paperToClient, but the position is measured on the page at pageIndex.

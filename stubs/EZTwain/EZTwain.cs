@@ -21,6 +21,7 @@ public enum ScanType { Bitonal = 0, Grayscale = 1, Color = 2 }
 public static class EZTwain
 {
     static readonly Dictionary<IntPtr, Bitmap> dibs = new Dictionary<IntPtr, Bitmap>();
+    static readonly HashSet<IntPtr> sections = new HashSet<IntPtr>();
     static int nextHandle = 1;
     static int pageToLoad;
     static string multipageFile;
@@ -144,7 +145,16 @@ public static class EZTwain
 
     public static Image DibToImage(IntPtr hdib) => Dib(hdib) == null ? null : new Bitmap(Dib(hdib));
 
-    public static IntPtr DIB_ToDibSection(IntPtr hdib) => Dib(hdib) == null ? IntPtr.Zero : Dib(hdib).GetHbitmap();
+    public static IntPtr DIB_ToDibSection(IntPtr hdib)
+    {
+        if (Dib(hdib) == null) return IntPtr.Zero;
+        IntPtr h = Dib(hdib).GetHbitmap();
+        lock (sections) sections.Add(h);
+        return h;
+    }
+
+    /// <summary>True once for a bitmap handle DIB_ToDibSection handed out (Gdi32.DeleteObject frees it).</summary>
+    internal static bool ForgetSection(IntPtr h) { lock (sections) return sections.Remove(h); }
 
     /// <summary>Rotates a copy by quarter turns (1 = 90 degrees clockwise, 2 = 180, 3 = 270).</summary>
     public static IntPtr DIB_Rotate90(IntPtr hdib, int turns)
@@ -271,6 +281,9 @@ public static class EZTwain
         if (multipageFile == null) return -1;
         try
         {
+            // The folder of the file is made when it is missing (the client scans into %TEMP%\Melranex).
+            int end = multipageFile.LastIndexOfAny(new[] { '\\', '/' });
+            if (end > 0) Directory.CreateDirectory(multipageFile.Substring(0, end));
             if (IsPdf(multipageFile)) WritePdf(multipageFile, multipagePages);
             else WriteTiff(multipageFile, multipagePages);
             return 0;

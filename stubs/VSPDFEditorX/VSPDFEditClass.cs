@@ -271,10 +271,10 @@ namespace VSPDFEditorX
         public virtual double PixelsToPoints(double SrcValue) { return SrcValue * 72.0 / 96.0 * 100.0 / zoom; }
 
         /// <summary>Draws page PageNumber (plain) on a device context, scaled by em11/em22 and moved by dx/dy.</summary>
-        public virtual void paintPageToDc(int DC, double em11, double em12, double em21, double em22, double dx, double dy, int PageNumber)
+        public virtual void paintPageToDc(long DC, double em11, double em12, double em21, double em22, double dx, double dy, int PageNumber)
         {
-            // A handle cut to 32 bits by a 64-bit caller can't be drawn on: the page stays unpainted.
-            if (DC == 0 || IntPtr.Size != 4) return;
+            // A handle cut to 32 bits on its way (by a 64-bit caller or wrapper) can't be drawn on.
+            if (DC == 0 || (IntPtr.Size == 8 && DC == (int)DC)) return;
             double w, h;
             getPageSize(PageNumber, out w, out h);
             using (Graphics g = Graphics.FromHdc(new IntPtr(DC)))

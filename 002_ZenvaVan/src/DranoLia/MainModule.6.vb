@@ -198,7 +198,7 @@ Partial Module MainModule
                     x = CInt(W * 96 / 72)
                     y = CInt(H * 96 / 72)
                     Dim HDC As System.IntPtr
-                    Dim hwnd As UInteger
+                    Dim hwnd As IntPtr
                     Dim intCount As Integer
 CreatePicture:
 
@@ -210,10 +210,7 @@ CreatePicture:
                     Application.DoEvents()
                     HDC = gfx.GetHdc() 'create an HDC from the graphics device context
                     Try
-                        ' Converting the handle to Int32 and then to UInteger can throw when the
-                        ' value does not fit. Each failure releases everything and retries from
-                        ' CreatePicture, up to NOTH more times.
-                        hwnd = CType(HDC.ToInt32, UInteger)
+                        hwnd = HDC
                     Catch ex As Exception
                         bitmap.Dispose()
                         brush.Dispose()

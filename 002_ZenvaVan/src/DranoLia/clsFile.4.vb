@@ -61,7 +61,7 @@ Partial Public Class clsFile
                 'Paste cut/copy
                 If MainModule.blnDragOrCopy = False Then
                     fp = Clipboard.GetDataObject()
-                    If fp.GetDataPresent(DataFormats.FileDrop) Then
+                    If fp IsNot Nothing AndAlso fp.GetDataPresent(DataFormats.FileDrop) Then
                         MainModule.blnOuttoIn = True
                         Dim lines As String() = CType(fp.GetData(DataFormats.FileDrop), System.String())
                         ' Rejects a single entry shaped like a drive root: three characters, with
@@ -276,7 +276,7 @@ Partial Public Class clsFile
                         Else
                             If MainModule.blnDragOrCopy = False Then
                                 fp = Clipboard.GetDataObject()
-                                If fp.GetDataPresent(DataFormats.FileDrop) Then
+                                If fp IsNot Nothing AndAlso fp.GetDataPresent(DataFormats.FileDrop) Then
                                     Dim lines As String() = CType(fp.GetData(DataFormats.FileDrop), System.String())
                                     ' Paths are joined with null characters, the separator the
                                     ' shell file operation uses for a list of several sources.
@@ -364,7 +364,7 @@ Partial Public Class clsFile
                         ' also empties the clipboard and disables Paste.
                         If MainModule.blnDragOrCopy = False Then
                             fp = Clipboard.GetDataObject()
-                            If fp.GetDataPresent(DataFormats.FileDrop) Then
+                            If fp IsNot Nothing AndAlso fp.GetDataPresent(DataFormats.FileDrop) Then
                                 MainModule.blnOuttoIn = True
                                 Dim lines As String() = CType(fp.GetData(DataFormats.FileDrop), System.String())
                                 If lines.Length = 1 AndAlso Len(lines(0).ToString) = 3 AndAlso lines(0).ToString.Substring(1).StartsWith(":") AndAlso lines(0).ToString.EndsWith("\") AndAlso Not lines(0).StartsWith("FD") _

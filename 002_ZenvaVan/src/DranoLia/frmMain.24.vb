@@ -25,7 +25,7 @@ Partial Public Class frmMain
     Private Sub HandlePasteMenu()
         Dim data As New DataObject()
         data = Clipboard.GetDataObject
-        If data.GetDataPresent(DataFormats.FileDrop) Then
+        If data IsNot Nothing AndAlso data.GetDataPresent(DataFormats.FileDrop) Then
             tbtnPaste.Enabled = True
             mnuPaste.Enabled = True
         Else

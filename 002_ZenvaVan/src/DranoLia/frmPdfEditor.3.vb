@@ -103,16 +103,13 @@ Partial Public Class frmPdfEditor
         Dim g As Graphics
         Dim b As Bitmap
         Dim Hdc As IntPtr
-        Dim l As UInteger
+        Dim l As IntPtr
         Try
             Thread.Sleep(100)
             AxVSPDFEdit1.getPageSize(i, pw, ph)
             AxVSPDFEdit1.printer.printWhat = VSPDFEditorX.TxVSPDFPrintWhat.VS_PR_CURRENT_PDF
             iw = AxVSPDFEdit1.PointsToPixels(pw)
             ih = AxVSPDFEdit1.PointsToPixels(ph)
-            ' Repeats until the device context handle fits in 32 bits. IntPtr.ToInt32 throws on a
-            ' 64-bit process when the handle is outside that range, and paintPageToDc takes the
-            ' handle as a 32-bit value.
             While True
                 b = New Bitmap(iw, ih)
                 g = Drawing.Graphics.FromImage(b)
@@ -123,7 +120,7 @@ Partial Public Class frmPdfEditor
                 Application.DoEvents()
                 Hdc = g.GetHdc()
                 Try
-                    l = Hdc.ToInt32
+                    l = Hdc
                     Exit While
                 Catch ex As Exception
 

@@ -26,7 +26,7 @@ Partial Public Class frmPreviewPdf
                     Dim width, height As Double
                     Dim lwidth, lheight As Integer
                     Dim hdc_ As IntPtr
-                    Dim newDC As UInt32
+                    Dim newDC As IntPtr
 
                     objMain.AxVSPDFEditmain.getPageSize(icntr, width, height)
 
@@ -48,9 +48,7 @@ Label1:             img = New Bitmap(lwidth, lheight)
                     ' ReleaseHdc must follow the paint before the bitmap is used.
                     hdc_ = g.GetHdc()
                     Try
-                        ' The conversion throws when the handle does not fit a non-negative 32-bit
-                        ' value. The jump back builds a new bitmap to get another handle.
-                        newDC = CUInt(hdc_.ToInt32())
+                        newDC = hdc_
                     Catch ex As Exception
 
                         GoTo Label1
@@ -227,7 +225,7 @@ Label1:             img = New Bitmap(lwidth, lheight)
                     Dim width, height As Double
                     Dim lwidth, lheight As Integer
                     Dim hdc_ As IntPtr
-                    Dim newDC As UInt32
+                    Dim newDC As IntPtr
                     objMain.AxVSPDFEditmain.getPageSize(icntr, width, height)
                     lwidth = Convert.ToInt32(width * 96 / 72)
                     lheight = Convert.ToInt32(height * 96 / 72)
@@ -240,7 +238,7 @@ Label2:             img = New Bitmap(lwidth, lheight)
 
                     hdc_ = g.GetHdc()
                     Try
-                        newDC = CUInt(hdc_.ToInt32())
+                        newDC = hdc_
 
                     Catch ex As Exception
                         GoTo Label2
@@ -446,7 +444,7 @@ Label2:             img = New Bitmap(lwidth, lheight)
             Dim bm As Image
             Dim i As Integer
             Dim Myrect As System.Drawing.Rectangle
-            Dim newDC As UInt32
+            Dim newDC As IntPtr
             Dim hdc_ As IntPtr
             Dim width, height As Double
             Dim lwidth, lheight As Integer
@@ -479,7 +477,7 @@ Label1:         img = New Bitmap(lwidth, lheight)
                 hdc_ = g.GetHdc()
 
                 Try
-                    newDC = CUInt(hdc_.ToInt32())
+                    newDC = hdc_
                 Catch ex As Exception
                     GoTo Label1
                 End Try

@@ -22,7 +22,7 @@ Partial Public Class frmPreviewPdf
         Dim img As Image
         Dim lWd1 As Integer
         Dim brush As SolidBrush
-        Dim hDC2 As UInt32
+        Dim hDC2 As IntPtr
         Dim bHandle1 As IntPtr
         Dim icon1 As Icon
         Dim ratio2 As Double
@@ -65,7 +65,7 @@ re_print:
                 hDC = g.GetHdc()
 
                 Try
-                    hDC2 = CType(hDC.ToInt32(), UInt32)
+                    hDC2 = hDC
                 Catch ex As Exception
                     GoTo re_print
                 End Try

@@ -77,9 +77,7 @@ Partial Public Class frmPreviewPdf
                 Dim width As Int32 = dwidth * 96 / 72
                 Dim height As Int32 = dheight * 96 / 72
                 Dim hdc As IntPtr
-                Dim LHdc As UInt32
-                ' The handle must fit the UInt32 that paintPageToDc takes. When the conversion
-                ' throws, a new bitmap and Graphics are made and the conversion is tried again.
+                Dim LHdc As IntPtr
                 Do
                     img = New System.Drawing.Bitmap(width, height)
                     sb = Graphics.FromImage(img)
@@ -88,7 +86,7 @@ Partial Public Class frmPreviewPdf
                     Application.DoEvents()
                     hdc = sb.GetHdc
                     Try
-                        LHdc = hdc.ToInt32
+                        LHdc = hdc
                         Exit Do
                     Catch ex As Exception
                     End Try

@@ -91,7 +91,9 @@ Partial Public Class frmPreviewPdf
     Private objFrmFind As frmpdfFind
     Public blnfrmfind As Boolean = False
 
-    Public Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+    Public Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+        Return Gdi32.DeleteObject(hObject)
+    End Function
 
     ''' <summary>
     ''' strflname and icntr are assigned first, so they are kept even when reading the saved size

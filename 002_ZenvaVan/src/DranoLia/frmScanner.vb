@@ -157,7 +157,9 @@ Partial Public Class frmScanner
     ''' Frees a GDI object handle, such as a bitmap, and returns False if the handle was not valid.
     ''' Each handle must be freed only once.
     ''' </summary>
-    Public Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+    Public Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+        Return Gdi32.DeleteObject(hObject)
+    End Function
 
 
 #Region "Constructor So Property of utility is set"
