@@ -7,6 +7,7 @@
 #    the client's schema script 002_ZenvaVan/src/Resources/DranoLia.NewDataScript.sql with isql-fb.
 #  - the registry values the installer writes and the start reads, in Mono's registry files:
 #    HKLM and HKCU Software\Melranex\DVPro (no licence key, no trial values).
+#  - xdg-utils (the desktop's opener) and CUPS with Debian's PDF printer as the default printer.
 set -euo pipefail
 
 REPO="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
@@ -119,5 +120,22 @@ W=/etc/mono/registry/LocalMachine/software/microsoft/windows/currentversion
 R="$USERHOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run"
 [ -e "$R/values.xml" ] || { mkdir -p "$R"; echo "<values></values>" > "$R/values.xml"; }
 if [ -n "${SUDO_USER:-}" ] && [ "$SUDO_USER" != root ]; then chown -R "$SUDO_USER" "$USERHOME/.mono"; fi
+
+# ---- desktop opener and PDF printer ---------------------------------------------------------
+# Open and View hand the fetched file to Process.Start, which Mono passes on to xdg-open (xdg-utils).
+# Print needs a printer: CUPS with Debian's PDF printer (cups-pdf) as the default printer "PDF", so a
+# print lands in a PDF file (in ~/PDF of the user who prints).
+NEED=""
+command -v xdg-open >/dev/null || NEED="$NEED xdg-utils"
+command -v cupsd >/dev/null || NEED="$NEED cups"
+[ -e /usr/lib/cups/backend/cups-pdf ] || NEED="$NEED printer-driver-cups-pdf"
+if [ -n "$NEED" ]; then
+    export DEBIAN_FRONTEND=noninteractive
+    apt-get install -y -qq $NEED >/dev/null 2>&1 || { apt-get update -qq && apt-get install -y -qq $NEED >/dev/null; }
+fi
+lpstat -r >/dev/null 2>&1 || service cups start >/dev/null 2>&1 || /usr/sbin/cupsd
+for i in $(seq 1 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.2; done
+lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
+lpadmin -d PDF
 
 echo "install.sh: Firebird SYSDBA/$PW, database ${DB}, DVPRO_DATA=${DATA}"

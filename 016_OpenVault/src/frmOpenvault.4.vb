@@ -127,7 +127,7 @@ Partial Public Class frmOpenvault
                     arrParam.Add("UID")
                     arrParam.Add("VIEW")
                     arrValue = New ArrayList
-                    arrValue.Add(3)
+                    arrValue.Add(4)
                     arrValue.Add(flid)
                     arrValue.Add(strUserId)
                     arrValue.Add(0)
@@ -408,7 +408,7 @@ Partial Public Class frmOpenvault
                 arrParam.Add("UID")
                 arrParam.Add("VIEW")
                 arrValue = New ArrayList
-                arrValue.Add(3)
+                arrValue.Add(4)
                 arrValue.Add(strfolid.Substring(cnt - 10, 10))
                 arrValue.Add(strUserId)
                 arrValue.Add(0)

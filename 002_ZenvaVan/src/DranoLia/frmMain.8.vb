@@ -473,6 +473,49 @@ Partial Public Class frmMain
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A right click on a task's documents (the list clsTask puts on the Tasks tab) selects the
+    ''' document under the pointer and shows Open with Check Out, Check In or Request Check In, as
+    ''' the file is free, held by this user or held by another.
+    ''' </summary>
+    Private Sub lbDocuments_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lbDocuments.MouseUp
+        Dim checkIn As Boolean
+        Dim checkOut As Boolean
+        Dim checkedOutByOther As Boolean
+        Dim currentFileId As String
+        Try
+            If e.Button = Windows.Forms.MouseButtons.Right Then
+                HitPoint.X = e.X
+                HitPoint.Y = e.Y
+                If lbDocuments.IndexFromPoint(HitPoint) >= 0 Then
+                    lbDocuments.SetSelected(lbDocuments.IndexFromPoint(HitPoint), True)
+                Else
+                    Exit Sub
+                End If
+                currentFileId = documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
+                If lbDocuments.SelectedItem.ToString.EndsWith(".lnk") Then
+                    currentFileId = CStr(objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(currentFileId, "'", "''") & "'", False))
+                End If
+                If IsCheckOut(currentFileId) Then
+                    If IsCheckoutByMe(currentFileId) Then
+                        checkIn = True
+                    Else
+                        checkedOutByOther = True
+                    End If
+                Else
+                    checkOut = True
+                End If
+                miCheckOut.Visibility = If(checkOut, BarItemVisibility.Always, BarItemVisibility.Never)
+                miCheckIn.Visibility = If(checkIn, BarItemVisibility.Always, BarItemVisibility.Never)
+                miRequestCheckIn.Visibility = If(checkedOutByOther, BarItemVisibility.Always, BarItemVisibility.Never)
+                popDocuments.ShowPopup(MousePosition)
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If Show_Error Then MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
 #End Region
 
 #Region "Create New Task..."
