@@ -25,8 +25,8 @@ Public Class OpenVaultTests
         GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
-    Private Shared Function ShowPicker(ByVal act As Action(Of Form)) As OpenVault.frmOpenvault
-        Dim frm As New OpenVault.frmOpenvault("UR0001", "SCAN", "", False, "*.msg", "DV", False)
+    Private Shared Function ShowPicker(ByVal act As Action(Of Form), Optional ByVal openFor As String = "SCAN") As OpenVault.frmOpenvault
+        Dim frm As New OpenVault.frmOpenvault("UR0001", openFor, "", False, "*.msg", "DV", False)
         Dim tmr As New Timer With {.Interval = 300}
         AddHandler tmr.Tick, Sub()
                                  If Not frm.Visible Then Return
@@ -83,6 +83,33 @@ Public Class OpenVaultTests
             Assert.Equal("\" & cabinetFolder & "\" & fid, CStr(frm.arrIDPath(0)))
             Assert.Equal("Melranex\Accounts Payable\" & fname, CStr(frm.arrNamePath(0)))
             Assert.Equal(fid, frm.LastID)
+        Finally
+            db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
+    ' The PDF editor's Append/Merge picker (frmPdfMerge: "APPEND_PDF_VISAGE") lists files with folders:
+    ' an opened cabinet shows its folders.
+    <Fact>
+    Public Sub PdfAppendPickerListsTheFoldersOfAnOpenedCabinet()
+        Dim db As clsDBOperation = OpenDb()
+        Dim cabinetFolder As String = CStr(db.cmdExecuteScalar("select folderid from drawer where drawername = 'Accounts Payable'"))
+        Dim fid As String = "FD9" & New Random().Next(1000000, 9999999).ToString()
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
+                                  New ArrayList From {2, 2, 1, "UR0001", fid, cabinetFolder, "Bills " & fid, "N", "made for the try"})
+        Try
+            Dim listed As New List(Of String)
+            ShowPicker(Sub(f)
+                           Dim lv As ListView = Find(Of ListView)(f, "lvdrfl")
+                           Choose(lv, "Accounts Payable")
+                           Raise(lv, "OnDoubleClick")
+                           For Each it As ListViewItem In lv.Items : listed.Add(it.Text) : Next
+                       End Sub, "APPEND_PDF_VISAGE")
+            Assert.Contains("Bills " & fid, listed)
         Finally
             db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
             db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
