@@ -534,8 +534,9 @@ Public Class AppDocumentsTests
 
             ' Request check-in of the file still out (frmRequestCheckIn): an empty title is refused,
             ' then a task to the holder names the file.
-            Dim rq As New frmRequestCheckIn("two.txt\" & two, "admin\" & strUserId)
+            Dim rq As New frmRequestCheckIn("two.txt\" & two, CStr(Scalar("select CHECKEDOUTBY from CHECKED_OUT_BY(@p0)", two)))
             rq.Show()
+            Assert.Equal(CStr(Scalar("select USERNAME from USERMASTER where USERID = @p0", strUserId)), rq.lblCheckedOutBy.Text)
             Assert.Single(Answering(Sub() Handler(rq, "cmdRequestCheckIn_Click")))
             rq.txtTaskTitle.Text = requestTitle
             Assert.Empty(Answering(Sub() Handler(rq, "cmdRequestCheckIn_Click")))

@@ -121,7 +121,7 @@ Public Class SchemaTests
     End Sub
 
     ' A file checked out (clsCheckInCheckout's update) shows its holder's id in the grid's "Check Out"
-    ' cell (free: empty), and CHECKED_OUT_BY gives frmRequestCheckIn "name\id".
+    ' cell (free: empty).
     <Fact>
     Public Sub ACheckedOutFileNamesItsHolder()
         Dim db As clsDBOperation = ClientDB()
@@ -132,8 +132,6 @@ Public Class SchemaTests
             Assert.Equal("", Convert.ToString(db.storeProcedureDataset("FILLFOLDERFILES", Params("INTID", "FFID", "UID"), args).Tables(0).Rows(0)("CKOUT")))
             db.cmdExecuteNonQuery("Update container set CHECKOUTFLG='1', CHECKOUTBY=@UID where fileid=@FID", Params("UID", "FID"), Params("UR0001", "FL99999901"))
             Assert.Equal("UR0001", CStr(db.storeProcedureDataset("FILLFOLDERFILES", Params("INTID", "FFID", "UID"), args).Tables(0).Rows(0)("CKOUT")))
-            Dim name As String = CStr(db.cmdExecuteScalar("select username from usermaster where userid = 'UR0001'"))
-            Assert.Equal(name & "\UR0001", CStr(db.storeProcedureDataset("CHECKED_OUT_BY", Params("FILEID"), Params("FL99999901")).Tables(0).Rows(0)(0)))
         Finally
             db.RollbackTran()
             db.closeConnection()
