@@ -2,7 +2,8 @@
 // CLSID {89F968A1-DBAC-4807-9B3C-405A55E4A279}, interface IVSPDFEdit, events IVSPDFEditEvents),
 // which is not to be had here. The document work (load, save, insert pages of another PDF, extract,
 // delete, move, rotate, page size, crop, document properties) hands on to PDFsharp through
-// VSPDFDocClass. Showing a page is plain: a white page of the right proportions with its number.
+// VSPDFDocClass. Showing a page is plain: a white page of the right proportions with its number; printing
+// prints such pages on the printer.
 // The interactive drawing and annotation tools, text search and the clipboard have nothing to work on
 // in a plain view and do nothing; the activation code is never accepted.
 using System;
@@ -412,17 +413,41 @@ namespace VSPDFEditorX
         public void Unadvise(int dwCookie) { sinks.Remove(dwCookie); }
     }
 
-    /// <summary>Stand-in for the control's printer object (VSPDFPrinterClass): there is no printer here, so
-    /// printing reports failure.</summary>
+    /// <summary>Stand-in for the control's printer object (VSPDFPrinterClass): prints the document, or the
+    /// current page (printWhat), on the default printer or the one chosen in the print dialog, each page in
+    /// the plain rendering. Paper sizes are the printer's own.</summary>
     [ClassInterface(ClassInterfaceType.None), ComVisible(true)]
     public class VSPDFPrinterClass : IVSPDFPrinter, VSPDFPrinter
     {
         private readonly VSPDFEditClass owner;
         internal VSPDFPrinterClass(VSPDFEditClass owner) { this.owner = owner; }
         public virtual TxVSPDFPrintWhat printWhat { get; set; }
-        public virtual bool print() { return false; }
+        public virtual bool print() { return Print(false); }
         public virtual bool setPaperSize(int paperSize) { return false; }
-        public virtual bool printWithDialog() { return false; }
-        public virtual bool printDoc() { return false; }
+        public virtual bool printWithDialog() { return Print(true); }
+        public virtual bool printDoc() { return Print(false); }
+
+        private bool Print(bool dialog)
+        {
+            if (owner.pageCount == 0) return false;
+            using (var pd = new System.Drawing.Printing.PrintDocument())
+            {
+                var ps = pd.PrinterSettings;
+                ps.MinimumPage = 1;
+                ps.MaximumPage = owner.pageCount;
+                ps.FromPage = printWhat == TxVSPDFPrintWhat.pwCurrentPage ? Math.Max(1, owner.CurrentPage) : 1;
+                ps.ToPage = printWhat == TxVSPDFPrintWhat.pwCurrentPage ? ps.FromPage : owner.pageCount;
+                ps.PrintRange = System.Drawing.Printing.PrintRange.SomePages;
+                if (dialog)
+                    using (var dlg = new System.Windows.Forms.PrintDialog { Document = pd, AllowSomePages = true })
+                        if (dlg.ShowDialog() != System.Windows.Forms.DialogResult.OK) return false;
+                if (!ps.IsValid) return false;
+                bool all = ps.PrintRange == System.Drawing.Printing.PrintRange.AllPages;
+                int page = all ? 1 : ps.FromPage, last = all ? owner.pageCount : Math.Min(ps.ToPage, owner.pageCount);
+                pd.PrintPage += (s, e) => { owner.PaintPage(e.Graphics, e.MarginBounds, page); e.HasMorePages = ++page <= last; };
+                pd.Print();
+            }
+            return true;
+        }
     }
 }
