@@ -546,6 +546,21 @@ Public Class AppDocumentsTests
             Assert.Equal(strUserId, CStr(Scalar("select MEMBERID from TASK where TASKID = @p0", task)))
             Assert.Equal(two, CStr(Scalar("select FILEID from TASKDOCUMENTS where TASKID = @p0", task)))
 
+            ' The same file among a task's documents on the Tasks tab (clsTask fills the main window's
+            ' list): a right click there offers Check In, not Check Out.
+            objMain.documents = New ArrayList From {"\" & two}
+            objMain.lbDocuments.Items.Clear()
+            objMain.lbDocuments.Items.Add("two.txt", 0)
+            objMain.tcMain.SelectedTabPage.Controls.Add(objMain.lbDocuments)
+            objMain.lbDocuments.Location = New Drawing.Point(10, 25)
+            objMain.lbDocuments.BringToFront()
+            objMain.lbDocuments.Visible = True
+            Application.DoEvents()
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objMain.lbDocuments, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            objMain.popDocuments.HidePopup()
+            objMain.lbDocuments.Visible = False
+            Assert.Equal({DevExpress.XtraBars.BarItemVisibility.Always, DevExpress.XtraBars.BarItemVisibility.Never}, {objMain.miCheckIn.Visibility, objMain.miCheckOut.Visibility})
+
             ' Undo the other check-out: back in, the stored copy unchanged.
             OpenFolder(cab(1), two)
             SelectRows(two)
