@@ -641,6 +641,13 @@ Public Class AppDocumentsTests
             ' Copy puts the version on the clipboard list.
             Handler(v, "PopCopy_ItemClick")
             Assert.EndsWith(CStr(v.gvVersion.GetRowCellValue(v.gvVersion.FocusedRowHandle, "FILEID")), CStr(arrCutCopyList(0)))
+            ' Pasted from the tree into the cabinet's folder "Sub" (the clipboard holds an empty data object): a new file there.
+            Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
+            Dim files As Integer = CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0 and FILEDELETEFLAG = 'N'", subId))
+            OpenFolder(subId, FileId(subId, "three.txt"))
+            blnClickOnGrid = False
+            Answering(Sub() clsFile.FilePaste())
+            Assert.Equal(files + 1, CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0 and FILEDELETEFLAG = 'N'", subId)))
             ' Made current: the store holds version 1's text again, the replaced text is kept as a
             ' version.
             Assert.True(Driving("frmSaveSearch", Sub(f)
