@@ -534,8 +534,9 @@ Public Class AppDocumentsTests
 
             ' Request check-in of the file still out (frmRequestCheckIn): an empty title is refused,
             ' then a task to the holder names the file.
-            Dim rq As New frmRequestCheckIn("two.txt\" & two, "admin\" & strUserId)
+            Dim rq As New frmRequestCheckIn("two.txt\" & two, CStr(Scalar("select CHECKEDOUTBY from CHECKED_OUT_BY(@p0)", two)))
             rq.Show()
+            Assert.Equal(CStr(Scalar("select USERNAME from USERMASTER where USERID = @p0", strUserId)), rq.lblCheckedOutBy.Text)
             Assert.Single(Answering(Sub() Handler(rq, "cmdRequestCheckIn_Click")))
             rq.txtTaskTitle.Text = requestTitle
             Assert.Empty(Answering(Sub() Handler(rq, "cmdRequestCheckIn_Click")))
@@ -544,6 +545,21 @@ Public Class AppDocumentsTests
             Assert.NotNull(task)
             Assert.Equal(strUserId, CStr(Scalar("select MEMBERID from TASK where TASKID = @p0", task)))
             Assert.Equal(two, CStr(Scalar("select FILEID from TASKDOCUMENTS where TASKID = @p0", task)))
+
+            ' The same file among a task's documents on the Tasks tab (clsTask fills the main window's
+            ' list): a right click there offers Check In, not Check Out.
+            objMain.documents = New ArrayList From {"\" & two}
+            objMain.lbDocuments.Items.Clear()
+            objMain.lbDocuments.Items.Add("two.txt", 0)
+            objMain.tcMain.SelectedTabPage.Controls.Add(objMain.lbDocuments)
+            objMain.lbDocuments.Location = New Drawing.Point(10, 25)
+            objMain.lbDocuments.BringToFront()
+            objMain.lbDocuments.Visible = True
+            Application.DoEvents()
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objMain.lbDocuments, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            objMain.popDocuments.HidePopup()
+            objMain.lbDocuments.Visible = False
+            Assert.Equal({DevExpress.XtraBars.BarItemVisibility.Always, DevExpress.XtraBars.BarItemVisibility.Never}, {objMain.miCheckIn.Visibility, objMain.miCheckOut.Visibility})
 
             ' Undo the other check-out: back in, the stored copy unchanged.
             OpenFolder(cab(1), two)
@@ -625,6 +641,13 @@ Public Class AppDocumentsTests
             ' Copy puts the version on the clipboard list.
             Handler(v, "PopCopy_ItemClick")
             Assert.EndsWith(CStr(v.gvVersion.GetRowCellValue(v.gvVersion.FocusedRowHandle, "FILEID")), CStr(arrCutCopyList(0)))
+            ' Pasted from the tree into the cabinet's folder "Sub" (the clipboard holds an empty data object): a new file there.
+            Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
+            Dim files As Integer = CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0 and FILEDELETEFLAG = 'N'", subId))
+            OpenFolder(subId, FileId(subId, "three.txt"))
+            blnClickOnGrid = False
+            Answering(Sub() clsFile.FilePaste())
+            Assert.Equal(files + 1, CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0 and FILEDELETEFLAG = 'N'", subId)))
             ' Made current: the store holds version 1's text again, the replaced text is kept as a
             ' version.
             Assert.True(Driving("frmSaveSearch", Sub(f)
