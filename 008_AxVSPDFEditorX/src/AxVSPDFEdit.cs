@@ -1161,11 +1161,11 @@ namespace AxVSPDFEditorX
 		}
 
 		/// <summary>
-		/// dC is an int device-context handle. em11 to em22 with dx and dy form a 2x3 affine
+		/// dC is a device-context handle (64-bit on a 64-bit process). em11 to em22 with dx and dy form a 2x3 affine
 		/// transform applied when painting the page. For example, em11=em22=1 with em12=em21=0 and
 		/// dx=dy=0 leaves the page unscaled and unmoved.
 		/// </summary>
-		public virtual void paintPageToDc(int dC, double em11, double em12, double em21, double em22, double dx, double dy, int pageNumber)
+		public virtual void paintPageToDc(long dC, double em11, double em12, double em21, double em22, double dx, double dy, int pageNumber)
 		{
 			if (this.ocx == null)
 			{

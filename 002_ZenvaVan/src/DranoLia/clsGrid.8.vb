@@ -144,7 +144,7 @@ Partial Public Class clsGrid
                             Else
                                 Clipboard = New DataObject
                                 Clipboard = CType(System.Windows.Forms.Clipboard.GetDataObject(), DataObject)
-                                If Clipboard.GetDataPresent(DataFormats.FileDrop) Then
+                                If Clipboard IsNot Nothing AndAlso Clipboard.GetDataPresent(DataFormats.FileDrop) Then
                                     objMain.popPasteGridBlank.Enabled = True
                                 Else
                                     objMain.popPasteGridBlank.Enabled = False

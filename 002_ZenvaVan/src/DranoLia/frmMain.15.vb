@@ -104,7 +104,7 @@ Partial Public Class frmMain
                     Else
                         Dim iData As New DataObject
                         iData = Clipboard.GetDataObject
-                        If iData.GetDataPresent(DataFormats.FileDrop) Then
+                        If iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop) Then
                             tbtnPaste.Enabled = True
                             mnuPaste.Enabled = True
                         Else
@@ -150,7 +150,7 @@ Partial Public Class frmMain
                     Else
                         Dim iData As New DataObject
                         iData = Clipboard.GetDataObject
-                        If iData.GetDataPresent(DataFormats.FileDrop) Then
+                        If iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop) Then
                             tbtnPaste.Enabled = True
                             mnuPaste.Enabled = True
                         Else
@@ -322,7 +322,7 @@ Partial Public Class frmMain
                     Else
                         Dim iData As New DataObject
                         iData = Clipboard.GetDataObject
-                        If iData.GetDataPresent(DataFormats.FileDrop) Then
+                        If iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop) Then
                             popPasteTree.Enabled = True
                         Else
                             popPasteTree.Enabled = False
@@ -361,7 +361,7 @@ Partial Public Class frmMain
                     Else
                         Dim iData As New DataObject
                         iData = Clipboard.GetDataObject
-                        If iData.GetDataPresent(DataFormats.FileDrop) Then
+                        If iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop) Then
                             popPasteTree.Enabled = True
                         Else
                             popPasteTree.Enabled = False

@@ -72,7 +72,7 @@ Partial Public Class frmMain
                             DataO = CType(Clipboard.GetDataObject(), System.Windows.Forms.DataObject)
                             ' FileDrop is the format that file lists copied in Windows Explorer
                             ' use. Paste stays disabled for clipboard text or images.
-                            If DataO.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
+                            If DataO IsNot Nothing AndAlso DataO.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
                                 popPasteGrid.Enabled = True
                             Else
                                 popPasteGrid.Enabled = False
@@ -158,7 +158,7 @@ Partial Public Class frmMain
                         Else
                             Dim DataO = New System.Windows.Forms.DataObject()
                             DataO = CType(Clipboard.GetDataObject(), System.Windows.Forms.DataObject)
-                            If DataO.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
+                            If DataO IsNot Nothing AndAlso DataO.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
                                 popPasteGrid.Enabled = True
                             Else
                                 popPasteGrid.Enabled = False

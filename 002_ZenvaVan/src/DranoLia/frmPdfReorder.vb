@@ -154,7 +154,7 @@ Public Class frmPdfReorder
             Dim ScaledHeight As Integer = frmobjpdfeditor.AxVSPDFEdit1.PointsToPixels(Height)
             Dim myBitmap As System.Drawing.Bitmap
 
-            Dim scaledDC As UInteger
+            Dim scaledDC As IntPtr
             Dim ipt As IntPtr
             ' Builds a fresh bitmap until the device-context handle converts to scaledDC.
             ' IntPtr.ToInt32 throws OverflowException when the handle does not fit in 32 bits, and
@@ -171,7 +171,7 @@ Public Class frmPdfReorder
                 System.Windows.Forms.Application.DoEvents()
                 ipt = gr.GetHdc()
                 Try
-                    scaledDC = ipt.ToInt32()
+                    scaledDC = ipt
                     Exit While
                 Catch ex As Exception
 
@@ -210,7 +210,7 @@ Public Class frmPdfReorder
             Dim ScaledWidth As Integer = objMain.AxVSPDFEditmain.PointsToPixels(Width)
             Dim ScaledHeight As Integer = objMain.AxVSPDFEditmain.PointsToPixels(Height)
             Dim myBitmap As System.Drawing.Bitmap
-            Dim scaledDC As UInteger
+            Dim scaledDC As IntPtr
             Dim ipt As IntPtr
             While (1)
                 myBitmap = New System.Drawing.Bitmap(ScaledWidth, ScaledHeight)
@@ -222,7 +222,7 @@ Public Class frmPdfReorder
                 System.Windows.Forms.Application.DoEvents()
                 ipt = gr.GetHdc()
                 Try
-                    scaledDC = ipt.ToInt32()
+                    scaledDC = ipt
                     Exit While
                 Catch ex As Exception
 
