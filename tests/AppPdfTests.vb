@@ -349,6 +349,8 @@ Public Class AppPdfTests
             Dim fileId As String = Convert.ToString(AppDocumentsTests.Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME starting with @p1", folderId, name))
             Assert.NotEqual("", fileId)
             Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select OCR_FLAG from CONTAINER where FILEID = @p0", fileId)))
+            ' C7/C4: the scanned PDF gets its thumbnail (the page painted through its device context handle).
+            Assert.False(IsDBNull(AppDocumentsTests.Scalar("select THUMBNAIL from CONTAINER where FILEID = @p0", fileId)))
             Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & System.IO.Path.GetExtension(CStr(AppDocumentsTests.Scalar("select FILENAME from CONTAINER where FILEID = @p0", fileId)))).Replace("\", "/")
             Assert.True(System.IO.File.Exists(store), store)
         Finally
