@@ -7,9 +7,9 @@ Public Class DVProIPCTests
     <Fact>
     Public Sub ChecksAndSendWithNoClientWindow()
         Using ipc As New DVProIPC.clsDVIPC
-            Assert.False(ipc.MELRANEX_exists("MELRANEX_IDENTITY_PRO_V4"))
-            Assert.False(ipc.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4"))
-            ipc.setAndSendMessage(" ADSV?/tmp/a.docx?12?SV?ZENVAVAN_TO_WORD ", "MELRANEX_IDENTITY_PRO_V4")
+            Assert.False(ipc.MELRANEX_exists("MELRANEX_IDENTITY_PROF"))
+            Assert.False(ipc.DOCSVAULT_exists("MELRANEX_IDENTITY_PROF"))
+            ipc.setAndSendMessage(" ADSV?/tmp/a.docx?12?SV?ZENVAVAN_TO_WORD ", "MELRANEX_IDENTITY_PROF")
         End Using
     End Sub
 End Class

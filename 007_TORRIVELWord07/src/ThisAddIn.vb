@@ -18,7 +18,7 @@ Public NotInheritable Class ThisAddIn
 
     Public Declare Function ShowWindow Lib "user32" Alias "ShowWindow" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
     ''' <summary>
-    ''' Sends command strings to the window registered as "MELRANEX_IDENTITY_PRO_V4".
+    ''' Sends command strings to the window registered as "MELRANEX_IDENTITY_PROF".
     ''' </summary>
     Public clsSendDVIPC As clsDVIPC = New clsDVIPC
     Public clsRecieveIpc As clsReceiveIPC = New clsReceiveIPC
@@ -207,7 +207,7 @@ Public NotInheritable Class ThisAddIn
             If BlnCon Then
                 ' With BlnCon set, this only checks. It never prompts, starts the system or waits,
                 ' and returns True only when the system is running and "LIn" is "True".
-                If clsSendDVIPC.MELRANEX_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                If clsSendDVIPC.MELRANEX_exists("MELRANEX_IDENTITY_PROF") Then
                     If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         Return True
                     Else
@@ -217,7 +217,7 @@ Public NotInheritable Class ThisAddIn
                     Return False
                 End If
             Else
-                If clsSendDVIPC.MELRANEX_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                If clsSendDVIPC.MELRANEX_exists("MELRANEX_IDENTITY_PROF") Then
                     If Not (Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True") Then
                         ' The system is running but not logged in. Its window is shown using the
                         ' handle it stored under "DVHandle", and "LIn" is reset to "False" before
@@ -230,9 +230,9 @@ Public NotInheritable Class ThisAddIn
                     If MsgBox("The Melranex Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, strDVTitleClient) = MsgBoxResult.Yes Then
                         Dim keyDV As RegistryKey
                         keyDV = Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
-                        ' "AppPath" must end with a path separator because "dvPro.exe" is appended
+                        ' "AppPath" must end with a path separator because "DVPro.exe" is appended
                         ' directly.
-                        Process.Start(keyDV.GetValue("AppPath").ToString & "dvPro.exe", "A")
+                        Process.Start(keyDV.GetValue("AppPath").ToString & "DVPro.exe", "A")
                         Return manual_IsLoggedIn()
                     Else
                         Return False
@@ -286,7 +286,7 @@ Public NotInheritable Class ThisAddIn
             End If
             ' Fields are joined with "?" in the order command, path, Word version, param, reply
             ' identity. The receiving side splits on that order.
-            clsSendDVIPC.setAndSendMessage(("ADSV?" & strDir & "?" & appVersion & "?" & param & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage(("ADSV?" & strDir & "?" & appVersion & "?" & param & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PROF")
             Globals.Ribbons.RibbonCtrl.btnSaveasNew.Enabled = True
             Return True
         Catch ex As Exception
@@ -318,7 +318,7 @@ Public NotInheritable Class ThisAddIn
             End If
             Application.ActiveDocument.Close()
             blnCheckinClose = False
-            clsSendDVIPC.setAndSendMessage(("ADCI?" & strpathToCheckOut & "?" & strPara & "?SV?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage(("ADCI?" & strpathToCheckOut & "?" & strPara & "?SV?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PROF")
             Return True
         Catch ex As Exception
             CheckInFile = False
@@ -336,7 +336,7 @@ Public NotInheritable Class ThisAddIn
             ' Set before Close so DocumentBeforeClose does not turn the undo into a check-in.
             blnCheckinClose = True
             Application.ActiveDocument.Close()
-            clsSendDVIPC.setAndSendMessage(("ADUC?" & strpathToCheckOut & "?" & strPara & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage(("ADUC?" & strpathToCheckOut & "?" & strPara & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PROF")
             Return True
         Catch ex As Exception
             UndoCheckoutFile = False
@@ -387,7 +387,7 @@ Public NotInheritable Class ThisAddIn
             End If
             ' The system answers this request itself. This call only sends the Word version and
             ' the current document's state.
-            clsSendDVIPC.setAndSendMessage(("ADCO?" & "Check out File Path?" & appVersion & "?" & strTrangThai & "?" & strPath & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage(("ADCO?" & "Check out File Path?" & appVersion & "?" & strTrangThai & "?" & strPath & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PROF")
             Return True
 
         Catch ex As Exception
@@ -402,7 +402,7 @@ Public NotInheritable Class ThisAddIn
         Try
             If check_DV_Before() = False Then Exit Function
             ' Only requests the view. The system picks and opens the file.
-            clsSendDVIPC.setAndSendMessage(("ADVF?" & "View File Path?" & appVersion & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage(("ADVF?" & "View File Path?" & appVersion & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PROF")
             Return True
         Catch ex As Exception
             ViewFile = False

@@ -553,7 +553,7 @@ Imports DevExpress.XtraEditors
                 Dim tempPath As String
                 objReg = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
-                frm = New Openvault.frmOpenvault(objReg.GetValue("UserId").ToString(), "ADDINS", applicationObject.activeworkbook.Name, False, "*.msg", "DV", False)
+                frm = New Openvault.frmOpenvault(objReg.GetValue("UserID").ToString(), "ADDINS", applicationObject.activeworkbook.Name, False, "*.msg", "DV", False)
                 If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
                     Exit Sub
                 End If
@@ -666,7 +666,7 @@ Imports DevExpress.XtraEditors
                 Dim objReg As Microsoft.Win32.RegistryKey
                 objReg = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
-                frm = New Openvault.frmOpenvault(objReg.GetValue("UserId").ToString(), "ADDINS", applicationObject.activedocument.Name, False, "*.msg", "DV", False)
+                frm = New Openvault.frmOpenvault(objReg.GetValue("UserID").ToString(), "ADDINS", applicationObject.activedocument.Name, False, "*.msg", "DV", False)
 
                 If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
                     Exit Sub
@@ -743,7 +743,7 @@ Imports DevExpress.XtraEditors
                 Dim objReg As Microsoft.Win32.RegistryKey
                 objReg = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
-                frm = New Openvault.frmOpenvault(objReg.GetValue("UserId").ToString(), "ADDINS", applicationObject.activepresentation.Name, False, "*.msg", "DV", False)
+                frm = New Openvault.frmOpenvault(objReg.GetValue("UserID").ToString(), "ADDINS", applicationObject.activepresentation.Name, False, "*.msg", "DV", False)
 
                 If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
                     Exit Sub
@@ -934,15 +934,15 @@ Imports DevExpress.XtraEditors
             Dim itmCounter As Integer = applicationObject.ActiveExplorer.Selection.Count
             selectedFolder = "Docsvault"
 
-            frm = New Openvault.frmOpenvault(key.GetValue("UserId").ToString(), "SCAN", selectedFolder, True, "*.msg", "DV", True)
+            frm = New Openvault.frmOpenvault(key.GetValue("UserID").ToString(), "SCAN", selectedFolder, True, "*.msg", "DV", True)
             If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             End If
 
-            ' The shared temp folder "%TEMP%\Docsvault\outlook\" is deleted and recreated on
+            ' The shared temp folder "%TEMP%\Melranex\outlook\" is deleted and recreated on
             ' every run. When the client is notified it therefore holds only the files written
             ' below. The other Outlook save handlers use and clear the same folder.
-            strTempPath = Path.GetTempPath & "Docsvault\" & "outlook\"
+            strTempPath = Path.GetTempPath & "Melranex\" & "outlook\"
 
             If Directory.Exists(strTempPath) Then
                 Directory.Delete(strTempPath, True)
@@ -1105,9 +1105,7 @@ Imports DevExpress.XtraEditors
 
                     Dim str As String
                     str = myMailSafe.EntryID
-                    ' Unlike the explorer handler, the grid here shows the name with its
-                    ' extension.
-                    dr.Item(1) = selectedFolder
+                    dr.Item(1) = Path.GetFileNameWithoutExtension(selectedFolder)
                     dr.Item(2) = myMailSafe.Attachments.Item(attIndex).Size
                     dr.Item(3) = myMailSafe.EntryID
                     dr.Item(4) = attIndex
@@ -1126,11 +1124,11 @@ Imports DevExpress.XtraEditors
             key = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
 
             selectedFolder = "Docsvault"
-            frm = New Openvault.frmOpenvault(key.GetValue("UserId").ToString(), "SCAN", selectedFolder, True, "*.msg", "DV", True)
+            frm = New Openvault.frmOpenvault(key.GetValue("UserID").ToString(), "SCAN", selectedFolder, True, "*.msg", "DV", True)
             If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             End If
-            strTempPath = Path.GetTempPath & "Docsvault\" & "outlook\"
+            strTempPath = Path.GetTempPath & "Melranex\" & "outlook\"
 
             If Directory.Exists(strTempPath) Then
                 Directory.Delete(strTempPath, True)
@@ -1272,10 +1270,10 @@ Imports DevExpress.XtraEditors
                 ' With several items the dialog gets only a placeholder name, and files are
                 ' then named after each item's subject.
                 strName = "Multiple Files Will Be Save By Their Mail Names"
-                frm = New Openvault.frmOpenvault(myKey.GetValue("UserId").ToString(), "ADDINS_O", strName, True, "*.msg", "DV", False)
+                frm = New Openvault.frmOpenvault(myKey.GetValue("UserID").ToString(), "ADDINS_O", strName, True, "*.msg", "DV", False)
             Else
                 strName = changeString(applicationObject.ActiveExplorer.Selection.Item(chkDoubleClick).Subject)
-                frm = New Openvault.frmOpenvault(myKey.GetValue("UserId").ToString(), "ADDINS_O", strName & ".msg", False, getExtensionString(applicationObject.ActiveExplorer.Selection.Item(chkDoubleClick)), "DV", False)
+                frm = New Openvault.frmOpenvault(myKey.GetValue("UserID").ToString(), "ADDINS_O", strName & ".msg", False, getExtensionString(applicationObject.ActiveExplorer.Selection.Item(chkDoubleClick)), "DV", False)
 
             End If
 
@@ -1283,7 +1281,7 @@ Imports DevExpress.XtraEditors
                 Exit Sub
             End If
 
-            strFOlderPath = Path.GetTempPath & "Docsvault\" & "outlook\"
+            strFOlderPath = Path.GetTempPath & "Melranex\" & "outlook\"
             ' A single item takes the name chosen in the dialog; several items take their
             ' cleaned subjects in the loop below.
             If chkDoubleClick = 1 Then
@@ -1484,12 +1482,12 @@ Imports DevExpress.XtraEditors
             Dim frm As Openvault.frmOpenvault
             Dim myKey As Microsoft.Win32.RegistryKey
             myKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
-            frm = New Openvault.frmOpenvault(myKey.GetValue("UserId").ToString(), "ADDINS_O", strFileName & ".msg", False, getExtensionString(applicationObject.activeInspector.currentItem), "DV", False)
+            frm = New Openvault.frmOpenvault(myKey.GetValue("UserID").ToString(), "ADDINS_O", strFileName & ".msg", False, getExtensionString(applicationObject.activeInspector.currentItem), "DV", False)
 
             If (frm.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
                 Exit Sub
             End If
-            strPath = Path.GetTempPath & "Docsvault\" & "outlook\"
+            strPath = Path.GetTempPath & "Melranex\" & "outlook\"
             strFileName = frm.strFileName
             If Directory.Exists(strPath) Then
                 Directory.Delete(strPath, True)
@@ -1604,6 +1602,21 @@ Imports DevExpress.XtraEditors
             End If
 
 
+        End Try
+    End Sub
+
+    Private Sub myexplorer_SelectionChange() Handles myexplorer.SelectionChange
+        Try
+            Dim blnSelected As Boolean = myexplorer.Selection.Count > 0
+            btnSaveMail.Enabled = blnSelected
+            btnSaveAttachments.Enabled = blnSelected
+            btnSaveMail_tlb.Enabled = blnSelected
+            btnSaveAttachments_tlb.Enabled = blnSelected
+        Catch ex As Exception
+            WriteLog(ex.ToString())
+            If show_error Then
+                MsgBox(ex.ToString)
+            End If
         End Try
     End Sub
 

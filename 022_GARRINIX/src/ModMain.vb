@@ -9,7 +9,7 @@ Module ModMain
 
     Public WithEvents objApplication As PowerPoint.Application
     Public appVersion As Double
-    Public Const MELRANEX_IDENTITY_PRO As String = "MELRANEX_IDENTITY_PRO_V4"
+    Public Const MELRANEX_IDENTITY_PRO As String = "MELRANEX_IDENTITY_PROF"
     Public Const DVPRO_MESSAGEFROM As String = "ZENVAVAN_TO_POWERPOINT"
     Public show_error As Boolean = True
     Public ArrCheckOutDocument As New Hashtable

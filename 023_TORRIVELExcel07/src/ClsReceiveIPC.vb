@@ -65,7 +65,7 @@ Public Class clsReceiveIPC
                                     If arrMessage(5) = "SN" Then
                                         Dim fileName As String = ModMain.ArrCheckOutDocument(arrMessage(1))
                                         Dim fileNames As String = arrMessage(1)
-                                        Globals.ThisAddIn.clsSendDVIPC.setAndSendMessage(("ADCI?" + fileNames + "?" + fileName + "?SN?ZENVAVAN_TO_EXCEL"), "MELRANEX_IDENTITY_PRO_V4")
+                                        Globals.ThisAddIn.clsSendDVIPC.setAndSendMessage(("ADCI?" + fileNames + "?" + fileName + "?SN?ZENVAVAN_TO_EXCEL"), "MELRANEX_IDENTITY_PROF")
                                     End If
                                     Exit For
                                     '//=======================================================

@@ -8,7 +8,7 @@ Module ModMain
     Public ArrOpenDocument As New Hashtable
     Public WithEvents objApplication As Microsoft.Office.Interop.Excel.Application
     Public appVersion As Double
-    Public Const MELRANEX_IDENTITY_PRO As String = "MELRANEX_IDENTITY_PRO_V4"
+    Public Const MELRANEX_IDENTITY_PRO As String = "MELRANEX_IDENTITY_PROF"
     Public Const DVPRO_MESSAGEFROM As String = "ZENVAVAN_TO_EXCEL"
     Public Sub AddHashTableData(ByRef hashTbl As Hashtable, ByVal StrKet As String, ByVal strVal As String)
         Try

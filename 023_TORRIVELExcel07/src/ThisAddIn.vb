@@ -211,7 +211,7 @@ Public NotInheritable Class ThisAddIn
             If BlnCon Then
 
 
-                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PROF") Then
                     If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         check_DV_Before = True
                     Else
@@ -223,7 +223,7 @@ Public NotInheritable Class ThisAddIn
                 End If
             Else
 
-                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PROF") Then
 
                     If Not Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         ' The window handle is read from the client's DVHandle registry value.
@@ -244,7 +244,7 @@ Public NotInheritable Class ThisAddIn
 
                         ' AppPath is joined directly to the file name, so it must end with a path
                         ' separator.
-                        Diagnostics.Process.Start(areg.GetValue("AppPath").ToString() & "dvPro.exe", "A")
+                        Diagnostics.Process.Start(areg.GetValue("AppPath").ToString() & "DVPro.exe", "A")
 
                         check_DV_Before = manual_IsLoggedIn()
                     Else
@@ -312,7 +312,7 @@ Public NotInheritable Class ThisAddIn
 
             ' Fields are separated by "?", which Windows file names cannot contain. The fields are
             ' command, path, version, param, and the reply identity.
-            clsSendDVIPC.setAndSendMessage("ADSV?" & strFileSavePath & "?" & appVersion & "?" & param & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSV?" & strFileSavePath & "?" & appVersion & "?" & param & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             Globals.Ribbons.RibbonCtrl.btnSaveasNew.Enabled = True
             SavetoDocsvault = True
         Catch ex As Exception
@@ -352,7 +352,7 @@ Public NotInheritable Class ThisAddIn
             ' Reset after Close so the next close of a checked-out workbook by the user runs a
             ' check-in again.
             blnCheckinClose = False
-            clsSendDVIPC.setAndSendMessage("ADCI?" & strdoclpath & "?" & strdvid & "?SV?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADCI?" & strdoclpath & "?" & strdvid & "?SV?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             CheckInFile = True
         Catch ex As Exception
             CheckInFile = False
@@ -375,7 +375,7 @@ Public NotInheritable Class ThisAddIn
             ' save is made, so edits are dropped.
             blnCheckinClose = True
             Application.ActiveWorkbook.Close()
-            clsSendDVIPC.setAndSendMessage("ADUC?" & strdoclpath & "?" & strdvid & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADUC?" & strdoclpath & "?" & strdvid & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             UndoCheckoutFile = True
         Catch ex As Exception
             UndoCheckoutFile = False
@@ -437,7 +437,7 @@ Public NotInheritable Class ThisAddIn
 
 
             ' The second field is fixed text, not a path. The id and path follow the version.
-            clsSendDVIPC.setAndSendMessage("ADCO?Check out File Path?" & appVersion & "?" & strdvid & "?" & strdoclpath & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADCO?Check out File Path?" & appVersion & "?" & strdvid & "?" & strdoclpath & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             CheckOutToEdit = True
         Catch ex As Exception
             CheckOutToEdit = False
@@ -453,7 +453,7 @@ Public NotInheritable Class ThisAddIn
             If check_DV_Before() = False Then
                 Return False
             End If
-            clsSendDVIPC.setAndSendMessage("ADVF?View File Path?" & appVersion & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADVF?View File Path?" & appVersion & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             ViewFile = True
         Catch ex As Exception
             ViewFile = False

@@ -5,7 +5,7 @@ Imports GalbeRio.ModMain
 Module ModMain
     Public WithEvents objApplication As outlook.Application
     Public appVersion As Double
-    Public Const DOCSVAULT_IDENTITY_PRO As String = "MELRANEX_IDENTITY_PRO_V4"
+    Public Const DOCSVAULT_IDENTITY_PRO As String = "MELRANEX_IDENTITY_PROF"
     Public Const DVPRO_MESSAGEFROM As String = "ZENVAVAN_TO_OUTLOOK"
     Public ArrCheckOutDocument As New Hashtable
     Public ArrOpenDocument As New Hashtable

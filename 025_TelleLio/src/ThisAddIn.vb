@@ -361,7 +361,7 @@ Partial Public NotInheritable Class ThisAddIn
             ' received times, reply identity. Names and times are each "<"-terminated and kept in
             ' the same order, so the n-th time belongs to the n-th file. Msg is never filled here,
             ' so the fourth field is empty.
-            clsSendDVIPC.setAndSendMessage("ADSO?" & TrgtPath & "?" & str & "?" & Msg & "?" & AttcStr & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSO?" & TrgtPath & "?" & str & "?" & Msg & "?" & AttcStr & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PROF")
             ' This is cleared only after a successful send; on failure the attachment selection is
             ' kept.
             ArrAttchment = Nothing
@@ -511,7 +511,7 @@ Partial Public NotInheritable Class ThisAddIn
                 StrFileName = StrFileName & tmpFileNameList.Item(DVMailcount) & ".msg<"
             Next
             ExtnToStore = "*.msg"
-            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpStoreDir & "?" & StrFileName & "?" & ExtnToStore & "?" & FileNameAttch & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpStoreDir & "?" & StrFileName & "?" & ExtnToStore & "?" & FileNameAttch & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PROF")
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then MsgBox(ex.ToString)
@@ -547,7 +547,7 @@ Partial Public NotInheritable Class ThisAddIn
         Try
             check_DV_Before = False
             If BlnCon = True Then
-                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+                If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PROF") Then
                     If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         Return True
                     Else
@@ -557,7 +557,7 @@ Partial Public NotInheritable Class ThisAddIn
                     Return False
                 End If
             End If
-            If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PRO_V4") Then
+            If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PROF") Then
                 If Not (Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True") Then
                     ShowWindow(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
                     ' This sets "False" before waiting, so a leftover "2" from an earlier wait
@@ -569,10 +569,10 @@ Partial Public NotInheritable Class ThisAddIn
             Else
                 If MsgBox("The Docsvault Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, strDVTitleClient) = MsgBoxResult.Yes Then
                     Dim tmpReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
-                    ' AppPath is joined straight to "dvPro.exe", so the stored path must end in a
+                    ' AppPath is joined straight to "DVPro.exe", so the stored path must end in a
                     ' backslash. "A" is passed as the command-line argument, and the wait starts
                     ' right after launch.
-                    System.Diagnostics.Process.Start(tmpReg.GetValue("AppPath").ToString & "dvPro.exe", "A") 'when user clicks yes from the dialog, starting DV and waiting for DV
+                    System.Diagnostics.Process.Start(tmpReg.GetValue("AppPath").ToString & "DVPro.exe", "A") 'when user clicks yes from the dialog, starting DV and waiting for DV
                     Return manual_IsLoggedIn()
                 Else
                     Return False 'user selects no, doing nothing here
@@ -587,7 +587,7 @@ Partial Public NotInheritable Class ThisAddIn
         Try
             ' The "ADAF" request is sent only once the application is running and signed in.
             If check_DV_Before() = False Then Exit Function
-            clsSendDVIPC.setAndSendMessage("ADAF?ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADAF?ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PROF")
 
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -646,7 +646,7 @@ Partial Public NotInheritable Class ThisAddIn
                 StrFileName = StrFileName & tmpFilenameList.Item(AttachmentsCount) & "<"
             Next
             strFilter = "*.*"
-            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpPath & "?" & StrFileName & "?" & strFilter & "?" & FileNamestr & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PRO_V4")
+            clsSendDVIPC.setAndSendMessage("ADSO?" & tmpPath & "?" & StrFileName & "?" & strFilter & "?" & FileNamestr & "?" & "ZENVAVAN_TO_OUTLOOK", "MELRANEX_IDENTITY_PROF")
 
         Catch ex As Exception
             WriteLog(ex.ToString)

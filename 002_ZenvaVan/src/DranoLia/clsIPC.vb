@@ -19,6 +19,7 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
     Private sendPath As String = ""
     Private idpath As String
     Private WithEvents openDLGSMB As frmOpenvault
+    Public clsSendAddinsIPC As New DVProIPC.clsDVIPC  'Class to communicate with Addins 
     Const MELRANEX_IDENTITY_SMB As String = "MELRANEX_IDENTITY_PROF"
     Const MELRANEX_IDENTITY_ADDIN As String = "MELRANEX_IDENTITY_ADDINPROF"
     Const MESSAGE_FOR_DV_WORD As String = "MESSAGE_TWO_WORD"
@@ -75,7 +76,143 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         Exit Sub
                     End If
 
-                    If FromClient.StartsWith("?_?") Then
+                    If FromClient.StartsWith("ADSV?") = True Then   'Addins Import from MS-Office handlling
+                        Dim splitStrings() As String = FromClient.Split("?")
+                        openDLGSMB = New frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False)
+                        openDLGSMB.TopMost = True
+                        If openDLGSMB.ShowDialog() <> DialogResult.OK Then
+                            clsSendAddinsIPC.setAndSendMessage("DVSV||||0", splitStrings(4))
+                            Exit Sub
+                        End If
+                        blnAddinsCheckOut = True
+                        frmImport = New frmAddFileFolder(openDLGSMB.arrIDPath(0).ToString, False)
+                        frmImport.chkImportDelete.Visible = False
+                        frmImport.AddFileFolder(New ArrayList From {splitStrings(1)})
+                        frmImport.TopMost = True
+                        frmImport.LinkLabel1.Visible = False
+                        If frmImport.ShowDialog() = DialogResult.OK Then
+                            Dim dr As DataRow = AddinRow("CHECKOUTBY = @p0 and FILENAME = @p1", strUserId, System.IO.Path.GetFileName(splitStrings(1)))
+                            clsSendAddinsIPC.setAndSendMessage("DVSV|" & splitStrings(1) & "|" & getXml("CheckoutPath") & GetPath(dr("ID"), "N").Split(">")(1) & "|" & dr("ID") & "|1|" & splitStrings(3), splitStrings(4))
+                        Else
+                            clsSendAddinsIPC.setAndSendMessage("DVSV||||0", splitStrings(4))
+                        End If
+                        blnAddinsCheckOut = False
+                        frmImport.Dispose()
+                    ElseIf FromClient.StartsWith("ADCI?") = True Then   'Addins Chechin  commitchanges 
+                        Dim splitStrings() As String = FromClient.Split("?")
+                        Dim frmCheckin As New frmCheckin_new
+                        frmCheckin.SetChecinParameter(True, Nothing)
+                        frmCheckin.myScanRow = AddinRow("FILEID = @p0", splitStrings(2))
+                        frmCheckin.TopMost = True
+                        If splitStrings(3) = "SV" AndAlso frmCheckin.ShowDialog() = DialogResult.OK OrElse splitStrings(3) <> "SV" AndAlso frmCheckin.Checkin() Then
+                            clsSendAddinsIPC.setAndSendMessage("DVCI|1|" & splitStrings(1) & "|" & splitStrings(3), splitStrings(4))
+                        Else
+                            clsSendAddinsIPC.setAndSendMessage("DVCI|0|" & splitStrings(1) & "|" & splitStrings(3), splitStrings(4))
+                        End If
+                        frmCheckin.Dispose()
+                    ElseIf FromClient.StartsWith("ADUC?") = True Then 'Addins Undocheckout
+                        Dim splitStrings() As String = FromClient.Split("?")
+                        If New clsCheckInCheckout().UndoCheckout(AddinRow("FILEID = @p0", splitStrings(2))) Then
+                            clsSendAddinsIPC.setAndSendMessage("DVUC|1|" & splitStrings(1), splitStrings(3))
+                        Else
+                            clsSendAddinsIPC.setAndSendMessage("DVUC|0", splitStrings(3))
+                        End If
+                    ElseIf FromClient.StartsWith("ADCO?") = True OrElse FromClient.StartsWith("ADVF?") = True Then 'Checkout / View File from Addins
+                        Dim splitStrings() As String = FromClient.Split("?")
+                        Dim strReply As String = splitStrings(splitStrings.Length - 1)
+                        Dim id As String = If(FromClient.StartsWith("ADCO?"), splitStrings(3), "0")
+                        If id = "0" Then
+                            Dim strExtension As String
+                            Select Case strReply
+                                Case "ZENVAVAN_TO_EXCEL"
+                                    If splitStrings(2) > "11" Then
+                                        strExtension = "*.xlsx, *.xls"
+                                    Else
+                                        strExtension = "*.xls"
+                                    End If
+
+                                Case "ZENVAVAN_TO_WORD"
+                                    If splitStrings(2) > "11" Then
+                                        strExtension = "*.docx, *.doc"
+                                    Else
+                                        strExtension = "*.doc"
+                                    End If
+
+                                Case "ZENVAVAN_TO_POWERPOINT"
+
+                                    If splitStrings(2) > "11" Then
+                                        strExtension = "*.pptx, *.ppt"
+                                    Else
+                                        strExtension = "*.ppt"
+                                    End If
+
+                            End Select
+                            openDLGSMB = New frmOpenvault(CStr(strUserId), "ADDINSVIEW", "", False, strExtension, "DV", False, False)
+                            openDLGSMB.TopMost = True
+                            If openDLGSMB.ShowDialog() <> DialogResult.OK Then Exit Sub
+                            id = openDLGSMB.arrIDPath(0).ToString.Substring(openDLGSMB.arrIDPath(0).ToString.LastIndexOf("\") + 1)
+                        End If
+                        Dim dr As DataRow = AddinRow("FILEID = @p0", id)
+                        Dim strPath() As String = GetPath(id, "N").Split(">")
+                        If FromClient.StartsWith("ADVF?") = True Then
+                            clsSendAddinsIPC.setAndSendMessage("DVVF|1|" & strDocsPath & "\" & strPath(0) & System.IO.Path.GetExtension(strPath(1)) & "|" & id & "|", strReply)
+                        ElseIf IsCheckOut(id) = True AndAlso IsCheckoutByMe(id) = False Then
+                            XtraMessageBox.Show(Message("A137"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            clsSendAddinsIPC.setAndSendMessage("DVCO|0", strReply)
+                        ElseIf IsCheckOut(id) = True Then
+                            clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & getXml("CheckoutPath") & strPath(1) & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|ALLREADYCHECKOUT", strReply)
+                        Else
+                            Dim cic As New clsCheckInCheckout()
+                            cic.SetCheckoutParameter(False, False, False)
+                            If cic.Checkout(dr) Then
+                                clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & strCheckoutFilePath & strPath(1) & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|", strReply)
+                            Else
+                                clsSendAddinsIPC.setAndSendMessage("DVCO|0", strReply)
+                            End If
+                        End If
+                    ElseIf FromClient.StartsWith("ADAF?") = True Then 'Attach File Addins
+                        Dim idList As String = "0"
+                        Dim splitStrings() As String = FromClient.Split("?")
+                        openDLGSMB = New frmOpenvault(CStr(strUserId), "TASK", "", False, "*.msg", "DV", False, False)
+                        openDLGSMB.TopMost = True
+                        If openDLGSMB.ShowDialog() = DialogResult.OK Then
+                            Dim sendPath As String = System.IO.Path.GetTempPath & "Melranex\Addins\Email\"
+                            For i As Integer = 0 To openDLGSMB.arrIDPath.Count - 1
+                                Dim strPath() As String = GetPath(openDLGSMB.arrIDPath(i).ToString.Substring(openDLGSMB.arrIDPath(i).ToString.LastIndexOf("\") + 1), "N").Split(">")
+                                mySocket.strFileNamePath = sendPath & System.IO.Path.GetFileName(strPath(1).Replace("\", "/"))
+                                If mySocket.DownloadFile(strDocsPath & "\" & strPath(0) & System.IO.Path.GetExtension(strPath(1)), False, True, True) = False Then
+                                    Continue For
+                                End If
+                                idList = idList & "<" & System.IO.Path.GetFileName(mySocket.strFileNamePath)
+                            Next
+                            clsSendAddinsIPC.setAndSendMessage("DVAF|1|" & sendPath & "|" & idList, splitStrings(1))
+                        End If
+                    ElseIf FromClient.StartsWith("ADSO?") = True Then  'Addins Sync Outlook 
+                        Dim splitStrings() As String = FromClient.Split("?")
+                        openDLGSMB = New frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False)
+                        openDLGSMB.TopMost = True
+                        If openDLGSMB.ShowDialog() <> DialogResult.OK Then
+                            clsSendAddinsIPC.setAndSendMessage("DVSO|0", splitStrings(5))
+                            Exit Sub
+                        End If
+                        Dim iobject As New ArrayList
+                        For Each strName As String In splitStrings(2).Split(New Char() {"<"c}, StringSplitOptions.RemoveEmptyEntries)
+                            iobject.Add(splitStrings(1) & strName)
+                        Next
+                        frmImport = New frmAddFileFolder(openDLGSMB.arrIDPath(0).ToString, False)
+                        frmImport.chkImportDelete.Visible = False
+                        frmImport.AddFileFolder(iobject)
+                        frmImport.TopMost = True
+                        frmImport.LinkLabel1.Visible = False
+                        blnImportDelete = True
+                        If frmImport.ShowDialog() = DialogResult.OK Then
+                            clsSendAddinsIPC.setAndSendMessage("DVSO|1", splitStrings(5))
+                        Else
+                            clsSendAddinsIPC.setAndSendMessage("DVSO|0", splitStrings(5))
+                        End If
+                        frmImport.Dispose()
+                        blnImportDelete = False
+                    ElseIf FromClient.StartsWith("?_?") Then
                         FromClient = FromClient.Substring(4)
                         Dim iobject As New ArrayList
                         iobject.AddRange(System.IO.Directory.GetFiles(System.IO.Path.GetTempPath & "Melranex\outlook\"))
@@ -123,6 +260,17 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
         End Try
         MyBase.WndProc(m)
     End Sub
+    ' The vault row of an add-in's file (ID, Name, Size, OCR, LinkTo, Path), as the check-in,
+    ' check-out and undo of clsCheckInCheckout read it from the grid.
+    Private Function AddinRow(ByVal strWhere As String, ByVal ParamArray values() As String) As DataRow
+        Dim fbCmd As New FirebirdSql.Data.FirebirdClient.FbCommand("select first 1 FILEID as ID, FILENAME as Name, FILESIZE as ""Size"", OCR_FLAG as OCR, coalesce(LINKTO, '') as LinkTo, FILEID as Path from CONTAINER where " & strWhere & " order by FILEID desc")
+        Dim ds As New DataSet
+        For i As Integer = 0 To values.Length - 1
+            fbCmd.Parameters.Add("@p" & i, values(i))
+        Next
+        objDB.cmdDataset(fbCmd, ds, Nothing, "C")
+        Return ds.Tables("C").Rows(0)
+    End Function
     Public ReadOnly Property GET_HANDLE_DV_ADDIN() As IntPtr
         Get
             Return FindWindow(Nothing, MELRANEX_IDENTITY_ADDIN)

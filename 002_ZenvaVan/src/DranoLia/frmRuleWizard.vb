@@ -115,7 +115,7 @@ Public Class frmRuleWizard
             ' OpenSubKey returns Nothing when the key is missing. GetValue then throws, and the
             ' outer Catch skips the rest of the grid setup.
             objRegistry = Registry.CurrentUser.OpenSubKey(strRegPath, False)
-            strUserId = objRegistry.GetValue("UserId")
+            strUserId = objRegistry.GetValue("UserID")
 
             If blnAdd Then                      ' check whether is add or not 
                 fillRules()
