@@ -9,9 +9,7 @@ Public Class TORRIVELWord07Tests
     ' (DVUC) turns the ribbon back to Save.
     <Fact>
     Public Sub CheckOutReplyOpensTheDocumentAndTurnsTheRibbon()
-        Dim app As New Word.Application()
-        Dim addIn As New TORRIVELWord07.ThisAddIn()
-        VstoRuntime.Load(addIn, app)
+        Dim addIn As TORRIVELWord07.ThisAddIn = Loaded()
         Dim ribbon As New TORRIVELWord07.RibbonCtrl()
         ribbon.OnLoad()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "TORRIVELWord07Tests", "Plan.docx")
@@ -19,15 +17,25 @@ Public Class TORRIVELWord07Tests
         IO.File.WriteAllText(file, "plan")
 
         WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & file & "|DV000002|0||NEW")
-        Assert.Equal(file, app.ActiveDocument.FullName)
+        Assert.Equal(file, App.ActiveDocument.FullName)
         Assert.Equal("btnSave- btnCheckin+ btnUndochkout+ btnSaveasNew+ btnCheckout+ btnView+", State(ribbon))
         WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & file & "|DV000002|0||ALLREADYCHECKOUT")
-        Assert.Equal(1, app.Documents.Count)
+        Assert.Single(App.Documents.Cast(Of Word.Document)().Where(Function(d) d.FullName = file))
 
         WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVUC|1|" & file)
         Assert.Equal("btnSave+ btnCheckin- btnUndochkout- btnSaveasNew+ btnCheckout+ btnView+", State(ribbon))
-        VstoRuntime.Unload(addIn)
     End Sub
+
+    ' Word loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
+    Friend Shared ReadOnly App As New Word.Application()
+    Private Shared addIn As TORRIVELWord07.ThisAddIn
+    Friend Shared Function Loaded() As TORRIVELWord07.ThisAddIn
+        If addIn Is Nothing Then
+            addIn = New TORRIVELWord07.ThisAddIn()
+            VstoRuntime.Load(addIn, App)
+        End If
+        Return addIn
+    End Function
 
     Private Shared Function State(ByVal ribbon As Microsoft.Office.Tools.Ribbon.OfficeRibbon) As String
         Return String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-")))

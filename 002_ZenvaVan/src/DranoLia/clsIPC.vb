@@ -87,12 +87,12 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         blnAddinsCheckOut = True
                         frmImport = New frmAddFileFolder(openDLGSMB.arrIDPath(0).ToString, False)
                         frmImport.chkImportDelete.Visible = False
-                        frmImport.AddFileFolder(New ArrayList From {splitStrings(1)})
+                        frmImport.AddFileFolder(New ArrayList From {splitStrings(1).Replace(System.IO.Path.DirectorySeparatorChar, "\"c)})
                         frmImport.TopMost = True
                         frmImport.LinkLabel1.Visible = False
                         If frmImport.ShowDialog() = DialogResult.OK Then
                             Dim dr As DataRow = AddinRow("CHECKOUTBY = @p0 and FILENAME = @p1", strUserId, System.IO.Path.GetFileName(splitStrings(1)))
-                            clsSendAddinsIPC.setAndSendMessage("DVSV|" & splitStrings(1) & "|" & getXml("CheckoutPath") & GetPath(dr("ID"), "N").Split(">")(1) & "|" & dr("ID") & "|1|" & splitStrings(3), splitStrings(4))
+                            clsSendAddinsIPC.setAndSendMessage("DVSV|" & splitStrings(1) & "|" & System.IO.Path.GetFullPath(getXml("CheckoutPath") & GetPath(dr("ID"), "N").Split(">")(1)) & "|" & dr("ID") & "|1|" & splitStrings(3), splitStrings(4))
                         Else
                             clsSendAddinsIPC.setAndSendMessage("DVSV||||0", splitStrings(4))
                         End If
@@ -104,7 +104,14 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         frmCheckin.SetChecinParameter(True, Nothing)
                         frmCheckin.myScanRow = AddinRow("FILEID = @p0", splitStrings(2))
                         frmCheckin.TopMost = True
-                        If splitStrings(3) = "SV" AndAlso frmCheckin.ShowDialog() = DialogResult.OK OrElse splitStrings(3) <> "SV" AndAlso frmCheckin.Checkin() Then
+                        Dim blnDone As Boolean
+                        If splitStrings(3) = "SV" Then
+                            frmCheckin.ShowDialog()
+                            blnDone = frmCheckin.DialogResult = DialogResult.OK
+                        Else
+                            blnDone = frmCheckin.Checkin()
+                        End If
+                        If blnDone Then
                             clsSendAddinsIPC.setAndSendMessage("DVCI|1|" & splitStrings(1) & "|" & splitStrings(3), splitStrings(4))
                         Else
                             clsSendAddinsIPC.setAndSendMessage("DVCI|0|" & splitStrings(1) & "|" & splitStrings(3), splitStrings(4))
@@ -155,17 +162,17 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         Dim dr As DataRow = AddinRow("FILEID = @p0", id)
                         Dim strPath() As String = GetPath(id, "N").Split(">")
                         If FromClient.StartsWith("ADVF?") = True Then
-                            clsSendAddinsIPC.setAndSendMessage("DVVF|1|" & strDocsPath & "\" & strPath(0) & System.IO.Path.GetExtension(strPath(1)) & "|" & id & "|", strReply)
+                            clsSendAddinsIPC.setAndSendMessage("DVVF|1|" & System.IO.Path.GetFullPath(strDocsPath & "\" & strPath(0) & System.IO.Path.GetExtension(strPath(1))) & "|" & id & "|", strReply)
                         ElseIf IsCheckOut(id) = True AndAlso IsCheckoutByMe(id) = False Then
                             XtraMessageBox.Show(Message("A137"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             clsSendAddinsIPC.setAndSendMessage("DVCO|0", strReply)
                         ElseIf IsCheckOut(id) = True Then
-                            clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & getXml("CheckoutPath") & strPath(1) & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|ALLREADYCHECKOUT", strReply)
+                            clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & System.IO.Path.GetFullPath(getXml("CheckoutPath") & strPath(1)) & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|ALLREADYCHECKOUT", strReply)
                         Else
                             Dim cic As New clsCheckInCheckout()
                             cic.SetCheckoutParameter(False, False, False)
                             If cic.Checkout(dr) Then
-                                clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & strCheckoutFilePath & strPath(1) & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|", strReply)
+                                clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & System.IO.Path.GetFullPath(strCheckoutFilePath & strPath(1)) & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|", strReply)
                             Else
                                 clsSendAddinsIPC.setAndSendMessage("DVCO|0", strReply)
                             End If
@@ -197,7 +204,7 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         End If
                         Dim iobject As New ArrayList
                         For Each strName As String In splitStrings(2).Split(New Char() {"<"c}, StringSplitOptions.RemoveEmptyEntries)
-                            iobject.Add(splitStrings(1) & strName)
+                            iobject.Add((splitStrings(1) & strName).Replace(System.IO.Path.DirectorySeparatorChar, "\"c))
                         Next
                         frmImport = New frmAddFileFolder(openDLGSMB.arrIDPath(0).ToString, False)
                         frmImport.chkImportDelete.Visible = False

@@ -1,0 +1,188 @@
+Imports Xunit
+Imports Microsoft.Win32
+Imports DranoLia
+Imports DranoLia.MainModule
+Imports OfficeStandIn
+Imports Word = Microsoft.Office.Interop.Word
+Imports T = Tests.AppDocumentsTests
+
+' C22: an Office add-in's job from its button to the client and back. Windows hands WM_COPYDATA
+' between the processes (user32 FindWindow/SendMessage, not to be had here): the add-in's button
+' runs up to its send (the text 010 would send), the client's clsIPC gets that text as
+' WM_COPYDATA hands it, and its reply (the text it would send) goes to the add-in's receiver.
+' The add-in finds no client window, so it asks to start the client: the answer is Yes, the
+' client it starts is ended; "LIn" is set where the client's login (ServerLogin) writes it.
+<Collection("DVPro client")>
+Public Class AppIpcTests
+
+    ' The text a sender (010's clsDVIPC, 015's) would have handed to SendMessage.
+    Private Shared Function Sent(ipc As Object) As String
+        Return CStr(ipc.GetType().GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(ipc))
+    End Function
+
+    ' Runs action while a timer does the user's part in the forms it opens (by type name, once
+    ' each) and answers other modal dialogs Yes; then ends the client the add-in started.
+    Private Shared Sub Acting(action As Action, steps As Dictionary(Of String, Action(Of Form)))
+        Dim done As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not f.Visible OrElse done.Contains(f) Then Continue For
+                                   If steps.ContainsKey(f.GetType().Name) Then
+                                       done.Add(f)
+                                       Dim act As Action(Of Form) = steps(f.GetType().Name)
+                                       f.BeginInvoke(Sub() act(f))
+                                   ElseIf f.Modal Then
+                                       f.DialogResult = DialogResult.Yes
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Dispose()
+            For Each d As String In IO.Directory.GetDirectories("/proc")
+                Try
+                    Dim stat As String = IO.File.ReadAllText(d & "/stat")
+                    If stat.Substring(stat.LastIndexOf(")") + 2).Split(" "c)(1) = CStr(Process.GetCurrentProcess().Id) AndAlso IO.File.ReadAllText(d & "/cmdline").Contains("DVPro.exe") Then
+                        Process.GetProcessById(CInt(IO.Path.GetFileName(d))).Kill()
+                    End If
+                Catch ex As Exception
+                End Try
+            Next
+        End Try
+    End Sub
+
+    ' The repository picker: open each folder of the path (double-click), choose the last item, OK.
+    Private Shared Function Pick(ParamArray path() As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim lv As ListView = DirectCast(f.Controls.Find("lvdrfl", True)(0), ListView)
+                   For i As Integer = 0 To path.Length - 1
+                                  For Each it As ListViewItem In lv.Items
+                           it.Selected = (it.Text = path(i))
+                       Next
+                       If i < path.Length - 1 Then GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, New Object() {EventArgs.Empty})
+                   Next
+                   GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Controls.Find("btnOk", True)(0), New Object() {EventArgs.Empty})
+                   If f.Visible Then f.Close()
+               End Sub
+    End Function
+
+    Private Shared Function Click(ribbon As Microsoft.Office.Tools.Ribbon.OfficeRibbon, name As String) As Action
+        Return Sub() ribbon.Buttons.First(Function(b) b.Name = name).PerformClick()
+    End Function
+
+    ' Word's Save: the new document is imported into the folder chosen in the client, checked
+    ' out to the user, and Word saves it where the check-out folder keeps it.
+    <Fact>
+    Public Sub WordSaveIsImportedAndCheckedOut()
+        T.Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
+        Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim lastVault As Object = hklm.GetValue("OpenVault")
+        Try
+            cab = T.NewCabinet(cabName)
+            T.NewFolder(cab(1), "Letters")
+            IO.Directory.CreateDirectory(dir)
+            editXml("CheckoutPath", dir & "\out\", False)
+            hklm.SetValue("LIn", "True")
+            Dim app As Word.Application = TORRIVELWord07Tests.App
+            Dim addIn As TORRIVELWord07.ThisAddIn = TORRIVELWord07Tests.Loaded()
+            Dim ribbon As New TORRIVELWord07.RibbonCtrl()
+            ribbon.OnLoad()
+            Dim doc As Word.Document = app.Documents.Add()
+            doc.Content = System.Text.Encoding.UTF8.GetBytes("Dear client")
+            doc.SaveAs(IO.Path.Combine(dir, "Letter.docx"))
+            Acting(Click(ribbon, "btnSave"), New Dictionary(Of String, Action(Of Form)))
+            Dim text As String = Sent(addIn.clsSendDVIPC)
+            Assert.Equal("ADSV?" & IO.Path.Combine(dir, "Letter.docx") & "?" & app.Version.Substring(0, 2) & "?SV?ZENVAVAN_TO_WORD", text)
+
+            Dim ipc As New clsIPC()
+            Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
+                       {"frmOpenvault", Pick(cabName, "Letters")},
+                       {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
+            Dim letters As String = CStr(T.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            Dim id As String = T.FileId(letters, "Letter.docx")
+            Assert.Equal("1" & strUserId, CStr(T.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
+            Assert.Equal("Dear client", IO.File.ReadAllText(T.StoredFile(id)))
+
+            Dim reply As String = Sent(ipc.clsSendAddinsIPC)
+            Dim outFile As String = dir & "\out\" & cabName & "\Letters\Letter.docx"
+            Assert.Equal("DVSV|" & IO.Path.Combine(dir, "Letter.docx") & "|" & IO.Path.GetFullPath(outFile) & "|" & id & "|1|SV", reply)
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, reply)
+            Assert.Equal(IO.Path.GetFullPath(outFile), app.ActiveDocument.FullName)
+            ipc.Dispose()
+        Finally
+            ' The client's import form (MainModule.frmImport) is left disposed, as its own imports
+            ' leave it; the import helper of the other tests does not set it anew.
+            frmImport = Nothing
+            hklm.DeleteValue("LIn", False)
+            If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
+            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+    ' Word's Check out (no document open): the file chosen in the client is checked out and opens
+    ' in Word; edited, Word's Check in makes it a new version in the vault.
+    <Fact>
+    Public Sub WordCheckOutAndCheckIn()
+        T.Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
+        Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim lastVault As Object = hklm.GetValue("OpenVault")
+        Try
+            cab = T.NewCabinet(cabName)
+            IO.Directory.CreateDirectory(dir)
+            IO.File.WriteAllText(IO.Path.Combine(dir, "Memo.docx"), "first draft")
+            frmImport = Nothing
+            T.ImportInto(T.TreePath(cab(1)), New ArrayList From {IO.Path.Combine(dir, "Memo.docx")})
+            Dim id As String = T.FileId(cab(1), "Memo.docx")
+            Assert.NotNull(id)
+            editXml("CheckoutPath", dir & "\out\", False)
+            hklm.SetValue("LIn", "True")
+            Dim app As Word.Application = TORRIVELWord07Tests.App
+            Dim addIn As TORRIVELWord07.ThisAddIn = TORRIVELWord07Tests.Loaded()
+            Dim ribbon As New TORRIVELWord07.RibbonCtrl()
+            ribbon.OnLoad()
+            Acting(Click(ribbon, "btnCheckout"), New Dictionary(Of String, Action(Of Form)))
+            Dim text As String = Sent(addIn.clsSendDVIPC)
+            Assert.Equal("ADCO?Check out File Path?" & app.Version.Substring(0, 2) & "?0??ZENVAVAN_TO_WORD", text)
+
+            Dim ipc As New clsIPC()
+            Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "Memo.docx")}})
+            Assert.Equal("1" & strUserId, CStr(T.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
+            Assert.Equal("first draft", System.Text.Encoding.UTF8.GetString(app.ActiveDocument.Content))
+
+            app.ActiveDocument.Content = System.Text.Encoding.UTF8.GetBytes("second draft")
+            T.OpenFolder(cab(1), id)
+            Acting(Click(ribbon, "btnCheckin"), New Dictionary(Of String, Action(Of Form)))
+            text = Sent(addIn.clsSendDVIPC)
+            Assert.Equal("ADCI?" & IO.Path.GetFullPath(dir & "\out\" & cabName & "\Memo.docx") & "?" & id & "?SV?ZENVAVAN_TO_WORD", text)
+            Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
+                       {"frmCheckin_new", Sub(f)
+                                              DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
+                                              T.Handler(f, "btnOk_Click")
+                                          End Sub}})
+            Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+            Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
+            Assert.Equal("second draft", IO.File.ReadAllText(T.StoredFile(id)))
+            Assert.StartsWith("DVCI|1|", Sent(ipc.clsSendAddinsIPC))
+            ipc.Dispose()
+        Finally
+            ' The client's import form (MainModule.frmImport) is left disposed, as its own imports
+            ' leave it; the import helper of the other tests does not set it anew.
+            frmImport = Nothing
+            hklm.DeleteValue("LIn", False)
+            If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
+            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+End Class
