@@ -4,6 +4,8 @@ Imports DranoLia
 Imports DranoLia.MainModule
 Imports OfficeStandIn
 Imports Word = Microsoft.Office.Interop.Word
+Imports Outlook = Microsoft.Office.Interop.Outlook
+Imports Office = Microsoft.Office.Core
 Imports T = Tests.AppDocumentsTests
 
 ' C22: an Office add-in's job from its button to the client and back. Windows hands WM_COPYDATA
@@ -180,6 +182,56 @@ Public Class AppIpcTests
             ' leave it; the import helper of the other tests does not set it anew.
             frmImport = Nothing
             hklm.DeleteValue("LIn", False)
+            If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
+            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+    ' The COM add-in's Save Attachments on an open mail: the attachments land in the folder the
+    ' client reads (Temp\Melranex\outlook), and the client's import of "?_?" + the folder chosen
+    ' in the add-in's picker (the text the add-in sends) puts them into that vault folder.
+    <Fact>
+    Public Sub OutlookAttachmentsAreImportedByTheClient()
+        T.Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
+        Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim lastVault As Object = hklm.GetValue("OpenVault")
+        Try
+            cab = T.NewCabinet(cabName)
+            T.NewFolder(cab(1), "Mail")
+            Dim folder As String = CStr(T.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            IO.Directory.CreateDirectory(dir)
+            IO.File.WriteAllText(IO.Path.Combine(dir, "bill.txt"), "amount due")
+            Dim app As New Outlook.Application()
+            app.Explorer = New Outlook.Explorer()
+            Dim connect As New ObsaRa.Connect()
+            Dim custom As Array = New Object() {}
+            connect.OnConnection(app, Extensibility.ext_ConnectMode.ext_cm_Startup, Nothing, custom)
+            connect.OnStartupComplete(custom)
+            Dim mail As New Outlook.MailItem With {.Subject = "Invoice"}
+            mail.Attachments.Add(IO.Path.Combine(dir, "bill.txt"))
+            app.Inspectors.Add(mail)
+            Dim menu As Office.CommandBarPopup = CType(app.ActiveInspector().CommandBars.FindControl(Tag:="ZenvaVan_Inspector"), Office.CommandBarPopup)
+            Dim picker As OpenVault.frmOpenvault = Nothing
+            Acting(Sub() menu.Controls(2).Execute(), New Dictionary(Of String, Action(Of Form)) From {
+                       {"frmOpenvault", Sub(f)
+                                            picker = DirectCast(f, OpenVault.frmOpenvault)
+                                            Pick(cabName, "Mail")(f)
+                                        End Sub},
+                       {"frmSelectAttachement", Sub(f) T.Handler(f, "cmdSelectOK_Click")}})
+            connect.OnDisconnection(Extensibility.ext_DisconnectMode.ext_dm_HostShutdown, custom)
+            Dim outlookDir As String = IO.Path.GetTempPath() & "Melranex\outlook\"
+            Assert.Equal({"bill.txt"}, IO.Directory.GetFiles(outlookDir).Select(Function(x) IO.Path.GetFileName(x)).ToArray())
+
+            Dim ipc As New clsIPC()
+            Acting(Sub() WindowMessages.SendCopyData(ipc, "?_?" & CStr(picker.arrIDPath(0))), New Dictionary(Of String, Action(Of Form)) From {
+                       {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
+            ipc.Dispose()
+            Assert.Equal("amount due", IO.File.ReadAllText(T.StoredFile(T.FileId(folder, "bill.txt"))))
+        Finally
+            frmImport = Nothing
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
             If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)

@@ -5,8 +5,9 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Public Class ObsaRaTests
     ' Outlook connects the COM add-in: it adds its "&ZenvaVan" menu to the explorer's File menu and
-    ' Standard toolbar (Save Items / Save Attachments, off until used), and when a mail is opened,
-    ' to the inspector's File menu (Save Item / Save Attachments, on).
+    ' Standard toolbar (Save Items / Save Attachments, on while items are selected in the
+    ' explorer), and when a mail is opened, to the inspector's File menu (Save Item / Save
+    ' Attachments, on).
     <Fact>
     Public Sub ConnectAddsTheZenvaVanMenusToOutlook()
         Dim app As New Outlook.Application()
@@ -20,6 +21,8 @@ Public Class ObsaRaTests
         Assert.Equal("&ZenvaVan", fileMenu.Controls(1).Caption)
         Assert.Equal({"Save &Items-", "Save &Attachments-"}, Items(CType(fileMenu.Controls(1), Office.CommandBarPopup)))
         Assert.NotNull(app.Explorer.CommandBars("Standard").FindControl(Tag:="ZenvaVan Toolbar"))
+        app.Explorer.Select(New Outlook.MailItem With {.Subject = "Order 7"})
+        Assert.Equal({"Save &Items+", "Save &Attachments+"}, Items(CType(fileMenu.Controls(1), Office.CommandBarPopup)))
 
         app.Inspectors.Add(New Outlook.MailItem With {.Subject = "Invoice 42"})
         Dim inspectorMenu As Office.CommandBarPopup = CType(app.ActiveInspector().CommandBars.FindControl(Tag:="ZenvaVan_Inspector"), Office.CommandBarPopup)

@@ -222,7 +222,7 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                     ElseIf FromClient.StartsWith("?_?") Then
                         FromClient = FromClient.Substring(4)
                         Dim iobject As New ArrayList
-                        iobject.AddRange(System.IO.Directory.GetFiles(System.IO.Path.GetTempPath & "Melranex\outlook\"))
+                        iobject.AddRange(Array.ConvertAll(System.IO.Directory.GetFiles(System.IO.Path.GetTempPath & "Melranex\outlook\"), Function(f) f.Replace(System.IO.Path.DirectorySeparatorChar, "\"c)))
 
                         Dim dFiles As String() = System.IO.Directory.GetFiles(System.IO.Path.GetTempPath & "Melranex\outlook\")
                         blnAddinsCheckOut = False
