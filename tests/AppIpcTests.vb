@@ -85,7 +85,7 @@ Public Class AppIpcTests
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
         Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
-        Dim lastVault As Object = hklm.GetValue("OpenVault")
+        Dim lastVault As Object = hklm.GetValue("OpenVault"), loggedIn As Object = hklm.GetValue("LIn")
         Try
             cab = T.NewCabinet(cabName)
             T.NewFolder(cab(1), "Letters")
@@ -122,7 +122,7 @@ Public Class AppIpcTests
             ' The client's import form (MainModule.frmImport) is left disposed, as its own imports
             ' leave it; the import helper of the other tests does not set it anew.
             frmImport = Nothing
-            hklm.DeleteValue("LIn", False)
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
             If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
@@ -137,7 +137,7 @@ Public Class AppIpcTests
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
         Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
-        Dim lastVault As Object = hklm.GetValue("OpenVault")
+        Dim lastVault As Object = hklm.GetValue("OpenVault"), loggedIn As Object = hklm.GetValue("LIn")
         Try
             cab = T.NewCabinet(cabName)
             IO.Directory.CreateDirectory(dir)
@@ -181,7 +181,7 @@ Public Class AppIpcTests
             ' The client's import form (MainModule.frmImport) is left disposed, as its own imports
             ' leave it; the import helper of the other tests does not set it anew.
             frmImport = Nothing
-            hklm.DeleteValue("LIn", False)
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
             If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
