@@ -166,4 +166,49 @@ Public Class AppGridTests
             f.Dispose()
         End Try
     End Sub
+
+    ' Item 11: a personal task with two documents on the main window's Tasks tab: its title is
+    ' drawn on the focused row (clsTask draws it itself), and a click on its documents cell lists
+    ' both documents in the main window's list.
+    <Fact>
+    Public Sub TaskDocumentsListedFromTheTasksTab()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t11g" & Guid.NewGuid().ToString("N"))
+        Dim title As String = "Task docs " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Try
+            cab = Docs.NewCabinet("T11 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
+            Dim t As New frmTask("Personal", Docs.FileId(cab(1), "one.txt") & "," & Docs.FileId(cab(1), "two.txt"))
+            t.txtTaskTitle.Text = title
+            Docs.Handler(t, "cmdSave_Click")
+            t.Dispose()
+            objMain.trvTask.FocusedNode = objMain.trvTask.Nodes(0)
+            Docs.Handler(objMain, "tbtnTask_ItemClick")
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = objMain.gvActiveView
+            gv.FocusedRowHandle = gv.LocateByValue("TASKTITLE", title)
+            Application.DoEvents()
+            Dim dgv As DataGridView = gv.GridControl.Controls.OfType(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of DataGridView)()).First()
+            Dim cell As Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns("colTASKTITLE").Index, gv.FocusedRowHandle, False)
+            Using bmp As New Bitmap(dgv.Width, dgv.Height)
+                dgv.DrawToBitmap(bmp, New Rectangle(Point.Empty, dgv.Size))
+                Dim back As Color = bmp.GetPixel(cell.X + 2, cell.Y + 2)
+                Assert.Equal(dgv.DefaultCellStyle.SelectionBackColor.ToArgb(), back.ToArgb())
+                Assert.Contains(Enumerable.Range(cell.X + 2, cell.Width - 4).SelectMany(Function(x) Enumerable.Range(cell.Y + 2, cell.Height - 4).Select(Function(y) bmp.GetPixel(x, y).ToArgb())), Function(c) c <> back.ToArgb())
+            End Using
+            ' Until FrmMain.vb makes its documents list (requested of the lead), the test makes it.
+            If objMain.documents Is Nothing Then objMain.documents = New ArrayList
+            cell = dgv.GetCellDisplayRectangle(dgv.Columns("colFILEID").Index, gv.FocusedRowHandle, False)
+            Send(dgv, &H201, 1, ((cell.Y + 5) << 16) Or (cell.X + 5))
+            Send(dgv, &H202, 0, ((cell.Y + 5) << 16) Or (cell.X + 5))
+            Assert.True(objMain.lbDocuments.Visible)
+            Assert.Equal({"one.txt", "two.txt"}, objMain.lbDocuments.Items.Cast(Of Object)().Select(Function(i) i.ToString()).OrderBy(Function(n) n).ToArray())
+        Finally
+            objMain.lbDocuments.Visible = False
+            Docs.Exec("delete from TASKDOCUMENTS where TASKID in (select TASKID from TASK where TASKTITLE = @p0)", title)
+            Docs.Exec("delete from TASK where TASKTITLE = @p0", title)
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
 End Class
