@@ -205,6 +205,7 @@ Public Class AppGridTests
             Assert.Equal({"one.txt", "two.txt"}, objMain.lbDocuments.Items.Cast(Of Object)().Select(Function(i) i.ToString()).OrderBy(Function(n) n).ToArray())
         Finally
             objMain.lbDocuments.Visible = False
+            Docs.Handler(objMain, "tbtnExplorer_ItemClick")
             Docs.Exec("delete from TASKDOCUMENTS where TASKID in (select TASKID from TASK where TASKTITLE = @p0)", title)
             Docs.Exec("delete from TASK where TASKTITLE = @p0", title)
             If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
