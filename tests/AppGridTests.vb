@@ -196,8 +196,6 @@ Public Class AppGridTests
                 Assert.Equal(dgv.DefaultCellStyle.SelectionBackColor.ToArgb(), back.ToArgb())
                 Assert.Contains(Enumerable.Range(cell.X + 2, cell.Width - 4).SelectMany(Function(x) Enumerable.Range(cell.Y + 2, cell.Height - 4).Select(Function(y) bmp.GetPixel(x, y).ToArgb())), Function(c) c <> back.ToArgb())
             End Using
-            ' Until FrmMain.vb makes its documents list (requested of the lead), the test makes it.
-            If objMain.documents Is Nothing Then objMain.documents = New ArrayList
             cell = dgv.GetCellDisplayRectangle(dgv.Columns("colFILEID").Index, gv.FocusedRowHandle, False)
             Send(dgv, &H201, 1, ((cell.Y + 5) << 16) Or (cell.X + 5))
             Send(dgv, &H202, 0, ((cell.Y + 5) << 16) Or (cell.X + 5))

@@ -75,9 +75,9 @@ Partial Public Class frmMain
     Dim pt As System.Drawing.Point
     ''' <summary>
     ''' Public and untyped, so any caller can add or remove items, and each item must be cast back
-    ''' to its type when read. Nothing until a list is created.
+    ''' to its type when read.
     ''' </summary>
-    Public documents As ArrayList
+    Public documents As New ArrayList
     Dim HitPoint As Point
     Public objExport As frmExport
 
