@@ -6,6 +6,8 @@ Imports OfficeStandIn
 Imports Word = Microsoft.Office.Interop.Word
 Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Office = Microsoft.Office.Core
+Imports Excel = Microsoft.Office.Interop.Excel
+Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
 Imports T = Tests.AppDocumentsTests
 
 ' C22: an Office add-in's job from its button to the client and back. Windows hands WM_COPYDATA
@@ -236,5 +238,122 @@ Public Class AppIpcTests
             If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
+    End Sub
+
+    ' A vault cabinet holding one imported file, the user logged in (LIn) and the check-out folder
+    ' under dir; body gets the cabinet's name and id and the file's id; all is put back after.
+    Private Shared Sub WithVaultFile(name As String, body As Action(Of String, String, String, String))
+        T.Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
+        Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim lastVault As Object = hklm.GetValue("OpenVault"), loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            ' An earlier test may leave a tab open on a folder since removed: its message is answered.
+            T.Answering(Sub() cab = T.NewCabinet(cabName))
+            IO.Directory.CreateDirectory(dir)
+            IO.File.WriteAllText(IO.Path.Combine(dir, name), "content of " & name)
+            frmImport = Nothing
+            T.ImportInto(T.TreePath(cab(1)), New ArrayList From {IO.Path.Combine(dir, name)})
+            editXml("CheckoutPath", dir & "\out\", False)
+            hklm.SetValue("LIn", "True")
+            body(cabName, cab(1), T.FileId(cab(1), name), dir)
+        Finally
+            frmImport = Nothing
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+            If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
+            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ' Excel's Check out, then Undo check-out: the workbook closes and the client frees the file.
+    <Fact>
+    Public Sub ExcelUndoCheckOutFreesTheFile()
+        WithVaultFile("Sums.xlsx", Sub(cabName, cabId, id, dir)
+                                       Dim app As Excel.Application = TORRIVELExcel07Tests.App
+                                       Dim addIn As TORRIVELExcel07.ThisAddIn = TORRIVELExcel07Tests.Loaded()
+                                       Dim ribbon As New TORRIVELExcel07.RibbonCtrl()
+                                       ribbon.OnLoad()
+                                       Dim ipc As New clsIPC()
+                                       Acting(Click(ribbon, "btnCheckout"), New Dictionary(Of String, Action(Of Form)))
+                                       Acting(Sub() WindowMessages.SendCopyData(ipc, Sent(addIn.clsSendDVIPC)), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "Sums.xlsx")}})
+                                       WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
+                                       Dim file As String = app.ActiveWorkbook.FullName
+                                       Acting(Click(ribbon, "btnUndochkout"), New Dictionary(Of String, Action(Of Form)))
+                                       Dim text As String = Sent(addIn.clsSendDVIPC)
+                                       Assert.Equal("ADUC?" & file & "?" & id & "?ZENVAVAN_TO_EXCEL", text)
+                                       WindowMessages.SendCopyData(ipc, text)
+                                       Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                                       Assert.Equal("DVUC|1|" & file, Sent(ipc.clsSendAddinsIPC))
+                                       ipc.Dispose()
+                                   End Sub)
+    End Sub
+
+    ' PowerPoint's View: the presentation chosen in the client opens in PowerPoint as a copy.
+    <Fact>
+    Public Sub PowerPointViewOpensTheVaultFile()
+        WithVaultFile("Deck.pptx", Sub(cabName, cabId, id, dir)
+                                       Dim app As PowerPoint.Application = GARRINIXTests.App
+                                       Dim addIn As GARRINIX.ThisAddIn = GARRINIXTests.Loaded()
+                                       Dim ribbon As New GARRINIX.RibbonCtrl()
+                                       ribbon.OnLoad()
+                                       Acting(Click(ribbon, "btnView"), New Dictionary(Of String, Action(Of Form)))
+                                       Dim text As String = Sent(addIn.clsSendDVIPC)
+                                       Assert.Equal("ADVF?View File Path?" & app.Version.Substring(0, 2) & "?ZENVAVAN_TO_POWERPOINT", text)
+                                       Dim ipc As New clsIPC()
+                                       Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "Deck.pptx")}})
+                                       WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
+                                       ipc.Dispose()
+                                       Assert.Equal("", app.ActivePresentation.Path)
+                                       Assert.Equal("Deck", app.ActivePresentation.Name)
+                                   End Sub)
+    End Sub
+
+    ' Outlook's Attach file on a new mail: the file chosen in the client is attached to the mail.
+    <Fact>
+    Public Sub OutlookAttachFileFromTheVault()
+        WithVaultFile("terms.txt", Sub(cabName, cabId, id, dir)
+                                       Dim app As Outlook.Application = TelleLioTests.App
+                                       Dim addIn As TelleLio.ThisAddIn = TelleLioTests.Loaded()
+                                       Dim draft As New Outlook.MailItem With {.Subject = "Draft"}
+                                       app.Inspectors.Add(draft)
+                                       Dim ribbon As New TelleLio.RibbonCtrl()
+                                       ribbon.OnLoad()
+                                       Acting(Click(ribbon, "btnAttachfile"), New Dictionary(Of String, Action(Of Form)))
+                                       Dim text As String = Sent(addIn.clsSendDVIPC)
+                                       Assert.Equal("ADAF?ZENVAVAN_TO_OUTLOOK", text)
+                                       Dim ipc As New clsIPC()
+                                       Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "terms.txt")}})
+                                       WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
+                                       ipc.Dispose()
+                                       Dim att As Outlook.Attachment = draft.Attachments.Cast(Of Outlook.Attachment)().Single()
+                                       Assert.Equal("terms.txt", att.FileName)
+                                   End Sub)
+    End Sub
+
+    ' Outlook's Save Attachments on a selected mail: the client imports them into the chosen folder.
+    <Fact>
+    Public Sub OutlookSaveAttachmentsIsImported()
+        WithVaultFile("note.txt", Sub(cabName, cabId, id, dir)
+                                      IO.File.WriteAllText(IO.Path.Combine(dir, "quote.txt"), "price")
+                                      Dim app As Outlook.Application = TelleLioTests.App
+                                      Dim addIn As TelleLio.ThisAddIn = TelleLioTests.Loaded()
+                                      Dim mail As New Outlook.MailItem With {.Subject = "Quote"}
+                                      mail.Attachments.Add(IO.Path.Combine(dir, "quote.txt"))
+                                      app.Explorer.Select(mail)
+                                      Dim button As Office.CommandBarButton = CType(app.Explorer.CommandBars("Standard").FindControl(Tag:="DVPRO Save Attachment From ToolBar"), Office.CommandBarButton)
+                                      Acting(Sub() button.Execute(), New Dictionary(Of String, Action(Of Form)))
+                                      Dim text As String = Sent(addIn.clsSendDVIPC)
+                                      Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?quote.txt<?*.*?", text)
+                                      Dim ipc As New clsIPC()
+                                      Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
+                                                 {"frmOpenvault", Pick(cabName)},
+                                                 {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
+                                      Assert.Equal("DVSO|1", Sent(ipc.clsSendAddinsIPC))
+                                      ipc.Dispose()
+                                      Assert.Equal("price", IO.File.ReadAllText(T.StoredFile(T.FileId(cabId, "quote.txt"))))
+                                  End Sub)
     End Sub
 End Class

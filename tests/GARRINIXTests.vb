@@ -7,20 +7,30 @@ Public Class GARRINIXTests
     ' "open to view" (DVVF): the presentation opens as an untitled copy and only Save stays on.
     <Fact>
     Public Sub ViewReplyOpensAnUntitledCopy()
-        Dim app As New PowerPoint.Application()
-        Dim addIn As New GARRINIX.ThisAddIn()
-        VstoRuntime.Load(addIn, app)
+        Dim app As PowerPoint.Application = GARRINIXTests.App
+        Dim addIn As GARRINIX.ThisAddIn = Loaded()
         Dim ribbon As New GARRINIX.RibbonCtrl()
         ribbon.OnLoad()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "GARRINIXTests", "Deck.pptx")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
         IO.File.WriteAllText(file, "deck")
 
+        Dim open As Integer = app.Presentations.Count
         WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVVF|1|" & file & "|DV000003|NEW")
-        Assert.Equal(1, app.Presentations.Count)
+        Assert.Equal(open + 1, app.Presentations.Count)
         Assert.Equal("Deck", app.ActivePresentation.Name)
         Assert.Equal("", app.ActivePresentation.Path)
         Assert.Equal("btnSave+ btnCheckin- btnUndochkout- btnSaveasNew- btnCheckout+ btnView+", String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-"))))
-        VstoRuntime.Unload(addIn)
     End Sub
+
+    ' PowerPoint loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
+    Friend Shared ReadOnly App As New PowerPoint.Application()
+    Private Shared addIn As GARRINIX.ThisAddIn
+    Friend Shared Function Loaded() As GARRINIX.ThisAddIn
+        If addIn Is Nothing Then
+            addIn = New GARRINIX.ThisAddIn()
+            VstoRuntime.Load(addIn, App)
+        End If
+        Return addIn
+    End Function
 End Class

@@ -8,9 +8,8 @@ Public Class TORRIVELExcel07Tests
     ' Save as new; a reply for a workbook that is not open changes nothing.
     <Fact>
     Public Sub SaveReplySavesTheWorkbookIntoTheVault()
-        Dim app As New Excel.Application()
-        Dim addIn As New TORRIVELExcel07.ThisAddIn()
-        VstoRuntime.Load(addIn, app)
+        Dim app As Excel.Application = TORRIVELExcel07Tests.App
+        Dim addIn As TORRIVELExcel07.ThisAddIn = Loaded()
         Dim ribbon As New TORRIVELExcel07.RibbonCtrl()
         ribbon.OnLoad()
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "TORRIVELExcel07Tests")
@@ -27,6 +26,16 @@ Public Class TORRIVELExcel07Tests
         Assert.Equal(vault, app.ActiveWorkbook.FullName)
         Assert.True(IO.File.Exists(vault))
         Assert.Equal("btnSave- btnCheckin+ btnUndochkout+ btnSaveasNew+ btnCheckout+ btnView+", String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-"))))
-        VstoRuntime.Unload(addIn)
     End Sub
+
+    ' Excel loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
+    Friend Shared ReadOnly App As New Excel.Application()
+    Private Shared addIn As TORRIVELExcel07.ThisAddIn
+    Friend Shared Function Loaded() As TORRIVELExcel07.ThisAddIn
+        If addIn Is Nothing Then
+            addIn = New TORRIVELExcel07.ThisAddIn()
+            VstoRuntime.Load(addIn, App)
+        End If
+        Return addIn
+    End Function
 End Class

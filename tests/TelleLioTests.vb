@@ -7,10 +7,8 @@ Public Class TelleLioTests
     ' answers "attach from vault" (DVAF) with two files: both are attached to the open mail.
     <Fact>
     Public Sub AttachReplyAddsTheVaultFilesToTheOpenMail()
-        Dim app As New Outlook.Application()
-        app.Explorer = New Outlook.Explorer()
-        Dim addIn As New TelleLio.ThisAddIn()
-        VstoRuntime.Load(addIn, app)
+        Dim app As Outlook.Application = TelleLioTests.App
+        Dim addIn As TelleLio.ThisAddIn = Loaded()
         Assert.NotNull(app.Explorer.CommandBars("Standard").FindControl(Tag:="Docsvault Toolbar"))
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "TelleLioTests") & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
@@ -21,6 +19,17 @@ Public Class TelleLioTests
 
         WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVAF|1|" & dir & "|<a.pdf<b.txt")
         Assert.Equal({"a.pdf", "b.txt"}, draft.Attachments.Cast(Of Outlook.Attachment)().Select(Function(a) a.FileName).ToArray())
-        VstoRuntime.Unload(addIn)
     End Sub
+
+    ' Outlook loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
+    Friend Shared ReadOnly App As New Outlook.Application()
+    Private Shared addIn As TelleLio.ThisAddIn
+    Friend Shared Function Loaded() As TelleLio.ThisAddIn
+        If addIn Is Nothing Then
+            addIn = New TelleLio.ThisAddIn()
+            App.Explorer = New Outlook.Explorer()
+            VstoRuntime.Load(addIn, App)
+        End If
+        Return addIn
+    End Function
 End Class

@@ -162,7 +162,8 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         Dim dr As DataRow = AddinRow("FILEID = @p0", id)
                         Dim strPath() As String = GetPath(id, "N").Split(">")
                         If FromClient.StartsWith("ADVF?") = True Then
-                            clsSendAddinsIPC.setAndSendMessage("DVVF|1|" & System.IO.Path.GetFullPath(strDocsPath & "\" & strPath(0) & System.IO.Path.GetExtension(strPath(1))) & "|" & id & "|", strReply)
+                            mySocket.strFileNamePath = System.IO.Path.GetTempPath & "Melranex\" & System.IO.Path.GetFileName(strPath(1).Replace("\", "/"))
+                            If mySocket.DownloadFile(strDocsPath & "\" & strPath(0) & System.IO.Path.GetExtension(strPath(1)), False, True, True) Then clsSendAddinsIPC.setAndSendMessage("DVVF|1|" & System.IO.Path.GetFullPath(mySocket.strFileNamePath) & "|" & id & "|", strReply)
                         ElseIf IsCheckOut(id) = True AndAlso IsCheckoutByMe(id) = False Then
                             XtraMessageBox.Show(Message("A137"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             clsSendAddinsIPC.setAndSendMessage("DVCO|0", strReply)
@@ -209,6 +210,7 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         frmImport = New frmAddFileFolder(openDLGSMB.arrIDPath(0).ToString, False)
                         frmImport.chkImportDelete.Visible = False
                         frmImport.AddFileFolder(iobject)
+                        frmImport.arrImpFilesFolders.AddRange(iobject)
                         frmImport.TopMost = True
                         frmImport.LinkLabel1.Visible = False
                         blnImportDelete = True
