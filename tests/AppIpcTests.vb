@@ -134,60 +134,38 @@ Public Class AppIpcTests
     ' in Word; edited, Word's Check in makes it a new version in the vault.
     <Fact>
     Public Sub WordCheckOutAndCheckIn()
-        T.Start()
-        Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
-        Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
-        Dim lastVault As Object = hklm.GetValue("OpenVault"), loggedIn As Object = hklm.GetValue("LIn")
-        Try
-            cab = T.NewCabinet(cabName)
-            IO.Directory.CreateDirectory(dir)
-            IO.File.WriteAllText(IO.Path.Combine(dir, "Memo.docx"), "first draft")
-            frmImport = Nothing
-            T.ImportInto(T.TreePath(cab(1)), New ArrayList From {IO.Path.Combine(dir, "Memo.docx")})
-            Dim id As String = T.FileId(cab(1), "Memo.docx")
-            Assert.NotNull(id)
-            editXml("CheckoutPath", dir & "\out\", False)
-            hklm.SetValue("LIn", "True")
-            Dim app As Word.Application = TORRIVELWord07Tests.App
-            Dim addIn As TORRIVELWord07.ThisAddIn = TORRIVELWord07Tests.Loaded()
-            Dim ribbon As New TORRIVELWord07.RibbonCtrl()
-            ribbon.OnLoad()
-            Acting(Click(ribbon, "btnCheckout"), New Dictionary(Of String, Action(Of Form)))
-            Dim text As String = Sent(addIn.clsSendDVIPC)
-            Assert.Equal("ADCO?Check out File Path?" & app.Version.Substring(0, 2) & "?0??ZENVAVAN_TO_WORD", text)
+        WithVaultFile("Memo.docx", Sub(cabName, cabId, id, dir)
+                Assert.NotNull(id)
+                Dim app As Word.Application = TORRIVELWord07Tests.App
+                Dim addIn As TORRIVELWord07.ThisAddIn = TORRIVELWord07Tests.Loaded()
+                Dim ribbon As New TORRIVELWord07.RibbonCtrl()
+                ribbon.OnLoad()
+                Acting(Click(ribbon, "btnCheckout"), New Dictionary(Of String, Action(Of Form)))
+                Dim text As String = Sent(addIn.clsSendDVIPC)
+                Assert.Equal("ADCO?Check out File Path?" & app.Version.Substring(0, 2) & "?0??ZENVAVAN_TO_WORD", text)
 
-            Dim ipc As New clsIPC()
-            Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "Memo.docx")}})
-            Assert.Equal("1" & strUserId, CStr(T.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
-            WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
-            Assert.Equal("first draft", System.Text.Encoding.UTF8.GetString(app.ActiveDocument.Content))
+                Dim ipc As New clsIPC()
+                Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "Memo.docx")}})
+                Assert.Equal("1" & strUserId, CStr(T.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
+                WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
+                Assert.Equal("content of Memo.docx", System.Text.Encoding.UTF8.GetString(app.ActiveDocument.Content))
 
-            app.ActiveDocument.Content = System.Text.Encoding.UTF8.GetBytes("second draft")
-            T.OpenFolder(cab(1), id)
-            Acting(Click(ribbon, "btnCheckin"), New Dictionary(Of String, Action(Of Form)))
-            text = Sent(addIn.clsSendDVIPC)
-            Assert.Equal("ADCI?" & IO.Path.GetFullPath(dir & "\out\" & cabName & "\Memo.docx") & "?" & id & "?SV?ZENVAVAN_TO_WORD", text)
-            Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
-                       {"frmCheckin_new", Sub(f)
-                                              DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
-                                              T.Handler(f, "btnOk_Click")
-                                          End Sub}})
-            Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
-            Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
-            Assert.Equal("second draft", IO.File.ReadAllText(T.StoredFile(id)))
-            Assert.StartsWith("DVCI|1|", Sent(ipc.clsSendAddinsIPC))
-            ipc.Dispose()
-        Finally
-            ' The client's import form (MainModule.frmImport) is left disposed, as its own imports
-            ' leave it; the import helper of the other tests does not set it anew.
-            frmImport = Nothing
-            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
-            If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
-            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
-            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
-        End Try
+                app.ActiveDocument.Content = System.Text.Encoding.UTF8.GetBytes("second draft")
+                T.OpenFolder(cabId, id)
+                Acting(Click(ribbon, "btnCheckin"), New Dictionary(Of String, Action(Of Form)))
+                text = Sent(addIn.clsSendDVIPC)
+                Assert.Equal("ADCI?" & IO.Path.GetFullPath(dir & "\out\" & cabName & "\Memo.docx") & "?" & id & "?SV?ZENVAVAN_TO_WORD", text)
+                Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
+                           {"frmCheckin_new", Sub(f)
+                                                  DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
+                                                  T.Handler(f, "btnOk_Click")
+                                              End Sub}})
+                Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
+                Assert.Equal("second draft", IO.File.ReadAllText(T.StoredFile(id)))
+                Assert.StartsWith("DVCI|1|", Sent(ipc.clsSendAddinsIPC))
+                ipc.Dispose()
+                                   End Sub)
     End Sub
     ' The COM add-in's Save Attachments on an open mail: the attachments land in the folder the
     ' client reads (Temp\Melranex\outlook), and the client's import of "?_?" + the folder chosen
