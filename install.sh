@@ -133,8 +133,10 @@ if [ -n "$NEED" ]; then
     export DEBIAN_FRONTEND=noninteractive
     apt-get install -y -qq $NEED >/dev/null 2>&1 || { apt-get update -qq && apt-get install -y -qq $NEED >/dev/null; }
 fi
-lpstat -r >/dev/null 2>&1 || service cups start >/dev/null 2>&1 || /usr/sbin/cupsd
-for i in $(seq 1 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.2; done
+# lpstat -r exits 0 whether or not the scheduler runs: its answer is read instead.
+cups_up() { lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
+cups_up || service cups start >/dev/null 2>&1 || /usr/sbin/cupsd
+for i in $(seq 1 50); do cups_up && break; sleep 0.2; done
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
 
