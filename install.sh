@@ -134,10 +134,14 @@ if [ -n "$NEED" ]; then
     apt-get install -y -qq $NEED >/dev/null 2>&1 || { apt-get update -qq && apt-get install -y -qq $NEED >/dev/null; }
 fi
 # lpstat -r exits 0 whether or not the scheduler runs: its answer is read instead.
-cups_up() { lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
-cups_up || service cups start >/dev/null 2>&1 || /usr/sbin/cupsd
+cups_up() { LC_ALL=C lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
+cups_up || service cups start >/dev/null 2>&1 || /usr/sbin/cupsd || true
 for i in $(seq 1 50); do cups_up && break; sleep 0.2; done
-lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
-lpadmin -d PDF
+if cups_up; then
+    lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
+    lpadmin -d PDF
+else
+    echo "install.sh: the CUPS scheduler did not start; Print has no printer" >&2
+fi
 
 echo "install.sh: Firebird SYSDBA/$PW, database ${DB}, DVPRO_DATA=${DATA}"
