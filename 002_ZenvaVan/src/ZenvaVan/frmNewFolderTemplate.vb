@@ -266,9 +266,9 @@ Partial Public Class frmNewFolderTemplate
                     gvProfile.SetRowCellValue(i, gvProfile.Columns(0), "0")
                     gvProfile.SetRowCellValue(i, gvProfile.Columns(4), "0")
                 Next
-                ' Single quotes in the template ID are doubled before the ID is placed inside the
-                ' quoted literal.
-                dtgeneral = objDB.cmdDataTable("select * from profiletemplate where PROFTEMPID ='" & Replace(strProfileTemplateID, "'", "''") & "'")
+                Dim fbCmd As New FirebirdSql.Data.FirebirdClient.FbCommand("select * from profiletemplate where PROFTEMPID = @p0")
+                fbCmd.Parameters.Add("@p0", strProfileTemplateID)
+                dtgeneral = objDB.cmdDataset(fbCmd, New DataSet, Nothing, "P").Tables("P")
                 For j = 0 To dtgeneral.Rows.Count - 1
                     For k = 0 To gvProfile.RowCount - 1
                         ' Rows are matched on ProfileID. A template row whose profile is not in
@@ -409,59 +409,11 @@ Partial Public Class frmNewFolderTemplate
     Private Sub cmdAddProperty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddProperty.Click
         'Add an available property to the assigned property grid once clicked on add new property
         Try
-            Dim drvw As DataRow
             ' The flags start False, so nothing is added until one of the two source grids has
             ' been clicked. Only one branch can run, because each grid click sets one flag and
             ' clears the other.
-            If blnDP = True Then
-                If Me.gvAvailProp.SelectedRowsCount > 0 Then
-                    drvw = dsAssgProp.Tables(0).NewRow
-                    ' Values come from the focused row, not from every selected row, so only one
-                    ' property moves per click.
-                    drvw(0) = Me.gvAvailProp.GetRowCellValue(Me.gvAvailProp.FocusedRowHandle, Me.gvAvailProp.Columns(0))
-                    drvw(1) = Me.gvAvailProp.GetRowCellValue(Me.gvAvailProp.FocusedRowHandle, Me.gvAvailProp.Columns(1))
-                    ' The new row is ordered after the last assigned row, which holds the highest
-                    ' order because the table is kept sorted on column 2. For example, if the last
-                    ' order is 4, the new row gets 5.
-                    drvw(2) = Me.gvAssgProp.GetRowCellValue(Me.gvAssgProp.RowCount - 1, Me.gvAssgProp.Columns(2)) + 1
-                    dsAssgProp.Tables(0).Rows.Add(drvw)
-                    dsAvailProp.Tables(0).Rows.Remove(Me.gvAvailProp.GetDataRow(Me.gvAvailProp.FocusedRowHandle))
-                    Me.gvAvailProp.RefreshData()
-                    ' The sort on column 2 must be set before ToTable so that the copy comes out
-                    ' in order. The old Tables(0) is then replaced by that copy, which is why the
-                    ' grid is rebound, and any reference to the old table no longer reflects the
-                    ' assigned list.
-                    dsAssgProp.Tables(0).DefaultView.Sort = dsAssgProp.Tables(0).Columns(2).ColumnName
-                    Dim dtView As DataTable
-                    dtView = New DataTable
-                    dtView = dsAssgProp.Tables(0).DefaultView.ToTable
-                    dsAssgProp.Tables.Clear()
-                    dsAssgProp.Tables.Add(dtView)
-                    Me.gdAssgProp.DataSource = dsAssgProp.Tables(0)
-                    Me.gvAssgProp.RefreshData()
-                End If
-            End If
-
-            If blnDC = True Then
-
-                If Me.gvDefCol.SelectedRowsCount > 0 Then
-                    drvw = dsAssgProp.Tables(0).NewRow
-                    drvw(0) = Me.gvDefCol.GetRowCellValue(Me.gvDefCol.FocusedRowHandle, Me.gvDefCol.Columns(0))
-                    drvw(1) = Me.gvDefCol.GetRowCellValue(Me.gvDefCol.FocusedRowHandle, Me.gvDefCol.Columns(1))
-                    drvw(2) = Me.gvAssgProp.GetRowCellValue(Me.gvAssgProp.RowCount - 1, Me.gvAssgProp.Columns(2)) + 1
-                    dsAssgProp.Tables(0).Rows.Add(drvw)
-                    dsDefProp.Tables(0).Rows.Remove(Me.gvDefCol.GetDataRow(Me.gvDefCol.FocusedRowHandle))
-                    Me.gvDefCol.RefreshData()
-                    dsAssgProp.Tables(0).DefaultView.Sort = dsAssgProp.Tables(0).Columns(2).ColumnName
-                    Dim dtView As DataTable
-                    dtView = New DataTable
-                    dtView = dsAssgProp.Tables(0).DefaultView.ToTable
-                    dsAssgProp.Tables.Clear()
-                    dsAssgProp.Tables.Add(dtView)
-                    Me.gdAssgProp.DataSource = dsAssgProp.Tables(0)
-                    Me.gvAssgProp.RefreshData()
-                End If
-            End If
+            If blnDP = True Then AddAssignedProperty(Me.gvAvailProp, dsAvailProp.Tables(0))
+            If blnDC = True Then AddAssignedProperty(Me.gvDefCol, dsDefProp.Tables(0))
             If strFormMode = "Edit" And blnFillTemplate = False Then
                 If Not trvFolder.FocusedNode Is Nothing Then trvFolder.FocusedNode.Item("ApplyChange") = True
             End If
@@ -472,6 +424,42 @@ Partial Public Class frmNewFolderTemplate
             End If
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Moves the focused row of a source grid (available or default properties) to the end of the
+    ''' assigned properties.
+    ''' </summary>
+    Private Sub AddAssignedProperty(ByVal gvSource As GridView, ByVal dtSource As DataTable)
+        If gvSource.SelectedRowsCount > 0 Then
+            Dim drvw As DataRow = dsAssgProp.Tables(0).NewRow
+            ' Values come from the focused row, not from every selected row, so only one
+            ' property moves per click.
+            drvw(0) = gvSource.GetRowCellValue(gvSource.FocusedRowHandle, gvSource.Columns(0))
+            drvw(1) = gvSource.GetRowCellValue(gvSource.FocusedRowHandle, gvSource.Columns(1))
+            ' The new row is ordered after the last assigned row, which holds the highest
+            ' order because the table is kept sorted on column 2. For example, if the last
+            ' order is 4, the new row gets 5.
+            drvw(2) = Me.gvAssgProp.GetRowCellValue(Me.gvAssgProp.RowCount - 1, Me.gvAssgProp.Columns(2)) + 1
+            dsAssgProp.Tables(0).Rows.Add(drvw)
+            dtSource.Rows.Remove(gvSource.GetDataRow(gvSource.FocusedRowHandle))
+            gvSource.RefreshData()
+            SortAssignedProperties()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The sort on column 2 must be set before ToTable so that the copy comes out in order. The
+    ''' old Tables(0) is then replaced by that copy, which is why the grid is rebound, and any
+    ''' reference to the old table no longer reflects the assigned list.
+    ''' </summary>
+    Private Sub SortAssignedProperties()
+        dsAssgProp.Tables(0).DefaultView.Sort = dsAssgProp.Tables(0).Columns(2).ColumnName
+        Dim dtView As DataTable = dsAssgProp.Tables(0).DefaultView.ToTable
+        dsAssgProp.Tables.Clear()
+        dsAssgProp.Tables.Add(dtView)
+        Me.gdAssgProp.DataSource = dsAssgProp.Tables(0)
+        Me.gvAssgProp.RefreshData()
     End Sub
 
     Private Sub cmdRemoveProperty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveProperty.Click
@@ -520,6 +508,18 @@ Partial Public Class frmNewFolderTemplate
 
     Private Sub cmdUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUp.Click
         'This functionality is used to bring up the selected property and thereby changing the place/index of the property.
+        MoveAssignedProperty(-1)
+    End Sub
+
+    Private Sub cmdDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDown.Click
+        'This functionality is used to bring down the selected property and thereby changing the place/index of the property.
+        MoveAssignedProperty(1)
+    End Sub
+
+    ''' <summary>
+    ''' Swaps the focused assigned property with the one above (offset -1) or below (offset 1) it.
+    ''' </summary>
+    Private Sub MoveAssignedProperty(ByVal offset As Integer)
         Try
             If Me.gvAssgProp.SelectedRowsCount = 1 Then
                 ' Multi-selection is turned off once a move starts, so later clicks keep dealing
@@ -528,25 +528,27 @@ Partial Public Class frmNewFolderTemplate
                 Dim Row As Integer
                 Dim PropName As String, PropCap As String
                 Row = Me.gvAssgProp.FocusedRowHandle
-                ' The top row has nowhere to move up to.
-                If Row = 0 Then
+                ' The top row has nowhere to move up to, the last row nowhere to move down to.
+                If Row + offset < 0 Or Row + offset > Me.gvAssgProp.RowCount - 1 Then
                     Exit Sub
                 End If
-                'Fetch the values of the selected row
-                PropName = Me.gvAssgProp.GetRowCellValue(Row - 1, Me.gvAssgProp.Columns(0))
-                PropCap = Me.gvAssgProp.GetRowCellValue(Row - 1, Me.gvAssgProp.Columns(1))
+                ' The upper row of the two is taken out and put back below the other. For A, B, C
+                ' with C focused and moved up, removing B gives A, C, and reinserting B at 2 gives
+                ' A, C, B.
+                Dim Upper As Integer = Math.Min(Row, Row + offset)
+                'Fetch the values of the upper row
+                PropName = Me.gvAssgProp.GetRowCellValue(Upper, Me.gvAssgProp.Columns(0))
+                PropCap = Me.gvAssgProp.GetRowCellValue(Upper, Me.gvAssgProp.Columns(1))
                 Dim drvw As DataRow
                 drvw = dsAssgProp.Tables(0).NewRow
                 drvw(0) = PropName
                 drvw(1) = PropCap
                 ' This order value is only provisional, since the renumbering loop below
                 ' overwrites every row's column 2.
-                drvw(2) = Row
-                ' This swaps the focused row with the one above it. For A, B, C with C focused
-                ' (Row 2), removing B gives A, C, and reinserting B at 2 gives A, C, B.
-                dsAssgProp.Tables(0).Rows.RemoveAt(Row - 1)
+                drvw(2) = Upper + 1
+                dsAssgProp.Tables(0).Rows.RemoveAt(Upper)
                 dsAssgProp.Tables(0).AcceptChanges()
-                dsAssgProp.Tables(0).Rows.InsertAt(drvw, Row)
+                dsAssgProp.Tables(0).Rows.InsertAt(drvw, Upper + 1)
                 dsAssgProp.Tables(0).AcceptChanges()
                 Dim Cnt As Short
                 ' Column 2 is renumbered to 1..n in row order, so sorting on it afterwards keeps
@@ -555,16 +557,9 @@ Partial Public Class frmNewFolderTemplate
                     dsAssgProp.Tables(0).Rows(Cnt)(2) = Cnt + 1
                 Next Cnt
                 dsAssgProp.Tables(0).AcceptChanges()
-                dsAssgProp.Tables(0).DefaultView.Sort = dsAssgProp.Tables(0).Columns(2).ColumnName
-                Dim dtView As DataTable
-                dtView = New DataTable
-                dtView = dsAssgProp.Tables(0).DefaultView.ToTable
-                dsAssgProp.Tables.Clear()
-                dsAssgProp.Tables.Add(dtView)
-                Me.gdAssgProp.DataSource = dsAssgProp.Tables(0)
-                Me.gvAssgProp.RefreshData()
+                SortAssignedProperties()
                 ' Focus follows the moved row to its new position.
-                Me.gvAssgProp.FocusedRowHandle = Row - 1
+                Me.gvAssgProp.FocusedRowHandle = Row + offset
             End If
             If strFormMode = "Edit" And blnFillTemplate = False Then
                 If Not trvFolder.FocusedNode Is Nothing Then trvFolder.FocusedNode.Item("ApplyChange") = True
@@ -578,90 +573,10 @@ Partial Public Class frmNewFolderTemplate
 
     End Sub
 
-    Private Sub cmdDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDown.Click
-        'This functionality is used to bring down the selected property and thereby changing the place/index of the property.
-        Try
-            If Me.gvAssgProp.SelectedRowsCount = 1 Then
-                Me.gvAssgProp.OptionsSelection.MultiSelect = False
-                Dim Row As Short
-                Dim PropName As String, PropCap As String, PropIndex As Short
-                Row = Me.gvAssgProp.FocusedRowHandle
-                Me.gvAssgProp.OptionsSelection.MultiSelect = False
-                ' The last row has nowhere to move down to.
-                If Row = Me.gvAssgProp.RowCount - 1 Then
-                    Exit Sub
-                End If
-                'Fetch the values of the selected row
-                PropName = Me.gvAssgProp.GetRowCellValue(Row, Me.gvAssgProp.Columns(0))
-                PropCap = Me.gvAssgProp.GetRowCellValue(Row, Me.gvAssgProp.Columns(1))
-                PropIndex = Me.gvAssgProp.GetRowCellValue(Row, Me.gvAssgProp.Columns(2))
-
-                Dim drvw As DataRow
-                drvw = dsAssgProp.Tables(0).NewRow
-                drvw(0) = PropName
-                drvw(1) = PropCap
-                drvw(2) = Row + 1
-                ' This swaps the focused row with the one below it. For A, B, C with A focused
-                ' (Row 0), removing A gives B, C, and reinserting A at 1 gives B, A, C.
-                dsAssgProp.Tables(0).Rows.RemoveAt(Row)
-                dsAssgProp.Tables(0).AcceptChanges()
-                dsAssgProp.Tables(0).Rows.InsertAt(drvw, Row + 1)
-                dsAssgProp.Tables(0).AcceptChanges()
-                Dim Cnt As Short
-                For Cnt = 0 To dsAssgProp.Tables(0).Rows.Count - 1
-                    dsAssgProp.Tables(0).Rows(Cnt)(2) = Cnt + 1
-                Next Cnt
-                dsAssgProp.Tables(0).AcceptChanges()
-                dsAssgProp.Tables(0).DefaultView.Sort = dsAssgProp.Tables(0).Columns(2).ColumnName
-                Dim dtView As DataTable
-                dtView = New DataTable
-                dtView = dsAssgProp.Tables(0).DefaultView.ToTable
-                dsAssgProp.Tables.Clear()
-                dsAssgProp.Tables.Add(dtView)
-                Me.gdAssgProp.DataSource = dsAssgProp.Tables(0)
-                Me.gvAssgProp.RefreshData()
-                ' Focus follows the moved row to its new position.
-                Me.gvAssgProp.FocusedRowHandle = Row + 1
-            End If
-            If strFormMode = "Edit" And blnFillTemplate = False Then
-                If Not trvFolder.FocusedNode Is Nothing Then trvFolder.FocusedNode.Item("ApplyChange") = True
-            End If
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If show_error = True Then
-                MsgBox(ex.ToString)
-            End If
-        End Try
-
-    End Sub
-
-    Private Sub gdDefCol_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gdDefCol.Click
+    Private Sub gdDefCol_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gdDefCol.Click, gdAvailProp.Click
         'This functionality is used to identify if the user has clicked on the default, available or the assigned properties grid.
-
-        Try
-            blnDC = True
-            blnDP = False
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If show_error = True Then
-                MsgBox(ex.ToString)
-            End If
-        End Try
-
-    End Sub
-
-    Private Sub gdAvailProp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gdAvailProp.Click
-        'This functionality is used to identify if the user has clicked on the default, available or the assigned properties grid.
-        Try
-            blnDC = False
-            blnDP = True
-        Catch ex As Exception
-            WriteLog(ex.ToString)
-            If show_error = True Then
-                MsgBox(ex.ToString)
-            End If
-        End Try
-
+        blnDC = sender Is gdDefCol
+        blnDP = sender Is gdAvailProp
     End Sub
 
 End Class
