@@ -87,6 +87,12 @@ namespace GdPicture
         {
             var src = Store.Get(id);
             if (src == null) return 0;
+            return Store.Add(Fit(src, width, height, background));
+        }
+
+        /// <summary>src scaled to fit, centred in a width x height bitmap on the background colour.</summary>
+        internal static Bitmap Fit(Image src, int width, int height, Color background)
+        {
             double scale = Math.Min((double)width / src.Width, (double)height / src.Height);
             int w = Math.Max(1, (int)(src.Width * scale)), h = Math.Max(1, (int)(src.Height * scale));
             var b = new Bitmap(width, height, PixelFormat.Format32bppArgb);
@@ -96,7 +102,7 @@ namespace GdPicture
                 g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
                 g.DrawImage(src, (width - w) / 2, (height - h) / 2, w, h);
             }
-            return Store.Add(b);
+            return b;
         }
 
         // ---- PDF reading (PDFsharp) ----
@@ -468,16 +474,7 @@ namespace GdPicture
             using (var b = PageBitmap(page))
             {
                 if (b == null) return 0;
-                double scale = Math.Min((double)width / b.Width, (double)height / b.Height);
-                int w = Math.Max(1, (int)(b.Width * scale)), h = Math.Max(1, (int)(b.Height * scale));
-                var t = new Bitmap(width, height, PixelFormat.Format32bppArgb);
-                using (var g = Graphics.FromImage(t))
-                {
-                    g.Clear(background);
-                    g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
-                    g.DrawImage(b, (width - w) / 2, (height - h) / 2, w, h);
-                }
-                return Store.Add(t);
+                return Store.Add(GdPictureImaging.Fit(b, width, height, background));
             }
         }
 

@@ -517,7 +517,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool PostEditor() { return true; }
         public void CloseEditor() { }
         public void HideEditor() { }
-        public void ShowEditor() { if (ShowEditorOnDisplay()) return; var e = new CancelEventArgs(); ShowingEditor?.Invoke(this, e); if (!e.Cancel) ShownEditor?.Invoke(this, EventArgs.Empty); }
+        public void ShowEditor() { if (ShowEditorOnDisplay()) return; if (RaiseShowingEditor()) RaiseShownEditor(); }
         /// <summary>Opens the focused cell's editor on a display that edits in place; false when the view has none.</summary>
         internal virtual bool ShowEditorOnDisplay() { return false; }
         internal void RaiseShownEditor() { ShownEditor?.Invoke(this, EventArgs.Empty); }
