@@ -73,7 +73,7 @@ Public Class AppTests
         Finally
             If folderId IsNot Nothing Then
                 For Each table As String In New String() {"FOLDERSETTING", "FOLDERRIGHT", "FOLDERSTRUCTURE"}
-                    objDB.cmdExecuteNonQuery("delete from " & table & " where FOLDERID = '" & folderId & "'")
+                    AppDocumentsTests.Exec("delete from " & table & " where FOLDERID = @p0", folderId)
                 Next
             End If
         End Try

@@ -495,7 +495,11 @@ Partial Public Class frmMain
                 End If
                 currentFileId = documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
                 If lbDocuments.SelectedItem.ToString.EndsWith(".lnk") Then
-                    currentFileId = CStr(objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(currentFileId, "'", "''") & "'", False))
+                    ' A shortcut stands for the file it links to (-1, as cmdExecuteScalar gives, when none).
+                    Dim fbCmd As New FirebirdSql.Data.FirebirdClient.FbCommand("select coalesce(LINKTO, '-1') from CONTAINER where FILEID = @p0")
+                    fbCmd.Parameters.Add("@p0", currentFileId)
+                    Dim link As DataRowCollection = objDB.cmdDataset(fbCmd, New DataSet, Nothing, "L").Tables("L").Rows
+                    currentFileId = If(link.Count = 0, "-1", CStr(link(0)(0)))
                 End If
                 If IsCheckOut(currentFileId) Then
                     If IsCheckoutByMe(currentFileId) Then

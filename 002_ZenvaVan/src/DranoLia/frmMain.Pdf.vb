@@ -93,7 +93,9 @@ Partial Public Class frmMain
                 nrowfile("Name") = IO.Path.GetFileName(strPdfPath)
                 nrowfile("ID") = strfileid
                 nrowfile("Path") = arrPath(0)
-                nrowfile("Size") = objDB.cmdExecuteScalar("select filesize from container where fileid='" & Replace(strfileid, "'", "''") & "'", False)
+                Dim fbCmd As New FirebirdSql.Data.FirebirdClient.FbCommand("select FILESIZE from CONTAINER where FILEID = @p0")
+                fbCmd.Parameters.Add("@p0", strfileid)
+                nrowfile("Size") = objDB.cmdDataset(fbCmd, New DataSet, Nothing, "S").Tables("S").Rows(0)(0)
                 nrowfile("OCR") = 0
                 Dim blnKeep As Boolean
                 If clsFile.CheckIn(True, blnKeep, nrowfile) Then FillTabPage()
