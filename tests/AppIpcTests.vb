@@ -27,36 +27,30 @@ Public Class AppIpcTests
     ' Runs action while a timer does the user's part in the forms it opens (by type name, once
     ' each) and answers other modal dialogs Yes; then ends the client the add-in started.
     Private Shared Sub Acting(action As Action, steps As Dictionary(Of String, Action(Of Form)))
-        Dim done As New HashSet(Of Form)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If Not f.Visible OrElse done.Contains(f) Then Continue For
-                                   If steps.ContainsKey(f.GetType().Name) Then
-                                       done.Add(f)
-                                       Dim act As Action(Of Form) = steps(f.GetType().Name)
-                                       f.BeginInvoke(Sub() act(f))
-                                   ElseIf f.Modal Then
-                                       f.DialogResult = DialogResult.Yes
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-            For Each d As String In IO.Directory.GetDirectories("/proc")
-                Try
-                    Dim stat As String = IO.File.ReadAllText(d & "/stat")
-                    If stat.Substring(stat.LastIndexOf(")") + 2).Split(" "c)(1) = CStr(Process.GetCurrentProcess().Id) AndAlso IO.File.ReadAllText(d & "/cmdline").Contains("DVPro.exe") Then
-                        Process.GetProcessById(CInt(IO.Path.GetFileName(d))).Kill()
-                    End If
-                Catch ex As Exception
-                End Try
+        Using ans As New AppPdfTests.Answerer()
+            For Each s As KeyValuePair(Of String, Action(Of Form)) In steps
+                Dim name As String = s.Key
+                ans.Add(Function(f) f.GetType().Name = name, s.Value)
             Next
-        End Try
+            ans.Add(Function(f) f.Modal, Sub(f)
+                                             f.DialogResult = DialogResult.Yes
+                                             f.Close()
+                                         End Sub)
+            Try
+                action()
+                Assert.Empty(ans.Errors)
+            Finally
+                For Each d As String In IO.Directory.GetDirectories("/proc")
+                    Try
+                        Dim stat As String = IO.File.ReadAllText(d & "/stat")
+                        If stat.Substring(stat.LastIndexOf(")") + 2).Split(" "c)(1) = CStr(Process.GetCurrentProcess().Id) AndAlso IO.File.ReadAllText(d & "/cmdline").Contains("DVPro.exe") Then
+                            Process.GetProcessById(CInt(IO.Path.GetFileName(d))).Kill()
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            End Try
+        End Using
     End Sub
 
     ' The repository picker: open each folder of the path (double-click), choose the last item, OK.

@@ -12,7 +12,7 @@ Imports PdfSharp.Pdf.IO
 Public Class AppPdfTests
 
     ' Answers the modal forms the program opens: each open form of a listed type is handled once.
-    Private Class Answerer
+    Friend Class Answerer
         Implements IDisposable
         Private ReadOnly tmr As New Timer With {.Interval = 100}
         Private ReadOnly handlers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
@@ -164,12 +164,10 @@ Public Class AppPdfTests
         End Using
     End Sub
 
-    ' C16: the grid's "Edit PDF" opens the checked-out copy in frmPdfEditor; another PDF is merged
-    ' at the end, the current page deleted, a page moved, the last page split off into a new file of
-    ' the folder, and "Check in" stores a new version (FILEVERSION row, CONTAINER page count, the
-    ' store file) whose pages are the edited ones.
-    <Fact>
-    Public Sub EditedPdfIsCheckedInAsANewVersion()
+    ' The two PDF-editing tries: a temporary checkout folder as CheckoutPath, a new folder whose three-page
+    ' PDF (pages 301-303) is focused in the grid, and another PDF (401, 402) in the checkout folder;
+    ' body gets the folder, the file id and the other PDF, and all of it is taken back after.
+    Private Shared Sub WithFocusedPdf(ByVal name As String, ByVal body As Action(Of String, String, String))
         AppDocumentsTests.Start()
         Dim folderId As String = Nothing
         Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
@@ -178,144 +176,142 @@ Public Class AppPdfTests
             System.IO.Directory.CreateDirectory(checkoutDir)
             editXml("CheckoutPath", checkoutDir & "\")
             folderId = NewFolder()
-            Dim fileId As String = NewPdfInFolder(folderId, "try.pdf", 301, 302, 303)
+            Dim fileId As String = NewPdfInFolder(folderId, name, 301, 302, 303)
             Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
             MakePdf(other, 401, 402)
             FocusFileRow(folderId, fileId)
-            Dim versionsBefore As Integer = CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId))
-
-            Using ans As New Answerer()
-                ' The editor: merge, delete the current page, move a page, check in.
-                ans.Add(Function(f) TypeOf f Is frmPdfEditor,
-                        Sub(f)
-                            Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
-                            Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
-                            Invoke(ed, "btnMerge_ItemClick", Nothing, Nothing)
-                            Assert.Equal(5, ed.AxVSPDFEdit1.pageCount)
-                            ed.AxVSPDFEdit1.CurrentPage = 2
-                            Invoke(ed, "btndeletepg_ItemClick", Nothing, Nothing)
-                            Assert.Equal(4, ed.AxVSPDFEdit1.pageCount)
-                            Invoke(ed, "btnreorder_ItemClick", Nothing, Nothing)
-                            Invoke(ed, "btnSpltfl_ItemClick", Nothing, Nothing)
-                            Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
-                            Invoke(ed, "tbtnCheckin_Click", Nothing, Nothing)
-                        End Sub)
-                ' The merge dialog: the other PDF as the vault picker hands it on, all pages, at the end.
-                ans.Add(Function(f) TypeOf f Is frmPdfMerge,
-                        Sub(f)
-                            Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
-                            m.strfladrs = other
-                            SetField(m, "p", 2)
-                            m.btnfilename.Text = "Accounts Payable\other.pdf"
-                            m.RdgPgRng.SelectedIndex = 0
-                            m.radgrpPos.SelectedIndex = 0
-                            m.btnOk.PerformClick()
-                        End Sub)
-                ans.Add(Function(f) TypeOf f Is frmPdfDelete,
-                        Sub(f)
-                            Dim d As frmPdfDelete = DirectCast(f, frmPdfDelete)
-                            d.rdgrpDelete.SelectedIndex = 0
-                            d.btnOk.PerformClick()
-                        End Sub)
-                ' Moves the first page to the last place.
-                ans.Add(Function(f) TypeOf f Is frmPdfReorder,
-                        Sub(f)
-                            Dim r As frmPdfReorder = DirectCast(f, frmPdfReorder)
-                            r.spnFrom.EditValue = 1
-                            r.spnto.EditValue = 4
-                            r.btnok.PerformClick()
-                        End Sub)
-                ' Split at page 4 into "part.pdf" of the same folder, as the vault picker names it.
-                ans.Add(Function(f) TypeOf f Is frmPdfExtract,
-                        Sub(f)
-                            Dim x As frmPdfExtract = DirectCast(f, frmPdfExtract)
-                            x.rdgSplt.SelectedIndex = 1
-                            x.spnSplit.EditValue = 4
-                            x.txtFileName.Text = "part"
-                            x.btnsave.Text = "Accounts Payable\Pdf " & folderId
-                            x.strfldrnm = GetPath(folderId, "N").Split(">"c)(0)
-                            x.btnOk.PerformClick()
-                        End Sub)
-                ans.Add(Function(f) TypeOf f Is frmAddFileFolder,
-                        Sub(f) DirectCast(f, frmAddFileFolder).cmdImport.PerformClick())
-                ans.Add(Function(f) TypeOf f Is frmCheckin_new,
-                        Sub(f)
-                            Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
-                            c.chkNewVersion.Checked = True
-                            c.chkCheckout.Checked = False
-                            c.btnOk.PerformClick()
-                        End Sub)
-                ' The questions (delete the page? ...) are answered Yes.
-                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
-                Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
-                Assert.Empty(ans.Errors)
-            End Using
-
-            Assert.Equal(versionsBefore + 1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
-            Assert.Equal(3, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
-            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
-            ' Pages 301, 303, 401, 402 after the delete; page 1 (301) moved to the end, then split off.
-            Assert.Equal(New List(Of Integer) From {303, 401, 402}, Widths(store))
-            Dim partId As String = Convert.ToString(AppDocumentsTests.Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
-            Assert.NotEqual("", partId)
-            Assert.Equal(New List(Of Integer) From {301}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
-            ' The old version stays in the store as <file id><version> (FILEVERSION.FILEID), three pages.
-            Dim verId As String = CStr(AppDocumentsTests.Scalar("select first 1 FILEID from FILEVERSION where FILEID starting with @p0 order by VERSION desc", fileId))
-            Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(store), verId & ".pdf")))
-            Assert.Equal("0", CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
+            body(folderId, fileId, other)
         Finally
             editXml("CheckoutPath", oldCheckout)
             If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
             If folderId IsNot Nothing Then RemoveTryData(folderId)
         End Try
     End Sub
+
+    ' C16: the grid's "Edit PDF" opens the checked-out copy in frmPdfEditor; another PDF is merged
+    ' at the end, the current page deleted, a page moved, the last page split off into a new file of
+    ' the folder, and "Check in" stores a new version (FILEVERSION row, CONTAINER page count, the
+    ' store file) whose pages are the edited ones.
+    <Fact>
+    Public Sub EditedPdfIsCheckedInAsANewVersion()
+        WithFocusedPdf("try.pdf",
+            Sub(folderId, fileId, other)
+                Dim versionsBefore As Integer = CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId))
+
+                Using ans As New Answerer()
+                    ' The editor: merge, delete the current page, move a page, check in.
+                    ans.Add(Function(f) TypeOf f Is frmPdfEditor,
+                            Sub(f)
+                                Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
+                                Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
+                                Invoke(ed, "btnMerge_ItemClick", Nothing, Nothing)
+                                Assert.Equal(5, ed.AxVSPDFEdit1.pageCount)
+                                ed.AxVSPDFEdit1.CurrentPage = 2
+                                Invoke(ed, "btndeletepg_ItemClick", Nothing, Nothing)
+                                Assert.Equal(4, ed.AxVSPDFEdit1.pageCount)
+                                Invoke(ed, "btnreorder_ItemClick", Nothing, Nothing)
+                                Invoke(ed, "btnSpltfl_ItemClick", Nothing, Nothing)
+                                Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
+                                Invoke(ed, "tbtnCheckin_Click", Nothing, Nothing)
+                            End Sub)
+                    ' The merge dialog: the other PDF as the vault picker hands it on, all pages, at the end.
+                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                            Sub(f)
+                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                                m.strfladrs = other
+                                SetField(m, "p", 2)
+                                m.btnfilename.Text = "Accounts Payable\other.pdf"
+                                m.RdgPgRng.SelectedIndex = 0
+                                m.radgrpPos.SelectedIndex = 0
+                                m.btnOk.PerformClick()
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmPdfDelete,
+                            Sub(f)
+                                Dim d As frmPdfDelete = DirectCast(f, frmPdfDelete)
+                                d.rdgrpDelete.SelectedIndex = 0
+                                d.btnOk.PerformClick()
+                            End Sub)
+                    ' Moves the first page to the last place.
+                    ans.Add(Function(f) TypeOf f Is frmPdfReorder,
+                            Sub(f)
+                                Dim r As frmPdfReorder = DirectCast(f, frmPdfReorder)
+                                r.spnFrom.EditValue = 1
+                                r.spnto.EditValue = 4
+                                r.btnok.PerformClick()
+                            End Sub)
+                    ' Split at page 4 into "part.pdf" of the same folder, as the vault picker names it.
+                    ans.Add(Function(f) TypeOf f Is frmPdfExtract,
+                            Sub(f)
+                                Dim x As frmPdfExtract = DirectCast(f, frmPdfExtract)
+                                x.rdgSplt.SelectedIndex = 1
+                                x.spnSplit.EditValue = 4
+                                x.txtFileName.Text = "part"
+                                x.btnsave.Text = "Accounts Payable\Pdf " & folderId
+                                x.strfldrnm = GetPath(folderId, "N").Split(">"c)(0)
+                                x.btnOk.PerformClick()
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmAddFileFolder,
+                            Sub(f) DirectCast(f, frmAddFileFolder).cmdImport.PerformClick())
+                    ans.Add(Function(f) TypeOf f Is frmCheckin_new,
+                            Sub(f)
+                                Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
+                                c.chkNewVersion.Checked = True
+                                c.chkCheckout.Checked = False
+                                c.btnOk.PerformClick()
+                            End Sub)
+                    ' The questions (delete the page? ...) are answered Yes.
+                    ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                    Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                End Using
+
+                Assert.Equal(versionsBefore + 1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+                Assert.Equal(3, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
+                Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
+                ' Pages 301, 303, 401, 402 after the delete; page 1 (301) moved to the end, then split off.
+                Assert.Equal(New List(Of Integer) From {303, 401, 402}, Widths(store))
+                Dim partId As String = Convert.ToString(AppDocumentsTests.Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
+                Assert.NotEqual("", partId)
+                Assert.Equal(New List(Of Integer) From {301}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
+                ' The old version stays in the store as <file id><version> (FILEVERSION.FILEID), three pages.
+                Dim verId As String = CStr(AppDocumentsTests.Scalar("select first 1 FILEID from FILEVERSION where FILEID starting with @p0 order by VERSION desc", fileId))
+                Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(store), verId & ".pdf")))
+                Assert.Equal("0", CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
+            End Sub)
+    End Sub
     ' C16 from the grid's menu: "Append PDF" puts the pages of another PDF after the last page of the
     ' focused file in the main window's PDF control and checks it in as a new version.
     <Fact>
     Public Sub AppendFromTheGridMenuMakesANewVersion()
-        AppDocumentsTests.Start()
-        Dim folderId As String = Nothing
-        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
-        Dim oldCheckout As String = getXml("CheckoutPath")
-        Try
-            System.IO.Directory.CreateDirectory(checkoutDir)
-            editXml("CheckoutPath", checkoutDir & "\")
-            folderId = NewFolder()
-            Dim fileId As String = NewPdfInFolder(folderId, "grid.pdf", 301, 302, 303)
-            Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
-            MakePdf(other, 401, 402)
-            FocusFileRow(folderId, fileId)
-            Using ans As New Answerer()
-                ans.Add(Function(f) TypeOf f Is frmPdfMerge,
-                        Sub(f)
-                            Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
-                            m.strfladrs = other
-                            SetField(m, "p", 2)
-                            m.btnfilename.Text = "Accounts Payable\other.pdf"
-                            m.RdgPgRng.SelectedIndex = 0
-                            m.radgrpPos.SelectedIndex = 1
-                            m.btnOk.PerformClick()
-                        End Sub)
-                ans.Add(Function(f) TypeOf f Is frmCheckin_new,
-                        Sub(f)
-                            Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
-                            c.chkNewVersion.Checked = True
-                            c.chkCheckout.Checked = False
-                            c.btnOk.PerformClick()
-                        End Sub)
-                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
-                Invoke(objMain, "popmnuApndPdf_ItemClick", Nothing, Nothing)
-                Assert.Empty(ans.Errors)
-            End Using
-            Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
-            Assert.Equal(5, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
-            Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
-            Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
-        Finally
-            editXml("CheckoutPath", oldCheckout)
-            If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
-            If folderId IsNot Nothing Then RemoveTryData(folderId)
-        End Try
+        WithFocusedPdf("grid.pdf",
+            Sub(folderId, fileId, other)
+                Using ans As New Answerer()
+                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                            Sub(f)
+                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                                m.strfladrs = other
+                                SetField(m, "p", 2)
+                                m.btnfilename.Text = "Accounts Payable\other.pdf"
+                                m.RdgPgRng.SelectedIndex = 0
+                                m.radgrpPos.SelectedIndex = 1
+                                m.btnOk.PerformClick()
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmCheckin_new,
+                            Sub(f)
+                                Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
+                                c.chkNewVersion.Checked = True
+                                c.chkCheckout.Checked = False
+                                c.btnOk.PerformClick()
+                            End Sub)
+                    ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                    Invoke(objMain, "popmnuApndPdf_ItemClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                End Using
+                Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+                Assert.Equal(5, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
+                Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
+                Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
+            End Sub)
     End Sub
 
     ' C17: "Scan documents" on a folder of the tree opens frmScanner for it; the stand-in device yields a page,
