@@ -156,9 +156,8 @@ Public Class frmPdfReorder
 
             Dim scaledDC As IntPtr
             Dim ipt As IntPtr
-            ' Builds a fresh bitmap until the device-context handle converts to scaledDC.
-            ' IntPtr.ToInt32 throws OverflowException when the handle does not fit in 32 bits, and
-            ' the catch repeats the loop.
+            ' The handle is kept whole (a 64-bit handle no longer fails a 32-bit conversion), so
+            ' the loop ends after its first bitmap.
             While (1)
                 myBitmap = New System.Drawing.Bitmap(ScaledWidth, ScaledHeight)
                 gr = System.Drawing.Graphics.FromImage(myBitmap)

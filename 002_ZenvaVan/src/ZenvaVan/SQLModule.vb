@@ -169,7 +169,7 @@ Module SQLModule
             gr.Clear(Color.White)
             Dim hdc As IntPtr = gr.GetHdc()
             Try
-                viewer.paintPageToDc(hdc.ToInt32(), s, 0, 0, s, x, y, page)
+                viewer.paintPageToDc(hdc.ToInt64(), s, 0, 0, s, x, y, page)
             Finally
                 gr.ReleaseHdc(hdc)
             End Try
@@ -198,29 +198,6 @@ Module SQLModule
         Dim fi As New IO.FileInfo(strDocsPath & "\" & destFilepath)
         Return ver.Addversion(destFileid, destFilepath, If(fi.Exists, fi.Length, 0), If(fi.Exists, fi.LastWriteTime, Now))
     End Function
-
-    ' Barcode types of the scan settings, stored as their numbers in a setting's barcode list.
-    Public Enum SetBarcodeType
-        NO_BARCODE = 0
-        Code_39
-        Code_93
-        CODE_128
-        CODEBAR
-        EAN_8
-        EAN_13
-        EAN_128
-        UPC_VERSION_A
-        UPC_VERSION_B
-        ADD_2
-        ADD_5
-        INDUSTRIAL_2_OF_5
-        INTERLEAVED_2_OF_5
-        INVERTED_2_OF_5
-        MATRIX_2_OF_5
-        DATALOGIC_2_OF_5
-        IATA_2_OF_5
-        BCD_MATRIX
-    End Enum
 
     ' Cleared by the SQL edition's check-out when a right is missing; the client's check-out
     ' checks rights itself, so it stays True.
