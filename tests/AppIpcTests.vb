@@ -110,9 +110,9 @@ Public Class AppIpcTests
 
             Dim reply As String = Sent(ipc.clsSendAddinsIPC)
             Dim outFile As String = dir & "\out\" & cabName & "\Letters\Letter.docx"
-            Assert.Equal("DVSV|" & IO.Path.Combine(dir, "Letter.docx") & "|" & IO.Path.GetFullPath(outFile) & "|" & id & "|1|SV", reply)
+            Assert.Equal("DVSV|" & IO.Path.Combine(dir, "Letter.docx") & "|" & outFile & "|" & id & "|1|SV", reply)
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, reply)
-            Assert.Equal(IO.Path.GetFullPath(outFile), app.ActiveDocument.FullName)
+            Assert.Equal(outFile, app.ActiveDocument.FullName)
             ipc.Dispose()
         Finally
             ' The client's import form (MainModule.frmImport) is left disposed, as its own imports
@@ -327,5 +327,64 @@ Public Class AppIpcTests
                                       ipc.Dispose()
                                       Assert.Equal("price", IO.File.ReadAllText(T.StoredFile(T.FileId(cabId, "quote.txt"))))
                                   End Sub)
+    End Sub
+
+    ' Office's Save, then Check in or Undo check-out, in Word, Excel and PowerPoint: the file saved
+    ' into the vault is saved by the application where the client's reply (DVSV) puts it, and the
+    ' add-in's Check in / Undo hands the client that file's id, which checks it in as a new version
+    ' or frees it.
+    <Fact>
+    Public Sub OfficeSaveThenCheckInOrUndo()
+        WithVaultFile("seed.txt", Sub(cabName, cabId, seedId, dir)
+            Dim ipc As New clsIPC()
+            Dim apps() As Object = {TORRIVELWord07Tests.App, TORRIVELExcel07Tests.App, GARRINIXTests.App}
+            Dim addIns() As Object = {TORRIVELWord07Tests.Loaded(), TORRIVELExcel07Tests.Loaded(), GARRINIXTests.Loaded()}
+            Dim ribbons() As Microsoft.Office.Tools.Ribbon.OfficeRibbon = {New TORRIVELWord07.RibbonCtrl(), New TORRIVELExcel07.RibbonCtrl(), New GARRINIX.RibbonCtrl()}
+            Dim exts() As String = {".docx", ".xlsx", ".pptx"}
+            For k As Integer = 0 To 2
+                ribbons(k).OnLoad()
+                For Each undo As Boolean In {False, True}
+                    Dim name As String = If(undo, "undo", "kept") & exts(k)
+                    Dim app As Object = apps(k)
+                    Dim doc As Object = If(k = 0, app.Documents.Add(), If(k = 1, app.Workbooks.Add(), app.Presentations.Add()))
+                    doc.Content = System.Text.Encoding.UTF8.GetBytes("first " & name)
+                    doc.SaveAs(IO.Path.Combine(dir, name))
+                    Acting(Click(ribbons(k), "btnSave"), New Dictionary(Of String, Action(Of Form)))
+                    Acting(Sub() WindowMessages.SendCopyData(ipc, Sent(addIns(k).clsSendDVIPC)), New Dictionary(Of String, Action(Of Form)) From {
+                               {"frmOpenvault", Pick(cabName)},
+                               {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
+                    Dim id As String = T.FileId(cabId, name)
+                    Dim reply As String = Sent(ipc.clsSendAddinsIPC)
+                    Assert.StartsWith("DVSV|", reply)
+                    WindowMessages.SendCopyData(addIns(k).clsRecieveIpc, reply)
+                    Dim saved As String = reply.Split("|"c)(2)
+                    Assert.True(IO.File.Exists(saved))
+                    If undo Then
+                        Acting(Click(ribbons(k), "btnUndochkout"), New Dictionary(Of String, Action(Of Form)))
+                        Dim text As String = Sent(addIns(k).clsSendDVIPC)
+                        Assert.StartsWith("ADUC?" & saved & "?" & id & "?", text)
+                        WindowMessages.SendCopyData(ipc, text)
+                        Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                        Assert.Equal("DVUC|1|" & saved, Sent(ipc.clsSendAddinsIPC))
+                    Else
+                        Dim open As Object = If(k = 0, app.ActiveDocument, If(k = 1, app.ActiveWorkbook, app.ActivePresentation))
+                        open.Content = System.Text.Encoding.UTF8.GetBytes("second " & name)
+                        T.OpenFolder(cabId, id)
+                        Acting(Click(ribbons(k), "btnCheckin"), New Dictionary(Of String, Action(Of Form)))
+                        Dim text As String = Sent(addIns(k).clsSendDVIPC)
+                        Assert.StartsWith("ADCI?" & saved & "?" & id & "?SV?", text)
+                        Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
+                                   {"frmCheckin_new", Sub(f)
+                                                          DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
+                                                          T.Handler(f, "btnOk_Click")
+                                                      End Sub}})
+                        Assert.Equal("0" & "2", CStr(T.Scalar("select CHECKOUTFLG || VERSIONS from CONTAINER where FILEID = @p0", id)))
+                        Assert.Equal("second " & name, IO.File.ReadAllText(T.StoredFile(id)))
+                        Assert.StartsWith("DVCI|1|" & saved, Sent(ipc.clsSendAddinsIPC))
+                    End If
+                Next
+            Next
+            ipc.Dispose()
+                                   End Sub)
     End Sub
 End Class

@@ -92,7 +92,7 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                         frmImport.LinkLabel1.Visible = False
                         If frmImport.ShowDialog() = DialogResult.OK Then
                             Dim dr As DataRow = AddinRow("CHECKOUTBY = @p0 and FILENAME = @p1", strUserId, System.IO.Path.GetFileName(splitStrings(1)))
-                            clsSendAddinsIPC.setAndSendMessage("DVSV|" & splitStrings(1) & "|" & System.IO.Path.GetFullPath(getXml("CheckoutPath") & GetPath(dr("ID"), "N").Split(">")(1)) & "|" & dr("ID") & "|1|" & splitStrings(3), splitStrings(4))
+                            clsSendAddinsIPC.setAndSendMessage("DVSV|" & splitStrings(1) & "|" & getXml("CheckoutPath") & GetPath(dr("ID"), "N").Split(">")(1) & "|" & dr("ID") & "|1|" & splitStrings(3), splitStrings(4))
                         Else
                             clsSendAddinsIPC.setAndSendMessage("DVSV||||0", splitStrings(4))
                         End If

@@ -20,13 +20,16 @@ namespace OfficeStandIn
         public bool Saved { get; set; } = true;
         public bool ReadOnly { get; set; }
         public string Name { get; protected set; }
-        public string Path => fullName == null ? "" : System.IO.Path.GetDirectoryName(fullName);
+        public string Path => fullName == null ? "" : fullName.Substring(0, Math.Max(0, fullName.LastIndexOfAny(Separators)));
         public string FullName => fullName ?? Name;
+        static readonly char[] Separators = { '\\', '/' };
+        // Office keeps the name a file was saved under (a relative name is taken from the current folder):
+        // FullName, Name and Path read back as given, with either separator, as the add-ins key their files by it.
         protected void WriteTo(string file)
         {
             File.WriteAllBytes(file, Content);
-            fullName = System.IO.Path.GetFullPath(file);
-            Name = System.IO.Path.GetFileName(fullName);
+            fullName = System.IO.Path.IsPathRooted(file) ? file : System.IO.Path.GetFullPath(file);
+            Name = fullName.Substring(fullName.LastIndexOfAny(Separators) + 1);
             Saved = true;
         }
         public void Save()
