@@ -210,4 +210,59 @@ Public Class AppGridTests
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
+
+    ' C4: File > Print of a folder's grid: the preview's Print, answered in the print dialog, prints
+    ' to the default printer (a CUPS PDF printer); the printed PDF holds the grid's file name and
+    ' the page header and footer, as the preview shows them.
+    <Fact>
+    Public Sub PrintedGridHoldsItsText()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "print" & Guid.NewGuid().ToString("N"))
+        Dim cabName As String = "Print " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim name As String = Guid.NewGuid().ToString("N").Substring(0, 5) & ".txt"
+        ' Where cups-pdf writes (its Out setting, ${HOME} being the user's home).
+        Dim conf As String = IO.File.ReadAllLines("/etc/cups/cups-pdf.conf").Select(Function(l) l.Trim()).LastOrDefault(Function(l) l.StartsWith("Out "))
+        Dim home As String = IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(u) u(0) = Environment.UserName)(5)
+        Dim outDir As String = If(conf Is Nothing, "/var/spool/cups-pdf/${USER}", conf.Substring(4).Trim()).Replace("${HOME}", home).Replace("${USER}", Environment.UserName)
+        Dim printed As String = Nothing
+        Dim preview As Form = Nothing
+        Try
+            cab = Docs.NewCabinet(cabName)
+            IO.Directory.CreateDirectory(dir)
+            IO.File.WriteAllText(IO.Path.Combine(dir, name), "figures")
+            Docs.ImportInto(Docs.TreePath(cab(1)), New ArrayList From {IO.Path.Combine(dir, name)})
+            Details(cab(1), Docs.FileId(cab(1), name))
+            Dim before As New HashSet(Of String)(If(IO.Directory.Exists(outDir), IO.Directory.GetFiles(outDir, "*.pdf"), New String() {}))
+            Using ans As New AppPdfTests.Answerer()
+                ans.Add(Function(f) TypeOf f Is DevExpress.XtraPrinting.Preview.PrintPreviewFormEx,
+                        Sub(f)
+                            preview = f
+                            f.Controls.OfType(Of ToolStrip)().First().Items(0).PerformClick()
+                        End Sub)
+                ans.Add(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing, Sub(f) CType(f.AcceptButton, Button).PerformClick())
+                Docs.Handler(objMain, "mnuPrint_ItemClick")
+                Dim until As Date = Now.AddSeconds(60)
+                While printed Is Nothing AndAlso Now < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(100)
+                    If IO.Directory.Exists(outDir) Then printed = IO.Directory.GetFiles(outDir, "*.pdf").FirstOrDefault(Function(x) Not before.Contains(x) AndAlso New IO.FileInfo(x).Length > 0)
+                End While
+                Assert.Empty(ans.Errors)
+            End Using
+            Assert.NotNull(printed)
+            Threading.Thread.Sleep(500)
+            Using pdf As UglyToad.PdfPig.PdfDocument = UglyToad.PdfPig.PdfDocument.Open(printed)
+                Dim text As String = String.Join(" ", pdf.GetPages().Select(Function(pg) pg.Text))
+                Assert.Contains(name, text)
+                Assert.Contains(objMain.tcMain.SelectedTabPage.Text.Trim(), text)
+                Assert.Contains(strDVTitle, text)
+            End Using
+        Finally
+            If preview IsNot Nothing Then preview.Dispose()
+            If printed IsNot Nothing Then IO.File.Delete(printed)
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
 End Class
