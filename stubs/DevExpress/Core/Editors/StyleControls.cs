@@ -45,6 +45,14 @@ namespace DevExpress.XtraEditors
         public bool AllowFormSkin { get; set; }
         public DefaultBoolean FormBorderEffect { get; set; }
         public DefaultBoolean ShowMdiChildCaptionInParentTitle { get; set; }
+        /// <summary>Mono works out the size of a form without a control box as captionless while its Text is empty, and keeps
+        /// that size when the Text is set later (last in the designer, or in Load): the caption then takes its height from
+        /// the client area. Windows keeps the client size when the caption comes or goes, and so is it kept here.</summary>
+        protected override void OnTextChanged(EventArgs e)
+        {
+            if (!ControlBox) ClientSize = ClientSize;
+            base.OnTextChanged(e);
+        }
     }
 
     /// <summary>A UserControl with DevExpress's Appearance and LookAndFeel.</summary>
