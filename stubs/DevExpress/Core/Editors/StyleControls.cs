@@ -218,7 +218,36 @@ namespace DevExpress.XtraEditors
                     : value == BorderStyles.Style3D ? System.Windows.Forms.BorderStyle.Fixed3D : System.Windows.Forms.BorderStyle.None;
             }
         }
-        public bool AllowHtmlString { get; set; }
+        bool allowHtmlString;
+        public bool AllowHtmlString { get { return allowHtmlString; } set { allowHtmlString = value; Invalidate(); } }
+        static readonly System.Text.RegularExpressions.Regex HtmlToken = new System.Text.RegularExpressions.Regex(
+            @"<(/?)([bi])>|<[^<>]*>|\r?\n|[ \t]+|[^<\s]+|<", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+        /// <summary>With AllowHtmlString the text's &lt;b&gt; and &lt;i&gt; tags (any case) draw their words bold or italic;
+        /// other tags are left out. The words wrap at the label's width; as with a Label, a line below the first that does not
+        /// fit in full is not drawn.</summary>
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            if (!allowHtmlString || Text.IndexOf('<') < 0) { base.OnPaint(e); return; }
+            var r = new Rectangle(Padding.Left, Padding.Top, ClientSize.Width - Padding.Horizontal, ClientSize.Height - Padding.Vertical);
+            var flags = TextFormatFlags.NoPadding | TextFormatFlags.NoPrefix;
+            int bold = 0, italic = 0, x = r.X, y = r.Y;
+            foreach (System.Text.RegularExpressions.Match m in HtmlToken.Matches(Text))
+            {
+                string t = m.Value;
+                if (m.Groups[2].Success) { int d = m.Groups[1].Value == "" ? 1 : -1; if (char.ToLower(t[t.Length - 2]) == 'b') bold += d; else italic += d; continue; }
+                if (t.Length > 1 && t[0] == '<') continue;
+                if (t[0] == '\r' || t[0] == '\n') { x = r.X; y += Font.Height; continue; }
+                bool space = t[0] == ' ' || t[0] == '\t';
+                using (var f = new Font(Font, Font.Style | (bold > 0 ? FontStyle.Bold : 0) | (italic > 0 ? FontStyle.Italic : 0)))
+                {
+                    int w = space ? TextRenderer.MeasureText(e.Graphics, "x" + t + "x", f, Size.Empty, flags).Width - TextRenderer.MeasureText(e.Graphics, "xx", f, Size.Empty, flags).Width
+                        : TextRenderer.MeasureText(e.Graphics, t, f, Size.Empty, flags).Width;
+                    if (x + w > r.Right && x > r.X) { x = r.X; y += Font.Height; if (space) continue; }
+                    if (!space && (y == r.Y || y + Font.Height <= r.Bottom)) TextRenderer.DrawText(e.Graphics, t, f, new Point(x, y), Enabled ? ForeColor : SystemColors.GrayText, flags);
+                    x += w;
+                }
+            }
+        }
         public bool LineVisible { get; set; }
         public ImageAlignToText ImageAlignToText { get; set; }
         public ToolTipController ToolTipController { get; set; }
