@@ -56,6 +56,7 @@ Partial Class frmPdfFlProp
         '
         'Label2
         '
+        Me.Label2.AutoSize = True
         Me.Label2.BackColor = System.Drawing.Color.Transparent
         Me.Label2.Location = New System.Drawing.Point(12, 76)
         Me.Label2.Name = "Label2"
@@ -65,6 +66,7 @@ Partial Class frmPdfFlProp
         '
         'Label3
         '
+        Me.Label3.AutoSize = True
         Me.Label3.BackColor = System.Drawing.Color.Transparent
         Me.Label3.Location = New System.Drawing.Point(12, 105)
         Me.Label3.Name = "Label3"
@@ -74,6 +76,7 @@ Partial Class frmPdfFlProp
         '
         'Label4
         '
+        Me.Label4.AutoSize = True
         Me.Label4.BackColor = System.Drawing.Color.Transparent
         Me.Label4.Location = New System.Drawing.Point(12, 138)
         Me.Label4.Name = "Label4"
@@ -138,6 +141,7 @@ Partial Class frmPdfFlProp
         '
         'lblsub
         '
+        Me.lblsub.AutoSize = True
         Me.lblsub.BackColor = System.Drawing.Color.Transparent
         Me.lblsub.Location = New System.Drawing.Point(12, 199)
         Me.lblsub.Name = "lblsub"
@@ -156,6 +160,7 @@ Partial Class frmPdfFlProp
         '
         'lbltitle
         '
+        Me.lbltitle.AutoSize = True
         Me.lbltitle.BackColor = System.Drawing.Color.Transparent
         Me.lbltitle.Location = New System.Drawing.Point(12, 229)
         Me.lbltitle.Name = "lbltitle"
@@ -174,6 +179,7 @@ Partial Class frmPdfFlProp
         '
         'lblflname
         '
+        Me.lblflname.AutoSize = True
         Me.lblflname.BackColor = System.Drawing.Color.Transparent
         Me.lblflname.Location = New System.Drawing.Point(12, 258)
         Me.lblflname.Name = "lblflname"
@@ -192,6 +198,7 @@ Partial Class frmPdfFlProp
         '
         'Label7
         '
+        Me.Label7.AutoSize = True
         Me.Label7.BackColor = System.Drawing.Color.Transparent
         Me.Label7.Location = New System.Drawing.Point(12, 289)
         Me.Label7.Name = "Label7"
@@ -210,6 +217,7 @@ Partial Class frmPdfFlProp
         '
         'lblcancopy
         '
+        Me.lblcancopy.AutoSize = True
         Me.lblcancopy.BackColor = System.Drawing.Color.Transparent
         Me.lblcancopy.Location = New System.Drawing.Point(12, 317)
         Me.lblcancopy.Name = "lblcancopy"
