@@ -4,7 +4,8 @@
 # Idempotent: a second run keeps an existing DVPro.FDB (DVPRO_RECREATE=1 makes a new one).
 #  - Firebird 3 server: SYSDBA password "masterkey" (also in /etc/firebird/3.0/SYSDBA.password), started.
 #  - data folder $DVPRO_DATA (default /var/lib/dvpro/) with Docs, Idx Data, Tab; Tab/DVPro.FDB made from
-#    the client's schema script 002_ZenvaVan/src/Resources/DranoLia.NewDataScript.sql with isql-fb.
+#    the client's schema script 002_ZenvaVan/src/Resources/DranoLia.NewDataScript.sql with isql-fb; a default
+#    ACL lets user firebird write in the folders made in the data folder.
 #  - the registry values the installer writes and the start reads, in Mono's registry files:
 #    HKLM and HKCU Software\Melranex\DVPro (no licence key, no trial values).
 #  - xdg-utils (the desktop's opener) and CUPS with Debian's PDF printer as the default printer.
@@ -55,6 +56,12 @@ sed -i "s/^ISC_PASSWORD=.*/ISC_PASSWORD=\"$PW\"/" "$FBCONF/SYSDBA.password"
 mkdir -p "${DATA}Docs" "${DATA}Idx Data" "${DATA}Tab"
 chmod 0777 "${DATA}Docs" "${DATA}Idx Data"
 chown firebird:firebird "${DATA}Tab"
+# Optimise and restore move Tab aside and make it anew, as the user who runs the client: as the
+# server's service account can on Windows, user firebird may write in every folder made in the data
+# folder (a default ACL, inherited by new folders whatever the umask).
+command -v setfacl >/dev/null || { export DEBIAN_FRONTEND=noninteractive
+    apt-get install -y -qq acl >/dev/null 2>&1 || { apt-get update -qq && apt-get install -y -qq acl >/dev/null; }; }
+setfacl -m d:u:firebird:rwx "$DATA"
 DB="${DATA}Tab/DVPro.FDB"
 if [ "${DVPRO_RECREATE:-0}" = 1 ] && [ -e "$DB" ]; then
     # No attachment may keep the old file: the server is restarted before it is removed.
@@ -102,7 +109,7 @@ write_key() {  # write_key DIR name=value ...
 write_key /etc/mono/registry/LocalMachine/software/melranex/dvpro \
     "DocsLocation=$DATA" "version=$VERSION" "DBpwd=$DBPWD" "AppPath=$APP" \
     "schBackupLocation=$USERHOME" "schBackupFileName=Melranex Backup" "BackupLocation=$USERHOME" \
-    "Alluser=True" "OpenVault=Melranex" "DonotPromptIdx=False" "OCRService=False"
+    "Alluser=True" "OpenVault=Melranex" "DonotPromptIdx=False" "OCRService=False" "DocsLocation_Local=True"
 # HKCU: what RegistryEntry (MainModule.2.vb) writes at a user's first start, with the real DBpwd.
 HKCU="$USERHOME/.mono/registry/CurrentUser/software/melranex/dvpro"
 write_key "$HKCU" \
@@ -122,7 +129,8 @@ R="$USERHOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversio
 if [ -n "${SUDO_USER:-}" ] && [ "$SUDO_USER" != root ]; then chown -R "$SUDO_USER" "$USERHOME/.mono"; fi
 
 # ---- desktop opener and PDF printer ---------------------------------------------------------
-# Open and View hand the fetched file to Process.Start, which Mono passes on to xdg-open (xdg-utils).
+# Open and View hand the fetched file to Process.Start, which Mono 6.8 does not pass on to xdg-open
+# (xdg-utils): it answers "Access denied" for a document (README).
 # Print needs a printer: CUPS with Debian's PDF printer (cups-pdf) as the default printer "PDF", so a
 # print lands in a PDF file (in ~/PDF of the user who prints).
 NEED=""

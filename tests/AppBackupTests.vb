@@ -71,16 +71,17 @@ Public Class AppBackupTests
     End Sub
 
     ' A data folder of its own holding a document, an index file and a copy of the install's
-    ' database; the globals name it as ServerLogin names the install's one.
+    ' database; the globals name it as ServerLogin names the install's one. It is made in the
+    ' install's data folder, whose default ACL (install step) lets the database server write in it.
     Private Shared Function Scratch(ByVal tag As String) As String
-        Dim root As String = Path.Combine(Path.GetTempPath(), tag & Guid.NewGuid().ToString("N").Substring(0, 8)) & "/"
+        Dim installedDocs As String = CStr(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation"))
+        Dim root As String = installedDocs & tag & Guid.NewGuid().ToString("N").Substring(0, 8) & "/"
         Directory.CreateDirectory(root & "Docs/FD99999912")
         Directory.CreateDirectory(root & "Idx Data")
         Directory.CreateDirectory(root & "Tab")
         File.WriteAllText(root & "Docs/FD99999912/FL99999912.txt", "C12 document")
         File.WriteAllText(root & "Idx Data/C12.idx", "index")
-        Process.Start("chmod", "-R a+rwX " & root).WaitForExit()
-        Dim installed As String = "Server=localhost;Database=" & CStr(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation")) & "Tab/DVPro.FDB;User=SYSDBA;Password=masterkey"
+        Dim installed As String = "Server=localhost;Database=" & installedDocs & "Tab/DVPro.FDB;User=SYSDBA;Password=masterkey"
         Dim gbk As String = root & "seed.gbk"
         Dim bk As New FbBackup(installed)
         bk.BackupFiles.Add(New FbBackupFile(gbk))
@@ -110,13 +111,14 @@ Public Class AppBackupTests
     End Sub
 
     ' C12: a full backup to a folder made by the wizard (File > Backup) restores, through the
-    ' wizard's Restore (File > Restore), into a working DVPro.FDB with the documents and index.
+    ' wizard's Restore (File > Restore), into a working DVPro.FDB with the documents and index; at
+    ' the usual umask 022 the Tab folder the restore makes anew is writable for the database server.
     <Fact>
     Public Sub FullBackupToAFolderRestoresIntoAWorkingDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
         Dim dvKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
         Dim oldBackup As Object = dvKey.GetValue("BackupLocation"), oldRestore As Object = dvKey.GetValue("RestoreLocation")
-        Dim oldMask As Integer = umask(0)
+        Dim oldMask As Integer = umask(&O22)
         Dim root As String = Scratch("C12Data")
         Dim target As String = Path.Combine(Path.GetTempPath(), "C12Backups" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(target)
@@ -295,14 +297,14 @@ Public Class AppBackupTests
     ' C13: optimising (Options > Optimize, or frmOptimize at start) backs the database up and
     ' restores it through Firebird's services: a new database file with the same data, no safe point
     ' left, only the program's new connection attached; the temp folder Melranex, made as the e-mail
-    ' export makes it, is not writable for the database server.
+    ' export makes it, is not writable for the database server; the umask is the usual 022.
     <Fact>
     Public Sub OptimiseBacksUpAndRestoresTheDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
         RemoveFolder(Path.GetTempPath() & "Melranex")
         Directory.CreateDirectory(Path.GetTempPath() & "Melranex")
         Process.Start("chmod", "755 " & Path.GetTempPath() & "Melranex").WaitForExit()
-        Dim oldMask As Integer = umask(0)
+        Dim oldMask As Integer = umask(&O22)
         Dim root As String = Scratch("C13Data")
         Try
             Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
