@@ -86,4 +86,44 @@ Public Class VeldaLixTests
             Assert.StartsWith("Trial", frm.OCRStatus.Text)
         End Using
     End Sub
+
+    ' Repository settings, Edit... (frmDocsChange): on a data folder on this machine's own disk
+    ' (the install's DocsLocation_Local, read as Sub main reads it) the dialog opens on Local Drive
+    ' with the current repository, a path with no backslash.
+    <Fact>
+    Public Sub TheRepositoryEditorOpensOnTheCurrentLocalRepository()
+        Module_AdvSetting.blnLocaNetwork = CBool(DVPro().GetValue("DocsLocation_Local"))
+        Using frm As New frmDocsChange()
+            frm.Show()
+            Application.DoEvents()
+            Assert.Equal(0, frm.rgDocsLocation.SelectedIndex)
+            Assert.Equal(CStr(DVPro().GetValue("DocsLocation")).TrimEnd("/"c), frm.txtDocsLocation.Text)
+        End Using
+    End Sub
+
+    ' The notes of the manager and its dialogs come from the forms' resources.
+    <Fact>
+    Public Sub TheNotesOfTheManagerAndItsDialogsHaveText()
+        Using adv As New frmAdvSetting(), docs As New frmDocsChange(), db As New frmDBChange(), logon As New frmSrvChangeLogon("MelranexOCRPro", "ocrservice")
+            For Each note As String In New String() {adv.lblSqlinstallbyus.Text, adv.lblP114.Text, docs.lblLocalDrive.Text, db.lblExistInstance.Text, logon.lblDocsNote.Text}
+                Assert.False(String.IsNullOrEmpty(note))
+            Next
+        End Using
+    End Sub
+
+    ' Closing the manager's window (mode O runs it with Application.Run) ends the whole
+    ' application: the window is disposed and its message loop returns.
+    <Fact>
+    Public Sub ClosingTheManagerWindowEndsItsMessageLoop()
+        Dim frm As New frmAdvSetting()
+        Dim closeIt As New Timer With {.Interval = 500}
+        AddHandler closeIt.Tick, Sub()
+                                     closeIt.Stop()
+                                     frm.Close()
+                                 End Sub
+        closeIt.Start()
+        Application.Run(frm)
+        closeIt.Dispose()
+        Assert.True(frm.IsDisposed)
+    End Sub
 End Class

@@ -33,8 +33,9 @@ Partial Public Class frmAdvSetting
 
     Private Sub frmAdvSetting_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            ' Closing this window ends the whole application, not just this form.
-            Application.Exit()
+            ' Closing this window ends the whole application, not just this form. Application.Exit
+            ' raises this event again (reason ApplicationExitCall), where it must not exit anew.
+            If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
         Catch ex As Exception
             WriteLogServer(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)

@@ -447,7 +447,7 @@ Public Class frmDocsChange
                 txtDocsLocation.Properties.ReadOnly = False
             End If
 
-            txtDocsLocation.Text = RepoLocation.Substring(0, RepoLocation.LastIndexOf("\"))
+            txtDocsLocation.Text = RepoLocation.Substring(0, RepoLocation.LastIndexOf(Path.DirectorySeparatorChar))
         Catch ex As Exception
             WriteLogServer(ex.ToString)
             If show_error = True Then
