@@ -11,7 +11,7 @@ Imports PdfSharp.Pdf.IO
 <Collection("DVPro client")>
 Public Class AppPdfTests
 
-    ' Answers the modal forms the program opens: each open form of a listed type is handled once.
+    ' Answers the modal forms the program opens: each showing of a form of a listed type is handled once.
     Friend Class Answerer
         Implements IDisposable
         Private ReadOnly tmr As New Timer With {.Interval = 100}
@@ -26,6 +26,7 @@ Public Class AppPdfTests
             handlers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(match, answer))
         End Sub
         Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+            done.RemoveWhere(Function(d) Not d.Visible)
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If done.Contains(f) OrElse Not f.Visible Then Continue For
                 For Each h In handlers
@@ -75,9 +76,43 @@ Public Class AppPdfTests
         End Using
     End Sub
 
-    Private Shared Function Widths(ByVal file As String) As List(Of Integer)
+    ' A PDF whose pages each have a width (points) and a line of text (Helvetica).
+    Private Shared Sub MakeTextPdf(ByVal file As String, ByVal widths() As Integer, ByVal texts() As String)
+        Using doc As New PdfDocument()
+            Dim font As New PdfDictionary(doc)
+            font.Elements.SetName("/Type", "/Font")
+            font.Elements.SetName("/Subtype", "/Type1")
+            font.Elements.SetName("/BaseFont", "/Helvetica")
+            doc.Internals.AddObject(font)
+            For i As Integer = 0 To widths.Length - 1
+                Dim pg As PdfPage = doc.AddPage()
+                pg.Width = PdfSharp.Drawing.XUnit.FromPoint(widths(i))
+                pg.Height = PdfSharp.Drawing.XUnit.FromPoint(800)
+                Dim fonts As New PdfDictionary(doc)
+                fonts.Elements.SetReference("/F1", font)
+                pg.Resources.Elements("/Font") = fonts
+                pg.Contents.AppendContent().CreateStream(System.Text.Encoding.ASCII.GetBytes("BT /F1 20 Tf 20 700 Td (" & texts(i) & ") Tj ET"))
+            Next
+            doc.Save(file)
+        End Using
+    End Sub
+
+    ' Saves the PDF anew with a password (user and owner).
+    Private Shared Sub Lock(ByVal file As String, ByVal password As String)
+        Using doc As PdfDocument = PdfReader.Open(file, PdfDocumentOpenMode.Modify)
+            doc.SecuritySettings.UserPassword = password
+            doc.SecuritySettings.OwnerPassword = password
+            doc.Save(file)
+        End Using
+    End Sub
+
+    Private Shared Function StoreFile(ByVal fileId As String) As String
+        Return (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
+    End Function
+
+    Private Shared Function Widths(ByVal file As String, Optional ByVal password As String = "") As List(Of Integer)
         Dim l As New List(Of Integer)
-        Using doc As PdfDocument = PdfReader.Open(file, PdfDocumentOpenMode.Import)
+        Using doc As PdfDocument = PdfReader.Open(file, password, PdfDocumentOpenMode.Import)
             For Each pg As PdfPage In doc.Pages
                 l.Add(CInt(Math.Round(pg.Width.Point)))
             Next
@@ -222,7 +257,7 @@ Public Class AppPdfTests
                                 SetField(m, "p", 2)
                                 m.btnfilename.Text = "Accounts Payable\other.pdf"
                                 m.RdgPgRng.SelectedIndex = 0
-                                m.radgrpPos.SelectedIndex = 0
+                                m.radgrpPos.SelectedIndex = 2
                                 m.btnOk.PerformClick()
                             End Sub)
                     ans.Add(Function(f) TypeOf f Is frmPdfDelete,
@@ -311,6 +346,181 @@ Public Class AppPdfTests
                 Assert.Equal(5, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
                 Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
                 Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
+            End Sub)
+    End Sub
+
+    ' C16: Document > Add Blank Page (A5) after the current page 2 makes the new page A5 and current;
+    ' Append or Merge "after current page" puts the other PDF's pages after it; Save writes that order.
+    <Fact>
+    Public Sub BlankPageAndMergedPagesGoWhereChosen()
+        WithFocusedPdf("sizes.pdf",
+            Sub(folderId, fileId, other)
+                Dim saved As String = Nothing
+                Using ans As New Answerer()
+                    ans.Add(Function(f) TypeOf f Is frmPdfEditor,
+                            Sub(f)
+                                Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
+                                Try
+                                    ed.AxVSPDFEdit1.CurrentPage = 2
+                                    Invoke(ed, "btnAddPg_ItemClick", Nothing, Nothing)
+                                    Assert.Equal(3, ed.AxVSPDFEdit1.CurrentPage)
+                                    Invoke(ed, "btnMerge_ItemClick", Nothing, Nothing)
+                                    Invoke(ed, "btnsave_ItemClick", Nothing, Nothing)
+                                    saved = CStr(Field(ed, "strfladrs")).Replace("\", "/")
+                                Finally
+                                    ed.Close()
+                                End Try
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmPdfPageSize,
+                            Sub(f)
+                                Dim ps As frmPdfPageSize = DirectCast(f, frmPdfPageSize)
+                                ps.grpPagesize.SelectedIndex = 0
+                                ps.cmbpapersize.SelectedIndex = 6
+                                ps.btnOk.PerformClick()
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                            Sub(f)
+                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                                m.strfladrs = other
+                                SetField(m, "p", 2)
+                                m.btnfilename.Text = "Accounts Payable\other.pdf"
+                                m.RdgPgRng.SelectedIndex = 0
+                                m.radgrpPos.SelectedIndex = 0
+                                m.btnOk.PerformClick()
+                            End Sub)
+                    Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                End Using
+                Assert.Equal(New List(Of Integer) From {301, 302, 420, 401, 402, 303}, Widths(saved))
+                Using doc As PdfDocument = PdfReader.Open(saved, PdfDocumentOpenMode.Import)
+                    Assert.Equal(595, CInt(Math.Round(doc.Pages(2).Height.Point)))
+                End Using
+            End Sub)
+    End Sub
+
+    ' C16 with passwords: a protected PDF opens with its password; a protected vault PDF is picked in
+    ' Append or Merge, its password asked by the editor, its pages put before the first page; the saved
+    ' file still needs the password it was opened with.
+    <Fact>
+    Public Sub ProtectedPdfIsMergedAndSavedWithItsPassword()
+        WithFocusedPdf("locked.pdf",
+            Sub(folderId, fileId, other)
+                Lock(StoreFile(fileId), "open1")
+                Dim lockedId As String = NewPdfInFolder(folderId, "vault.pdf", 501, 502)
+                Lock(StoreFile(lockedId), "open2")
+                Dim passwords As New Queue(Of String)({"open1", "open2"})
+                Dim saved As String = Nothing, pickedPages As String = Nothing
+                Using ans As New Answerer()
+                    ans.Add(Function(f) TypeOf f Is frmPdfPswd,
+                            Sub(f)
+                                Dim pw As frmPdfPswd = DirectCast(f, frmPdfPswd)
+                                pw.Textbox1.Text = passwords.Dequeue()
+                                pw.btnok.PerformClick()
+                            End Sub)
+                    ' Once its Load has opened the file (Load asks for the password).
+                    ans.Add(Function(f) TypeOf f Is frmPdfEditor AndAlso DirectCast(f, frmPdfEditor).AxVSPDFEdit1.pageCount > 0,
+                            Sub(f)
+                                Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
+                                Try
+                                    Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
+                                    Invoke(ed, "btnMerge_ItemClick", Nothing, Nothing)
+                                    Invoke(ed, "btnsave_ItemClick", Nothing, Nothing)
+                                    saved = CStr(Field(ed, "strfladrs")).Replace("\", "/")
+                                Finally
+                                    ed.Close()
+                                End Try
+                            End Sub)
+                    ' The vault picker hands on the protected file, as a user picks it.
+                    ans.Add(Function(f) TypeOf f Is Openvault.frmOpenvault,
+                            Sub(f)
+                                Dim ov As Openvault.frmOpenvault = DirectCast(f, Openvault.frmOpenvault)
+                                ov.arrIDPath.Clear()
+                                ov.arrNamePath.Clear()
+                                ov.arrIDPath.Add(GetPath(lockedId, "N").Split(">"c)(0))
+                                ov.arrNamePath.Add("Accounts Payable\Pdf " & folderId & "\vault.pdf")
+                                ov.DialogResult = DialogResult.OK
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                            Sub(f)
+                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                                Invoke(m, "btnfilename_ButtonClick", Nothing, Nothing)
+                                pickedPages = m.lblTlPgs.Text
+                                m.RdgPgRng.SelectedIndex = 0
+                                m.radgrpPos.SelectedIndex = 4
+                                m.btnOk.PerformClick()
+                                If m.Visible Then m.Close()
+                            End Sub)
+                    Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                End Using
+                Assert.Equal("Total pages: 2", pickedPages)
+                Assert.Empty(passwords)
+                Assert.Throws(Of PdfReaderException)(Sub() Widths(saved))
+                Assert.Equal(New List(Of Integer) From {501, 502, 301, 302, 303}, Widths(saved, "open1"))
+            End Sub)
+    End Sub
+
+    ' C16: Edit > Find goes down the pages to each place of the text and says so when there is no
+    ' further one; Stamp > Static > Approved and a click on the page put the stamp into the saved file.
+    <Fact>
+    Public Sub FindGoesToTheTextAndAStampIsSaved()
+        WithFocusedPdf("text.pdf",
+            Sub(folderId, fileId, other)
+                MakeTextPdf(StoreFile(fileId), {301, 302, 303}, {"alpha", "beta gamma", "Beta"})
+                Dim messages As New List(Of String)
+                Dim saved As String = Nothing
+                Using ans As New Answerer()
+                    ans.Add(Function(f) TypeOf f Is frmPdfEditor,
+                            Sub(f)
+                                Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
+                                Try
+                                    Invoke(ed, "btnSearch_ItemClick", Nothing, Nothing)
+                                    Dim find As frmpdfFind = DirectCast(Field(ed, "objFrmFind"), frmpdfFind)
+                                    find.mruFind.EditValue = "beta"
+                                    find.rgrpDirection.SelectedIndex = 1
+                                    find.btnSearch.PerformClick()
+                                    Assert.Equal(2, ed.AxVSPDFEdit1.CurrentPage)
+                                    find.btnSearch.PerformClick()
+                                    Assert.Equal(3, ed.AxVSPDFEdit1.CurrentPage)
+                                    find.btnSearch.PerformClick()
+                                    Assert.Equal(New List(Of String) From {Message("A206")}, messages)
+                                    ' Matching case, "Beta" of page 3 is passed over.
+                                    find.chkCase.Checked = True
+                                    ed.AxVSPDFEdit1.CurrentPage = 1
+                                    find.btnSearch.PerformClick()
+                                    Assert.Equal(2, ed.AxVSPDFEdit1.CurrentPage)
+                                    find.btnSearch.PerformClick()
+                                    Assert.Equal(2, ed.AxVSPDFEdit1.CurrentPage)
+                                    Assert.Equal(2, messages.Count)
+                                    find.Close()
+                                    ' The stamp goes where the page is clicked.
+                                    ed.AxVSPDFEdit1.CurrentPage = 1
+                                    Invoke(ed, "btnstampaprvd_ItemClick", Nothing, Nothing)
+                                    ed.AxVSPDFEdit1.Refresh()
+                                    Invoke(ed.AxVSPDFEdit1, "OnClick", New MouseEventArgs(MouseButtons.Left, 1, ed.AxVSPDFEdit1.Width \ 2, 40, 0))
+                                    Invoke(ed, "btnsave_ItemClick", Nothing, Nothing)
+                                    saved = CStr(Field(ed, "strfladrs")).Replace("\", "/")
+                                Finally
+                                    ed.Close()
+                                End Try
+                            End Sub)
+                    ans.Add(Function(f) f.GetType().Name = "MessageBoxForm",
+                            Sub(f)
+                                messages.Add(CStr(Field(f, "msgbox_text")))
+                                f.DialogResult = DialogResult.OK
+                            End Sub)
+                    Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                End Using
+                Using doc As PdfDocument = PdfReader.Open(saved, PdfDocumentOpenMode.Import)
+                    Dim annots As PdfArray = doc.Pages(0).Elements.GetArray("/Annots")
+                    Assert.Equal(1, annots.Elements.Count)
+                    Dim stamp As PdfDictionary = DirectCast(DirectCast(annots.Elements(0), PdfSharp.Pdf.Advanced.PdfReference).Value, PdfDictionary)
+                    Assert.Equal("/Stamp", stamp.Elements.GetName("/Subtype"))
+                    Assert.Equal("/Approved", stamp.Elements.GetName("/Name"))
+                    Assert.Equal("Approved", stamp.Elements.GetString("/Contents"))
+                    Assert.Null(doc.Pages(1).Elements.GetArray("/Annots"))
+                End Using
             End Sub)
     End Sub
 

@@ -69,7 +69,7 @@ namespace AxVSPDFEditorX
         {
             base.OnClick(e);
             VSPDFEditorX.VSPDFEditClass view = instance as VSPDFEditorX.VSPDFEditClass;
-            if (view != null) view.HostClick();
+            if (view != null) view.HostClick(e is MouseEventArgs ? ((MouseEventArgs)e).Location : PointToClient(MousePosition));
         }
 
         protected override void OnDoubleClick(EventArgs e)

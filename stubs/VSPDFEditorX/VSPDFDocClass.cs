@@ -1,7 +1,7 @@
 // Stand-in for the VSPDFEditorX PDF document COM class (coclass VSPDFDocClass,
 // CLSID {2214C4A5-F9F4-4280-86A8-970EFF9F7E75}, interface IVSPDFDoc), which is not to be had here.
 // Page work (load, page count, insert, delete, move, rotate, page size, encryption, save) hands on to
-// PDFsharp 6.2.4. The low-level object model (dictionaries, outlines, xref objects) is not in the
+// PDFsharp 6.2.4, reading the pages' text to PdfPig 0.1.16. The low-level object model (dictionaries, outlines, xref objects) is not in the
 // stand-in: nothing in the program calls it.
 using System;
 using System.Collections.Generic;
@@ -20,6 +20,8 @@ namespace VSPDFEditorX
         private string password = "";
         private string owner = "";
         private int locks;
+        private int closedPageCount = -1;   // pages of an encrypted file loaded without its password
+        private string user;                // the user password the document is saved with (null: not encrypted)
 
         /// <summary>The PDFsharp document behind this one (the editor stand-in works on it too).</summary>
         internal PdfDocument Document { get { return document; } }
@@ -56,7 +58,18 @@ namespace VSPDFEditorX
             }
             MemoryStream again = new MemoryStream(bytes);
             document = string.IsNullOrEmpty(password) ? PdfReader.Open(again, PdfDocumentOpenMode.Modify) : PdfReader.Open(again, password, PdfDocumentOpenMode.Modify);
+            Protect();
             return bytes;
+        }
+
+        /// <summary>The text of each page, its words parted by spaces (PdfPig reads them from the document as it stands now).</summary>
+        internal List<string> PageTexts()
+        {
+            List<string> texts = new List<string>();
+            using (UglyToad.PdfPig.PdfDocument pig = UglyToad.PdfPig.PdfDocument.Open(Snapshot(), new UglyToad.PdfPig.ParsingOptions { Password = password }))
+                foreach (UglyToad.PdfPig.Content.Page page in pig.GetPages())
+                    texts.Add(string.Join(" ", System.Linq.Enumerable.Select(page.GetWords(), w => w.Text)));
+            return texts;
         }
 
         internal void SaveTo(string filename)
@@ -68,6 +81,7 @@ namespace VSPDFEditorX
 
         internal void Load(string filename, string password)
         {
+            bool readOnly = false;
             try
             {
                 document = Open(filename, password, PdfDocumentOpenMode.Modify);
@@ -77,18 +91,39 @@ namespace VSPDFEditorX
                 // Opened with the user password only: PDFsharp changes such a file only with the owner
                 // password, so it is shown and read but not changed.
                 document = Open(filename, password, PdfDocumentOpenMode.ReadOnly);
+                readOnly = true;
             }
             this.password = password ?? "";
             FileName = filename;
             Modified = false;
+            closedPageCount = -1;
+            // PDFsharp writes an opened file without its encryption: a file that needs its password to
+            // open is saved with the password it was opened with (as user and owner password).
+            user = null;
+            if (this.password.Length > 0 && !readOnly && !Opens(""))
+            {
+                user = owner = this.password;
+                Protect();
+            }
+        }
+
+        /// <summary>Gives the document the passwords it is to be saved with (PDFsharp forgets them when a
+        /// file is read, also the copies Snapshot reads back).</summary>
+        private void Protect()
+        {
+            if (user == null) return;
+            document.SecuritySettings.UserPassword = user;
+            document.SecuritySettings.OwnerPassword = owner;
         }
 
         internal void Reset()
         {
             document = new PdfDocument();
             password = "";
+            user = null;
             FileName = "";
             Modified = false;
+            closedPageCount = -1;
         }
 
         /// <summary>Page numbers are 1-based; a number outside the document throws.</summary>
@@ -139,10 +174,42 @@ namespace VSPDFEditorX
         }
 
         // ---- IVSPDFDoc --------------------------------------------------------------------------------
-        public virtual void loadFromFile(string Filename, string Password) { Load(Filename, Password); }
+        /// <summary>Opens a PDF. An encrypted file without its password is not opened, but its pages are
+        /// counted: PDF encrypts only strings and streams, not the numbers of the page tree.</summary>
+        public virtual void loadFromFile(string Filename, string Password)
+        {
+            try
+            {
+                Load(Filename, Password);
+            }
+            catch (PdfReaderException) when (string.IsNullOrEmpty(Password))
+            {
+                int count = PageTreeCount(Filename);
+                if (count < 0) throw;
+                Reset();
+                FileName = Filename;
+                closedPageCount = count;
+            }
+        }
+
+        /// <summary>The /Count of the root of the page tree (the Pages dictionary without a /Parent) as the
+        /// file writes it, or -1 when it is not found (e.g. kept in a compressed object stream).</summary>
+        private static int PageTreeCount(string filename)
+        {
+            string text = System.Text.Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(filename));
+            foreach (System.Text.RegularExpressions.Match obj in System.Text.RegularExpressions.Regex.Matches(text, @"\bobj\b(.*?)\bendobj\b", System.Text.RegularExpressions.RegexOptions.Singleline))
+            {
+                string body = obj.Groups[1].Value;
+                if (!System.Text.RegularExpressions.Regex.IsMatch(body, @"/Type\s*/Pages\b") || body.Contains("/Parent")) continue;
+                System.Text.RegularExpressions.Match count = System.Text.RegularExpressions.Regex.Match(body, @"/Count\s+(\d+)");
+                if (count.Success) return int.Parse(count.Groups[1].Value);
+            }
+            return -1;
+        }
+
         public virtual void SaveToFile(string Filename) { SaveTo(Filename); }
         public virtual void SaveToFileEx(string Filename, TxVSPDFSaveMode mode) { SaveTo(Filename); }
-        public virtual int getPageCount() { return document.PageCount; }
+        public virtual int getPageCount() { return closedPageCount >= 0 ? closedPageCount : document.PageCount; }
 
         public virtual void getPageSize(int pageIndex, out double Width, out double Height)
         {
@@ -205,6 +272,7 @@ namespace VSPDFEditorX
             security.OwnerPassword = Owner;
             security.UserPassword = User;
             owner = Owner ?? "";
+            user = User ?? "";
             password = string.IsNullOrEmpty(Owner) ? User : Owner;
             return true;
         }
@@ -226,6 +294,7 @@ namespace VSPDFEditorX
             document.SecuritySettings.UserPassword = "";
             password = "";
             owner = "";
+            user = null;
             return true;
         }
 

@@ -3,9 +3,10 @@
 // which is not to be had here. The document work (load, save, insert pages of another PDF, extract,
 // delete, move, rotate, page size, crop, document properties) hands on to PDFsharp through
 // VSPDFDocClass. Showing a page is plain: a white page of the right proportions with its number; printing
-// prints such pages on the printer.
-// The interactive drawing and annotation tools, text search and the clipboard have nothing to work on
-// in a plain view and do nothing; the activation code is never accepted.
+// prints such pages on the printer. Page text and text search hand on to PdfPig; a design stamp is placed
+// where the page is clicked next, as a rubber stamp annotation (PDFsharp).
+// The other interactive drawing and annotation tools and the clipboard have nothing to work on in a plain
+// view and do nothing; the activation code is never accepted.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -14,6 +15,7 @@ using System.IO;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using PdfSharp.Pdf;
+using PdfSharp.Pdf.Annotations;
 using PdfSharp.Pdf.IO;
 
 namespace VSPDFEditorX
@@ -28,6 +30,10 @@ namespace VSPDFEditorX
         private int currentPage;
         private int zoom = 100;
         private int updates;
+        private RectangleF pageArea;                // where PaintView last drew the current page
+        private PdfRubberStampAnnotation stamp;     // the design stamp the next click on the page places
+        private string findWhat;                    // the last place findText found: text, page, index
+        private int findPage, findAt;
 
         /// <summary>Raised when what the view shows has changed (the host repaints).</summary>
         public event EventHandler ViewChanged;
@@ -202,10 +208,11 @@ namespace VSPDFEditorX
             AfterPagesChanged(currentPage);
         }
 
+        /// <summary>Puts a blank page before or after page index; the new page becomes the current page.</summary>
         public virtual void insertPage(int index, bool beforePage)
         {
             doc.insertPage(beforePage ? index : index + 1);
-            AfterPagesChanged(currentPage == 0 ? 1 : currentPage);
+            AfterPagesChanged(beforePage ? index : index + 1);
         }
 
         public virtual void insertPages(int index, int count)
@@ -320,11 +327,26 @@ namespace VSPDFEditorX
                          : ZoomMode == TxVSZoomMode.zmFitPage ? Math.Min((client.Width - 8) / w, (client.Height - 8) / h)
                          : 96.0 / 72.0 * zoom / 100.0;
             float pw = (float)(w * scale), ph = (float)(h * scale);
-            PaintPage(g, new RectangleF(Math.Max(4, (client.Width - pw) / 2), 4, pw, ph), currentPage);
+            pageArea = new RectangleF(Math.Max(4, (client.Width - pw) / 2), 4, pw, ph);
+            PaintPage(g, pageArea, currentPage);
         }
 
-        // Input from the host window, passed on as the control's events.
-        public void HostClick() { Fire(s => s.OnClick()); }
+        // Input from the host window, passed on as the control's events. A click on the page places
+        // the design stamp waiting for it, its top left corner at the point clicked.
+        public void HostClick(Point at)
+        {
+            if (stamp != null && currentPage > 0 && pageArea.Contains(at))
+            {
+                PdfPage page = doc.Page(currentPage);
+                double scale = page.Width.Point / pageArea.Width;
+                double x = page.MediaBox.X1 + (at.X - pageArea.X) * scale, y = page.MediaBox.Y2 - (at.Y - pageArea.Y) * scale;
+                stamp.Rectangle = new PdfRectangle(new PdfSharp.Drawing.XPoint(x, y - 40), new PdfSharp.Drawing.XPoint(x + 160, y));
+                page.Annotations.Add(stamp);
+                stamp = null;
+                AfterPagesChanged(currentPage);
+            }
+            Fire(s => s.OnClick());
+        }
         public void HostDoubleClick() { Fire(s => s.OnDblClick()); }
         public void HostKeyPress(short key) { Fire(s => s.OnKeyPress(ref key)); }
 
@@ -332,8 +354,27 @@ namespace VSPDFEditorX
         // The drawing and annotation tools wait for the user to draw on the page, which the plain view
         // does not offer; there is no selection, no text layer and no undo history.
         public virtual void CreateTextAnnotation() { }
-        public virtual void CreateDesignStampPreBuild(TxVSPDFStamp Stamp) { }
-        public virtual void CreateDesignStampEx(string Text, string Subject, int BaseColor, int BgGradientStartColor, int BgGradientEndColor) { }
+
+        /// <summary>A ready-made stamp (its name, e.g. Approved; a dynamic one also says who and when), placed by the next click on the page.</summary>
+        public virtual void CreateDesignStampPreBuild(TxVSPDFStamp Stamp)
+        {
+            string name = Stamp.ToString().Substring("STAMP_".Length);
+            bool dynamic = name.StartsWith("DYNAMIC_");
+            if (dynamic) name = System.Globalization.CultureInfo.InvariantCulture.TextInfo.ToTitleCase(name.Substring("DYNAMIC_".Length).ToLowerInvariant());
+            string text = System.Text.RegularExpressions.Regex.Replace(name, "(?<=[a-z])(?=[A-Z])", " ");
+            CreateDesignStampEx(dynamic ? text + " " + Environment.UserName + " " + DateTime.Now : text, name, 0x0000C0, 0xFFFFFF, 0xFFFFFF);
+        }
+
+        /// <summary>A stamp of the given text, subject and colour (red in the low byte), placed by the next click on the page.</summary>
+        public virtual void CreateDesignStampEx(string Text, string Subject, int BaseColor, int BgGradientStartColor, int BgGradientEndColor)
+        {
+            stamp = new PdfRubberStampAnnotation();
+            stamp.Elements.SetName("/Name", "/" + Subject.Replace(" ", ""));
+            stamp.Contents = Text;
+            stamp.Subject = Subject;
+            stamp.Title = Environment.UserName;
+            stamp.Color = PdfSharp.Drawing.XColor.FromArgb(BaseColor & 0xFF, (BaseColor >> 8) & 0xFF, (BaseColor >> 16) & 0xFF);
+        }
         public virtual void CreateImage() { }
         public virtual void CreateBezier() { }
         public virtual void GroupSelection() { }
@@ -348,8 +389,33 @@ namespace VSPDFEditorX
         public virtual void CopyToClipboard() { }
         public virtual void CopyGraphicSelectionToClipboard() { }
         public virtual void PasteFromClipboard() { }
-        public virtual string getPageText() { return ""; }
-        public virtual bool findText(string What, bool matchCase, bool bottomUp) { return false; }
+        public virtual string getPageText() { return currentPage == 0 ? "" : doc.PageTexts()[currentPage - 1]; }
+
+        /// <summary>Finds What in the page text after the place last found (before it, bottomUp), from the
+        /// current page on towards the end (the start) of the document, and goes to its page; false when
+        /// there is no further place (the search does not wrap).</summary>
+        public virtual bool findText(string What, bool matchCase, bool bottomUp)
+        {
+            if (string.IsNullOrEmpty(What) || currentPage == 0) return false;
+            List<string> texts = doc.PageTexts();
+            StringComparison cmp = matchCase ? StringComparison.Ordinal : StringComparison.OrdinalIgnoreCase;
+            if (What != findWhat || findPage != currentPage) { findWhat = What; findPage = currentPage; findAt = bottomUp ? int.MaxValue : -1; }
+            for (int p = findPage; p >= 1 && p <= texts.Count; p += bottomUp ? -1 : 1)
+            {
+                string t = texts[p - 1];
+                int at = bottomUp ? t.Substring(0, Math.Min(t.Length, Math.Max(0, Math.Min(findAt, t.Length) - 1 + What.Length))).LastIndexOf(What, cmp)
+                                  : findAt + 1 > t.Length ? -1 : t.IndexOf(What, findAt + 1, cmp);
+                if (at >= 0)
+                {
+                    findAt = at;
+                    findPage = p;
+                    GoTo(p);
+                    return true;
+                }
+                findAt = bottomUp ? int.MaxValue : -1;
+            }
+            return false;
+        }
         public virtual bool setActivationCode(string Serial, string RegistrationEmail) { return false; }
 
         // ---- properties -------------------------------------------------------------------------------

@@ -18,6 +18,8 @@ Partial Public Class frmPdfEditor
     Private Function open_pswdDFile_merge(ByVal strflnm As String) As String
 
         Try
+            ' The dialog exists already only when the edited file itself asked for a password.
+            If objfrmpswd Is Nothing Then objfrmpswd = New frmPdfPswd
             objfrmpswd.Textbox1.Text = ""
             If objfrmpswd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 If Not AxVSPDFEdit1.IsPasswordOK(strflnm, objfrmpswd.Textbox1.Text.Trim) Then
@@ -94,17 +96,17 @@ Partial Public Class frmPdfEditor
                 ' Each radgrpPos index maps to one insert position. An index outside 0 to 5
                 ' inserts nothing.
                 If FileDialog.radgrpPos.SelectedIndex = 0 Then
-                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesAtEnd)
+                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesAfterCurrent)
                 ElseIf FileDialog.radgrpPos.SelectedIndex = 1 Then
                     AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesAfterStart)
                 ElseIf FileDialog.radgrpPos.SelectedIndex = 2 Then
-                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesAfterCurrent)
+                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesAtEnd)
                 ElseIf FileDialog.radgrpPos.SelectedIndex = 3 Then
-                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesAfterMiddle)
-                ElseIf FileDialog.radgrpPos.SelectedIndex = 4 Then
-                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesBeforeEnd)
-                ElseIf FileDialog.radgrpPos.SelectedIndex = 5 Then
                     AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesBeforeMiddle)
+                ElseIf FileDialog.radgrpPos.SelectedIndex = 4 Then
+                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesBeforeStart)
+                ElseIf FileDialog.radgrpPos.SelectedIndex = 5 Then
+                    AxVSPDFEdit1.insertPagesFromPDF(strfladrs, strmergepswd, strpgrng, TxVSPDFInsertPagesPosition.VSPDFInsertPagesBeforeEnd)
                 End If
                 bstStPageno.EditValue = "Page: " & String.Format("{0} / {1}", AxVSPDFEdit1.CurrentPage, AxVSPDFEdit1.pageCount)
             End If
