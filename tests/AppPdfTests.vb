@@ -388,6 +388,8 @@ Public Class AppPdfTests
                                 m.radgrpPos.SelectedIndex = 0
                                 m.btnOk.PerformClick()
                             End Sub)
+                    ' A question (save the changes?) is answered No.
+                    ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.No)
                     Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
                     Assert.Empty(ans.Errors)
                 End Using
@@ -450,6 +452,7 @@ Public Class AppPdfTests
                                 m.btnOk.PerformClick()
                                 If m.Visible Then m.Close()
                             End Sub)
+                    ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.No)
                     Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
                     Assert.Empty(ans.Errors)
                 End Using
