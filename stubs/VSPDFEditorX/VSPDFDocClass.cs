@@ -1,8 +1,8 @@
 // Stand-in for the VSPDFEditorX PDF document COM class (coclass VSPDFDocClass,
 // CLSID {2214C4A5-F9F4-4280-86A8-970EFF9F7E75}, interface IVSPDFDoc), which is not to be had here.
 // Page work (load, page count, insert, delete, move, rotate, page size, encryption, save) hands on to
-// PDFsharp 6.2.4, reading the pages' text to PdfPig 0.1.16. The low-level object model (dictionaries, outlines, xref objects) is not in the
-// stand-in: nothing in the program calls it.
+// PDFsharp 6.2.4, reading the pages' text to PdfPig 0.1.16. The low-level object model (dictionaries,
+// outlines, xref objects) is not in the stand-in: nothing in the program calls it.
 using System;
 using System.Collections.Generic;
 using System.IO;

@@ -351,8 +351,8 @@ namespace VSPDFEditorX
         public void HostKeyPress(short key) { Fire(s => s.OnKeyPress(ref key)); }
 
         // ---- tools without a plain counterpart --------------------------------------------------------
-        // The drawing and annotation tools wait for the user to draw on the page, which the plain view
-        // does not offer; there is no selection, no text layer and no undo history.
+        // The other drawing and annotation tools wait for the user to draw on the page, which the plain
+        // view does not offer; there is no selection and no undo history.
         public virtual void CreateTextAnnotation() { }
 
         /// <summary>A ready-made stamp (its name, e.g. Approved; a dynamic one also says who and when), placed by the next click on the page.</summary>
