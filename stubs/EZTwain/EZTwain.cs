@@ -2,12 +2,14 @@
 // callers (002 frmScanner/frmPreviewPdf, 009, 012). The scanner is a device that is not to be had here:
 // Acquire yields one plain white page. OCR is not to be had: OCR_IsAvailable answers False and nothing is
 // recognised. The image work is real: DIB handles are System.Drawing bitmaps; TIFF/JPEG/BMP/PNG files load
-// and save through System.Drawing, and multipage PDF files are written and counted through PDFsharp.
+// and save through System.Drawing, multipage PDF files are written and counted through PDFsharp, and
+// multipage TIFF files are written through LibTiff.NET (libgdiplus cannot add frames to a TIFF).
 using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
+using BitMiracle.LibTiff.Classic;
 using PdfSharp.Drawing;
 using PdfSharp.Pdf;
 using PdfSharp.Pdf.IO;
@@ -44,6 +46,18 @@ public static class EZTwain
     {
         lock (dibs) { return dibs.TryGetValue(h, out var b) ? b : null; }
     }
+
+    // A copy keeps the resolution (libgdiplus gives a copy none), so pages keep their size in inches.
+    static Bitmap Copy(Image img)
+    {
+        var b = new Bitmap(img);
+        b.SetResolution(img.HorizontalResolution, img.VerticalResolution);
+        return b;
+    }
+
+    // Image files are read through a managed stream: Image.FromFile hands the name to libgdiplus, which
+    // does not see the client's backslash paths (%TEMP%\Melranex\_tmpScan.tif) as MONO_IOMAP does.
+    static Image Load(string path) => Image.FromStream(new MemoryStream(File.ReadAllBytes(path)));
 
     static bool IsPdf(string path) => string.Equals(Path.GetExtension(path), ".pdf", StringComparison.OrdinalIgnoreCase);
 
@@ -127,12 +141,12 @@ public static class EZTwain
                 using (var g = Graphics.FromImage(blank)) g.Clear(Color.White);
                 return Keep(blank);
             }
-            using (var img = Image.FromFile(path))
+            using (var img = Load(path))
             {
                 var dim = new FrameDimension(img.FrameDimensionsList[0]);
                 if (page >= img.GetFrameCount(dim)) { lastError = 1; return IntPtr.Zero; }
                 img.SelectActiveFrame(dim, page);
-                return Keep(new Bitmap(img));
+                return Keep(Copy(img));
             }
         }
         catch (Exception) { lastError = 1; return IntPtr.Zero; }
@@ -245,7 +259,7 @@ public static class EZTwain
         {
             if (IsPdf(path))
                 using (var doc = PdfReader.Open(path, PdfDocumentOpenMode.Import)) return doc.PageCount;
-            using (var img = Image.FromFile(path))
+            using (var img = Load(path))
                 return img.GetFrameCount(new FrameDimension(img.FrameDimensionsList[0]));
         }
         catch (Exception) { return -1; }
@@ -263,7 +277,7 @@ public static class EZTwain
         if (appendFlag && File.Exists(path) && !IsPdf(path))
         {
             int n = PagesInFile(path);
-            for (int i = 0; i < n; i++) { var h = DIB_LoadPage(path, i); multipagePages.Add(new Bitmap(Dib(h))); DIB_Free(h); }
+            for (int i = 0; i < n; i++) { var h = DIB_LoadPage(path, i); multipagePages.Add(Copy(Dib(h))); DIB_Free(h); }
         }
         return 0;
     }
@@ -272,7 +286,7 @@ public static class EZTwain
     {
         var b = Dib(hdib);
         if (multipageFile == null || b == null) return -1;
-        multipagePages.Add(new Bitmap(b));
+        multipagePages.Add(Copy(b));
         return 0;
     }
 
@@ -306,9 +320,9 @@ public static class EZTwain
             ms.Position = 0;
             var img = XImage.FromStream(ms);
             var page = doc.AddPage();
-            page.Width = XUnit.FromPoint(img.PointWidth);
-            page.Height = XUnit.FromPoint(img.PointHeight);
-            using (var g = XGraphics.FromPdfPage(page)) g.DrawImage(img, 0, 0, img.PointWidth, img.PointHeight);
+            page.Width = XUnit.FromInch(bmp.Width / bmp.HorizontalResolution);
+            page.Height = XUnit.FromInch(bmp.Height / bmp.VerticalResolution);
+            using (var g = XGraphics.FromPdfPage(page)) g.DrawImage(img, 0, 0, page.Width.Point, page.Height.Point);
         }
         // Files this toolkit writes name it as their producer (the client checks that before it appends scans).
         doc.Info.Elements.SetString("/Producer", "EZTwain Pro");
@@ -316,18 +330,40 @@ public static class EZTwain
         doc.Dispose();
     }
 
+    /// <summary>Writes the pages as one TIFF file, one LZW-compressed RGB page each, with its resolution.</summary>
     static void WriteTiff(string path, List<Bitmap> pages)
     {
         if (pages.Count == 0) return;
-        var codec = Array.Find(ImageCodecInfo.GetImageEncoders(), c => c.MimeType == "image/tiff");
-        var ps = new EncoderParameters(1);
-        ps.Param[0] = new EncoderParameter(Encoder.SaveFlag, (long)EncoderValue.MultiFrame);
-        var first = new Bitmap(pages[0]);
-        first.Save(path, codec, ps);
-        ps.Param[0] = new EncoderParameter(Encoder.SaveFlag, (long)EncoderValue.FrameDimensionPage);
-        for (int i = 1; i < pages.Count; i++) first.SaveAdd(pages[i], ps);
-        ps.Param[0] = new EncoderParameter(Encoder.SaveFlag, (long)EncoderValue.Flush);
-        first.SaveAdd(ps);
-        first.Dispose();
+        using (var tif = Tiff.Open(path, "w"))
+        {
+            if (tif == null) throw new IOException("Cannot write " + path);
+            for (int i = 0; i < pages.Count; i++)
+            {
+                var b = pages[i];
+                tif.SetField(TiffTag.IMAGEWIDTH, b.Width);
+                tif.SetField(TiffTag.IMAGELENGTH, b.Height);
+                tif.SetField(TiffTag.SAMPLESPERPIXEL, 3);
+                tif.SetField(TiffTag.BITSPERSAMPLE, 8);
+                tif.SetField(TiffTag.PHOTOMETRIC, Photometric.RGB);
+                tif.SetField(TiffTag.PLANARCONFIG, PlanarConfig.CONTIG);
+                tif.SetField(TiffTag.COMPRESSION, Compression.LZW);
+                tif.SetField(TiffTag.ROWSPERSTRIP, 16);
+                tif.SetField(TiffTag.XRESOLUTION, b.HorizontalResolution);
+                tif.SetField(TiffTag.YRESOLUTION, b.VerticalResolution);
+                tif.SetField(TiffTag.RESOLUTIONUNIT, ResUnit.INCH);
+                tif.SetField(TiffTag.SUBFILETYPE, FileType.PAGE);
+                tif.SetField(TiffTag.PAGENUMBER, i, pages.Count);
+                var data = b.LockBits(new Rectangle(0, 0, b.Width, b.Height), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb);
+                var row = new byte[b.Width * 3];
+                for (int y = 0; y < b.Height; y++)
+                {
+                    System.Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, row, 0, row.Length);
+                    for (int x = 0; x < row.Length; x += 3) { byte t = row[x]; row[x] = row[x + 2]; row[x + 2] = t; } // BGR to RGB
+                    tif.WriteScanline(row, y);
+                }
+                b.UnlockBits(data);
+                tif.WriteDirectory();
+            }
+        }
     }
 }

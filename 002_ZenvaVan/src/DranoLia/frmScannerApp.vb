@@ -136,7 +136,7 @@ Partial Public Class frmScanner
     Private Sub cmdflname_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles cmdflname.ButtonClick
         Try
 
-            frmOpVault = New Openvault.frmOpenvault(strUserId, "APPEND_PDF", "", False, "*.msg", "DV", False)
+            frmOpVault = New Openvault.frmOpenvault(strUserId, "APPEND_PDF_VISAGE", "", False, "*.msg", "DV", False)
 
             If (frmOpVault.ShowDialog() = DialogResult.OK) Then
                 strflnm = frmOpVault.arrNamePath(0).ToString
