@@ -176,15 +176,18 @@ Partial Public Class frmOpenvault
                     objDB.fbCmd.Dispose()
                 End If
             End If
-            ' ListView.Clear also removes the columns, so the headers are rebuilt on every call.
-            ' This happens even when the list right check fails.
+            ' ListView.Clear also removes the columns, so the headers are rebuilt on every call
+            ' in the details view (the list view has none, see FillDrawer). This happens even when
+            ' the list right check fails.
             lvdrfl.Columns.Clear()
-            With lvdrfl
-                .Columns.Add("Name", 150, HorizontalAlignment.Left)
-                .Columns.Add("Description", 150, HorizontalAlignment.Left)
-                .Columns.Add("Size", 75, HorizontalAlignment.Right)
-                .Columns.Add("Created", 150, HorizontalAlignment.Left)
-            End With
+            If lvdrfl.View = View.Details Then
+                With lvdrfl
+                    .Columns.Add("Name", 150, HorizontalAlignment.Left)
+                    .Columns.Add("Description", 150, HorizontalAlignment.Left)
+                    .Columns.Add("Size", 75, HorizontalAlignment.Right)
+                    .Columns.Add("Created", 150, HorizontalAlignment.Left)
+                End With
+            End If
             btnOk.Enabled = True
         Catch ex As Exception
             ' Errors are always logged. They are shown to the user only when show_error is set.
@@ -274,6 +277,7 @@ Partial Public Class frmOpenvault
     Private Sub btnList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnList.Click
         Try
             lvdrfl.BeginUpdate()
+            lvdrfl.Columns.Clear()
             lvdrfl.View = View.List
             lvdrfl.EndUpdate()
             ' Only the button for the view not currently shown stays enabled.
@@ -446,10 +450,12 @@ Partial Public Class frmOpenvault
                 dst.Dispose()
                 objDB.fbCmd.Dispose()
             End If
-            lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
-            lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
-            lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
-            lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
+            If lvdrfl.View = View.Details Then
+                lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
+                lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
+                lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
+                lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
+            End If
 
             ' The combo and path box are synced to the level just reached.
             imgcmbDir.Properties.Items.RemoveAt(1)

@@ -210,6 +210,10 @@ Partial Public Class frmOpenvault
             ' BeginUpdate/EndUpdate suppress repainting while the view changes. Only the button
             ' for the other view is left enabled.
             lvdrfl.BeginUpdate()
+            lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
+            lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
+            lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
+            lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
             lvdrfl.View = View.Details
             lvdrfl.EndUpdate()
             btnDetails.Enabled = False
