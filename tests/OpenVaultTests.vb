@@ -5,7 +5,8 @@ Imports Microsoft.Win32
 Imports Xunit
 Imports DBOperation
 
-' The repository picker, called the way the client calls it (frmPdfExtract, frmScanner: "SCAN"):
+' The repository picker, called the way the client calls it (frmPdfExtract, frmMain: "SCAN"; frmPdfMerge
+' and the scanner's Append: "APPEND_PDF_VISAGE"):
 ' New frmOpenvault(user, "SCAN", "", False, "*.msg", "DV", False), ShowDialog, then arrIDPath / arrNamePath /
 ' LastID. It reads DVPro.FDB made by install.sh (registry HKLM Software\Melranex\DVPro). The modal form is
 ' driven from a WinForms timer in its own message loop (Xvfb display).
@@ -113,6 +114,46 @@ Public Class OpenVaultTests
         Finally
             db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
             db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
+    ' More cabinets with long names than one list column holds: on first show each column of the
+    ' list starts after the longest name of the one before, so no two names are drawn over each other.
+    <Fact>
+    Public Sub FirstShowListsLongCabinetNamesWithoutOverlap()
+        Dim db As clsDBOperation = OpenDb()
+        Dim tag As String = New Random().Next(100000, 999999).ToString()
+        Dim ids As New List(Of String)
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        Try
+            For i As Integer = 10 To 27
+                Dim dr As String = "DR" & tag & i, fd As String = "FD" & tag & i
+                ids.Add(fd)
+                db.storeProcedureNonQuery("NEWDRAWER", New ArrayList From {"INTID", "UID", "CID", "CNAME", "CDESC", "FMAX", "ICONID"},
+                                          New ArrayList From {1, "UR0001", dr, "Cabinet of scanned supplier correspondence " & tag & i, "made for the try", fd, 1})
+                db.cmdExecuteNonQuery("insert into FOLDERRIGHT (FOLDERID, USERID, RIGHTFLAG, FLOWNER, UTYPE, CUID) values (@FID, 'UR0001', 'YYYYYYYYY', 'UR0001', '1', 'UR0001')",
+                                      New ArrayList From {"FID"}, New ArrayList From {fd})
+            Next
+            Dim bounds As New List(Of Drawing.Rectangle)
+            ShowPicker(Sub(f)
+                           For Each it As ListViewItem In Find(Of ListView)(f, "lvdrfl").Items : bounds.Add(it.Bounds) : Next
+                       End Sub, "APPEND_PDF_VISAGE")
+            Assert.True(bounds.Count >= 30)
+            Assert.True(bounds.Exists(Function(b) b.X > 0))
+            For i As Integer = 0 To bounds.Count - 1
+                For j As Integer = i + 1 To bounds.Count - 1
+                    Assert.False(bounds(i).IntersectsWith(bounds(j)), bounds(i).ToString() & " " & bounds(j).ToString())
+                Next
+            Next
+        Finally
+            For Each fd As String In ids
+                For Each t As String In {"FOLDERRIGHT", "FOLDERSETTING", "FOLDERSTRUCTURE"}
+                    db.cmdExecuteNonQuery("delete from " & t & " where FOLDERID = @FID", New ArrayList From {"FID"}, New ArrayList From {fd})
+                Next
+                db.cmdExecuteNonQuery("delete from DRAWER where FOLDERID = @FID", New ArrayList From {"FID"}, New ArrayList From {fd})
+            Next
             db.closeConnection()
             If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
         End Try

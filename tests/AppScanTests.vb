@@ -1,0 +1,156 @@
+Imports Xunit
+Imports DranoLia
+Imports DranoLia.MainModule
+Imports PdfSharp.Pdf
+Imports PdfSharp.Pdf.IO
+
+' 002 App, job C17 (scanning) through the main window's toolbar Scan (tbtnScan_ItemClick) on a
+' cabinet of its own, the scanner's own handlers and the files it stores. The scanner is EZTwain's
+' device stand-in (plain letter pages). Needs the install step, Firebird, Xvfb and MONO_IOMAP=all.
+<Collection("DVPro client")>
+Public Class AppScanTests
+
+    ' Opens the scanner on the cabinet's tree node as the toolbar does; prepare sets the form up,
+    ' then Scan runs with "Scan another page?" answered Yes until pages are scanned, and Save stores.
+    Private Shared Sub Scan(ByVal drawerId As String, ByVal pages As Integer, ByVal prepare As Action(Of frmScanner))
+        objMain.trvExplorer.SetFocusedNode(AppDocumentsTests.TreeNode(drawerId))
+        Dim asked As Integer = 0
+        Using ans As New AppPdfTests.Answerer()
+            ans.Add(Function(f) TypeOf f Is frmScanner AndAlso DirectCast(f, frmScanner).cmdSaveTo.Text <> "",
+                    Sub(f)
+                        Dim sc As frmScanner = DirectCast(f, frmScanner)
+                        Try
+                            prepare(sc)
+                            AppDocumentsTests.Handler(sc, "cmdScan_Click")
+                            AppDocumentsTests.Handler(sc, "cmdSave_Click")
+                        Finally
+                            sc.Close()
+                        End Try
+                    End Sub)
+            ans.Add(Function(f) f.GetType().Name = "MessageBoxForm",
+                    Sub(f)
+                        asked += 1
+                        f.DialogResult = If(asked < pages, DialogResult.Yes, DialogResult.No)
+                    End Sub)
+            AppDocumentsTests.Handler(objMain, "tbtnScan_ItemClick")
+            Assert.Empty(ans.Errors)
+        End Using
+        Assert.Equal(pages, asked)
+    End Sub
+
+    ' The store copy of a file (<Docs>\<id path>.<ext>), as the client names it.
+    Private Shared Function Stored(ByVal fileId As String) As String
+        Dim name As String = CStr(AppDocumentsTests.Scalar("select FILENAME from CONTAINER where FILEID = @p0", fileId))
+        Return (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & System.IO.Path.GetExtension(name)).Replace("\", "/")
+    End Function
+
+    Private Shared Function PageSizes(ByVal file As String) As List(Of String)
+        Dim l As New List(Of String)
+        Using doc As PdfDocument = PdfReader.Open(file, PdfDocumentOpenMode.Import)
+            For Each pg As PdfPage In doc.Pages
+                l.Add(CInt(pg.Width.Point) & "x" & CInt(pg.Height.Point))
+            Next
+        End Using
+        Return l
+    End Function
+
+    ' Two pages scanned as TIFF are stored as one file of two letter-size frames.
+    <Fact>
+    Public Sub TiffScanIsStoredAsOneMultipageFile()
+        AppDocumentsTests.Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = AppDocumentsTests.NewCabinet("C17 tiff " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Scan(cab(0), 2, Sub(sc)
+                                sc.txtflname.Text = "tiffscan"
+                                sc.cmbFileFormat.SelectedIndex = 1
+                            End Sub)
+            Dim fileId As String = AppDocumentsTests.FileId(cab(1), "tiffscan.tif")
+            Assert.NotNull(fileId)
+            Using img As Drawing.Image = Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Stored(fileId))))
+                Assert.Equal(2, img.GetFrameCount(Drawing.Imaging.FrameDimension.Page))
+                Assert.Equal(8.5, Math.Round(img.Width / img.HorizontalResolution, 2))
+                Assert.Equal(11.0, Math.Round(img.Height / img.VerticalResolution, 2))
+            End Using
+        Finally
+            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+        End Try
+    End Sub
+
+    ' Letter pages scanned into a PDF are letter pages (612 x 792 points).
+    <Fact>
+    Public Sub PdfScanOfLetterPagesHasLetterPages()
+        AppDocumentsTests.Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = AppDocumentsTests.NewCabinet("C17 pdf " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Scan(cab(0), 2, Sub(sc)
+                                sc.txtflname.Text = "letterscan"
+                                sc.cmbFileFormat.SelectedIndex = 2
+                                Assert.Equal("Paper US Letter", sc.cmbPaperSize.Text)
+                            End Sub)
+            Dim fileId As String = AppDocumentsTests.FileId(cab(1), "letterscan.pdf")
+            Assert.NotNull(fileId)
+            Assert.Equal({"612x792", "612x792"}, PageSizes(Stored(fileId)))
+        Finally
+            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+        End Try
+    End Sub
+
+    ' "Append...": the "..." picker lists the cabinet's PDF, OK names it, and the scanned page is
+    ' checked in after its two pages (told apart by their widths).
+    <Fact>
+    Public Sub AppendPickerChoosesTheFileAndTheScanIsAppended()
+        AppDocumentsTests.Start()
+        Dim cab() As String = Nothing
+        Dim cabName As String = "C17 append " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "scanco" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        Dim oldCheckout As String = getXml("CheckoutPath")
+        Dim listed As New List(Of String)
+        Try
+            System.IO.Directory.CreateDirectory(checkoutDir)
+            editXml("CheckoutPath", checkoutDir & "\")
+            cab = AppDocumentsTests.NewCabinet(cabName)
+            ' The file to append to: a PDF this toolkit wrote (its producer), stored in the cabinet.
+            Dim fileId As String = GetMaxNo("", "", "FL", 10)
+            objDB.storeProcedureNonQuery("NEWFILE", New ArrayList From {"FID", "FLID", "FNAME", "FDESC", "FSIZE", "UID", "VERNOTE", "THUMBNAIL", "NOTES", "LINKTO", "PAGECOUNT", "OCRFLAG"},
+                                         New ArrayList From {fileId, cab(1), "bills.pdf", "", 1, strUserId, "", Nothing, Nothing, Nothing, 2, 0})
+            Dim store As String = Stored(fileId)
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(store))
+            Using doc As New PdfDocument()
+                For Each w As Integer In {301, 302}
+                    doc.AddPage().Width = PdfSharp.Drawing.XUnit.FromPoint(w)
+                    doc.Pages(doc.PageCount - 1).Height = PdfSharp.Drawing.XUnit.FromPoint(792)
+                Next
+                doc.Info.Elements.SetString("/Producer", "EZTwain Pro")
+                doc.Save(store)
+            End Using
+            Using ans As New AppPdfTests.Answerer()
+                ans.Add(Function(f) TypeOf f Is OpenVault.frmOpenvault,
+                        Sub(f)
+                            Dim lv As ListView = DirectCast(f.Controls.Find("lvdrfl", True)(0), ListView)
+                            For Each it As ListViewItem In lv.Items : it.Selected = (it.Text = cabName) : Next
+                            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, New Object() {EventArgs.Empty})
+                            For Each it As ListViewItem In lv.Items : listed.Add(it.Text) : it.Selected = (it.Text = "bills.pdf") : Next
+                            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Controls.Find("btnOk", True)(0), New Object() {EventArgs.Empty})
+                            If f.Visible Then f.Close()
+                        End Sub)
+                ' The check-in options (new version) are taken as they are.
+                ans.Add(Function(f) TypeOf f Is frmCheckin_new, Sub(f) AppDocumentsTests.Handler(f, "btnOk_Click"))
+                Scan(cab(0), 1, Sub(sc)
+                                    sc.rdgnew_apndScan.SelectedIndex = 1
+                                    AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
+                                    Assert.Equal("bills.pdf", sc.cmdflname.Text)
+                                End Sub)
+                Assert.Empty(ans.Errors)
+            End Using
+            Assert.Equal({"bills.pdf"}, listed)
+            Assert.Equal({"301x792", "302x792", "612x792"}, PageSizes(Stored(fileId)))
+        Finally
+            editXml("CheckoutPath", oldCheckout)
+            If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
+            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+        End Try
+    End Sub
+
+End Class
