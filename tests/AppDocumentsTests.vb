@@ -577,6 +577,60 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
+    ' Item 1: a task's document on the Tasks tab (the main window's list): its right-click menu
+    ' checks the file out to the check-out folder (Check Out), then back in (Check In, no new
+    ' version) with the edited copy in the store.
+    <Fact>
+    Public Sub TaskDocumentMenuChecksOutAndIn()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t1m" & Guid.NewGuid().ToString("N"))
+        Dim outDir As String = dir & "out"
+        Try
+            cab = NewCabinet(Unique("T1 cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            Dim one As String = FileId(cab(1), "one.txt")
+            IO.Directory.CreateDirectory(outDir)
+            editXml("CheckoutPath", outDir & "\", False)
+            editXml("ShowCheckoutForm", "True", False)
+            editXml("checkoutfileopen", "False", False)
+            ' The Tasks tab as its Personal tab leaves the task tree.
+            objMain.trvTask.FocusedNode = objMain.trvTask.Nodes(0)
+            objMain.documents = New ArrayList From {"\" & one}
+            objMain.lbDocuments.Items.Clear()
+            objMain.lbDocuments.Items.Add("one.txt", 0)
+            objMain.tcMain.SelectedTabPage.Controls.Add(objMain.lbDocuments)
+            objMain.lbDocuments.Visible = True
+            Application.DoEvents()
+            Dim rightClick = Sub() GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objMain.lbDocuments, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            rightClick()
+            objMain.popDocuments.HidePopup()
+            Assert.Equal(DevExpress.XtraBars.BarItemVisibility.Always, objMain.miCheckOut.Visibility)
+            Assert.Empty(Answering(Sub() objMain.miCheckOut.PerformClick()))
+            Assert.Equal("1" & strUserId, CheckOutState(one))
+            Dim outOne As String = IO.Directory.GetFiles(outDir, "one.txt", IO.SearchOption.AllDirectories).Single()
+            IO.File.WriteAllText(outOne, "first file, from the task")
+
+            rightClick()
+            objMain.popDocuments.HidePopup()
+            Assert.Equal(DevExpress.XtraBars.BarItemVisibility.Always, objMain.miCheckIn.Visibility)
+            Assert.True(Driving("frmCheckin_new", Sub(f)
+                                                      Dim ci As frmCheckin_new = DirectCast(f, frmCheckin_new)
+                                                      ci.chkNewVersion.Checked = False
+                                                      ci.chkCheckout.Checked = False
+                                                      Handler(ci, "btnOk_Click")
+                                                  End Sub, Sub() objMain.miCheckIn.PerformClick()))
+            Assert.Equal("0", CheckOutState(one))
+            Assert.Equal("first file, from the task", IO.File.ReadAllText(StoredFile(one)))
+        Finally
+            objMain.lbDocuments.Visible = False
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            For Each d As String In {dir, outDir}
+                If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+            Next
+        End Try
+    End Sub
+
     ' A new version of file id as the user makes one: check out from the grid, edit the copy,
     ' check in with "new version" and a note (C5's path).
     Friend Shared Sub NewVersion(folderId As String, id As String, outDir As String, content As String, note As String)

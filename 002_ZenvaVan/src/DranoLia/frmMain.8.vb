@@ -520,6 +520,337 @@ Partial Public Class frmMain
             If Show_Error Then MessageBox.Show(ex.ToString)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' This opens the selected list document. The blnOpenwith flag goes to clsFile.FileOpen; the
+    ''' preview is shown without Previous/Next, which would walk the grid, not this list.
+    ''' </summary>
+    Private Function FileOpen(Optional ByVal blnOpenwith As Boolean = False)
+        Dim strarr(1) As String
+        Try
+            ' With no selection the function does nothing.
+            If lbDocuments.SelectedIndex < 0 Then
+
+            Else
+                ' The file id is the text after the last backslash, e.g. "Docs\Sub\FL9" gives
+                ' "FL9". With no backslash, LastIndexOf returns -1, so the whole string is taken.
+                Dim strFileName As String = (documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1))
+                ' A shortcut item is replaced by the id of its target, so the path and check-out
+                ' tests below all apply to the target.
+                If CType(lbDocuments.SelectedItem, Object).ToString.EndsWith(".lnk") Then
+                    strFileName = objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
+                End If
+
+                If IsFileFolderExist(strFileName) Then
+
+                    ' GetPath with "N" returns two parts joined by ">". strarr(0) is the stored
+                    ' copy's name under the store, and strarr(1) the file name under the checkout
+                    ' folder.
+                    Dim strpath As String = GetPath(strFileName, "N")
+                    strarr = strpath.Split(">")
+                    ' A file checked out by the current user opens from the local checkout
+                    ' folder. No Viewed event is recorded.
+                    If (IsCheckoutByMe(strFileName)) Then
+                        clsFile.FileOpen(strCheckoutFilePath.ToString & "\" & strarr(1).ToString, blnOpenwith, False, "")
+                    Else
+
+                        ' Example: stored name "12\345" and file name "Report.pdf" give
+                        ' strDocsPath & "\12\345.pdf".
+                        Dim strDisplayName As String = strDocsPath & "\" & strarr(0) & IO.Path.GetExtension(strarr(1))
+
+                        ' Any failure in the viewer branch falls back to opening the stored copy
+                        ' directly.
+                        Try
+                            Dim thumbnail() As Byte = objDB.cmdExecuteScalar("Select Thumbnail from container where fileid ='" & Replace(strFileName, "'", "''") & "'", False)
+                            If useDVPDFView Then
+                                Dim FrmDVViewer As New frmPreviewPdf(strDisplayName, 0, True)
+                                FrmDVViewer.ShowDialog()
+                                FrmDVViewer.Dispose()
+                            Else
+                                clsFile.FileOpen(strDisplayName, blnOpenwith, True, "")
+                            End If
+                        Catch ex As Exception
+                            clsFile.FileOpen(strDisplayName, blnOpenwith, True, "")
+                        End Try
+                        ' The Viewed audit event is written only for the stored copy.
+                        AddEvent(IO.Path.GetFileNameWithoutExtension(strDisplayName), AuditEvent.Viewed, False)
+                    End If
+
+
+                    ' The access date is written on both branches and uses the server clock,
+                    ' not the local one.
+                    Dim str As String
+                    str = "Update container set FILEACCESSEDDATE ='" & Strings.Format(GetServerDateTime, "MM-dd-yyyy H:mm:ss") & "' where FILEID ='" & Replace(strFileName, "'", "''") & "'"
+                    objDB.cmdExecuteNonQuery(str, Nothing, Nothing)
+                Else
+                    XtraMessageBox.Show(Message("A156"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                End If
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then System.Windows.Forms.MessageBox.Show(ex.ToString)
+        End Try
+    End Function
+
+    Private Sub miOpen_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles miOpen.ItemClick
+
+        Try
+
+            WaitCursor()
+            ' FileOpen catches its own exceptions, so the cursor is normally restored.
+            Call FileOpen()
+            DefaultCursorProf()
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then System.Windows.Forms.MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub miCheckIn_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles miCheckIn.ItemClick
+        Dim blnTemp As Boolean = True
+        Dim FrmTempCheckIn As frmCheckin_new = Nothing
+
+        Try
+            ' The focused node's first-column text picks the root node that must also be selected.
+            ' This edition's task tree holds only "Personal", its node 0; any other text skips this
+            ' test.
+            Select Case trvTask.FocusedNode.GetDisplayText(0)
+                Case "Task In"
+                    If Not objMain.trvTask.Nodes.Item(0).Selected Then Exit Sub
+                Case "Task Out"
+                    If Not objMain.trvTask.Nodes.Item(1).Selected Then Exit Sub
+                Case "Personal"
+                    If Not objMain.trvTask.Nodes.Item(0).Selected Then Exit Sub
+            End Select
+            Dim strpath As String
+            Dim dRow As DataRow
+            Dim strarr() As String
+            Dim objDataTable As DataTable
+            Dim objCheckInCheckout As clsCheckInCheckout
+
+            objCheckInCheckout = New clsCheckInCheckout(True)
+            FrmTempCheckIn = New frmCheckin_new
+            ' Only the single selected document is checked in, so the subfolder option is forced
+            ' off.
+            FrmTempCheckIn.ChkSubFolders.Checked = False
+            FrmTempCheckIn.ChkSubFolders.Enabled = False
+            ' The dialog only records the choices; the check-in itself is done below.
+            FrmTempCheckIn.blnTaskin = True
+            ' Cancel leaves before any database work; Finally still disposes the dialog.
+            If FrmTempCheckIn.ShowDialog(objMain) = DialogResult.Cancel Then Exit Sub
+            objCheckInCheckout.SetCheckinParameter(blnCreateVersion, FrmTempCheckIn.blnChekinDel, FrmTempCheckIn.blnCheckout, False)
+
+
+            ' Only the schema is needed here. The row from NewRow goes to CheckIn without ever
+            ' being added to the table.
+            objDataTable = New DataTable
+            objDataTable.Columns.Add(New DataColumn("ID"))
+            objDataTable.Columns.Add(New DataColumn("NAME"))
+            objDataTable.Columns.Add(New DataColumn("SIZE"))
+            objDataTable.Columns.Add(New DataColumn("LINKTO"))
+
+            ' With no selection the index is -1, the ArrayList lookup throws, and the Catch below
+            ' logs it.
+            Dim strFileName As String = documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
+
+            If CType(lbDocuments.SelectedItem, Object).ToString.EndsWith(".lnk") Then
+                strFileName = objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
+            End If
+
+
+            If IsFileFolderExist(strFileName) Then
+                ' If the file is not checked out, nothing happens and no message is shown.
+                If IsCheckOut(strFileName) Then
+                strpath = GetPath(strFileName, "N")
+
+                dRow = objDataTable.NewRow
+
+                ' ID and LINKTO both hold the resolved id, which is the target for a
+                ' shortcut, while NAME keeps the list item.
+                dRow("ID") = strFileName
+                dRow("NAME") = lbDocuments.SelectedItem
+                dRow("SIZE") = objDB.cmdExecuteScalar("select filesize from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
+                dRow("LINKTO") = strFileName
+                If objCheckInCheckout.CheckIn(dRow, False, -1) Then
+                    ' The icon's second argument is 1 if the user chose to keep the file
+                    ' checked out and 0 otherwise.
+                    If FrmTempCheckIn.chkCheckout.Checked Then
+                        CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 1, False)
+                    Else
+                        CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 0, False)
+                    End If
+                    ' After a versioned check-in, the path is read again and the entry for
+                    ' its parent folder is refreshed.
+                    If blnCreateVersion Then
+                        strpath = GetPath(strFileName, "N")
+                        strarr = strpath.Split(">")
+                        EditHashTable(IO.Path.GetDirectoryName(strarr(0)), True)
+                    End If
+
+                End If
+                    Exit Sub
+                End If
+
+            Else
+                XtraMessageBox.Show(Message("A156"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then System.Windows.Forms.MessageBox.Show(ex.ToString)
+        Finally
+            If FrmTempCheckIn IsNot Nothing Then FrmTempCheckIn.Dispose()
+        End Try
+    End Sub
+
+    Private Sub miRequestCheckIn_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles miRequestCheckIn.ItemClick
+        Try
+            Dim colNames As New ArrayList
+            Dim colValues As New ArrayList
+
+
+            colNames.Add("fileid")
+
+            Dim strFileID As String = documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
+
+            'Check for Shortcut. 
+
+            Dim strPath As String = GetPath(strFileID, "N")
+
+            ' This tests the stored name returned by GetPath for ".lnk", while FileOpen and
+            ' check-in test the list item text instead.
+            If strPath.Substring(strPath.LastIndexOf(">") + 1).EndsWith(".lnk") Then
+                strFileID = objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(strFileID, "'", "''") & "'", False)
+            End If
+
+            Dim dtCheckedOutBy As New DataTable
+
+            If IsFileFolderExist(strFileID) Then
+                colValues.Clear()
+                colValues.Add(strFileID)
+                ' An empty result means nobody holds the file, and then nothing is shown.
+                dtCheckedOutBy = objDB.storeProcedureDataTable("checked_out_by", colNames, colValues)
+                If dtCheckedOutBy.Rows.Count > 0 Then
+                    Dim strCheckedOutBy As String = dtCheckedOutBy.Rows(0).Item(0)
+                    strPath = GetPath(strFileID, "N")
+                    ' The form gets the file name, "\" and the id, shows the name and stores the id.
+                    ' Example: path "12\345>Report.pdf" with id FL9 gives "Report.pdf\FL9".
+                    Dim frmRequest As New frmRequestCheckIn(strPath.Substring(strPath.LastIndexOf(">") + 1) & "\" & strFileID, strCheckedOutBy)
+                    frmRequest.ShowDialog()
+                    frmRequest.Dispose()
+                End If
+                dtCheckedOutBy.Dispose()
+
+            Else
+                XtraMessageBox.Show(Message("A156"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then System.Windows.Forms.MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub lbDocuments_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lbDocuments.DoubleClick
+        Try
+            WaitCursor()
+            FileOpen()
+            DefaultCursorProf()
+
+        Catch ex As Exception
+            WriteLog(ex.ToString)
+            If show_error = True Then System.Windows.Forms.MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub miCheckOut_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles miCheckOut.ItemClick
+
+        Dim blnReplace As Boolean = True
+        Dim blnOverwrite As Boolean = True
+
+        Try
+
+            Dim drCheckout As DataRow
+            Dim dtCheckout As DataTable
+            Dim strID As String
+
+            Dim checkin As New clsCheckInCheckout(False)
+
+            ' The dialog appears when the ShowCheckoutForm setting compares equal to False.
+            ' Otherwise the stored checkoutfileopen value is used and subfolders are excluded.
+            If getXml("ShowCheckoutForm") = False Then
+                Dim Cform As New frmCheckOut
+                Cform.blnSubFld = False
+                Cform.blnFileCheckout = True
+                Cform.rbtnOpen.Enabled = True
+                Cform.ChkSubFolders.Checked = False
+                Cform.ChkSubFolders.Enabled = False
+
+                ' blnClose is tested both before and after the dialog, and a set flag at either
+                ' point cancels the checkout.
+                If Cform.blnClose = True Then Exit Sub
+
+                Cform.ShowDialog()
+
+                If Cform.blnClose = True Then Exit Sub
+
+                ' Only the first rbtnOpen option passes False as the third parameter.
+                If Cform.rbtnOpen.SelectedIndex = 0 Then
+                    checkin.SetCheckoutParameter(Cform.blnOpenFile, Cform.blnSubFld, False)
+                Else
+                    checkin.SetCheckoutParameter(Cform.blnOpenFile, Cform.blnSubFld, True)
+                End If
+
+            Else
+                checkin.SetCheckoutParameter(getXml("checkoutfileopen"), False, False)
+            End If
+
+            dtCheckout = New DataTable
+
+            dtCheckout.Columns.Add(New DataColumn("ID"))
+            dtCheckout.Columns.Add(New DataColumn("NAME"))
+            dtCheckout.Columns.Add(New DataColumn("LINKTO"))
+
+            ' documents must line up with the lbDocuments items, because the ID is the last path
+            ' segment of the entry at the same index. With no selection the index is -1, which
+            ' throws into the catch.
+            strID = documents.Item(lbDocuments.SelectedIndex).ToString.Substring(documents.Item(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
+
+            If lbDocuments.SelectedItem.ToString.EndsWith(".lnk") Then
+                ' Shortcut items are resolved to their target's fileid. Single quotes are doubled
+                ' to keep the SQL literal intact.
+                strID = objDB.cmdExecuteScalar("select linkto from container where fileid='" & strID.Replace("'", "''") & "'", False)
+            End If
+
+            ' Checks run in this order: the item exists and the item is not already checked out.
+            ' Each failure shows its own message.
+            If IsFileFolderExist(strID) = True Then
+                If IsCheckOut(strID) = False Then
+
+                    drCheckout = dtCheckout.NewRow
+
+                    drCheckout("ID") = strID
+                    drCheckout("NAME") = lbDocuments.SelectedItem
+                    ' LINKTO repeats the ID because shortcuts were already resolved above.
+                    drCheckout("LINKTO") = strID
+
+                    If checkin.Checkout(drCheckout) = True Then
+                        ' The list icon changes only when Checkout reports success.
+                        lbDocuments.SelectedItem.ImageIndex = GetIconIDX(System.IO.Path.GetExtension(lbDocuments.SelectedItem.ToString), 1, False)
+                    End If
+                Else
+                    XtraMessageBox.Show(Message("A137"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
+            Else
+                XtraMessageBox.Show(Message("A156"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+
+        Catch ex As Exception
+
+            WriteLog(ex.ToString)
+            If show_error = True Then MessageBox.Show(ex.ToString)
+
+        End Try
+
+    End Sub
 #End Region
 
 #Region "Create New Task..."
