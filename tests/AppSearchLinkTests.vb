@@ -563,6 +563,50 @@ Public Class AppSearchLinkTests
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub
+    ' C9: a search of the whole vault (Search toolbar, Look In "Melranex") saved and run again
+    ' from the saved-search tree finds its file again.
+    <Fact>
+    Public Sub SavedVaultSearchFindsItsFileAgain()
+        AppDocumentsTests.Start()
+        Dim cab() As String = Nothing
+        Dim token As String = "zr" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim ssName As String = Unique("C9 vault search")
+        Try
+            cab = MakeFolder("C9v")
+            Dim f1 As String = NewFile(cab(1), token & " report.txt", "one")
+            Dim f2 As String = NewFile(cab(1), "other.txt", "two")
+            objMain.tbtnSearch.PerformClick()
+            Dim frm As frmSearch = OpenSearchForm()
+            Assert.Equal("Melranex", frm.btnEdit.Text)
+            frm.cbkFileName.Checked = True
+            frm.rdoOption.SelectedIndex = 0
+            frm.txtSearchText.Text = token
+            Assert.Empty(AppDocumentsTests.Answering(Sub() frm.cmdSearch_Click(Nothing, EventArgs.Empty)))
+            Assert.Contains(f1, GridIds())
+            Dim save As New frmSaveSearch
+            save.Show()
+            save.tbxSavesearch.Text = ssName
+            Assert.Empty(AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(save, "btnOK_Click")))
+            save.Dispose()
+            Dim ssno As Object = AppDocumentsTests.Scalar("select SSNO from SAVESEARCH where SSNAME = @p0", ssName)
+            Assert.Equal("Melranex", CStr(AppDocumentsTests.Scalar("select SPATH from SAVESEARCH where SSNO = @p0", ssno)))
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If TypeOf f Is frmSearch Then f.Dispose()
+            Next
+            OpenFolder(cab(0), cab(1))
+            objMain.trvSearch.SetFocusedNode(SavedSearchNode(ssno))
+            AppDocumentsTests.Handler(objMain, "trvSearch_DoubleClick")
+            Assert.Contains(f1, GridIds())
+            Assert.DoesNotContain(f2, GridIds())
+        Finally
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If TypeOf f Is frmSearch Then f.Dispose()
+            Next
+            objMain.Enabled = True
+            AppDocumentsTests.Exec("delete from SAVESEARCH where SSNAME = @p0", ssName)
+            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+        End Try
+    End Sub
     ' C18: main menu Archive > to other locations (ExporEntireRepository): the folder chosen in the
     ' folder dialog gets Docsvault\<cabinet>\<folder>\<file> copies of the store's files.
     <Fact>

@@ -410,9 +410,10 @@ Partial Public Class frmMain
                 objSearch.ChkAnnotation.Checked = True
             End If
 
-            ' The root "Docsvault" is stored in strSearchPath(0). Any other saved path goes in
+            ' A root, "Melranex" as frmSearch's Look In saves it or "Docsvault" as the built-in
+            ' searches name it, is stored in strSearchPath(0). Any other saved path goes in
             ' strSearchPath(1), and slot 0 is left empty.
-            If tempRead.Tables(0).Rows(0).Item("SPATH") = "Docsvault" Then
+            If tempRead.Tables(0).Rows(0).Item("SPATH") = "Melranex" OrElse tempRead.Tables(0).Rows(0).Item("SPATH") = "Docsvault" Then
                 objSearch.strSearchPath(0) = tempRead.Tables(0).Rows(0).Item("SPATH")
                 objSearch.strSearchPath(1) = ""
             Else
