@@ -122,7 +122,7 @@ Public Class frmYesNo
                 Case "Drawer"
                     Me.Width = 575
                     lblMessage.Text = Message("A33") 'Are you sure you want to delete selected drawer?
-                    lblMessage.Text += Chr(13) & Chr(10) & Chr(13) & Chr(10) & Message("A34") ' All documents attached earlier with the drawer(s) will no longer be attached with these drawer(s). These documents will be available in main drawer after deleting the selected drawer(s).
+                    lblMessage.Text += Chr(13) & Chr(10) & Chr(13) & Chr(10) & Message("A34") ' Make sure a recent backup exists. Do you want to continue?
                     lblMessage.TextAlign = ContentAlignment.BottomLeft
 
                     btnYes.Left = CType(211, Integer)
@@ -139,20 +139,20 @@ Public Class frmYesNo
                 Case Else
                     Select Case strMsg
                         Case "CR"
-                            lblMessage.Text = "'" & arrFileFolderNm(0).ToString & "' " & Message("A42") 'Cannot remove root folder.
+                            lblMessage.Text = "'" & arrFileFolderNm(0).ToString & "' " & Message("A42") 'Checked out and attached to a task: delete it?
                         Case "C"
                             ' Only "C" sets lenMessage, so "CR" and "R" widen by the name alone.
                             lenMessage = Len(Message("A40"))
-                            lblMessage.Text = "'" & arrFileFolderNm(0).ToString & "' " & Message("A40") 'Are you sure you want to close "" folder?
+                            lblMessage.Text = "'" & arrFileFolderNm(0).ToString & "' " & Message("A40") 'Checked out: delete it?
                             Me.Width = 575
                         Case "R"
-                            lblMessage.Text = "'" & arrFileFolderNm(0).ToString & "' " & Message("A41") 'Are you sure you want to restore ""?
+                            lblMessage.Text = "'" & arrFileFolderNm(0).ToString & "' " & Message("A41") 'Attached to a task: delete it?
                         Case "FCR"
                             lblMessage.Text = Message("A48") 'Can not restore because it is in the folder marked for deletion.
                         Case "DR"
                             Me.Width = 575
                             lblMessage.Text = Message("A33") 'Are you sure you want to delete selected drawer?
-                            lblMessage.Text += Chr(13) & Chr(10) & Chr(13) & Chr(10) & Message("A34") ' All documents attached earlier with the drawer(s) will no longer be attached with these drawer(s). These documents will be available in main drawer after deleting the selected drawer(s).
+                            lblMessage.Text += Chr(13) & Chr(10) & Chr(13) & Chr(10) & Message("A34") ' Make sure a recent backup exists. Do you want to continue?
                             lblMessage.TextAlign = ContentAlignment.BottomLeft
 
                             btnYes.Left = CType(211, Integer)
