@@ -181,6 +181,41 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+    ' Item 4: the Document Tasks panel (gdTasks) draws each task's title itself
+    ' (gvTasks_CustomDrawCell with the form's brush): the title cell holds text beside its icon.
+    <Fact>
+    Public Sub DocumentTasksPanelDrawsTheTaskTitle()
+        AppDocumentsTests.Start()
+        Dim taskId As String = GetMaxNo("", "", "TK", 10)
+        Try
+            objDB.storeProcedureNonQuery("TASKMANIPULATION",
+                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
+                New ArrayList From {"INSERT", "Personal", taskId, "WWWWWWWWWWWW", Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C"})
+            ' The narrow panel shares its width among all columns: the title column is widened.
+            objMain.gvTasks.OptionsView.ColumnAutoWidth = False
+            FocusTask(taskId)
+            objMain.gvTasks.Columns("TASKTITLE").Width = 150
+            Application.DoEvents()
+            Dim dgv As DataGridView = objMain.gdTasks.Controls.OfType(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of DataGridView)()).First()
+            Dim cell As Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns("colTASKTITLE").Index, objMain.gvTasks.FocusedRowHandle, False)
+            ' The handler logs what it cannot draw: nothing of it in the log written meanwhile.
+            Dim log As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Melranex", "DVPro_Log.log")
+            Dim logged As Long = If(IO.File.Exists(log), New IO.FileInfo(log).Length, 0)
+            Using bmp As New Bitmap(dgv.Width, dgv.Height)
+                dgv.DrawToBitmap(bmp, New Rectangle(Point.Empty, dgv.Size))
+                Dim written As String = If(IO.File.Exists(log), IO.File.ReadAllText(log).Substring(CInt(Math.Min(logged, New IO.FileInfo(log).Length))), "")
+                Assert.DoesNotContain("gvTasks_CustomDrawCell", written)
+                Dim back As Integer = bmp.GetPixel(cell.Right - 2, cell.Bottom - 2).ToArgb()
+                ' Right of the 16-pixel icon: the title's pixels.
+                Assert.Contains(Enumerable.Range(cell.X + 20, cell.Width - 22).SelectMany(Function(x) Enumerable.Range(cell.Y + 2, cell.Height - 4).Select(Function(y) bmp.GetPixel(x, y).ToArgb())), Function(c) c <> back)
+            End Using
+        Finally
+            objMain.gvTasks.OptionsView.ColumnAutoWidth = True
+            AppDocumentsTests.Exec("delete from TASK where TASKID = @p0", taskId)
+            ShowTasks()
+        End Try
+    End Sub
+
     ' C10: a reminder as tmrReminder_Tick shows it (frmReminder): snoozing makes the snooze entry
     ' (RD id) once and then moves it (UPDATESNOOZEREMINDER); Mark Done sets the task done and
     ' removes its snooze entry.
@@ -214,6 +249,56 @@ Public Class AppTasksOptionsTests
             Assert.Equal("D", AppDocumentsTests.Scalar("select STATUS from TASK where TASKID = @p0", taskId))
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", snoozeId)))
         Finally
+            AppDocumentsTests.Exec("delete from TASK where TASKTITLE = @p0", title)
+        End Try
+    End Sub
+
+    ' Item 8: a reminder that pops up while a dialog of the main window is open (New Task) and is
+    ' answered with a snooze while that dialog is the active window: the snooze entry is made and
+    ' the reminder closes.
+    <Fact>
+    Public Sub ReminderAnsweredOverADialogCloses()
+        AppDocumentsTests.Start()
+        Dim title As String = "Reminder " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim taskId As String = GetMaxNo("", "", "TK", 10)
+        Dim reminder As frmReminder = Nothing
+        Dim active As Form = Nothing
+        Dim failure As Exception = Nothing
+        Try
+            objDB.storeProcedureNonQuery("TASKMANIPULATION",
+                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
+                New ArrayList From {"INSERT", "Personal", taskId, title, Today, "N", Today, Format(Now, "HH:mm"), DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C"})
+            Driving(Of frmTask)(Sub() Task("Personal").AddTask(),
+                Sub(f)
+                    Try
+                        reminder = New frmReminder(taskId, title, Today)
+                        reminder.Show()
+                        ' The window manager keeps the input focus on the open modal window (Xvfb has none).
+                        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+                        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic
+                        Dim display As Object = x11.GetField("DisplayHandle", flags).GetValue(Nothing)
+                        Dim before As Object() = {display, IntPtr.Zero, IntPtr.Zero}
+                        x11.GetMethod("XGetInputFocus", flags).Invoke(Nothing, before)
+                        Dim focus = Sub(w As IntPtr, revert As Integer) x11.GetMethod("XSetInputFocus", flags).Invoke(Nothing, {display, w, [Enum].ToObject(x11.Assembly.GetType("System.Windows.Forms.RevertTo"), revert), IntPtr.Zero})
+                        focus(f.Handle, 0)
+                        active = Form.ActiveForm
+                        reminder.rbtnMarkDone.SelectedIndex = 1
+                        reminder.cmbSnooze.Text = "5 Mins"
+                        reminder.cmdClose.PerformClick()
+                        Application.DoEvents()
+                        focus(CType(before(1), IntPtr), CType(before(2), IntPtr).ToInt32())
+                    Catch ex As Exception
+                        failure = ex
+                    Finally
+                        f.cmdCancel.PerformClick()
+                    End Try
+                End Sub)
+            Assert.Null(failure)
+            Assert.IsType(Of frmTask)(active)
+            Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", taskId.Replace("TK", "RD"))))
+            Assert.False(Application.OpenForms.Cast(Of Form).Contains(reminder))
+        Finally
+            If reminder IsNot Nothing Then reminder.Dispose()
             AppDocumentsTests.Exec("delete from TASK where TASKTITLE = @p0", title)
         End Try
     End Sub

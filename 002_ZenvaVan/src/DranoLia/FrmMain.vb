@@ -46,7 +46,7 @@ Partial Public Class frmMain
     ''' Dim at class level declares a Private field. SolidBrush holds a GDI+ resource, so replacing
     ''' this reference without Dispose leaves the old brush alive until finalization.
     ''' </summary>
-    Dim br As System.Drawing.SolidBrush
+    Dim br As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
     Private blnpswd_notGiven As Boolean
     Private blnLOut As Boolean
     'Document Preview

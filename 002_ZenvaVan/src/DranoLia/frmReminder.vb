@@ -138,7 +138,9 @@ Public Class frmReminder
                     End If
                 End If
                 refreshPersonalTasks()
-                Me.Close()
+                ' Dispose, not Close: Mono ignores Close while a modal window of the main window is the
+                ' active one, and the reminder is answered over such a dialog too.
+                Me.Dispose()
             Else
                 ' Index 0 is "Mark Done".
                 cmdMarkDone_Click(sender, e)
@@ -222,7 +224,7 @@ Public Class frmReminder
                     objTask = Nothing
                 End If
             End If
-            Me.Close()
+            Me.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
