@@ -603,6 +603,8 @@ Public Class AppSearchLinkTests
                 If TypeOf f Is frmSearch Then f.Dispose()
             Next
             objMain.Enabled = True
+            ' The tree's root focused again, as the user leaves it (see SearchByPropertySaved).
+            objMain.trvSearch.SetFocusedNode(objMain.trvSearch.Nodes(0))
             AppDocumentsTests.Exec("delete from SAVESEARCH where SSNAME = @p0", ssName)
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try

@@ -661,33 +661,33 @@ Partial Public Class frmMain
             If IsFileFolderExist(strFileName) Then
                 ' If the file is not checked out, nothing happens and no message is shown.
                 If IsCheckOut(strFileName) Then
-                strpath = GetPath(strFileName, "N")
+                    strpath = GetPath(strFileName, "N")
 
-                dRow = objDataTable.NewRow
+                    dRow = objDataTable.NewRow
 
-                ' ID and LINKTO both hold the resolved id, which is the target for a
-                ' shortcut, while NAME keeps the list item.
-                dRow("ID") = strFileName
-                dRow("NAME") = lbDocuments.SelectedItem
-                dRow("SIZE") = objDB.cmdExecuteScalar("select filesize from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
-                dRow("LINKTO") = strFileName
-                If objCheckInCheckout.CheckIn(dRow, False, -1) Then
-                    ' The icon's second argument is 1 if the user chose to keep the file
-                    ' checked out and 0 otherwise.
-                    If FrmTempCheckIn.chkCheckout.Checked Then
-                        CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 1, False)
-                    Else
-                        CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 0, False)
+                    ' ID and LINKTO both hold the resolved id, which is the target for a
+                    ' shortcut, while NAME keeps the list item.
+                    dRow("ID") = strFileName
+                    dRow("NAME") = lbDocuments.SelectedItem
+                    dRow("SIZE") = objDB.cmdExecuteScalar("select filesize from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
+                    dRow("LINKTO") = strFileName
+                    If objCheckInCheckout.CheckIn(dRow, False, -1) Then
+                        ' The icon's second argument is 1 if the user chose to keep the file
+                        ' checked out and 0 otherwise.
+                        If FrmTempCheckIn.chkCheckout.Checked Then
+                            CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 1, False)
+                        Else
+                            CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 0, False)
+                        End If
+                        ' After a versioned check-in, the path is read again and the entry for
+                        ' its parent folder is refreshed.
+                        If blnCreateVersion Then
+                            strpath = GetPath(strFileName, "N")
+                            strarr = strpath.Split(">")
+                            EditHashTable(IO.Path.GetDirectoryName(strarr(0)), True)
+                        End If
+
                     End If
-                    ' After a versioned check-in, the path is read again and the entry for
-                    ' its parent folder is refreshed.
-                    If blnCreateVersion Then
-                        strpath = GetPath(strFileName, "N")
-                        strarr = strpath.Split(">")
-                        EditHashTable(IO.Path.GetDirectoryName(strarr(0)), True)
-                    End If
-
-                End If
                     Exit Sub
                 End If
 
@@ -732,8 +732,8 @@ Partial Public Class frmMain
                 If dtCheckedOutBy.Rows.Count > 0 Then
                     Dim strCheckedOutBy As String = dtCheckedOutBy.Rows(0).Item(0)
                     strPath = GetPath(strFileID, "N")
-                    ' The form gets the file name, "\" and the id, shows the name and stores the id.
-                    ' Example: path "12\345>Report.pdf" with id FL9 gives "Report.pdf\FL9".
+                    ' The form gets the name path, "\" and the id, shows the name and stores the id.
+                    ' Example: path "FD10\FL9>Sales\Report.pdf" with id FL9 gives "Sales\Report.pdf\FL9".
                     Dim frmRequest As New frmRequestCheckIn(strPath.Substring(strPath.LastIndexOf(">") + 1) & "\" & strFileID, strCheckedOutBy)
                     frmRequest.ShowDialog()
                     frmRequest.Dispose()
