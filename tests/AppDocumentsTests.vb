@@ -631,6 +631,46 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
+    ' Item 3: Delete on a checked-out file asks about deleting a checked-out file, on a free file
+    ' about deleting it (to the recycle bin, not "permanently"); answered No, both stay.
+    <Fact>
+    Public Sub DeletePromptsFitTheFile()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t3d" & Guid.NewGuid().ToString("N"))
+        Dim outDir As String = dir & "out"
+        Try
+            cab = NewCabinet(Unique("T3 cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
+            IO.Directory.CreateDirectory(outDir)
+            editXml("CheckoutPath", outDir & "\", False)
+            editXml("ShowCheckoutForm", "True", False)
+            editXml("checkoutfileopen", "False", False)
+            OpenFolder(cab(1), one)
+            SelectRows(one)
+            Assert.Empty(Answering(Sub() clsFile.CheckOut()))
+            Dim asked As New List(Of String)
+            For Each id As String In {one, two}
+                OpenFolder(cab(1), id)
+                SelectRows(id)
+                blnClickOnGrid = True
+                Assert.True(Driving("frmYesNo", Sub(f)
+                                                    asked.Add(DirectCast(f, frmYesNo).lblMessage.Text)
+                                                    Handler(f, "btnNo_Click")
+                                                End Sub, Sub() objMain.mnuDelete.PerformClick()))
+                Assert.Equal("N", CStr(Scalar("select FILEDELETEFLAG from CONTAINER where FILEID = @p0", id)))
+            Next
+            Assert.Equal("'one.txt' is checked out. Are you sure you want to delete it?", asked(0))
+            Assert.DoesNotContain("permanently", asked(1))
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            For Each d As String In {dir, outDir}
+                If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+            Next
+        End Try
+    End Sub
+
     ' A new version of file id as the user makes one: check out from the grid, edit the copy,
     ' check in with "new version" and a note (C5's path).
     Friend Shared Sub NewVersion(folderId As String, id As String, outDir As String, content As String, note As String)
