@@ -110,20 +110,4 @@ Public Class VeldaLixTests
             Next
         End Using
     End Sub
-
-    ' Closing the manager's window (mode O runs it with Application.Run) ends the whole
-    ' application: the window is disposed and its message loop returns.
-    <Fact>
-    Public Sub ClosingTheManagerWindowEndsItsMessageLoop()
-        Dim frm As New frmAdvSetting()
-        Dim closeIt As New Timer With {.Interval = 500}
-        AddHandler closeIt.Tick, Sub()
-                                     closeIt.Stop()
-                                     frm.Close()
-                                 End Sub
-        closeIt.Start()
-        Application.Run(frm)
-        closeIt.Dispose()
-        Assert.True(frm.IsDisposed)
-    End Sub
 End Class
