@@ -220,7 +220,8 @@ Public Class AppGridTests
         Dim cab() As String = Nothing
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "print" & Guid.NewGuid().ToString("N"))
         Dim cabName As String = "Print " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim name As String = Guid.NewGuid().ToString("N").Substring(0, 5) & ".txt"
+        ' Short enough for the Name column the page gives it (a longer name is cut with an ellipsis, as in the preview).
+        Dim name As String = "pr.txt"
         ' Where cups-pdf writes (its Out setting, ${HOME} being the user's home).
         Dim conf As String = IO.File.ReadAllLines("/etc/cups/cups-pdf.conf").Select(Function(l) l.Trim()).LastOrDefault(Function(l) l.StartsWith("Out "))
         Dim home As String = IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(u) u(0) = Environment.UserName)(5)
