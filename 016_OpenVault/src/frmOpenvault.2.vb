@@ -464,14 +464,7 @@ Partial Public Class frmOpenvault
             objDB.fbCmd.Dispose()
 
             Me.lvdrfl.Columns.Clear()
-            ' The headers belong to the details view only: Mono lays a list view with headers out
-            ' at the narrowest header's width, drawing long names over the next column.
-            If lvdrfl.View = View.Details Then
-                Me.lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
-                Me.lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
-                Me.lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
-                Me.lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
-            End If
+            AddDetailsHeaders()
 
             ' Both the text with the access-key ampersand and the text without it are accepted.
             If Me.btnOk.Text = "&Create" Or Me.btnOk.Text = "Create" Then 'create button

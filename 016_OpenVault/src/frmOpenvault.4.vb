@@ -177,17 +177,10 @@ Partial Public Class frmOpenvault
                 End If
             End If
             ' ListView.Clear also removes the columns, so the headers are rebuilt on every call
-            ' in the details view (the list view has none, see FillDrawer). This happens even when
+            ' in the details view (the list view has none, see AddDetailsHeaders). This happens even when
             ' the list right check fails.
             lvdrfl.Columns.Clear()
-            If lvdrfl.View = View.Details Then
-                With lvdrfl
-                    .Columns.Add("Name", 150, HorizontalAlignment.Left)
-                    .Columns.Add("Description", 150, HorizontalAlignment.Left)
-                    .Columns.Add("Size", 75, HorizontalAlignment.Right)
-                    .Columns.Add("Created", 150, HorizontalAlignment.Left)
-                End With
-            End If
+            AddDetailsHeaders()
             btnOk.Enabled = True
         Catch ex As Exception
             ' Errors are always logged. They are shown to the user only when show_error is set.
@@ -450,12 +443,7 @@ Partial Public Class frmOpenvault
                 dst.Dispose()
                 objDB.fbCmd.Dispose()
             End If
-            If lvdrfl.View = View.Details Then
-                lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
-                lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
-                lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
-                lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
-            End If
+            AddDetailsHeaders()
 
             ' The combo and path box are synced to the level just reached.
             imgcmbDir.Properties.Items.RemoveAt(1)

@@ -205,16 +205,23 @@ Partial Public Class frmOpenvault
 
     End Sub
 
+    ' The details view's headers. The list view has none: Mono lays a list view with headers out at
+    ' the narrowest header's width, drawing long names over the next column.
+    Private Sub AddDetailsHeaders()
+        If lvdrfl.View <> View.Details Then Return
+        lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
+        lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
+        lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
+        lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
+    End Sub
+
     Private Sub btnDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetails.Click
         Try
             ' BeginUpdate/EndUpdate suppress repainting while the view changes. Only the button
             ' for the other view is left enabled.
             lvdrfl.BeginUpdate()
-            lvdrfl.Columns.Add("Name", 150, HorizontalAlignment.Left)
-            lvdrfl.Columns.Add("Description", 150, HorizontalAlignment.Left)
-            lvdrfl.Columns.Add("Size", 75, HorizontalAlignment.Right)
-            lvdrfl.Columns.Add("Created", 150, HorizontalAlignment.Left)
             lvdrfl.View = View.Details
+            AddDetailsHeaders()
             lvdrfl.EndUpdate()
             btnDetails.Enabled = False
             btnList.Enabled = True
