@@ -231,21 +231,28 @@ namespace DevExpress.XtraEditors
             var r = new Rectangle(Padding.Left, Padding.Top, ClientSize.Width - Padding.Horizontal, ClientSize.Height - Padding.Vertical);
             var flags = TextFormatFlags.NoPadding | TextFormatFlags.NoPrefix;
             int bold = 0, italic = 0, x = r.X, y = r.Y;
-            foreach (System.Text.RegularExpressions.Match m in HtmlToken.Matches(Text))
+            var fonts = new Font[4];    // one font a style (bold 1, italic 2), made when first needed
+            try
             {
-                string t = m.Value;
-                if (m.Groups[2].Success) { int d = m.Groups[1].Value == "" ? 1 : -1; if (char.ToLower(t[t.Length - 2]) == 'b') bold += d; else italic += d; continue; }
-                if (t.Length > 1 && t[0] == '<') continue;
-                if (t[0] == '\r' || t[0] == '\n') { x = r.X; y += Font.Height; continue; }
-                bool space = t[0] == ' ' || t[0] == '\t';
-                using (var f = new Font(Font, Font.Style | (bold > 0 ? FontStyle.Bold : 0) | (italic > 0 ? FontStyle.Italic : 0)))
+                foreach (System.Text.RegularExpressions.Match m in HtmlToken.Matches(Text))
                 {
+                    string t = m.Value;
+                    if (m.Groups[2].Success) { int d = m.Groups[1].Value == "" ? 1 : -1; if (char.ToLower(t[t.Length - 2]) == 'b') bold += d; else italic += d; continue; }
+                    if (t.Length > 1 && t[0] == '<') continue;
+                    if (t[0] == '\r' || t[0] == '\n') { x = r.X; y += Font.Height; continue; }
+                    bool space = t[0] == ' ' || t[0] == '\t';
+                    int style = (bold > 0 ? 1 : 0) | (italic > 0 ? 2 : 0);
+                    var f = fonts[style] ?? (fonts[style] = new Font(Font, Font.Style | (bold > 0 ? FontStyle.Bold : 0) | (italic > 0 ? FontStyle.Italic : 0)));
                     int w = space ? TextRenderer.MeasureText(e.Graphics, "x" + t + "x", f, Size.Empty, flags).Width - TextRenderer.MeasureText(e.Graphics, "xx", f, Size.Empty, flags).Width
                         : TextRenderer.MeasureText(e.Graphics, t, f, Size.Empty, flags).Width;
                     if (x + w > r.Right && x > r.X) { x = r.X; y += Font.Height; if (space) continue; }
                     if (!space && (y == r.Y || y + Font.Height <= r.Bottom)) TextRenderer.DrawText(e.Graphics, t, f, new Point(x, y), Enabled ? ForeColor : SystemColors.GrayText, flags);
                     x += w;
                 }
+            }
+            finally
+            {
+                foreach (var f in fonts) if (f != null) f.Dispose();
             }
         }
         public bool LineVisible { get; set; }
