@@ -68,6 +68,12 @@ Public Class AppIpcTests
                End Sub
     End Function
 
+    ' The client's check-in dialog: a new version, OK.
+    Private Shared Sub CheckInAsNewVersion(f As Form)
+        DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
+        T.Handler(f, "btnOk_Click")
+    End Sub
+
     Private Shared Function Click(ribbon As Microsoft.Office.Tools.Ribbon.OfficeRibbon, name As String) As Action
         Return Sub() ribbon.Buttons.First(Function(b) b.Name = name).PerformClick()
     End Function
@@ -150,10 +156,7 @@ Public Class AppIpcTests
                 text = Sent(addIn.clsSendDVIPC)
                 Assert.Equal("ADCI?" & IO.Path.GetFullPath(dir & "\out\" & cabName & "\Memo.docx") & "?" & id & "?SV?ZENVAVAN_TO_WORD", text)
                 Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
-                           {"frmCheckin_new", Sub(f)
-                                                  DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
-                                                  T.Handler(f, "btnOk_Click")
-                                              End Sub}})
+                           {"frmCheckin_new", AddressOf CheckInAsNewVersion}})
                 Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
                 Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
                 Assert.Equal("second draft", IO.File.ReadAllText(T.StoredFile(id)))
@@ -374,10 +377,7 @@ Public Class AppIpcTests
                         Dim text As String = Sent(addIns(k).clsSendDVIPC)
                         Assert.StartsWith("ADCI?" & saved & "?" & id & "?SV?", text)
                         Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
-                                   {"frmCheckin_new", Sub(f)
-                                                          DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
-                                                          T.Handler(f, "btnOk_Click")
-                                                      End Sub}})
+                                   {"frmCheckin_new", AddressOf CheckInAsNewVersion}})
                         Assert.Equal("0" & "2", CStr(T.Scalar("select CHECKOUTFLG || VERSIONS from CONTAINER where FILEID = @p0", id)))
                         Assert.Equal("second " & name, IO.File.ReadAllText(T.StoredFile(id)))
                         Assert.StartsWith("DVCI|1|" & saved, Sent(ipc.clsSendAddinsIPC))

@@ -223,6 +223,32 @@ Public Class AppPdfTests
         End Try
     End Sub
 
+    ' The merge dialog: the other PDF (two pages) as the vault picker hands it on, all pages, at the
+    ' position of radgrpPos index position.
+    Private Shared Sub AnswerMerge(ByVal ans As Answerer, ByVal other As String, ByVal position As Integer)
+        ans.Add(Function(f) TypeOf f Is frmPdfMerge,
+                Sub(f)
+                    Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
+                    m.strfladrs = other
+                    SetField(m, "p", 2)
+                    m.btnfilename.Text = "Accounts Payable\other.pdf"
+                    m.RdgPgRng.SelectedIndex = 0
+                    m.radgrpPos.SelectedIndex = position
+                    m.btnOk.PerformClick()
+                End Sub)
+    End Sub
+
+    ' The check-in dialog: a new version, nothing kept checked out.
+    Private Shared Sub AnswerCheckInAsNewVersion(ByVal ans As Answerer)
+        ans.Add(Function(f) TypeOf f Is frmCheckin_new,
+                Sub(f)
+                    Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
+                    c.chkNewVersion.Checked = True
+                    c.chkCheckout.Checked = False
+                    c.btnOk.PerformClick()
+                End Sub)
+    End Sub
+
     ' C16: the grid's "Edit PDF" opens the checked-out copy in frmPdfEditor; another PDF is merged
     ' at the end, the current page deleted, a page moved, the last page split off into a new file of
     ' the folder, and "Check in" stores a new version (FILEVERSION row, CONTAINER page count, the
@@ -250,16 +276,7 @@ Public Class AppPdfTests
                                 Invoke(ed, "tbtnCheckin_Click", Nothing, Nothing)
                             End Sub)
                     ' The merge dialog: the other PDF as the vault picker hands it on, all pages, at the end.
-                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
-                            Sub(f)
-                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
-                                m.strfladrs = other
-                                SetField(m, "p", 2)
-                                m.btnfilename.Text = "Accounts Payable\other.pdf"
-                                m.RdgPgRng.SelectedIndex = 0
-                                m.radgrpPos.SelectedIndex = 2
-                                m.btnOk.PerformClick()
-                            End Sub)
+                    AnswerMerge(ans, other, 2)
                     ans.Add(Function(f) TypeOf f Is frmPdfDelete,
                             Sub(f)
                                 Dim d As frmPdfDelete = DirectCast(f, frmPdfDelete)
@@ -287,13 +304,7 @@ Public Class AppPdfTests
                             End Sub)
                     ans.Add(Function(f) TypeOf f Is frmAddFileFolder,
                             Sub(f) DirectCast(f, frmAddFileFolder).cmdImport.PerformClick())
-                    ans.Add(Function(f) TypeOf f Is frmCheckin_new,
-                            Sub(f)
-                                Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
-                                c.chkNewVersion.Checked = True
-                                c.chkCheckout.Checked = False
-                                c.btnOk.PerformClick()
-                            End Sub)
+                    AnswerCheckInAsNewVersion(ans)
                     ' The questions (delete the page? ...) are answered Yes.
                     ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
                     Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
@@ -321,23 +332,8 @@ Public Class AppPdfTests
         WithFocusedPdf("grid.pdf",
             Sub(folderId, fileId, other)
                 Using ans As New Answerer()
-                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
-                            Sub(f)
-                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
-                                m.strfladrs = other
-                                SetField(m, "p", 2)
-                                m.btnfilename.Text = "Accounts Payable\other.pdf"
-                                m.RdgPgRng.SelectedIndex = 0
-                                m.radgrpPos.SelectedIndex = 1
-                                m.btnOk.PerformClick()
-                            End Sub)
-                    ans.Add(Function(f) TypeOf f Is frmCheckin_new,
-                            Sub(f)
-                                Dim c As frmCheckin_new = DirectCast(f, frmCheckin_new)
-                                c.chkNewVersion.Checked = True
-                                c.chkCheckout.Checked = False
-                                c.btnOk.PerformClick()
-                            End Sub)
+                    AnswerMerge(ans, other, 1)
+                    AnswerCheckInAsNewVersion(ans)
                     ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
                     Invoke(objMain, "popmnuApndPdf_ItemClick", Nothing, Nothing)
                     Assert.Empty(ans.Errors)
@@ -378,16 +374,7 @@ Public Class AppPdfTests
                                 ps.cmbpapersize.SelectedIndex = 6
                                 ps.btnOk.PerformClick()
                             End Sub)
-                    ans.Add(Function(f) TypeOf f Is frmPdfMerge,
-                            Sub(f)
-                                Dim m As frmPdfMerge = DirectCast(f, frmPdfMerge)
-                                m.strfladrs = other
-                                SetField(m, "p", 2)
-                                m.btnfilename.Text = "Accounts Payable\other.pdf"
-                                m.RdgPgRng.SelectedIndex = 0
-                                m.radgrpPos.SelectedIndex = 0
-                                m.btnOk.PerformClick()
-                            End Sub)
+                    AnswerMerge(ans, other, 0)
                     ' A question (save the changes?) is answered No.
                     ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.No)
                     Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)

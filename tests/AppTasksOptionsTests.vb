@@ -44,6 +44,15 @@ Public Class AppTasksOptionsTests
         Return New clsTaskManipulation(taskType)
     End Function
 
+    ' A task row as the client's task forms write it (TASKMANIPULATION INSERT): type, id, title, due date,
+    ' priority, reminder date and time, recurrence, owner, member, file, status.
+    Private Shared Sub InsertTask(ParamArray values() As Object)
+        Dim args As New ArrayList From {"INSERT"}
+        args.AddRange(values)
+        objDB.storeProcedureNonQuery("TASKMANIPULATION",
+            New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"}, args)
+    End Sub
+
     Private Shared Sub FocusTask(taskId As String)
         ShowTasks()
         For i As Integer = 0 To objMain.gvTasks.RowCount - 1
@@ -116,9 +125,7 @@ Public Class AppTasksOptionsTests
             For Each choice As Integer In {0, 1}
                 For Each id As String In {taskId, taskId.Replace("TK", "RD")}
                     If CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKID = @p0", id)) = 0 Then
-                        objDB.storeProcedureNonQuery("TASKMANIPULATION",
-                            New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
-                            New ArrayList From {"INSERT", "Personal", id, title, Today, "N", DBNull.Value, DBNull.Value, "D", strUserId, DBNull.Value, DBNull.Value, "C"})
+                        InsertTask("Personal", id, title, Today, "N", DBNull.Value, DBNull.Value, "D", strUserId, DBNull.Value, DBNull.Value, "C")
                     End If
                 Next
                 FocusTask(taskId)
@@ -162,9 +169,7 @@ Public Class AppTasksOptionsTests
         AppDocumentsTests.Start()
         Dim taskId As String = GetMaxNo("", "", "TR", 10)
         Try
-            objDB.storeProcedureNonQuery("TASKMANIPULATION",
-                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
-                New ArrayList From {"INSERT", "Task Out", taskId, "Notes " & taskId, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, "UR9999", DBNull.Value, "C"})
+            InsertTask("Task Out", taskId, "Notes " & taskId, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, "UR9999", DBNull.Value, "C")
             Dim f As New frmTaskNotes(taskId, "O"c, "Member", "C"c)
             f.Show()
             For Each note As String In {"first note", "second note"}
@@ -188,9 +193,7 @@ Public Class AppTasksOptionsTests
         AppDocumentsTests.Start()
         Dim taskId As String = GetMaxNo("", "", "TK", 10)
         Try
-            objDB.storeProcedureNonQuery("TASKMANIPULATION",
-                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
-                New ArrayList From {"INSERT", "Personal", taskId, "WWWWWWWWWWWW", Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C"})
+            InsertTask("Personal", taskId, "WWWWWWWWWWWW", Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C")
             ' The narrow panel shares its width among all columns: the title column is widened.
             objMain.gvTasks.OptionsView.ColumnAutoWidth = False
             FocusTask(taskId)
@@ -226,9 +229,7 @@ Public Class AppTasksOptionsTests
         Dim taskId As String = GetMaxNo("", "", "TK", 10)
         Dim snoozeId As String = taskId.Replace("TK", "RD")
         Try
-            objDB.storeProcedureNonQuery("TASKMANIPULATION",
-                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
-                New ArrayList From {"INSERT", "Personal", taskId, title, Today, "N", Today, Format(Now, "HH:mm"), DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C"})
+            InsertTask("Personal", taskId, title, Today, "N", Today, Format(Now, "HH:mm"), DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C")
             For Each snooze As String In {"5 Mins", "2 Hrs"}
                 Dim f As New frmReminder(If(snooze = "5 Mins", taskId, snoozeId), title, Today)
                 f.Show()
@@ -265,9 +266,7 @@ Public Class AppTasksOptionsTests
         Dim active As Form = Nothing
         Dim failure As Exception = Nothing
         Try
-            objDB.storeProcedureNonQuery("TASKMANIPULATION",
-                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
-                New ArrayList From {"INSERT", "Personal", taskId, title, Today, "N", Today, Format(Now, "HH:mm"), DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C"})
+            InsertTask("Personal", taskId, title, Today, "N", Today, Format(Now, "HH:mm"), DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C")
             Driving(Of frmTask)(Sub() Task("Personal").AddTask(),
                 Sub(f)
                     Try
@@ -314,9 +313,7 @@ Public Class AppTasksOptionsTests
         Dim counted As Integer = CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKTYPE = 'Task Out' and MEMBERID = @p0 and NEWTASKFLAG = 'Y'", strUserId))
         Try
             objMain.TaskNotify.Visible = False
-            objDB.storeProcedureNonQuery("TASKMANIPULATION",
-                New ArrayList From {"command", "tasktype", "taskid", "tasktitle", "duedate", "priority", "reminderdate", "remindertime", "recurrence", "ownerid", "memberid", "fileid", "status"},
-                New ArrayList From {"INSERT", "Task Out", taskId, title, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, "UR9999", strUserId, DBNull.Value, "C"})
+            InsertTask("Task Out", taskId, title, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, "UR9999", strUserId, DBNull.Value, "C")
             objMain.tmrCheckForNewTasks_Tick(objMain, EventArgs.Empty)
             Assert.True(objMain.TaskNotify.Visible)
             Assert.Equal(counted + 1, CInt(NewTasksIn))
