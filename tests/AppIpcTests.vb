@@ -243,6 +243,25 @@ Public Class AppIpcTests
         End Try
     End Sub
 
+    ' Office's check-in while the client shows its vault's root tab (Tag "DV", as after start):
+    ' the file is checked in and the add-in is answered done.
+    <Fact>
+    Public Sub CheckInWhileTheRootTabIsShown()
+        WithVaultFile("Root.docx", Sub(cabName, cabId, id, dir)
+                                       Dim ipc As New clsIPC()
+                                       WindowMessages.SendCopyData(ipc, "ADCO?Check out File Path?12?" & id & "??ZENVAVAN_TO_WORD")
+                                       Dim out As String = Sent(ipc.clsSendAddinsIPC).Split("|"c)(2)
+                                       IO.File.WriteAllText(out, "edited in Word")
+                                       objMain.trvExplorer.SetFocusedNode(objMain.trvExplorer.FindNodeByFieldValue("Path", "DV"))
+                                       objMain.FillTabPage()
+                                       Assert.Equal("DV", CStr(objMain.tcMain.SelectedTabPage.Tag))
+                                       Acting(Sub() WindowMessages.SendCopyData(ipc, "ADCI?" & out & "?" & id & "?SN?ZENVAVAN_TO_WORD"), New Dictionary(Of String, Action(Of Form)))
+                                       Assert.Equal("DVCI|1|" & out & "|SN", Sent(ipc.clsSendAddinsIPC))
+                                       Assert.Equal("edited in Word", IO.File.ReadAllText(T.StoredFile(id)))
+                                       ipc.Dispose()
+                                   End Sub)
+    End Sub
+
     ' Excel's Check out, then Undo check-out: the workbook closes and the client frees the file.
     <Fact>
     Public Sub ExcelUndoCheckOutFreesTheFile()

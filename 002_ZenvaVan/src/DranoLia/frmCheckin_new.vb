@@ -336,11 +336,13 @@ Public Class frmCheckin_new
 
 
                             If objMain.tcMain.SelectedTabPage.Tag.ToString <> "<Search>" Then
-                                ' The temp folder name is the last 10 characters of the tab Tag. A
-                                ' Tag shorter than 10 characters throws.
-                                strPath = System.IO.Path.GetTempPath & "\Docsvault\" & objMain.tcMain.SelectedTabPage.Tag.ToString.Substring(objMain.tcMain.SelectedTabPage.Tag.ToString.Length - 10, 10)
-                                If Directory.Exists(strPath) Then
-                                    DeleteFolder(strPath)
+                                ' The temp folder name is the last 10 characters of the tab Tag;
+                                ' a shorter Tag (the root tab "DV") has no such folder.
+                                If objMain.tcMain.SelectedTabPage.Tag.ToString.Length >= 10 Then
+                                    strPath = System.IO.Path.GetTempPath & "\Docsvault\" & objMain.tcMain.SelectedTabPage.Tag.ToString.Substring(objMain.tcMain.SelectedTabPage.Tag.ToString.Length - 10, 10)
+                                    If Directory.Exists(strPath) Then
+                                        DeleteFolder(strPath)
+                                    End If
                                 End If
                             ElseIf blnScancheckin Then '20090302
                                 ' Only reached on the "<Search>" tab. A scan check-in on any other
