@@ -186,20 +186,19 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' Item 4: the Document Tasks panel (gdTasks) draws each task's title itself
-    ' (gvTasks_CustomDrawCell with the form's brush): the title cell holds text beside its icon.
+    ' Item 4: the Document Tasks panel (gdTasks) shows its one title column, and draws each task's
+    ' title itself (gvTasks_CustomDrawCell with the form's brush): the title cell holds text beside
+    ' its icon.
     <Fact>
     Public Sub DocumentTasksPanelDrawsTheTaskTitle()
         AppDocumentsTests.Start()
         Dim taskId As String = GetMaxNo("", "", "TK", 10)
         Try
             InsertTask("Personal", taskId, "WWWWWWWWWWWW", Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, strUserId, DBNull.Value, DBNull.Value, "C")
-            ' The narrow panel shares its width among all columns: the title column is widened.
-            objMain.gvTasks.OptionsView.ColumnAutoWidth = False
             FocusTask(taskId)
-            objMain.gvTasks.Columns("TASKTITLE").Width = 150
             Application.DoEvents()
             Dim dgv As DataGridView = objMain.gdTasks.Controls.OfType(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of DataGridView)()).First()
+            Assert.Equal({"colTASKTITLE"}, dgv.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.Name).ToArray())
             Dim cell As Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns("colTASKTITLE").Index, objMain.gvTasks.FocusedRowHandle, False)
             ' The handler logs what it cannot draw: nothing of it in the log written meanwhile.
             Dim log As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Melranex", "DVPro_Log.log")
@@ -213,7 +212,6 @@ Public Class AppTasksOptionsTests
                 Assert.Contains(Enumerable.Range(cell.X + 20, cell.Width - 22).SelectMany(Function(x) Enumerable.Range(cell.Y + 2, cell.Height - 4).Select(Function(y) bmp.GetPixel(x, y).ToArgb())), Function(c) c <> back)
             End Using
         Finally
-            objMain.gvTasks.OptionsView.ColumnAutoWidth = True
             AppDocumentsTests.Exec("delete from TASK where TASKID = @p0", taskId)
             ShowTasks()
         End Try

@@ -37,6 +37,7 @@ Partial Public Class frmMain
     Friend WithEvents mnuReportABug As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents AxVSPDFEditmain As AxVSPDFEditorX.AxVSPDFEdit
     Friend WithEvents ImgFlag As DevExpress.Utils.ImageCollection
+    Friend WithEvents colTASKTITLE As DevExpress.XtraGrid.Columns.GridColumn
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -265,6 +266,7 @@ Partial Public Class frmMain
         Me.cmdTask = New DevExpress.XtraEditors.SimpleButton
         Me.gdTasks = New DevExpress.XtraGrid.GridControl
         Me.gvTasks = New DevExpress.XtraGrid.Views.Grid.GridView
+        Me.colTASKTITLE = New DevExpress.XtraGrid.Columns.GridColumn
         Me.pnlTaskButtons = New DevExpress.XtraEditors.PanelControl
         Me.picMarkDone = New DevExpress.XtraEditors.PictureEdit
         Me.picDeleteTask = New DevExpress.XtraEditors.PictureEdit
@@ -2069,12 +2071,21 @@ Partial Public Class frmMain
         '
         'gvTasks
         '
+        Me.gvTasks.Columns.AddRange(New DevExpress.XtraGrid.Columns.GridColumn() {Me.colTASKTITLE})
         Me.gvTasks.GridControl = Me.gdTasks
         Me.gvTasks.Name = "gvTasks"
         Me.gvTasks.OptionsBehavior.Editable = False
         Me.gvTasks.OptionsView.ShowColumnHeaders = False
         Me.gvTasks.OptionsView.ShowGroupPanel = False
         Me.gvTasks.OptionsView.ShowIndicator = False
+        '
+        'colTASKTITLE
+        '
+        Me.colTASKTITLE.Caption = "Title"
+        Me.colTASKTITLE.FieldName = "TASKTITLE"
+        Me.colTASKTITLE.Name = "colTASKTITLE"
+        Me.colTASKTITLE.Visible = True
+        Me.colTASKTITLE.VisibleIndex = 0
         '
         'pnlTaskButtons
         '
