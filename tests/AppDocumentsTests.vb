@@ -330,6 +330,31 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
+    ' Deleting the folder its tab shows (toolbar Delete, Yes): the tab goes, and the tab left
+    ' shows the parent's grid at once.
+    <Fact>
+    Public Sub DeletingTheShownFolderShowsTheParent()
+        Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = NewCabinet(Unique("T3 cabinet"))
+            Dim name As String = Unique("Shown")
+            NewFolder(cab(1), name)
+            Dim id As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERNAME = @p0", name))
+            objMain.trvExplorer.SetFocusedNode(TreeNode(id))
+            objMain.FillTabPage()
+            blnClickOnGrid = False
+            Assert.True(Driving("frmYesNo", Sub(f) Handler(f, "btnYes_Click"), Sub() Handler(objMain, "tbtnDelete_ItemClick")))
+            Assert.Equal("Y", CStr(Scalar("select FOLDERDELETEFLAG from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+            Dim page As DevExpress.XtraTab.XtraTabPage = objMain.tcMain.SelectedTabPage
+            Assert.Equal(cab(1), CStr(page.Tag))
+            Assert.True(page.Visible)
+            Assert.Contains(page.Controls.OfType(Of DevExpress.XtraGrid.GridControl)(), Function(g) g.Visible)
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+        End Try
+    End Sub
+
     ' Source files for an import: two files and a folder holding a third one, under a new temp
     ' folder; returns the paths the picker would return.
     Friend Shared Function SourceFiles(dir As String) As ArrayList

@@ -201,6 +201,9 @@ namespace DevExpress.XtraTab
                     if (!pages.Has(base.TabPages[k])) base.TabPages.RemoveAt(k);
                 if (pending != null && base.TabPages.Contains(pending)) { sel = pending; pending = null; }
                 if (sel != null && base.TabPages.Contains(sel) && SelectedTab != sel) SelectedTab = sel;
+                // Mono's TabControl keeps the selected index, not the page, when pages go or move, and leaves the
+                // page that comes to that index hidden: the selected page is shown and the others hidden.
+                foreach (TabPage p in base.TabPages) if (p == SelectedTab) { if (!p.Visible) p.Show(); } else if (p.Visible) p.Hide();
             }
             finally { syncing--; }
             CheckSelectionChanged();
