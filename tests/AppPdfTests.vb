@@ -97,11 +97,11 @@ Public Class AppPdfTests
         End Using
     End Sub
 
-    ' Saves the PDF anew with a password (user and owner).
-    Private Shared Sub Lock(ByVal file As String, ByVal password As String)
+    ' Saves the PDF anew with a password (user, and owner unless another owner password is given).
+    Private Shared Sub Lock(ByVal file As String, ByVal password As String, Optional ByVal owner As String = Nothing)
         Using doc As PdfDocument = PdfReader.Open(file, PdfDocumentOpenMode.Modify)
             doc.SecuritySettings.UserPassword = password
-            doc.SecuritySettings.OwnerPassword = password
+            doc.SecuritySettings.OwnerPassword = If(owner, password)
             doc.Save(file)
         End Using
     End Sub
@@ -447,6 +447,48 @@ Public Class AppPdfTests
                 Assert.Empty(passwords)
                 Assert.Throws(Of PdfReaderException)(Sub() Widths(saved))
                 Assert.Equal(New List(Of Integer) From {501, 502, 301, 302, 303}, Widths(saved, "open1"))
+            End Sub)
+    End Sub
+
+    ' C16: a PDF whose owner password is another than its user password, opened with the user password,
+    ' takes a rotation and a page deletion, and Check In stores them as a new version that still needs
+    ' the user password.
+    <Fact>
+    Public Sub PdfOpenedWithItsUserPasswordIsCheckedInChanged()
+        WithFocusedPdf("owned.pdf",
+            Sub(folderId, fileId, other)
+                Lock(StoreFile(fileId), "open3", "boss3")
+                Using ans As New Answerer()
+                    ans.Add(Function(f) TypeOf f Is frmPdfPswd,
+                            Sub(f)
+                                DirectCast(f, frmPdfPswd).Textbox1.Text = "open3"
+                                DirectCast(f, frmPdfPswd).btnok.PerformClick()
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmPdfEditor AndAlso DirectCast(f, frmPdfEditor).AxVSPDFEdit1.pageCount > 0,
+                            Sub(f)
+                                Dim ed As frmPdfEditor = DirectCast(f, frmPdfEditor)
+                                Invoke(ed, "btnrotateright_ItemClick", Nothing, Nothing)
+                                ed.AxVSPDFEdit1.CurrentPage = 2
+                                Invoke(ed, "btndeletepg_ItemClick", Nothing, Nothing)
+                                Invoke(ed, "tbtnCheckin_Click", Nothing, Nothing)
+                                If ed.Visible Then ed.Close()
+                            End Sub)
+                    ans.Add(Function(f) TypeOf f Is frmPdfDelete,
+                            Sub(f)
+                                DirectCast(f, frmPdfDelete).rdgrpDelete.SelectedIndex = 0
+                                DirectCast(f, frmPdfDelete).btnOk.PerformClick()
+                            End Sub)
+                    AnswerCheckInAsNewVersion(ans)
+                    ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                    Invoke(objMain, "popEditpdfgrid_ItemClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                End Using
+                Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId)))
+                Assert.Throws(Of PdfReaderException)(Sub() Widths(StoreFile(fileId)))
+                Assert.Equal(New List(Of Integer) From {301, 303}, Widths(StoreFile(fileId), "open3"))
+                Using doc As PdfDocument = PdfReader.Open(StoreFile(fileId), "open3", PdfDocumentOpenMode.Import)
+                    Assert.Equal(90, doc.Pages(0).Rotate)
+                End Using
             End Sub)
     End Sub
 

@@ -81,7 +81,6 @@ namespace VSPDFEditorX
 
         internal void Load(string filename, string password)
         {
-            bool readOnly = false;
             try
             {
                 document = Open(filename, password, PdfDocumentOpenMode.Modify);
@@ -89,9 +88,12 @@ namespace VSPDFEditorX
             catch (PdfReaderException) when (!string.IsNullOrEmpty(password))
             {
                 // Opened with the user password only: PDFsharp changes such a file only with the owner
-                // password, so it is shown and read but not changed.
-                document = Open(filename, password, PdfDocumentOpenMode.ReadOnly);
-                readOnly = true;
+                // password, so its pages and document information go into a new document, which is changed.
+                PdfDocument source = Open(filename, password, PdfDocumentOpenMode.Import);
+                document = new PdfDocument();
+                foreach (PdfPage page in source.Pages) document.AddPage(page);
+                foreach (string key in source.Info.Elements.Keys)
+                    if (source.Info.Elements[key] is PdfString) document.Info.Elements[key] = source.Info.Elements[key];
             }
             this.password = password ?? "";
             FileName = filename;
@@ -100,7 +102,7 @@ namespace VSPDFEditorX
             // PDFsharp writes an opened file without its encryption: a file that needs its password to
             // open is saved with the password it was opened with (as user and owner password).
             user = null;
-            if (this.password.Length > 0 && !readOnly && !Opens(""))
+            if (this.password.Length > 0 && !Opens(""))
             {
                 user = owner = this.password;
                 Protect();
