@@ -9,6 +9,7 @@
 #  - the registry values the installer writes and the start reads, in Mono's registry files:
 #    HKLM and HKCU Software\Melranex\DVPro (no licence key, no trial values).
 #  - xdg-utils (the desktop's opener) and CUPS with Debian's PDF printer as the default printer.
+#  - Tahoma (Debian's fonts-wine), which the forms are laid out for, where fontconfig finds it.
 set -euo pipefail
 
 REPO="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
@@ -128,19 +129,26 @@ R="$USERHOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversio
 [ -e "$R/values.xml" ] || { mkdir -p "$R"; echo "<values></values>" > "$R/values.xml"; }
 if [ -n "${SUDO_USER:-}" ] && [ "$SUDO_USER" != root ]; then chown -R "$SUDO_USER" "$USERHOME/.mono"; fi
 
-# ---- desktop opener and PDF printer ---------------------------------------------------------
+# ---- desktop opener, PDF printer and Tahoma ---------------------------------------------------
 # Open and View hand the fetched file to Process.Start, which Mono 6.8 does not pass on to xdg-open
 # (xdg-utils): it answers "Access denied" for a document (README).
 # Print needs a printer: CUPS with Debian's PDF printer (cups-pdf) as the default printer "PDF", so a
 # print lands in a PDF file (in ~/PDF of the user who prints).
+# The forms are laid out for Tahoma: without it fontconfig gives DejaVu Sans, wider and taller, which
+# cuts captions and leaves labels blank. fonts-wine holds a Tahoma of Tahoma's metrics in Wine's own
+# folder, which fontconfig does not read: links in /usr/local/share/fonts show it.
 NEED=""
 command -v xdg-open >/dev/null || NEED="$NEED xdg-utils"
 command -v cupsd >/dev/null || NEED="$NEED cups"
 [ -e /usr/lib/cups/backend/cups-pdf ] || NEED="$NEED printer-driver-cups-pdf"
+[ -e /usr/share/wine/fonts/tahoma.ttf ] || NEED="$NEED fonts-wine"
 if [ -n "$NEED" ]; then
     export DEBIAN_FRONTEND=noninteractive
     apt-get install -y -qq $NEED >/dev/null 2>&1 || { apt-get update -qq && apt-get install -y -qq $NEED >/dev/null; }
 fi
+mkdir -p /usr/local/share/fonts/wine
+ln -sf /usr/share/wine/fonts/tahoma.ttf /usr/share/wine/fonts/tahomabd.ttf /usr/local/share/fonts/wine/
+fc-cache /usr/local/share/fonts >/dev/null 2>&1 || true
 # lpstat -r exits 0 whether or not the scheduler runs: its answer is read instead.
 cups_up() { LC_ALL=C lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
 cups_up || service cups start >/dev/null 2>&1 || /usr/sbin/cupsd || true
