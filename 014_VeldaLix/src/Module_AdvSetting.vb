@@ -133,12 +133,14 @@ Module Module_AdvSetting
                     If Not Module_AdvSetting.checkSQLServiceExists Then
                         Dim ob As New frmSetup()
                         If ob.ShowDialog = DialogResult.Cancel Then
+                            ob.Dispose()
                             End
                         End If
                     ElseIf Not Module_AdvSetting.CheckMelranexRegitryEntries() Then
 
                         Dim ob As New frmSetup()
                         If ob.ShowDialog = DialogResult.Cancel Then
+                            ob.Dispose()
                             End
                         End If
                     Else
@@ -196,9 +198,11 @@ Module Module_AdvSetting
 
                         End Try
 
+                        ob.Dispose()
                         End
                     End If
 
+                    ob.Dispose()
                     End
 
                 ElseIf (cmdPara(0) = "P") Then  'CALLED FROM SETUP TO CHNAGE SA PWD WHEN SQL INSTANCE IS BY US
@@ -207,6 +211,7 @@ Module Module_AdvSetting
 
                     Dim ob As New frmChangeSapwd()
                     If ob.ShowDialog = DialogResult.Cancel Then
+                        ob.Dispose()
                         End
                     End If
                     Stop_Service(Service.All)
@@ -387,6 +392,7 @@ Module Module_AdvSetting
                         Start_Service(Service.All, True)
                     Else
                         Stop_Service(Service.All, True)
+                        ob.Dispose()
                         End
                     End If
                 End If
