@@ -8,11 +8,15 @@ Public Class VeldaLixTests
     Implements IDisposable
 
     ' The program's own message boxes (no WMI under Mono, licence notices) are closed as they open,
-    ' while a test of this class runs.
+    ' while a test of this class runs; their texts are kept in shown.
     Private WithEvents closer As New Timer With {.Interval = 200}
+    Private ReadOnly shown As New List(Of String)
     Private Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name = "MessageBoxForm" Then f.Close()
+            If f.GetType().Name = "MessageBoxForm" Then
+                shown.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                f.Close()
+            End If
         Next
     End Sub
 
@@ -36,6 +40,55 @@ Public Class VeldaLixTests
         Assert.Equal("Your trial period has expired. Please activate Melranex.", Module_AdvSetting.Message("LC9"))
         Assert.NotNull(Module_AdvSetting.newImage)
         Assert.NotNull(Module_AdvSetting.objSerMan)
+    End Sub
+
+    ' Mode P (frmChangeSapwd): OK with no password shows its message, Cancel then ends the program
+    ' (End), and the process ends cleanly. A message box still owned by an undisposed dialog at exit is
+    ' taken from it by its finalizer, which lays the dialog out, at times after the fonts' finalizers:
+    ' a GDI+ error, exit code 255. End ends the whole process: the mode runs in a runner of its own (no
+    ' app domain), which runs this test with VELDALIX_MODE=P and tells at exit what the dialog owns.
+    <Fact>
+    Public Sub ModePEndsCleanlyWhenCancelledAfterItsMessage()
+        If Environment.GetEnvironmentVariable("VELDALIX_MODE") = "P" Then
+            Dim dlg As frmChangeSapwd = Nothing
+            Dim answer As New Timer With {.Interval = 300}
+            AddHandler answer.Tick, Sub()
+                                        dlg = Application.OpenForms.OfType(Of frmChangeSapwd)().FirstOrDefault()
+                                        If dlg Is Nothing Then Return
+                                        answer.Stop()
+                                        dlg.btnOk.PerformClick()
+                                        dlg.btnCancel.PerformClick()
+                                    End Sub
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Console.WriteLine("owned at exit: " & dlg.OwnedForms.Length)
+            answer.Start()
+            Module_AdvSetting.main(New String() {"P"})
+            Return
+        End If
+        Dim psi As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" -noshadow -parallel none -appdomains denied -method Tests.VeldaLixTests.ModePEndsCleanlyWhenCancelledAfterItsMessage",
+                                                              Environment.GetCommandLineArgs()(0), GetType(VeldaLixTests).Assembly.Location)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        psi.EnvironmentVariables("VELDALIX_MODE") = "P"
+        Using p As Process = Process.Start(psi)
+            Dim output As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
+            If Not p.WaitForExit(120000) Then p.Kill()
+            Assert.Contains("owned at exit: 0", output.Result)
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
+    ' Services > Change (frmSrvChangeLogon): a password and a confirmation that differ are refused
+    ' with a message that says so, and the dialog stays open.
+    <Fact>
+    Public Sub TheLogonChangeRefusesAPasswordUnlikeItsConfirmation()
+        Module_AdvSetting.main(New String() {"-"})
+        Using frm As New frmSrvChangeLogon("MelranexOCRPro", "ocrservice")
+            frm.Show()
+            frm.rgLocalAccount.SelectedIndex = 1
+            frm.txtPwd.Text = "abc"
+            frm.txtConPwd.Text = "xyz"
+            frm.btnOK.PerformClick()
+            Assert.Equal(New String() {"The password and the confirmation do not match."}, shown.ToArray())
+            Assert.Equal(DialogResult.None, frm.DialogResult)
+        End Using
     End Sub
 
     ' Licence: with no activation the trial of this machine counts as over, and keys that break
