@@ -37,6 +37,7 @@ namespace DevExpress.XtraEditors
         public XtraForm()
         {
             lookAndFeel = new UserLookAndFeel(this);
+            base.Font = AppearanceObject.DefaultFont;
             appearance.Changed += (s, e) => AppearanceApply.To(this, appearance);
         }
         public AppearanceObject Appearance { get { return appearance; } }
@@ -63,6 +64,7 @@ namespace DevExpress.XtraEditors
         public XtraUserControl()
         {
             lookAndFeel = new UserLookAndFeel(this);
+            base.Font = AppearanceObject.DefaultFont;
             appearance.Changed += (s, e) => AppearanceApply.To(this, appearance);
         }
         public AppearanceObject Appearance { get { return appearance; } }
@@ -246,7 +248,10 @@ namespace DevExpress.XtraEditors
                     int w = space ? TextRenderer.MeasureText(e.Graphics, "x" + t + "x", f, Size.Empty, flags).Width - TextRenderer.MeasureText(e.Graphics, "xx", f, Size.Empty, flags).Width
                         : TextRenderer.MeasureText(e.Graphics, t, f, Size.Empty, flags).Width;
                     if (x + w > r.Right && x > r.X) { x = r.X; y += Font.Height; if (space) continue; }
-                    if (!space && (y == r.Y || y + Font.Height <= r.Bottom)) TextRenderer.DrawText(e.Graphics, t, f, new Point(x, y), Enabled ? ForeColor : SystemColors.GrayText, flags);
+                    // Mono clips a NoPadding draw to the measured box, which cuts a last letter's overhang: drawn padded,
+                    // moved left by the padding.
+                    int pad = (TextRenderer.MeasureText(e.Graphics, t, f, Size.Empty, TextFormatFlags.NoPrefix).Width - w) / 2;
+                    if (!space && (y == r.Y || y + Font.Height <= r.Bottom)) TextRenderer.DrawText(e.Graphics, t, f, new Point(x - pad, y), Enabled ? ForeColor : SystemColors.GrayText, TextFormatFlags.NoPrefix);
                     x += w;
                 }
             }

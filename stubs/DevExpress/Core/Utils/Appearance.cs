@@ -86,7 +86,7 @@ namespace DevExpress.Utils
         public Color BackColor2 { get { return backColor2; } set { backColor2 = value; OnChanged(); } }
         public Color ForeColor { get { return foreColor; } set { foreColor = value; Options.UseForeColor = !value.IsEmpty; OnChanged(); } }
         public Color BorderColor { get { return borderColor; } set { borderColor = value; Options.UseBorderColor = !value.IsEmpty; OnChanged(); } }
-        public Font Font { get { return font ?? ParentAppearance?.Font ?? Control_DefaultFont; } set { font = value; Options.UseFont = value != null; OnChanged(); } }
+        public Font Font { get { return font ?? ParentAppearance?.Font ?? DefaultFont; } set { font = value; Options.UseFont = value != null; OnChanged(); } }
         public Image Image { get { return image; } set { image = value; Options.UseImage = value != null; OnChanged(); } }
         public ContentAlignment ImageAlign { get; set; }
         public int ImageIndex { get; set; } = -1;
@@ -96,7 +96,8 @@ namespace DevExpress.Utils
         public TextOptions TextOptions { get; private set; }
         public string Name { get; set; }
 
-        static Font Control_DefaultFont { get { return System.Windows.Forms.Control.DefaultFont; } }
+        /// <summary>DevExpress's own default font (Tahoma 8.25), which the forms are laid out for.</summary>
+        public static Font DefaultFont { get; } = new Font("Tahoma", 8.25f);
         public bool HasFont { get { return font != null; } }
 
         public Brush GetForeBrush(Drawing.GraphicsCache cache) { return new SolidBrush(ForeColor.IsEmpty ? SystemColors.ControlText : ForeColor); }
