@@ -214,10 +214,10 @@ Partial Public Class frmScanner
 			OptimizeMemory()
 
 			If blnApndflg Then
-				EditHashTable(GetFileName(objMain.trvExplorer.FocusedNode.Item("Path")), True)
+				EditHashTable(Path.GetFileName(objMain.trvExplorer.FocusedNode.Item("Path")), True)
 
 			ElseIf rdgnew_apndScan.SelectedIndex = 1 Then
-				EditHashTable(GetFileName(GetFileName(strFullParentIDPath)), True)
+				EditHashTable(Path.GetFileName(Path.GetDirectoryName(strFullParentIDPath)), True)
 			Else
 				EditHashTable(objMain.trvExplorer.FocusedNode.Tag, True)
 
@@ -233,15 +233,15 @@ Partial Public Class frmScanner
 						' "Ca&ncel" means a scan is in progress. Changing either caption text
 						' breaks these checks and the toggle in cmdScan_Click.
 						If cmdScan.Text = "&Scan" And cmdSave.Enabled = False Then
-							UndoCheckout_fromScanner(GetFileName(strFullParentIDPath))
+							UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
 						ElseIf cmdScan.Text = "Ca&ncel" And cmdSave.Enabled = True Then
-							UndoCheckout_fromScanner(GetFileName(strFullParentIDPath))
+							UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
 						End If
 					ElseIf rdgnew_apndScan.SelectedIndex = 1 And cmdflname.Text <> "" Then
 						If cmdScan.Text = "&Scan" And cmdSave.Enabled = False Then
-							UndoCheckout_fromScanner(GetFileName(strFullParentIDPath))
+							UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
 						ElseIf cmdScan.Text = "Ca&ncel" And cmdSave.Enabled = True Then
-							UndoCheckout_fromScanner(GetFileName(strFullParentIDPath))
+							UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
 						End If
 					End If
 				Else
@@ -249,11 +249,11 @@ Partial Public Class frmScanner
 					' set, so it gates the undo.
 					If rdgnew_apndScan.SelectedIndex = 1 Then
 						If strApndFileId IsNot Nothing Then
-							UndoCheckout_fromScanner(GetFileName(strFullParentIDPath))
+							UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
 						End If
 					End If
 				End If
-				EditHashTable(GetFileName(objMain.trvExplorer.FocusedNode.Item("Path")), True)
+				EditHashTable(Path.GetFileName(objMain.trvExplorer.FocusedNode.Item("Path")), True)
 				Me.Close()
 			End If
 
@@ -362,8 +362,8 @@ Partial Public Class frmScanner
 				' Clearing strApndFileId after the undo stops cmdClose_Click from undoing the same
 				' checkout again, because it checks that field for the new/append radio path.
 				If blnApndflg Or rdgnew_apndScan.SelectedIndex = 1 Then
-					If IsCheckOut(GetFileName(strFullParentIDPath)) = True Then
-						UndoCheckout_fromScanner(GetFileName(strFullParentIDPath))
+					If IsCheckOut(Path.GetFileName(strFullParentIDPath)) = True Then
+						UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
 						strApndFileId = Nothing
 					End If
 					cmdflname.Enabled = True
@@ -487,7 +487,7 @@ Partial Public Class frmScanner
 
 				' Folder profiles come back default first, so item 0 becomes the selected profile.
 				' A folder with no profiles makes Item(0) throw, and the grid is then not filled.
-				readerProfile = objDB.cmdExecuteReader("Select pf.Profileid,pf.Profilename from Profile pf,folderprofile fp where (fp.folderid='" & Replace(GetFileName(strPTag), "'", "''") & "') and (pf.profileid = fp.profileid) order by fp.defaultprofile desc")
+				readerProfile = objDB.cmdExecuteReader("Select pf.Profileid,pf.Profilename from Profile pf,folderprofile fp where (fp.folderid='" & Replace(Path.GetFileName(strPTag), "'", "''") & "') and (pf.profileid = fp.profileid) order by fp.defaultprofile desc")
 				cmbProfile.Properties.Items.Clear()
 				Do While readerProfile.Read()
 					cmbProfile.Properties.Items.Add(New DataItem(readerProfile.GetValue(readerProfile.GetOrdinal("PROFILENAME")), readerProfile.GetValue(readerProfile.GetOrdinal("PROFILEID")), Nothing))
