@@ -6,7 +6,8 @@ Imports PdfSharp.Pdf.IO
 
 ' 002 App, job C17 (scanning) through the main window's toolbar Scan (tbtnScan_ItemClick) on a
 ' cabinet of its own, the scanner's own handlers and the files it stores. The scanner is EZTwain's
-' device stand-in (plain letter pages). Needs the install step, Firebird, Xvfb and MONO_IOMAP=all.
+' device stand-in (plain pages of the paper size set). Needs the install step, Firebird, Xvfb and
+' MONO_IOMAP=all.
 <Collection("DVPro client")>
 Public Class AppScanTests
 
@@ -98,6 +99,7 @@ Public Class AppScanTests
             Scan(cab(0), 2, Sub(sc)
                                 sc.txtflname.Text = "tiffscan"
                                 sc.cmbFileFormat.SelectedIndex = 1
+                                sc.cmbPaperSize.SelectedItem = "Paper US Letter"
                             End Sub)
             Dim fileId As String = AppDocumentsTests.FileId(cab(1), "tiffscan.tif")
             Assert.NotNull(fileId)
@@ -114,22 +116,25 @@ Public Class AppScanTests
         End Try
     End Sub
 
-    ' Letter pages scanned into a PDF are letter pages (612 x 792 points).
+    ' Pages scanned into a PDF on the paper size chosen are of that size: A4 is 595 x 842 points.
+    ' The choice is kept in the settings, so it is put back.
     <Fact>
-    Public Sub PdfScanOfLetterPagesHasLetterPages()
+    Public Sub PdfScanHasPagesOfThePaperSizeChosen()
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
+        Dim oldPaper As String = getXml("scanpapersize")
         Try
             cab = AppDocumentsTests.NewCabinet("C17 pdf " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Scan(cab(0), 2, Sub(sc)
-                                sc.txtflname.Text = "letterscan"
+                                sc.txtflname.Text = "a4scan"
                                 sc.cmbFileFormat.SelectedIndex = 2
-                                Assert.Equal("Paper US Letter", sc.cmbPaperSize.Text)
+                                sc.cmbPaperSize.SelectedItem = "Paper A4 Letter"
                             End Sub)
-            Dim fileId As String = AppDocumentsTests.FileId(cab(1), "letterscan.pdf")
+            Dim fileId As String = AppDocumentsTests.FileId(cab(1), "a4scan.pdf")
             Assert.NotNull(fileId)
-            Assert.Equal({"612x792", "612x792"}, PageSizes(Stored(fileId)))
+            Assert.Equal({"595x842", "595x842"}, PageSizes(Stored(fileId)))
         Finally
+            editXml("scanpapersize", oldPaper)
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub
@@ -157,7 +162,8 @@ Public Class AppScanTests
                                     sc.rdgnew_apndScan.SelectedIndex = 1
                                     AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
                                     Assert.Equal("bills.pdf", sc.cmdflname.Text)
-                                    End Sub)
+                                    sc.cmbPaperSize.SelectedItem = "Paper US Letter"
+                                End Sub)
                 Assert.Empty(ans.Errors)
             End Using
             Assert.Equal({"bills.pdf"}, listed)

@@ -33,6 +33,16 @@ public static class EZTwain
     static int lastError;
     static double resolution = 200;
     static int pixelType = (int)ScanType.Color;
+    static SizeF paper = new SizeF(8.5f, 11f); // inches; the device starts on US Letter
+
+    // Paper sizes in inches by the codes the client's SetPageSize passes (its size list in order, from 1):
+    // A4, B5 (JIS), US Letter, US Legal, A5, B4, B6, US Ledger, US Executive, A3.
+    static readonly SizeF[] papers =
+    {
+        new SizeF(210 / 25.4f, 297 / 25.4f), new SizeF(182 / 25.4f, 257 / 25.4f), new SizeF(8.5f, 11f), new SizeF(8.5f, 14f),
+        new SizeF(148 / 25.4f, 210 / 25.4f), new SizeF(250 / 25.4f, 353 / 25.4f), new SizeF(125 / 25.4f, 176 / 25.4f),
+        new SizeF(11f, 17f), new SizeF(7.25f, 10.5f), new SizeF(297 / 25.4f, 420 / 25.4f),
+    };
 
     // File formats answered by FormatOfFile.
     public const int FF_TIFF = 0, FF_BMP = 2, FF_JPEG = 4, FF_PNG = 7, FF_PDF = 10, FF_UNKNOWN = -1;
@@ -86,7 +96,7 @@ public static class EZTwain
     public static void SetHideUI(bool hide) { }
     public static void SetCurrentResolution(double dpi) { resolution = dpi; }
     public static void SetCurrentPixelType(int type) { pixelType = type; }
-    public static void SetPaperSize(int size) { }
+    public static void SetPaperSize(int size) { if (size >= 1 && size <= papers.Length) paper = papers[size - 1]; }
     public static void SetBrightness(double value) { }
     public static void SetContrast(double value) { }
     public static void SetThreshold(double value) { }
@@ -97,12 +107,12 @@ public static class EZTwain
     public static bool IsFeederLoaded() => false;
     public static void SetMultiTransfer(bool on) { }
 
-    /// <summary>Yields one plain white letter-size page at the chosen resolution; the source then has no more pages.</summary>
+    /// <summary>Yields one plain white page of the chosen paper size at the chosen resolution; the source then has no more pages.</summary>
     public static IntPtr Acquire(IntPtr hwnd) => AcquireNative(hwnd, 0);
 
     public static IntPtr AcquireNative(IntPtr hwnd, int mode)
     {
-        int w = (int)(8.5 * resolution / 2), h = (int)(11 * resolution / 2);
+        int w = (int)Math.Round(paper.Width * resolution / 2), h = (int)Math.Round(paper.Height * resolution / 2);
         var bmp = new Bitmap(w, h, PixelFormat.Format24bppRgb);
         using (var g = Graphics.FromImage(bmp)) g.Clear(Color.White);
         bmp.SetResolution((float)resolution / 2, (float)resolution / 2);
