@@ -248,10 +248,8 @@ namespace DevExpress.XtraEditors
                     int w = space ? TextRenderer.MeasureText(e.Graphics, "x" + t + "x", f, Size.Empty, flags).Width - TextRenderer.MeasureText(e.Graphics, "xx", f, Size.Empty, flags).Width
                         : TextRenderer.MeasureText(e.Graphics, t, f, Size.Empty, flags).Width;
                     if (x + w > r.Right && x > r.X) { x = r.X; y += Font.Height; if (space) continue; }
-                    // Mono clips a NoPadding draw to the measured box, which cuts a last letter's overhang: drawn padded,
-                    // moved left by the padding.
-                    int pad = (TextRenderer.MeasureText(e.Graphics, t, f, Size.Empty, TextFormatFlags.NoPrefix).Width - w) / 2;
-                    if (!space && (y == r.Y || y + Font.Height <= r.Bottom)) TextRenderer.DrawText(e.Graphics, t, f, new Point(x - pad, y), Enabled ? ForeColor : SystemColors.GrayText, TextFormatFlags.NoPrefix);
+                    // Drawn unclipped: Mono clips to the measured box, which cuts a last letter's overhang.
+                    if (!space && (y == r.Y || y + Font.Height <= r.Bottom)) TextRenderer.DrawText(e.Graphics, t, f, new Point(x, y), Enabled ? ForeColor : SystemColors.GrayText, flags | TextFormatFlags.NoClipping);
                     x += w;
                 }
             }
