@@ -526,8 +526,10 @@ namespace DevExpress.XtraEditors.Repository
     {
         public RepositoryItemSpinEdit() { Increment = 1; }
         protected override void AddDefaultButtons() { Buttons.Add(new EditorButton(ButtonPredefines.SpinUp)); }
-        public decimal MinValue { get; set; }
-        public decimal MaxValue { get; set; }
+        decimal minValue, maxValue;
+        /// <summary>The limits reach the editor whenever they are set (the designer sets them after the buttons).</summary>
+        public decimal MinValue { get { return minValue; } set { minValue = value; OnPropertiesChanged(); } }
+        public decimal MaxValue { get { return maxValue; } set { maxValue = value; OnPropertiesChanged(); } }
         public decimal Increment { get; set; }
         public bool IsFloatValue { get; set; }
         public SpinStyles SpinStyle { get; set; }
