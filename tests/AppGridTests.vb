@@ -211,6 +211,43 @@ Public Class AppGridTests
         End Try
     End Sub
 
+    ' Item 7: File > Print of the grid (landscape, as it prints): the preview shows a landscape
+    ' page, wider than high, on which the footer stands in the bottom margin.
+    <Fact>
+    Public Sub PrintPreviewShowsTheLandscapePage()
+        Start()
+        Dim preview As Form = Nothing
+        Try
+            Dim before As List(Of Form) = Application.OpenForms.OfType(Of Form)().ToList()
+            Docs.Handler(objMain, "mnuPrint_ItemClick")
+            preview = Application.OpenForms.OfType(Of Form)().Except(before).OfType(Of DevExpress.XtraPrinting.Preview.PrintPreviewFormEx)().Single()
+            Application.DoEvents()
+            Dim pc As Control = CType(preview, DevExpress.XtraPrinting.Preview.PrintPreviewFormEx).PrintControl
+            Using bmp As New Bitmap(pc.Width, pc.Height)
+                pc.DrawToBitmap(bmp, New Rectangle(Point.Empty, pc.Size))
+                ' The page: the white pixels' bounds; the footer: the lowest dark pixel on it.
+                Dim white As New List(Of Point)
+                Dim lowest As Integer = -1
+                For y As Integer = 0 To bmp.Height - 1
+                    For x As Integer = 0 To bmp.Width - 1
+                        Dim c As Color = bmp.GetPixel(x, y)
+                        If c.R > 250 AndAlso c.G > 250 AndAlso c.B > 250 Then white.Add(New Point(x, y))
+                    Next
+                Next
+                Dim page As Rectangle = Rectangle.FromLTRB(white.Min(Function(p) p.X), white.Min(Function(p) p.Y), white.Max(Function(p) p.X) + 1, white.Max(Function(p) p.Y) + 1)
+                For y As Integer = page.Top To page.Bottom - 1
+                    For x As Integer = page.Left To page.Right - 1
+                        If bmp.GetPixel(x, y).GetBrightness() < 0.5 Then lowest = y
+                    Next
+                Next
+                Assert.True(page.Width > page.Height, "page " & page.ToString())
+                Assert.True(lowest > page.Top + page.Height * 0.85, "footer at " & lowest & " on " & page.ToString())
+            End Using
+        Finally
+            If preview IsNot Nothing Then preview.Dispose()
+        End Try
+    End Sub
+
     ' C4: File > Print of a folder's grid: the preview's Print, answered in the print dialog, prints
     ' to the default printer (a CUPS PDF printer); the printed PDF holds the grid's file name and
     ' the page header and footer, as the preview shows them.
