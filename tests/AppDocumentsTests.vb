@@ -515,10 +515,7 @@ Public Class AppDocumentsTests
             cab = NewCabinet(Unique("C5 cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
-            IO.Directory.CreateDirectory(outDir)
-            editXml("CheckoutPath", outDir & "\", False)
-            editXml("ShowCheckoutForm", "True", False)
-            editXml("checkoutfileopen", "False", False)
+            UseCheckoutFolder(outDir)
             OpenFolder(cab(1), one)
             SelectRows(one, two)
             Dim ok As Boolean
@@ -615,10 +612,7 @@ Public Class AppDocumentsTests
             cab = NewCabinet(Unique("T1 cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt")
-            IO.Directory.CreateDirectory(outDir)
-            editXml("CheckoutPath", outDir & "\", False)
-            editXml("ShowCheckoutForm", "True", False)
-            editXml("checkoutfileopen", "False", False)
+            UseCheckoutFolder(outDir)
             ' The Tasks tab as its Personal tab leaves the task tree.
             objMain.trvTask.FocusedNode = objMain.trvTask.Nodes(0)
             objMain.documents = New ArrayList From {"\" & one}
@@ -668,10 +662,7 @@ Public Class AppDocumentsTests
             cab = NewCabinet(Unique("T3 cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
-            IO.Directory.CreateDirectory(outDir)
-            editXml("CheckoutPath", outDir & "\", False)
-            editXml("ShowCheckoutForm", "True", False)
-            editXml("checkoutfileopen", "False", False)
+            UseCheckoutFolder(outDir)
             OpenFolder(cab(1), one)
             SelectRows(one)
             Assert.Empty(Answering(Sub() clsFile.CheckOut()))
@@ -696,13 +687,18 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
-    ' A new version of file id as the user makes one: check out from the grid, edit the copy,
-    ' check in with "new version" and a note (C5's path).
-    Friend Shared Sub NewVersion(folderId As String, id As String, outDir As String, content As String, note As String)
+    ' Check-outs go to outDir (made here), with the check-out form shown and the file not opened.
+    Friend Shared Sub UseCheckoutFolder(outDir As String)
         IO.Directory.CreateDirectory(outDir)
         editXml("CheckoutPath", outDir & "\", False)
         editXml("ShowCheckoutForm", "True", False)
         editXml("checkoutfileopen", "False", False)
+    End Sub
+
+    ' A new version of file id as the user makes one: check out from the grid, edit the copy,
+    ' check in with "new version" and a note (C5's path).
+    Friend Shared Sub NewVersion(folderId As String, id As String, outDir As String, content As String, note As String)
+        UseCheckoutFolder(outDir)
         OpenFolder(folderId, id)
         SelectRows(id)
         Answering(Sub() clsFile.CheckOut())

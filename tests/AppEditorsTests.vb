@@ -1,7 +1,6 @@
 Imports Xunit
 Imports DranoLia
 Imports DranoLia.MainModule
-Imports PdfSharp.Pdf
 Imports Docs = Tests.AppDocumentsTests
 
 ' 002 App: the number editors (SpinEdit) of the client's forms, a number typed into them, driven
@@ -24,14 +23,7 @@ Public Class AppEditorsTests
         Dim file As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "del" & Guid.NewGuid().ToString("N") & ".pdf")
         Dim ed As frmPdfEditor = Nothing
         Try
-            Using doc As New PdfDocument()
-                For Each w As Integer In {401, 402, 403, 404}
-                    Dim pg As PdfPage = doc.AddPage()
-                    pg.Width = PdfSharp.Drawing.XUnit.FromPoint(w)
-                    pg.Height = PdfSharp.Drawing.XUnit.FromPoint(800)
-                Next
-                doc.Save(file)
-            End Using
+            AppPdfTests.MakePdf(file, 401, 402, 403, 404)
             ed = New frmPdfEditor("FL_EDITORS", file)
             ed.Show()
             Application.DoEvents()

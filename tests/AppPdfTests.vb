@@ -65,7 +65,7 @@ Public Class AppPdfTests
     End Sub
 
     ' A PDF whose pages are told apart by their widths (points).
-    Private Shared Sub MakePdf(ByVal file As String, ByVal ParamArray widths() As Integer)
+    Friend Shared Sub MakePdf(ByVal file As String, ByVal ParamArray widths() As Integer)
         Using doc As New PdfDocument()
             For Each w As Integer In widths
                 Dim pg As PdfPage = doc.AddPage()
@@ -204,22 +204,33 @@ Public Class AppPdfTests
     ' body gets the folder, the file id and the other PDF, and all of it is taken back after.
     Private Shared Sub WithFocusedPdf(ByVal name As String, ByVal body As Action(Of String, String, String))
         AppDocumentsTests.Start()
-        Dim folderId As String = Nothing
-        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "pdfco" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        WithCheckoutFolder(Sub(checkoutDir)
+                               Dim folderId As String = Nothing
+                               Try
+                                   folderId = NewFolder()
+                                   Dim fileId As String = NewPdfInFolder(folderId, name, 301, 302, 303)
+                                   Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
+                                   MakePdf(other, 401, 402)
+                                   FocusFileRow(folderId, fileId)
+                                   body(folderId, fileId, other)
+                               Finally
+                                   If folderId IsNot Nothing Then RemoveTryData(folderId)
+                               End Try
+                           End Sub)
+    End Sub
+
+    ' A temporary folder as CheckoutPath while body runs (body gets the folder); the setting is put back
+    ' and the folder deleted after.
+    Friend Shared Sub WithCheckoutFolder(ByVal body As Action(Of String))
+        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "co" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Dim oldCheckout As String = getXml("CheckoutPath")
         Try
             System.IO.Directory.CreateDirectory(checkoutDir)
             editXml("CheckoutPath", checkoutDir & "\")
-            folderId = NewFolder()
-            Dim fileId As String = NewPdfInFolder(folderId, name, 301, 302, 303)
-            Dim other As String = System.IO.Path.Combine(checkoutDir, "other.pdf")
-            MakePdf(other, 401, 402)
-            FocusFileRow(folderId, fileId)
-            body(folderId, fileId, other)
+            body(checkoutDir)
         Finally
             editXml("CheckoutPath", oldCheckout)
             If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
-            If folderId IsNot Nothing Then RemoveTryData(folderId)
         End Try
     End Sub
 

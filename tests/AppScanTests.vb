@@ -144,35 +144,31 @@ Public Class AppScanTests
     <Fact>
     Public Sub AppendPickerChoosesTheFileAndTheScanIsAppended()
         AppDocumentsTests.Start()
-        Dim cab() As String = Nothing
-        Dim cabName As String = "C17 append " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "scanco" & Guid.NewGuid().ToString("N").Substring(0, 6))
-        Dim oldCheckout As String = getXml("CheckoutPath")
-        Dim listed As New List(Of String)
-        Try
-            System.IO.Directory.CreateDirectory(checkoutDir)
-            editXml("CheckoutPath", checkoutDir & "\")
-            cab = AppDocumentsTests.NewCabinet(cabName)
-            Dim fileId As String = VaultPdf(cab(1))
-            Using ans As New AppPdfTests.Answerer()
-                PickBills(ans, cabName, listed)
-                ' The check-in options (new version) are taken as they are.
-                ans.Add(Function(f) TypeOf f Is frmCheckin_new, Sub(f) AppDocumentsTests.Handler(f, "btnOk_Click"))
-                Scan(cab(0), 1, Sub(sc)
-                                    sc.rdgnew_apndScan.SelectedIndex = 1
-                                    AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
-                                    Assert.Equal("bills.pdf", sc.cmdflname.Text)
-                                    sc.cmbPaperSize.SelectedItem = "Paper US Letter"
-                                End Sub)
-                Assert.Empty(ans.Errors)
-            End Using
-            Assert.Equal({"bills.pdf"}, listed)
-            Assert.Equal({"301x792", "302x792", "612x792"}, PageSizes(Stored(fileId)))
-        Finally
-            editXml("CheckoutPath", oldCheckout)
-            If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
-            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
-        End Try
+        AppPdfTests.WithCheckoutFolder(Sub(checkoutDir)
+                                       Dim cab() As String = Nothing
+                                       Dim cabName As String = "C17 append " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                                       Dim listed As New List(Of String)
+                                       Try
+                                           cab = AppDocumentsTests.NewCabinet(cabName)
+                                           Dim fileId As String = VaultPdf(cab(1))
+                                           Using ans As New AppPdfTests.Answerer()
+                                               PickBills(ans, cabName, listed)
+                                               ' The check-in options (new version) are taken as they are.
+                                               ans.Add(Function(f) TypeOf f Is frmCheckin_new, Sub(f) AppDocumentsTests.Handler(f, "btnOk_Click"))
+                                               Scan(cab(0), 1, Sub(sc)
+                                                                   sc.rdgnew_apndScan.SelectedIndex = 1
+                                                                   AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
+                                                                   Assert.Equal("bills.pdf", sc.cmdflname.Text)
+                                                                   sc.cmbPaperSize.SelectedItem = "Paper US Letter"
+                                                               End Sub)
+                                               Assert.Empty(ans.Errors)
+                                           End Using
+                                           Assert.Equal({"bills.pdf"}, listed)
+                                           Assert.Equal({"301x792", "302x792", "612x792"}, PageSizes(Stored(fileId)))
+                                       Finally
+                                           AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+                                       End Try
+                                       End Sub)
     End Sub
 
     ' Append: the PDF the "..." picker names is checked out; Cancel after a scan gives it back, and
@@ -180,53 +176,49 @@ Public Class AppScanTests
     <Fact>
     Public Sub CancelOrCloseAfterAppendPickChecksTheFileBackIn()
         AppDocumentsTests.Start()
-        Dim cab() As String = Nothing
-        Dim cabName As String = "C17 undo " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim checkoutDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "scanco" & Guid.NewGuid().ToString("N").Substring(0, 6))
-        Dim oldCheckout As String = getXml("CheckoutPath")
-        Dim flags As New List(Of String)
-        Try
-            System.IO.Directory.CreateDirectory(checkoutDir)
-            editXml("CheckoutPath", checkoutDir & "\")
-            cab = AppDocumentsTests.NewCabinet(cabName)
-            Dim fileId As String = VaultPdf(cab(1))
-            Dim flag As Func(Of String) = Function() CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId))
-            objMain.trvExplorer.SetFocusedNode(AppDocumentsTests.TreeNode(cab(0)))
-            Using ans As New AppPdfTests.Answerer()
-                PickBills(ans, cabName, New List(Of String))
-                ' "Scan another page?": No.
-                ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.No)
-                ans.Add(Function(f) TypeOf f Is frmScanner AndAlso DirectCast(f, frmScanner).cmdSaveTo.Text <> "",
-                        Sub(f)
-                            Dim sc As frmScanner = DirectCast(f, frmScanner)
-                            Try
-                                sc.rdgnew_apndScan.SelectedIndex = 1
-                                AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
-                                flags.Add(flag())
-                                AppDocumentsTests.Handler(sc, "cmdScan_Click")
-                                AppDocumentsTests.Handler(sc, "cmdScan_Click")
-                                flags.Add(flag())
-                                sc.rdgnew_apndScan.SelectedIndex = 1
-                                AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
-                                flags.Add(flag())
-                                AppDocumentsTests.Handler(sc, "cmdClose_Click")
-                                flags.Add(flag())
-                            Finally
-                                If sc.Visible Then sc.Close()
-                            End Try
-                        End Sub)
-                AppDocumentsTests.Handler(objMain, "tbtnScan_ItemClick")
-                Assert.Empty(ans.Errors)
-            End Using
-            Assert.Equal({"1", "0", "1", "0"}, flags)
-        Finally
-            ' Close marks the cabinet's tab for a refresh: the main window shows it once more while
-            ' the cabinet is there (a later refresh of a removed cabinet's tab asks a question).
-            objMain.FillTabPage()
-            editXml("CheckoutPath", oldCheckout)
-            If System.IO.Directory.Exists(checkoutDir) Then System.IO.Directory.Delete(checkoutDir, True)
-            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
-        End Try
+        AppPdfTests.WithCheckoutFolder(Sub(checkoutDir)
+                                       Dim cab() As String = Nothing
+                                       Dim cabName As String = "C17 undo " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                                       Dim flags As New List(Of String)
+                                       Try
+                                           cab = AppDocumentsTests.NewCabinet(cabName)
+                                           Dim fileId As String = VaultPdf(cab(1))
+                                           Dim flag As Func(Of String) = Function() CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId))
+                                           objMain.trvExplorer.SetFocusedNode(AppDocumentsTests.TreeNode(cab(0)))
+                                           Using ans As New AppPdfTests.Answerer()
+                                               PickBills(ans, cabName, New List(Of String))
+                                               ' "Scan another page?": No.
+                                               ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.No)
+                                               ans.Add(Function(f) TypeOf f Is frmScanner AndAlso DirectCast(f, frmScanner).cmdSaveTo.Text <> "",
+                                                       Sub(f)
+                                                           Dim sc As frmScanner = DirectCast(f, frmScanner)
+                                                           Try
+                                                               sc.rdgnew_apndScan.SelectedIndex = 1
+                                                               AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
+                                                               flags.Add(flag())
+                                                               AppDocumentsTests.Handler(sc, "cmdScan_Click")
+                                                               AppDocumentsTests.Handler(sc, "cmdScan_Click")
+                                                               flags.Add(flag())
+                                                               sc.rdgnew_apndScan.SelectedIndex = 1
+                                                               AppDocumentsTests.Handler(sc, "cmdflname_ButtonClick")
+                                                               flags.Add(flag())
+                                                               AppDocumentsTests.Handler(sc, "cmdClose_Click")
+                                                               flags.Add(flag())
+                                                           Finally
+                                                               If sc.Visible Then sc.Close()
+                                                           End Try
+                                                       End Sub)
+                                               AppDocumentsTests.Handler(objMain, "tbtnScan_ItemClick")
+                                               Assert.Empty(ans.Errors)
+                                           End Using
+                                           Assert.Equal({"1", "0", "1", "0"}, flags)
+                                       Finally
+                                           ' Close marks the cabinet's tab for a refresh: the main window shows it once more while
+                                           ' the cabinet is there (a later refresh of a removed cabinet's tab asks a question).
+                                           objMain.FillTabPage()
+                                           AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+                                       End Try
+                                       End Sub)
     End Sub
 
 End Class
