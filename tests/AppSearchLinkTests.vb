@@ -610,7 +610,8 @@ Public Class AppSearchLinkTests
         End Try
     End Sub
     ' C18: main menu Archive > to other locations (ExporEntireRepository): the folder chosen in the
-    ' folder dialog gets Docsvault\<cabinet>\<folder>\<file> copies of the store's files.
+    ' folder dialog gets Docsvault\<cabinet>\<folder>\<file> copies of the store's files, and an
+    ' older version beside its file as <name><version id after the file id><extension>.
     <Fact>
     Public Sub ArchiveToOtherLocation()
         AppDocumentsTests.Start()
@@ -621,6 +622,7 @@ Public Class AppSearchLinkTests
             cab = MakeFolder("C18a")
             Dim f1 As String = NewFile(cab(1), "ledger.txt", "ledger")
             Dim f2 As String = NewFile(cab(1), "budget.txt", "budget")
+            AppDocumentsTests.NewVersion(cab(1), f1, dest & "out", "ledger two", "second")
             IO.Directory.CreateDirectory(dest)
             Dim tm As New Timer With {.Interval = 200}
             AddHandler tm.Tick, Sub()
@@ -651,8 +653,16 @@ Public Class AppSearchLinkTests
             Dim dir As String = IO.Path.Combine(dest, "Docsvault", cabName, folderName)
             Assert.True(IO.File.Exists(IO.Path.Combine(dir, "ledger.txt")), String.Join(";", seen) & "|" & String.Join(";", IO.Directory.GetFileSystemEntries(dest, "*", IO.SearchOption.AllDirectories).Take(10)))
             Assert.Equal("budget", IO.File.ReadAllText(IO.Path.Combine(dir, "budget.txt")))
+            Assert.Equal("ledger two", IO.File.ReadAllText(IO.Path.Combine(dir, "ledger.txt")))
+            Dim verId As String = CStr(AppDocumentsTests.Scalar("select FILEID from FILEVERSION where FILEID starting with @p0", f1))
+            Assert.Equal("ledger", IO.File.ReadAllText(IO.Path.Combine(dir, "ledger" & verId.Substring(10) & ".txt")))
         Finally
-            If IO.Directory.Exists(dest) Then IO.Directory.Delete(dest, True)
+            For Each d As String In {dest, dest & "out"}
+                If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+            Next
+            ' The vault's root shown again: NewVersion left the folder removed below open.
+            objMain.trvExplorer.SetFocusedNode(objMain.trvExplorer.Nodes(0))
+            objMain.FillTabPage()
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub

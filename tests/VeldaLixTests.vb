@@ -154,6 +154,33 @@ Public Class VeldaLixTests
         End Using
     End Sub
 
+    ' Repository settings, Edit..., Network share or NAS: a password unlike its reconfirmation is
+    ' refused with BR10, a field left empty with ER8, and the dialog stays open.
+    <Fact>
+    Public Sub TheRepositoryEditorRefusesAShareLogonItCannotUse()
+        Module_AdvSetting.main(New String() {"-"})
+        Dim share As String = "/tmp/share" & Guid.NewGuid().ToString("N")
+        IO.Directory.CreateDirectory(share)
+        Try
+            Using frm As New frmDocsChange()
+                frm.Show()
+                frm.rgDocsLocation.SelectedIndex = 1
+                frm.txtDocsLocation.Text = share.Replace("/", "\").Insert(0, "\")
+                frm.txtDocsUser.Text = "docs"
+                frm.txtDocspwd.Text = "abc"
+                frm.txtDocsRecpwd.Text = "xyz"
+                frm.btnOK.PerformClick()
+                frm.txtDocsRecpwd.Text = "abc"
+                frm.txtDocsUser.Text = ""
+                frm.btnOK.PerformClick()
+                Assert.Equal(New String() {"The password and the confirmation do not match.", "Please enter the user name and password."}, shown.ToArray())
+                Assert.True(frm.Visible)
+            End Using
+        Finally
+            IO.Directory.Delete(share, True)
+        End Try
+    End Sub
+
     ' The notes of the manager and its dialogs come from the forms' resources.
     <Fact>
     Public Sub TheNotesOfTheManagerAndItsDialogsHaveText()

@@ -321,7 +321,7 @@ Public Class frmDocsChange
                         Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DSusername", DSusername)
                         Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DSpwd", DSpwd)
                     Else
-                        If chkLogon = 0 Then
+                        If chkTxtbxes = 0 Then
                             XtraMessageBox.Show(Message("BR10"), strDVTitleServer, MessageBoxButtons.OK)
                             Exit Sub
                         ElseIf chkTxtbxes = 1 Then

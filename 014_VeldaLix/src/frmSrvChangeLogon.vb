@@ -65,7 +65,7 @@ Public Class frmSrvChangeLogon
             End If
 
             If txtPwd.Text.Trim <> txtConPwd.Text.Trim Then
-                XtraMessageBox.Show(Message("ER24"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                XtraMessageBox.Show(Message("BR10"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Return False
             End If
 
