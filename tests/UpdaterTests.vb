@@ -23,16 +23,11 @@ Public Class UpdaterTests
             Updater.mainMod.main()
             Return
         End If
-        Dim psi As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" -noshadow -parallel none -appdomains denied -method Tests.UpdaterTests.StartWithoutAServerShowsTheLogAndEndsCleanly",
-                                                              Environment.GetCommandLineArgs()(0), GetType(UpdaterTests).Assembly.Location)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        psi.EnvironmentVariables("UPDATER_RUN") = "1"
-        Using p As Process = Process.Start(psi)
-            Dim output As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
-            If Not p.WaitForExit(120000) Then p.Kill()
-            Assert.Contains("Database connection error", output.Result)
-            Assert.DoesNotContain("SqlClientEventSource", output.Result)
-            Assert.Equal(0, p.ExitCode)
-        End Using
+        Dim exitCode As Integer
+        Dim output As String = VeldaLixTests.RunAlone("UpdaterTests.StartWithoutAServerShowsTheLogAndEndsCleanly", "UPDATER_RUN", "1", exitCode)
+        Assert.Contains("Database connection error", output)
+        Assert.DoesNotContain("SqlClientEventSource", output)
+        Assert.Equal(0, exitCode)
     End Sub
 
     ' The log viewer's 21 px high buttons show their captions: dark text pixels inside the border.

@@ -64,16 +64,24 @@ Public Class VeldaLixTests
             Module_AdvSetting.main(New String() {"P"})
             Return
         End If
-        Dim psi As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" -noshadow -parallel none -appdomains denied -method Tests.VeldaLixTests.ModePEndsCleanlyWhenCancelledAfterItsMessage",
-                                                              Environment.GetCommandLineArgs()(0), GetType(VeldaLixTests).Assembly.Location)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        psi.EnvironmentVariables("VELDALIX_MODE") = "P"
+        Dim exitCode As Integer
+        Assert.Contains("owned at exit: 0", RunAlone("VeldaLixTests.ModePEndsCleanlyWhenCancelledAfterItsMessage", "VELDALIX_MODE", "P", exitCode))
+        Assert.Equal(0, exitCode)
+    End Sub
+
+    ' Runs test Tests.<method> in an xunit runner of its own (no app domain, so that a program's End
+    ' ends that runner only) with variable set to value; returns what it printed, and its exit code.
+    Friend Shared Function RunAlone(method As String, variable As String, value As String, ByRef exitCode As Integer) As String
+        Dim psi As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" -noshadow -parallel none -appdomains denied -method Tests.{2}",
+                                                              Environment.GetCommandLineArgs()(0), GetType(VeldaLixTests).Assembly.Location, method)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        psi.EnvironmentVariables(variable) = value
         Using p As Process = Process.Start(psi)
             Dim output As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
             If Not p.WaitForExit(120000) Then p.Kill()
-            Assert.Contains("owned at exit: 0", output.Result)
-            Assert.Equal(0, p.ExitCode)
+            exitCode = p.ExitCode
+            Return output.Result
         End Using
-    End Sub
+    End Function
 
     ' Services > Change (frmSrvChangeLogon): a password and a confirmation that differ are refused
     ' with a message that says so, and the dialog stays open.
