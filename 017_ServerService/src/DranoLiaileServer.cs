@@ -187,6 +187,7 @@ namespace Server_Service
             catch (Exception exc)
             {
                 GalbeRio.ModMain.WriteLogServer(exc.ToString());
+                throw;
             }
 
         }
@@ -410,7 +411,7 @@ namespace Server_Service
                                 InDocsPath(strDocsPath + strTgtFile);
                                 try
                                 {
-                                    if (File.Exists(strDocsPath + strTgtFile))
+                                    if (File.Exists(strDocsPath + strFName) && File.Exists(strDocsPath + strTgtFile))
                                         File.Delete(strDocsPath + strTgtFile);
                                 }
                                 catch (Exception)
@@ -899,7 +900,9 @@ namespace Server_Service
                 DirectoryEntry entry = new DirectoryEntry();
                 split = Registry.LocalMachine.OpenSubKey("Software\\Melranex\\DVPro").GetValue("ADDomain").ToString().Split('.');
                 //method to pass domain
-                entry.Path = "LDAP://" + Registry.LocalMachine.OpenSubKey("Software\\Melranex\\DVPro").GetValue("ADServer") + "/dc=" + split[0] + ",dc=" + split[1];
+                entry.Path = "LDAP://" + Registry.LocalMachine.OpenSubKey("Software\\Melranex\\DVPro").GetValue("ADServer") + "/dc=" + string.Join(",dc=", split);
+                if (string.IsNullOrEmpty(UNAME) || UPWD == null)
+                    return false;
                 entry.Username = UNAME;
                 entry.Password = UPWD;
                 entry.AuthenticationType = AuthenticationTypes.Secure;
