@@ -446,8 +446,8 @@ Partial Public Class clsFile
                     If strFilePath.ToString.Substring(strFilePath.LastIndexOf("\") + 1, 2) = "FL" Then
                         Return mySocket.uploadfile(strDocsPath & "\" & strFilePath, strDocsPath & "\" & strDestPath & "\" & strMaxFileID)
                     ElseIf strFilePath.ToString.Substring(strFilePath.LastIndexOf("\") + 1, 2) = "FD" Then
-                        ' For a copied folder, the result of copyDirectory is not checked, and the
-                        ' function still returns True.
+                        ' A copied folder that fails part way throws, and the catch below returns
+                        ' False.
                         mySocket.copyDirectory(strDocsPath & "\" & strFilePath, strDocsPath & "\" & strDestPath)
                     End If
                 End If

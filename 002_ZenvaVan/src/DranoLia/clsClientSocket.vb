@@ -225,8 +225,9 @@ Public Class clsClientSocket
                 System.IO.Directory.CreateDirectory(Dst)
             End If
 
-            ' Errors are logged and swallowed, so a failure partway leaves a partial copy and the
-            ' caller gets no signal.
+            ' A folder that holds no document yet has no store folder: nothing to copy. Other
+            ' errors are logged and thrown on, so a failure partway reaches the caller.
+            If Not System.IO.Directory.Exists(Src) Then Exit Sub
             Files = System.IO.Directory.GetFileSystemEntries(Src)
 
             ' Copy the files, overwriting existing ones
@@ -251,7 +252,7 @@ Public Class clsClientSocket
         Catch exc As Exception
 
             WriteLog(exc.ToString)
-
+            Throw
         End Try
     End Sub
 
