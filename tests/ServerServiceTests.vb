@@ -67,6 +67,10 @@ Public Class ServerServiceTests
             Assert.Equal(content, received.ToArray())
             client.Send(Encoding.ASCII.GetBytes("DOW5FD99999999\FL99999998.txt>"))
             Assert.Equal("NOT5", Receive(client, 513))
+            ' A rename whose source is missing leaves an existing target as it is.
+            client.Send(Encoding.ASCII.GetBytes("REN5FD99999999\FL99999998.txt>FD99999999\FL99999999.txt>"))
+            Assert.StartsWith("REC5", Receive(client, 513))
+            Assert.True(File.Exists(Path.Combine(storeDir, "FL99999999.txt")))
             client.Send(Encoding.ASCII.GetBytes("QUI5 Quit"))
         End Using
         srv.StopService()
