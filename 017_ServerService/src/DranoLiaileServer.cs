@@ -893,7 +893,6 @@ namespace Server_Service
 
         private bool GetActiveDirectoryUser(string UNAME, string UPWD)
         {
-            DataSet ds = new DataSet();
             try
             {
                 string[] split;
@@ -906,7 +905,6 @@ namespace Server_Service
                 entry.Username = UNAME;
                 entry.Password = UPWD;
                 entry.AuthenticationType = AuthenticationTypes.Secure;
-                DirectorySearcher searcher = new DirectorySearcher(entry);
 
                 try
                 {
