@@ -893,6 +893,8 @@ namespace Server_Service
 
         private bool GetActiveDirectoryUser(string UNAME, string UPWD)
         {
+            if (string.IsNullOrEmpty(UNAME) || UPWD == null)
+                return false;
             try
             {
                 string[] split;
@@ -900,8 +902,6 @@ namespace Server_Service
                 split = Registry.LocalMachine.OpenSubKey("Software\\Melranex\\DVPro").GetValue("ADDomain").ToString().Split('.');
                 //method to pass domain
                 entry.Path = "LDAP://" + Registry.LocalMachine.OpenSubKey("Software\\Melranex\\DVPro").GetValue("ADServer") + "/dc=" + string.Join(",dc=", split);
-                if (string.IsNullOrEmpty(UNAME) || UPWD == null)
-                    return false;
                 entry.Username = UNAME;
                 entry.Password = UPWD;
                 entry.AuthenticationType = AuthenticationTypes.Secure;
