@@ -421,7 +421,7 @@ Partial Public Class clsFile
             blnsocketConnect = True
 
             If InStr(strFilePath.Trim, ".") Then
-                If InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "?") = 0 OrElse InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "\") = 0 OrElse InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "/") = 0 OrElse InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "*") = 0 OrElse InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "<") = 0 OrElse InStr(strFileName.Substring(strFileName.LastIndexOf(".")), ">") = 0 OrElse InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "|") = 0 Then
+                If InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "?") = 0 AndAlso InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "\") = 0 AndAlso InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "/") = 0 AndAlso InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "*") = 0 AndAlso InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "<") = 0 AndAlso InStr(strFileName.Substring(strFileName.LastIndexOf(".")), ">") = 0 AndAlso InStr(strFileName.Substring(strFileName.LastIndexOf(".")), "|") = 0 Then
                     If (blnDragOrCopy = True AndAlso blnFlagDragCopy = False) OrElse strCutorCopy = "Cut" Then
                         ' The extension is taken from the last dot in SFilePath, not from
                         ' FileName.
