@@ -26,9 +26,6 @@ Public Class ClsIndexing
                 ' A result of 0 means the folder is not yet in the crawl scope. Only then are
                 ' scopes rewritten.
                 If objIncludeExcludeMgr.IncludedInCrawlScope("file:///" & strPath) = 0 Then
-                    ' Reverting first drops earlier user scope rules before this folder's rule is
-                    ' added.
-                    objIncludeExcludeMgr.RevertToDefaultScopes()
                     ' The arguments give an include rule that overrides child rules.
                     objIncludeExcludeMgr.AddUserScopeRule("file:///" & strPath, 1, 1, 1)
                     objIncludeExcludeMgr.SaveAll()
@@ -39,11 +36,8 @@ Public Class ClsIndexing
             End If
             Return True
         Catch ex As Exception
-            ' The End statement terminates the whole application after the warning. Only
-            ' CreateIndexing does this.
             If InStr(ex.ToString, "Access is denied.") Then
                 XtraMessageBox.Show(Message("A217"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                End
             End If
             WriteLog(ex.ToString)
             Return False
@@ -64,8 +58,6 @@ Public Class ClsIndexing
             objCatalogManager = objManager.GetCatalog("SystemIndex")
             objIncludeExcludeMgr = objCatalogManager.GetCrawlScopeManager()
 
-            objIncludeExcludeMgr.RevertToDefaultScopes()
-            objIncludeExcludeMgr.RevertToDefaultScopes()
             strPath = strPath.ToLower()
             objIncludeExcludeMgr.RemoveScopeRule("file:///" & strPath)
             objIncludeExcludeMgr.SaveAll()
@@ -168,6 +160,8 @@ Public Class ClsIndexing
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
+        Finally
+            If con IsNot Nothing Then con.Dispose()
         End Try
     End Function
 
@@ -220,21 +214,22 @@ Public Class ClsIndexing
     ''' start the service. Declining stores DonotPromptIdx so later calls skip the prompt.
     ''' </summary>
     Public Function EnableIndexService() As Boolean
+        Dim theService As ManagementObject = Nothing
         Try
             If Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DonotPromptIdx") <> False Then Return True
-            Dim theService As ManagementObject = _
+            theService = _
             New ManagementObject("Win32_Service.Name='WSearch'")
             theService.Get()
             If theService("StartMode").ToString = "Disabled" Then
                 Dim frmM As New frmMsg("It seems that the windows search service necessary for full text indexing is not running." & vbCrLf & vbCrLf & _
                     "Do you want Melranex to attempt to start this service?", "&YES, try it", "&NO, disable Indexing")
                 Dim dlgRes As DialogResult = frmM.ShowDialog()
+                frmM.Dispose()
 
                 If dlgRes = Windows.Forms.DialogResult.OK Then
                     Dim inParams As ManagementBaseObject = theService.GetMethodParameters("ChangeStartMode")
                     inParams("StartMode") = "Automatic"
                     Dim outParams As ManagementBaseObject = theService.InvokeMethod("ChangeStartMode", inParams, Nothing)
-                    MsgBox(outParams.Properties("ReturnValue").Value.ToString)
                     ' ChangeStartMode returns 0 on success. Any other code shows the A217 warning
                     ' and returns False.
                     If outParams.Properties("ReturnValue").Value.ToString = 0 Then
@@ -246,7 +241,6 @@ Public Class ClsIndexing
                     Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DonotPromptIdx", "True")
                 End If
             End If
-            theService.Dispose()
             Return True
         Catch ex As Exception
             If InStr(ex.ToString, "Access is denied.") Then
@@ -254,6 +248,8 @@ Public Class ClsIndexing
             End If
             WriteLog(ex.ToString)
             Return False
+        Finally
+            If theService IsNot Nothing Then theService.Dispose()
         End Try
     End Function
     ''' <summary>
