@@ -258,24 +258,32 @@ Partial Module MainModule
             ' 3 asks Office to load the add-in at startup. The key name ObsaRa.Connect must
             ' match the add-in's registered ProgID.
             AddInRegkey.SetValue("LoadBehavior", 3)
+            AddInRegkey.Close()
+            regKey.Close()
 
             regKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Office\excel\Addins\ObsaRa.Connect")
             regKey.SetValue("FriendlyName", "Melranex")
             AddInRegkey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Office\excel\Addins\ObsaRa.Connect", True)
             AddInRegkey.SetValue("Description", "Melranex Professional Add-in")
             AddInRegkey.SetValue("LoadBehavior", 3)
+            AddInRegkey.Close()
+            regKey.Close()
 
             regKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Office\PowerPoint\Addins\ObsaRa.Connect")
             regKey.SetValue("FriendlyName", "Melranex")
             AddInRegkey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Office\PowerPoint\Addins\ObsaRa.Connect", True)
             AddInRegkey.SetValue("Description", "Melranex Professional Add-in")
             AddInRegkey.SetValue("LoadBehavior", 3)
+            AddInRegkey.Close()
+            regKey.Close()
 
             regKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Office\outlook\Addins\ObsaRa.Connect")
             regKey.SetValue("FriendlyName", "Melranex")
             AddInRegkey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Office\outlook\Addins\ObsaRa.Connect", True)
             AddInRegkey.SetValue("Description", "Melranex Professional Add-in")
             AddInRegkey.SetValue("LoadBehavior", 3)
+            AddInRegkey.Close()
+            regKey.Close()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
