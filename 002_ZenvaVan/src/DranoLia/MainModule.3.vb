@@ -66,7 +66,9 @@ Partial Module MainModule
 
             ' Server is this machine's host name, so the database file is opened through the
             ' Firebird server on the local computer.
-            connectionString = "Server=" & strServerName & ";Database=" & strDocsLocation & "Tab\DVPro.FDB;User=SYSDBA;Password=" & dbPwd
+            Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";Database=" & strDocsLocation & "Tab\DVPro.FDB;User=SYSDBA;")
+            System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
+            connectionString = sbCon.ToString()
 
             objDB = New clsDBOperation(connectionString)
 
@@ -118,10 +120,11 @@ Partial Module MainModule
                             fs = New System.IO.FileStream(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml", IO.FileMode.Create, IO.FileAccess.Write)
                             Dim buf() As Byte  ' Holds the file's bytes
                             buf = objDB.cmdExecuteScalar("Select USERSETTING from USERMASTER WHERE USERID='" & strUserId & "'and delflag='1'", False)
+                            ' UpdateXML stores the file with one extra zero byte at the end.
                             fs.Write(buf, 0, buf.Length - 1)
                             fs.Close()
                         Catch ex As Exception
-                            fs.Close()
+                            If fs IsNot Nothing Then fs.Close()
                             ' CheckXMLFile writes defaults only when the file is absent, so the
                             ' partly written download must be removed first or the defaults step
                             ' is skipped.
@@ -356,7 +359,7 @@ Partial Module MainModule
 
     ''' <summary>CreateXML - Creates an XML file to Store Default Values.</summary>
     Public Sub CreateXML()
-        Dim dsXML As DataSet
+        Dim dsXML As DataSet = New DataSet()
         Try
             Dim tblPro As DataTable = New DataTable("DVPro")
             Dim coProperty As DataColumn = New DataColumn("Property", Type.GetType("System.String"))
