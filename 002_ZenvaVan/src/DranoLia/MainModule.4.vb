@@ -164,6 +164,7 @@ Partial Module MainModule
             End Select
             objDB.RollbackTran()
             WriteLog(ex.ToString)
+            Throw
         Finally
         End Try
 
@@ -265,7 +266,7 @@ Partial Module MainModule
             strtemp = strtemp.Replace("(", "((")
             strtemp = strtemp.Replace("{", "{{")
             strtemp = strtemp.Replace("}", "}}")
-            strtemp = strtemp.Replace("^", "^^")
+            strtemp = strtemp.Replace("^", "\^")
             strtemp = strtemp.Replace("+", "")
             strtemp = strtemp.Replace("""", """""")
             Pattern = "([" & strtemp & "])"
@@ -288,6 +289,7 @@ Partial Module MainModule
     Public Function GetPath(ByVal filefolderid As String, Optional ByVal stateDelete As String = "N") As String
         Dim lstFields As ArrayList
         Dim lstValues As ArrayList
+        Dim r As FbDataReader = Nothing
         Try
             lstFields = New ArrayList
             lstValues = New ArrayList
@@ -298,7 +300,7 @@ Partial Module MainModule
             lstFields.Add("STATE")
             lstValues.Add(stateDelete)
 
-            Dim r As FbDataReader = objDB.storeProcedureReader("GETPATH", lstFields, lstValues)
+            r = objDB.storeProcedureReader("GETPATH", lstFields, lstValues)
             If r.Read Then
                 GetPath = r(0).ToString
                 If GetPath = "" Then GetPath = "False>False"
@@ -310,6 +312,7 @@ Partial Module MainModule
             GetPath = "False>False"
             If Show_Error Then MsgBox(ex.ToString)
         Finally
+            If r IsNot Nothing AndAlso Not r.IsClosed Then r.Close()
             ' The shared command is disposed here whether or not the reader succeeded.
             objDB.fbCmd.Dispose()
             lstFields = Nothing
@@ -424,6 +427,7 @@ Partial Module MainModule
         idx = IconArrayMain.IndexOf(ext.ToLower)
         If idx = -1 Then
             iconList.Images.Add(clsIcon.GetDefaultIcon((ext), 0, True))
+            iconlistlarge.Images.Add(clsIcon.GetDefaultIcon((ext), 0, False))
             iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", iconList.Images.Count - 1, iconList.Images.Count - 1)})
             IconArrayMain.Add(ext.ToLower)
             idx = IconArrayMain.IndexOf(ext.ToLower)
@@ -547,7 +551,7 @@ Partial Module MainModule
             ' GetPath returns "name>path". On failure it returns "False>False", which makes the
             ' path here "False".
             Dim pt() As String = Split(GetPath(fileid), ">")
-            strNamepath = pt(1)
+            If pt.Length > 1 Then strNamepath = pt(1) Else strNamepath = "False"
         End If
         ' Only the folder part is kept, so the file name is stored separately through FILENAME.
         strNamepath = Path.GetDirectoryName(strNamepath)
