@@ -251,6 +251,8 @@ Partial Module MainModule
                         Else
                             frmDelYesNo = New frmYesNo("Multiple", arrFileFolderID, arrFileFolderNm, False, "")
                         End If
+                    Else
+                        frmDelYesNo = New frmYesNo("Multiple", arrFileFolderID, arrFileFolderNm, False, "")
                     End If
                     frmDelYesNo.ShowDialog()
                     frmDelYesNo.Dispose()
@@ -425,6 +427,7 @@ Partial Module MainModule
     End Sub
 
     Private Sub GetRecursiveFolder(ByVal FolderID As String)
+        Dim rdrRecFol As FbDataReader = Nothing
         Try
             Dim arrParamName As New ArrayList
             Dim arrParamValue As ArrayList
@@ -435,7 +438,7 @@ Partial Module MainModule
             arrParamValue.Add(4)
             arrParamValue.Add(FolderID)
             arrParamValue.Add("UR0001")
-            Dim rdrRecFol As FbDataReader = objDB.storeProcedureReader("FILLFOLDERFILES", arrParamName, arrParamValue)
+            rdrRecFol = objDB.storeProcedureReader("FILLFOLDERFILES", arrParamName, arrParamValue)
             arrParamValue = Nothing
             arrParamName = Nothing
 
@@ -472,6 +475,10 @@ Partial Module MainModule
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If rdrRecFol IsNot Nothing AndAlso Not rdrRecFol.IsClosed Then
+                rdrRecFol.Close()
+            End If
         End Try
     End Sub
 
@@ -490,9 +497,10 @@ Partial Module MainModule
                 HasChild = True
                 Exit Function
             End If
-            ' After an error the function returns False, the same as for an empty drawer.
+            ' After an error the function returns True, the same as for a drawer with children.
             HasChild = False
         Catch ex As Exception
+            HasChild = True
             WriteLog(ex.ToString)
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
