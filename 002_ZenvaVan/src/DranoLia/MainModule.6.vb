@@ -86,7 +86,7 @@ Partial Module MainModule
                     newrow1(0) = rdAllProperties.Item(0)
                     FolderTable.Rows.Add(newrow1)
                     If rdAllProperties.Item(1) = "Date" Then
-                        Dim strProfileVal As String
+                        Dim strProfileVal As String = Nothing
                         newrow1 = FolderTable.NewRow
                         For intCount = 0 To arrProp.Count - 1
                             ' A match needs the first six characters of the stored entry to equal
@@ -108,7 +108,7 @@ Partial Module MainModule
                         End If
                         FolderTable.Rows.Add(newrow1)
                     Else
-                        Dim strProfileVal As String
+                        Dim strProfileVal As String = Nothing
                         newrow1 = FolderTable.NewRow
                         For intCount = 0 To arrProp.Count - 1
                             If rdAllProperties.Item(3) = arrProp(intCount).ToString.Substring(0, 6) Then
@@ -229,6 +229,8 @@ CreatePicture:
                     End Try
                     objMain.AxVSPDFEditmain.paintPageToDc(hwnd, 1, 0, 0, 1, 0, 0, intCurrPage) 'do the actual painting
                     gfx.ReleaseHdc(HDC) 'release the device context.
+                    gfx.Dispose()
+                    brush.Dispose()
                     Dim percent As Double
                     ' Portrait: the height is limited to HT or the page height, the width follows
                     ' from the aspect ratio, and then the width is capped at 180. For example, 816
@@ -263,6 +265,7 @@ CreatePicture:
                     Dim img As System.Drawing.Image
                     img = bitmap.GetThumbnailImage(WT, HT, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), IntPtr.Zero)
                     img.Save(thumbnailStream, Imaging.ImageFormat.Png)
+                    img.Dispose()
                     ' ReDim takes an upper bound, so the array is one byte longer than the stream
                     ' and the last byte stays zero.
                     ReDim [sbyte](thumbnailStream.Length)
@@ -517,9 +520,9 @@ tryagain:
             objMain.ActiveTable.DefaultView.RowFilter = "ID='" & Replace(FID, "'", "''") & "'"
             If objMain.ActiveTable.DefaultView.Count > 0 Then
                 objMain.ActiveTable.DefaultView.Item(0).Delete()
-                ' This filter is restored only after a deletion.
-                objMain.ActiveTable.DefaultView.RowFilter = "Name<>'???'"
             End If
+            ' This filter is restored whether or not a row was deleted.
+            objMain.ActiveTable.DefaultView.RowFilter = "Name<>'???'"
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then MessageBox.Show(ex.ToString)
