@@ -29,11 +29,11 @@ Partial Module MainModule
         Try
             Dim strChkQry As String = ""
             Dim blnRemove As Boolean = False
-            For k As Long = 0 To arrFileFolderIDs.Count - 1
+            For k As Long = arrFileFolderIDs.Count - 1 To 0 Step -1
                 ' Apostrophes are doubled so an ID that contains one stays inside the SQL string
                 ' literal.
                 If objDB.cmdExecuteScalar("Select count(DrawerID) from Drawer where FolderID = '" & Convert.ToString(arrFileFolderIDs(k)).Replace("'", "''") & "'") = 0 Then
-                    arrFileFolderIDs.Remove(k)
+                    arrFileFolderIDs.RemoveAt(k)
                     blnRemove = True
                 End If
             Next
