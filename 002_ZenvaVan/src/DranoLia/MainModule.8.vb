@@ -194,11 +194,12 @@ Partial Module MainModule
         Try
 
             ' The database service starts before the indexer. Each wait loop polls every 100 ms
-            ' and exits only once the service reports Running.
+            ' until the service reports Running; the database wait also ends if it stops again.
             serFirebird.Refresh()
             If serFirebird.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 serFirebird.Start()
-                While serFirebird.Status <> ServiceProcess.ServiceControllerStatus.Running
+                serFirebird.Refresh()
+                While serFirebird.Status <> ServiceProcess.ServiceControllerStatus.Running AndAlso serFirebird.Status <> ServiceProcess.ServiceControllerStatus.Stopped
                     Threading.Thread.Sleep(100)
                     serFirebird.Refresh()
                 End While
@@ -411,7 +412,8 @@ Partial Module MainModule
             serFirebird.Refresh()
             If serFirebird.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 serFirebird.Start()
-                While serFirebird.Status <> ServiceProcess.ServiceControllerStatus.Running
+                serFirebird.Refresh()
+                While serFirebird.Status <> ServiceProcess.ServiceControllerStatus.Running AndAlso serFirebird.Status <> ServiceProcess.ServiceControllerStatus.Stopped
                     Threading.Thread.Sleep(100)
                     serFirebird.Refresh()
                 End While
