@@ -368,18 +368,18 @@ Partial Module MainModule
     End Sub
 
     Private Sub MYExceptionHandler(ByVal sender As Object, ByVal e As System.UnhandledExceptionEventArgs)
-        WriteLog(e.ToString)
+        WriteLog(e.ExceptionObject.ToString)
 
     End Sub
 
     Private Sub UHThreadEX(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
-        WriteLog(e.ToString)
+        WriteLog(e.Exception.ToString)
     End Sub
 
     ''' <summary>
     ''' The Status value is cached, so Refresh is needed before each check. Start is called only
     ''' from Stopped, so a service in any other state is not waited for. After a start, the loop
-    ''' polls every 100 ms with no limit and returns once Running is reported.
+    ''' polls every 100 ms with no limit and returns once Running or Stopped is reported.
     ''' </summary>
     Public Sub WaitClient()
         Try
@@ -387,7 +387,8 @@ Partial Module MainModule
             serFirebird.Refresh()
             If serFirebird.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 serFirebird.Start()
-                While serFirebird.Status <> ServiceControllerStatus.Running
+                serFirebird.Refresh()
+                While serFirebird.Status <> ServiceControllerStatus.Running AndAlso serFirebird.Status <> ServiceControllerStatus.Stopped
                     Thread.Sleep(100)
                     serFirebird.Refresh()
                 End While
@@ -405,7 +406,7 @@ Partial Module MainModule
     ''' </summary>
     Public Function SocketConnect_Check() As Boolean
         Try
-            Dim objSocket As New System.Net.Sockets.Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+            Using objSocket As New System.Net.Sockets.Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             Dim objIpendP As IPEndPoint
             Dim ipAdd As System.Net.IPAddress = System.Net.Dns.Resolve("Localhost").AddressList(0)
             objIpendP = New IPEndPoint(ipAdd, 3831)
@@ -415,6 +416,7 @@ Partial Module MainModule
             Else
                 Return False
             End If
+            End Using
         Catch ex As Exception
             Return False
         End Try
@@ -444,10 +446,11 @@ Partial Module MainModule
                     dbPwd = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
                     ' The server is the local host name, and strDocsLocation must end with a
                     ' separator. For example, "C:\Data\" gives "C:\Data\Tab\DVPro.FDB".
-                    connectionString = _
-                                                        "Server=" & strServerName & ";" _
+                    Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";" _
                                                         & "Database=" & strDocsLocation & "Tab\DVPro.FDB" _
-                                                        & ";User=SYSDBA;Password=" & dbPwd
+                                                        & ";User=SYSDBA;")
+                    System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
+                    connectionString = sbCon.ToString()
                     Dim Val As String
                     objDB = New clsDBOperation(connectionString)
                     If objDB.blnConOpen Then
@@ -486,8 +489,10 @@ Partial Module MainModule
 
                     proc = System.Diagnostics.Process.Start(Application.StartupPath & "\extensibilityMSM.msi", "/Quiet")
                     proc.WaitForExit()
+                    proc.Dispose()
                     proc = System.Diagnostics.Process.Start(Application.StartupPath & "\lockbackRegKey.msi", "/Quiet")
                     proc.WaitForExit()
+                    proc.Dispose()
                     proc = System.Diagnostics.Process.Start(Application.StartupPath & "\office2003-kb907417sfxcab-ENU.exe", "/Quiet")
                     proc.WaitForExit()
                     proc.Dispose()
