@@ -10,6 +10,9 @@ Public Class UCth
     Dim strFileaddress As String
     Dim ImgSize As Size
     Dim imgFile As System.Drawing.Image
+    ' The page image made by PrevPage or NextPage; the tile alone owns it (imgFile may be the
+    ' grid's Picture image).
+    Dim imgPage As System.Drawing.Image
     Dim IntTotPage As Integer = 0
     Dim IntCurrpage As Integer = 0
     Dim strFileName As String
@@ -436,8 +439,10 @@ Public Class UCth
             imgMain = CreateThumbnail(strFileaddress, WT, HT, 0, IntCurrpage)
             If Not imgMain Is Nothing Then
                 Me.pctMain.Image = Nothing
+                If imgPage IsNot Nothing Then imgPage.Dispose()
                 myStream = New System.IO.MemoryStream(imgMain)
                 imgFile = New Bitmap(CType(myStream, System.IO.Stream))
+                imgPage = imgFile
                 pctMain.Image = imgFile
                 ImgSize = pctMain.Size
             End If
@@ -493,8 +498,10 @@ Public Class UCth
             imgMain = CreateThumbnail(strFileaddress, WT, HT, 0, IntCurrpage)
             If Not imgMain Is Nothing Then
                 Me.pctMain.Image = Nothing
+                If imgPage IsNot Nothing Then imgPage.Dispose()
                 myStream = New System.IO.MemoryStream(imgMain)
                 imgFile = New Bitmap(CType(myStream, System.IO.Stream))
+                imgPage = imgFile
                 pctMain.Image = imgFile
                 ImgSize = pctMain.Size
             End If
@@ -561,7 +568,7 @@ Public Class UCth
             ' Only rows from this page's first handle on are searched; the first row whose ID
             ' matches is selected alone and focused.
             For i = addConst To objMain.gvActiveView.RowCount - 1
-                If objMain.gvActiveView.GetRowCellValue(i, "ID") Is Me.FileUniqueId Then
+                If Object.Equals(objMain.gvActiveView.GetRowCellValue(i, "ID"), Me.FileUniqueId) Then
                     objMain.gvActiveView.ClearSelection()
                     objMain.gvActiveView.SelectRow(i)
                     objMain.gvActiveView.FocusedRowHandle = i
@@ -609,7 +616,7 @@ Public Class UCth
                 ' clearing the rest.
                 If System.Windows.Forms.Control.ModifierKeys = Keys.Control Then
                     For rowHandle = addConst To objMain.gvActiveView.RowCount - 1
-                        If objMain.gvActiveView.GetRowCellValue(rowHandle, "ID") Is Me.FileUniqueId Then
+                        If Object.Equals(objMain.gvActiveView.GetRowCellValue(rowHandle, "ID"), Me.FileUniqueId) Then
                             objMain.gvActiveView.SelectRow(rowHandle)
                             objMain.gvActiveView.FocusedRowHandle = rowHandle
                             Call SetSelection(True)
@@ -694,7 +701,8 @@ Public Class UCth
 
             Call objMain.objGrid.gvExplorer_MouseUp(sender, e)
         Catch ex As Exception
-
+            WriteLog(ex.ToString)
+            If Show_Error Then MsgBox(ex.ToString)
         End Try
 
     End Sub
@@ -763,10 +771,10 @@ Public Class UCth
                 End If
                 If Strname.ToString.Length > 50 Then
                     ' Names over 50 characters are cut to 46 plus the old extension, so with
-                    ' ".pdf" the result is exactly 50. The shortened name is only put in the grid;
-                    ' nothing is saved.
+                    ' ".pdf" the result is exactly 50. The grid keeps the old name; nothing is
+                    ' saved.
                     Strname = Strname.ToString.Trim.Substring(0, 46) & System.IO.Path.GetExtension(objMain.strOldObjName)
-                    objMain.gvActiveView.SetFocusedValue(Strname.ToString.Trim)
+                    objMain.gvActiveView.SetFocusedValue(objMain.strOldObjName)
                     objMain.gvActiveView.OptionsBehavior.Editable = False
                     objMain.gvActiveView.OptionsSelection.InvertSelection = False
                     XtraMessageBox.Show(Message("A86"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -789,7 +797,7 @@ Public Class UCth
                 ' strPath(1) is taken as the item's disk path; its directory plus the new name
                 ' must stay within 250 characters. This exit does not redraw the thumbnails.
                 If (System.IO.Path.GetDirectoryName(strPath(1)) & "\" & Strname.ToString).ToString.Length > 250 Then
-                    objMain.gvActiveView.SetFocusedValue(Strname.ToString.Trim)
+                    objMain.gvActiveView.SetFocusedValue(objMain.strOldObjName)
                     objMain.gvActiveView.OptionsBehavior.Editable = False
                     objMain.gvActiveView.OptionsSelection.InvertSelection = False
                     XtraMessageBox.Show(Message("A99"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -829,7 +837,7 @@ Public Class UCth
                                 ' INDEXFLG is reset to N together with the new name and the server
                                 ' time of access.
                                 objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & _
-                                    Trim(Strname.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'," & _
+                                    Trim(Strname.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & _
                                       " INDEXFLG='N' where FOLDERID='" & Replace(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "ID")), "'", "''") & "'", Nothing, Nothing)
                             End If
                         ElseIf objMain.gvActiveView.GetRowCellValue(intRow, "ID").substring(0, 2) = "FL" Then
@@ -871,7 +879,7 @@ Public Class UCth
                             objMain.gvActiveView.OptionsSelection.InvertSelection = False
                             objMain.gvActiveView.SetRowCellValue(intRow, "Name", Trim(Strname))
                             objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & _
-                                    Trim(Strname.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'," & _
+                                    Trim(Strname.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & _
                                       " INDEXFLG='N' where FILEID='" & Replace(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "ID")), "'", "''") & "'", Nothing, Nothing)
                             ' The rename is written to the audit trail only for files.
                             Call AddEvent(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "ID")), AuditEvent.Rename, False)
@@ -911,7 +919,7 @@ Public Class UCth
                         ' node matches, SetValue throws and the Catch logs it.
                         If objMain.gvActiveView.GetRowCellValue(intRow, "ID").substring(0, 2) = "DR" Or objMain.gvActiveView.GetRowCellValue(intRow, "ID").substring(0, 2) = "FD" Then
                             Dim treeNode As TreeListNode = objMain.trvExplorer.FindNodeByFieldValue("Path", objMain.gvActiveView.GetRowCellValue(intRow, "Path"))
-                            treeNode.SetValue(0, Trim(Replace(Strname, "'", "''")))
+                            treeNode.SetValue(0, Trim(Strname))
                         End If
                     Case "LC"
                         ' Only rows tagged "c" are renamed on disk; other local rows are left as
@@ -938,7 +946,7 @@ Public Class UCth
                                 objMain.gvActiveView.SetRowCellValue(intRow, "Path", desFile)
                                 ' For local files the row ID is the file name itself, so it
                                 ' changes with the rename.
-                                objMain.gvActiveView.SetRowCellValue(intRow, "ID", Strname)
+                                objMain.gvActiveView.SetRowCellValue(intRow, "ID", System.IO.Path.GetFileName(desFile))
 
                         End Select
                 End Select
