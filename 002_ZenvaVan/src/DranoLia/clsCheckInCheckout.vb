@@ -207,19 +207,20 @@ Public Class clsCheckInCheckout
         Catch ex As Exception
             WriteLog(ex.ToString)
             If System.IO.File.Exists(path) Then
-                System.Diagnostics.Process.Start(path)
-                System.Windows.Forms.SendKeys.SendWait("%{F4}")
+                Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(path)
+                If objProc IsNot Nothing Then objProc.CloseMainWindow()
                 System.Windows.Forms.Application.DoEvents()
             End If
         End Try
     End Function
 
     Private Sub GetFolderFile(ByVal strObjID As String, ByVal strobjName As String, ByVal intPara As Short)
+        Dim FbDtReader As FirebirdSql.Data.FirebirdClient.FbDataReader = Nothing
         Try
             Dim blnClick As Boolean
             Dim dsChecCheckout As DataSet = SetCheckincheckoutDS()
             Dim dtrowNewRow As DataRow
-            Dim FbDtReader As FirebirdSql.Data.FirebirdClient.FbDataReader = objDB.cmdExecuteReader("select * from container WHERE FOLDERID ='" & strObjID.ToString & "' and filedeleteflag <> 'Y'")
+            FbDtReader = objDB.cmdExecuteReader("select * from container WHERE FOLDERID ='" & strObjID.ToString & "' and filedeleteflag <> 'Y'")
             While FbDtReader.Read
 
                 If intPara = 0 Then
@@ -314,6 +315,7 @@ Public Class clsCheckInCheckout
                 FbDtReader.Close()
             End If
         Catch ex As Exception
+            If FbDtReader IsNot Nothing AndAlso Not FbDtReader.IsClosed Then FbDtReader.Close()
             WriteLog(ex.ToString)
             If Show_Error Then
                 MsgBox(ex.ToString)
@@ -359,6 +361,7 @@ Public Class clsCheckInCheckout
                     End If
                 Else
                     strFilePath = GetPath(dtRow("ID").ToString, "N").ToString.Split(">")
+                    strFileName = dtRow("ID").ToString
                 End If
                 strIDPath = strFilePath(1).ToString
                 If File.Exists(strCheckoutFilePath & strFilePath(1).ToString) = False Then
@@ -436,11 +439,12 @@ Public Class clsCheckInCheckout
                         strLinkToName = ""
 
                     End If
+                    objFileName = strLinkToName
 
                 End If
 
                 mySocket.strSourcePhysicalPath = strCheckoutFilePath & strFilePath(1).ToString
-                If mySocket.uploadfile(strCheckoutFilePath & strFilePath(1).ToString, strDocsPath & "\" & Path.GetDirectoryName(strFilePath(0).ToString) & "\" & dtRow("ID").ToString & objFileName) = False Then
+                If mySocket.uploadfile(strCheckoutFilePath & strFilePath(1).ToString, strDocsPath & "\" & Path.GetDirectoryName(strFilePath(0).ToString) & "\" & strFileName & objFileName) = False Then
                     If blnBeginTrans AndAlso objDB.blnTran Then objDB.RollbackTran()
                     Return False
                 End If
