@@ -389,12 +389,11 @@ Public Class clsClientSocket
                             Try
                                 FLN = FreeFile()
                                 ' If the file cannot be opened with a read lock, it is left in
-                                ' place and True is returned, so callers cannot tell it was not
-                                ' deleted.
+                                ' place and False is returned.
                                 FileOpen(FreeFile(), strDocsPath & "\" & srcPath, OpenMode.Random, OpenAccess.Read, OpenShare.LockRead)
                                 FileClose(FLN)
                             Catch ex As Exception
-                                Return True
+                                Return False
                             End Try
                             File.Delete(strDocsPath & "\" & srcPath)
                             Application.DoEvents()
@@ -411,8 +410,9 @@ Public Class clsClientSocket
                     End If
                     Return True
                 Case Action.Rename
-                    ' The target is deleted first because File.Move will not overwrite. A missing
-                    ' source returns True without changes.
+                    ' The target is first set aside with a "MOVE" suffix because File.Move will not
+                    ' overwrite, and is put back if the move fails. A missing source returns True
+                    ' without changes.
                     If File.Exists(strDocsPath & "\" & srcPath) Then
                         If File.Exists(strDocsPath & "\" & dstPath) Then
                             Try
@@ -420,14 +420,27 @@ Public Class clsClientSocket
                             Catch ex As Exception
                             End Try
                             Application.DoEvents()
-                            File.Delete(strDocsPath & "\" & dstPath)
+                            File.Move(strDocsPath & "\" & dstPath, strDocsPath & "\" & dstPath & "MOVE")
                         End If
                         Try
                             System.IO.File.SetAttributes(strDocsPath & "\" & srcPath, FileAttributes.Normal)
                         Catch ex As Exception
                         End Try
                         Application.DoEvents()
-                        File.Move(strDocsPath & "\" & srcPath, strDocsPath & "\" & dstPath)
+                        Try
+                            File.Move(strDocsPath & "\" & srcPath, strDocsPath & "\" & dstPath)
+                        Catch exMove As Exception
+                            If File.Exists(strDocsPath & "\" & dstPath & "MOVE") Then
+                                File.Move(strDocsPath & "\" & dstPath & "MOVE", strDocsPath & "\" & dstPath)
+                            End If
+                            Throw
+                        End Try
+                        If File.Exists(strDocsPath & "\" & dstPath & "MOVE") Then
+                            Try
+                                File.Delete(strDocsPath & "\" & dstPath & "MOVE")
+                            Catch exDel As Exception
+                            End Try
+                        End If
                         If InStr(dstPath.ToString, "FD00000001") = 0 Then
                             Dim strtxt As String = dstPath.ToString.Substring(dstPath.ToString.LastIndexOf("\") + 1).ToString
                             If InStr(dstPath.ToString.Substring(dstPath.ToString.LastIndexOf("\") + 1).ToString, ".") = 0 Then
@@ -526,6 +539,10 @@ Public Class clsClientSocket
                         Application.DoEvents()
                     End If
                     File.Copy(srcPath, dstPath, True)
+                    Try
+                        System.IO.File.SetAttributes(srcPath, FileAttributes.Normal)
+                    Catch ex As Exception
+                    End Try
                     File.Delete(srcPath)
                     Return True
             End Select
