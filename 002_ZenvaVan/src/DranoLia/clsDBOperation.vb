@@ -1,9 +1,9 @@
 Imports FirebirdSql.Data.FirebirdClient
 Namespace DranoLia
 ''' <summary>
-''' Wraps one Firebird connection per instance. Query methods log an error, show it when Show_Error
-''' is set, and rethrow it, while the transaction and connection methods log and show without
-''' rethrowing.
+''' Wraps one Firebird connection per instance. Query methods and CommitTran log an error, show it
+''' when Show_Error is set, and rethrow it, while the other transaction methods and the connection
+''' methods log and show without rethrowing.
 ''' </summary>
 Public Class clsDBOperation
     Public fbCmd As FbCommand
@@ -206,6 +206,7 @@ Public Class clsDBOperation
             If Show_Error Then MsgBox(ex.ToString)
             Throw ex
         Finally
+            If fbCmd IsNot Nothing Then fbCmd.Dispose()
         End Try
     End Sub
     Public Function storeProcedureReader(ByVal proName As String, ByVal parameter As ArrayList, ByVal paraValue As ArrayList) As FbDataReader
@@ -344,8 +345,7 @@ Public Class clsDBOperation
     End Sub
     Public Sub CommitTran()
         Try
-            ' A failed commit is rolled back and logged but not rethrown, so the caller sees no
-            ' exception either way.
+            ' A failed commit is rolled back, logged and rethrown to the caller.
             fbtran.Commit()
             tranValue = False
         Catch ex As Exception
@@ -353,6 +353,7 @@ Public Class clsDBOperation
             tranValue = False
             fbtran.Rollback()
             If Show_Error Then MsgBox(ex.ToString)
+            Throw ex
         Finally
             ' The transaction is disposed on every path; BeginTran must run again before the next
             ' transactional batch.
@@ -427,6 +428,7 @@ Public Class clsDBOperation
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
+            closeConnection()
         End Try
 
     End Sub
