@@ -53,9 +53,10 @@ Public Class clsDeleteFileFolders
             fbReader = objDB.cmdExecuteReader("select fileid, filepath from FileVersion where substring(fileid from 1 for 10)='" & FileID & "'")
             Dim strNewFileName As String
             While fbReader.Read
-                strNewFileName = CStr(fbReader("filepath").ToString.Substring(0, CInt(IIf(InStr(CStr(fbReader("filepath").ToString.LastIndexOf("\")), "\") > 0, fbReader("filepath").ToString.LastIndexOf("\"), 10))) & "\" & fbReader("fileid") & StrFileExtension)
+                strNewFileName = CStr(fbReader("filepath").ToString.Substring(0, CInt(IIf(fbReader("filepath").ToString.LastIndexOf("\") > 0, fbReader("filepath").ToString.LastIndexOf("\"), 10))) & "\" & fbReader("fileid") & StrFileExtension)
                 mySocket.FileDelete(strDocsPath & "\" & strNewFileName)
             End While
+            fbReader.Close()
             objDB.fbCmd.Dispose()
             objDB.cmdExecuteNonQuery("delete from fileversion where substring(fileid from 1 for 10)='" & FileID & "'")
         Catch ex As Exception
@@ -63,6 +64,8 @@ Public Class clsDeleteFileFolders
             If Show_Error Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If Not fbReader Is Nothing AndAlso Not fbReader.IsClosed Then fbReader.Close()
         End Try
     End Sub
 
@@ -96,10 +99,10 @@ Public Class clsDeleteFileFolders
                     If ds.Tables("Del").Rows(intCtrl).Item(0).ToString().Substring(ds.Tables("Del").Rows(intCtrl).Item(0).ToString().LastIndexOf("\") + 1, 2) = "FD" Then
                         strSQL = "delete from audittrail where Folderid='" & ds.Tables("Del").Rows(intCtrl).Item(0).ToString().Substring(ds.Tables("Del").Rows(intCtrl).Item(0).ToString().LastIndexOf("\") + 1) & "'"
                         objDB.cmdExecuteNonQuery(strSQL)
-                        strFlagDeleted = objDB.cmdExecuteScalar("Select FOLDERDELETEFLAG from FOLDERSTRUCTURE WHERE FOLDERID = '" & strFileFolderID & "'")
+                        strFlagDeleted = objDB.cmdExecuteScalar("Select FOLDERDELETEFLAG from FOLDERSTRUCTURE WHERE FOLDERID = '" & ds.Tables("Del").Rows(intCtrl).Item(0).ToString().Substring(ds.Tables("Del").Rows(intCtrl).Item(0).ToString().LastIndexOf("\") + 1) & "'")
                         If strFlagDeleted IsNot Nothing Then
                             If strFlagDeleted = "Z" Then
-                                objDB.cmdExecuteNonQuery("Update FolderStructure set FOLDERDELETEFLAG = 'N' where FOLDERID = '" & strFlagDeleted & "'")
+                                objDB.cmdExecuteNonQuery("Update FolderStructure set FOLDERDELETEFLAG = 'N' where FOLDERID = '" & ds.Tables("Del").Rows(intCtrl).Item(0).ToString().Substring(ds.Tables("Del").Rows(intCtrl).Item(0).ToString().LastIndexOf("\") + 1) & "'")
                             ElseIf strFlagDeleted = "Y" Then
                                 strSQL = "Delete from folderstructure where folderid='" & ds.Tables("Del").Rows(intCtrl).Item(0).ToString().Substring(ds.Tables("Del").Rows(intCtrl).Item(0).ToString().LastIndexOf("\") + 1) & "'"
                                 objDB.cmdExecuteNonQuery(strSQL)
@@ -257,6 +260,7 @@ Public Class clsDeleteFileFolders
                 strFileFolderName = gViewRecyclebin.GetRowCellValue(arrGroup(gLen), gViewRecyclebin.Columns("FILEFOLDERNAME"))
                 If gViewRecyclebin.GetRowCellValue(arrGroup(gLen), gViewRecyclebin.Columns("IDPATH")) Is DBNull.Value Then
                     ErrFile = True
+                    strOldPath = Nothing
                 Else
                     strOldPath = gViewRecyclebin.GetRowCellValue(arrGroup(gLen), gViewRecyclebin.Columns("IDPATH"))
                 End If
@@ -351,6 +355,7 @@ Public Class clsDeleteFileFolders
                             UpdateModifyDate(arrOldFolder(intCount))
                             blnRestoreParent = True
                         End If
+                        dr.Close()
                     End If
                     If blnRestoreParent = False Then
                         Exit For
@@ -498,6 +503,7 @@ Public Class clsDeleteFileFolders
                                         arrNewFolder1(intCount) = dr1(1)
                                         intCount = intCount + 1
                                     End While
+                                    dr1.Close()
                                     While dr.Read
                                         blnRestored = False
                                         If Not arrNewFolder1 Is Nothing Then
@@ -570,6 +576,7 @@ Public Class clsDeleteFileFolders
                                             End If
                                         End If
                                     End While
+                                    dr.Close()
                                     If strOldFileFolderID.Substring(0, 2) = "FD" Then
                                         strDupFilename = objDB.cmdExecuteScalar("Select FolderId from folderstructure where folderdeleteflag='Z' and selfdeleteflag='Y'  and folderid= '" & strOldFileFolderID & "'")
                                         If Not strDupFilename Is Nothing AndAlso Len(strDupFilename) = 10 AndAlso strOldFileFolderID <> strDupFilename Then
@@ -658,6 +665,7 @@ Public Class clsDeleteFileFolders
                                         strSelfdelete = dr(0)
                                         strFileDeleteFlag = dr(1)
                                     End If
+                                    dr.Close()
                                     If strSelfdelete IsNot Nothing AndAlso strFileDeleteFlag IsNot Nothing AndAlso strSelfdelete = "N" AndAlso strFileDeleteFlag = "Y" Then
                                         objDB.cmdExecuteNonQuery("Update container set FileDeleteFlag='N',indexflg='N',checkoutflg='0',CHECKOUTBY= NULL  where FOLDERID='" & strOldPath.Substring(strOldPath.LastIndexOf("\") + 1) & "' and Fileid='" & fbReader("Fileid") & "'")
                                         UpdateModifyDate(fbReader("Fileid"))
@@ -732,6 +740,7 @@ Public Class clsDeleteFileFolders
                                 RemoveRecyclebin(dr(0))
                             End If
                         End If
+                        dr1.Close()
                     Else
                         FindRestoreFolder(dr(0))
                     End If
@@ -742,6 +751,7 @@ Public Class clsDeleteFileFolders
                         End If
                     End If
                 End While
+                dr.Close()
             End If
         Catch ex As Exception
             WriteLog(ex.ToString())
@@ -936,8 +946,8 @@ Public Class clsDeleteFileFolders
                 DelFileFolders = True
                 If Not blnClickOnGrid Then
                     Dim i As Long
-                    For i = 1 To objMain.gvActiveView.RowCount - 1
-                        If objMain.gvActiveView.GetRowCellValue(i, objMain.gvActiveView.Columns("ID")) = strFLFD Then
+                    For i = 0 To objMain.gvActiveView.RowCount - 1
+                        If Convert.ToString(objMain.gvActiveView.GetRowCellValue(i, objMain.gvActiveView.Columns("ID"))) = strFLFD Then
                             objMain.gvActiveView.DeleteRow(i)
                             Exit For
                         End If
@@ -1073,9 +1083,9 @@ Public Class clsDeleteFileFolders
                     strOldFileFolderID = Convert.ToString(FileEnumer.Key).Trim
                     objDB.cmdExecuteNonQuery("update container set indexflg='N' ,checkoutflg='0', filedeleteflag='N',FOLDERID = '" & StrNewFolderName & "' where fileid='" & strOldFileFolderID & "'")
                     objDB.cmdExecuteScalar("delete from CONTAINER where FILEID = '" & strNewFileFolderID & "'")
-                    strOldFile = StrNewFolderID & "\" & strNewFileFolderID
+                    Dim strOldExt As String = System.IO.Path.GetExtension(Convert.ToString(HtNewFileFolder(strNewFileFolderID)))
+                    strOldFile = StrNewFolderID & "\" & strNewFileFolderID & strOldExt
                     mySocket.FileDelete(strDocsPath & "\" & strOldFile)
-                    Dim strOldExt As String = System.IO.Path.GetExtension(strNewFileFolderID)
                     DeleteFileVersion(strNewFileFolderID, strOldExt)
                     AddEvent(strOldFileFolderID, AuditEvent.RESTORED)
                 Else
@@ -1194,6 +1204,7 @@ Public Class clsDeleteFileFolders
                 While dr.Read
                     If dr(0).ToString.Substring(dr(0).ToString.LastIndexOf("\") + 1, 2) = "FD" Then
                         strSubFolderPath = dr(0).ToString
+                        arrParamFolder.Clear() : arrValueFolder.Clear()
                         arrParamFolder.Add("FID")
                         arrValueFolder.Add(strSubFolderPath)
                         arrParamFolder.Add("STATE")
@@ -1225,7 +1236,7 @@ Public Class clsDeleteFileFolders
                                 Dim SelfDelete As String
                                 SelfDelete = objDB.cmdExecuteScalar("Select selfdeleteflag from container where fileid='" & dr1(0).ToString.Substring(dr1(0).ToString.LastIndexOf("\") + 1) & "'")
                                 If SelfDelete IsNot Nothing AndAlso SelfDelete = "N" Then
-                                    strFileName = GetFileName(dr(0).ToString.Substring(dr1(0).ToString.LastIndexOf("\") + 1))
+                                    strFileName = GetFileName(dr1(0).ToString.Substring(dr1(0).ToString.LastIndexOf("\") + 1))
                                     If (Not strFileName Is Nothing) Then
                                         If InStr(strFileName, ".", CompareMethod.Text) > 0 Then strExtension = strFileName.Substring(strFileName.LastIndexOf("."))
                                     End If
@@ -1288,6 +1299,8 @@ Public Class clsDeleteFileFolders
                     arrPath(0) = arrPath(0).ToString & strExtension
                     RemoveRecyclebin(strFileFolderID)
                     RetVal = True
+                Else
+                    Return RetVal
                 End If
             End If
             mySocket.FileDelete(strDocsPath & "\" & arrPath(0))
@@ -1328,9 +1341,10 @@ Public Class clsDeleteFileFolders
             arrFilesOfFolder = "Select Fileid,filename from container where folderid = '" & strFolderIdOld & "' and selfdeleteflag= 'Y'"
             dr = objDB.cmdExecuteReader(arrFilesOfFolder)
             While dr.Read
-                objDB.cmdExecuteNonQuery("update container set indexflg='N' ,checkoutflg='0',CHECKOUTBY= NULL,folderid = '" & strFolderIdNew & "' where folderid= '" & strFolderIdOld & "'")
+                objDB.cmdExecuteNonQuery("update container set indexflg='N' ,checkoutflg='0',CHECKOUTBY= NULL,folderid = '" & strFolderIdNew & "' where folderid= '" & strFolderIdOld & "' and fileid='" & dr(0) & "'")
                 mySocket.FileMove(strPath & "\" & dr(0).ToString & IO.Path.GetExtension(dr(1).ToString), tempPath & "\" & dr(0).ToString & IO.Path.GetExtension(dr(1)))
             End While
+            dr.Close()
         Catch ex As Exception
             WriteLog(ex.ToString())
             If Show_Error Then
@@ -1422,7 +1436,7 @@ Public Class clsDeleteFileFolders
                 arrFolderIdColl.Add(strParentFolderID)
                 While intBoolean = 1
                     strFolderDetail = objDB.cmdExecuteScalar("Select FolderHeader from FolderStructure where folderid = '" & strParentFolderID & "'")
-                    If Not strFolderDetail Is Nothing Or strFolderDetail <> "-1" Then
+                    If Not strFolderDetail Is Nothing AndAlso strFolderDetail <> "-1" Then
                         If strFolderDetail.Substring(0, 2) = "DR" Then
                             intBoolean = 0
                             Exit While
@@ -1442,7 +1456,7 @@ Public Class clsDeleteFileFolders
                 strParentFolderID = strFileFolderID
                 While intBoolean = 1
                     strFolderDetail = objDB.cmdExecuteScalar("Select folderheader from folderstructure where folderid='" & strParentFolderID & "'")
-                    If Not strFolderDetail Is Nothing Or strFolderDetail <> "-1" Then
+                    If Not strFolderDetail Is Nothing AndAlso strFolderDetail <> "-1" Then
                         If strFolderDetail.Substring(0, 2) = "DR" Then
                             intBoolean = 0
                             Exit While
