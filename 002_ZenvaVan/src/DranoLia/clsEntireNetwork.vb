@@ -109,6 +109,7 @@ Public Class clsEntireNetwork
     Function EntireNetwork(ByVal node As DevExpress.XtraTreeList.Nodes.TreeListNode)
         Dim ResChild As DevExpress.XtraTreeList.Nodes.TreeListNode
         Dim rChild As DevExpress.XtraTreeList.Nodes.TreeListNode
+        Dim blnUpdating As Boolean = False
         Dim netRes As New NETRESOURCE
 
         Dim it As String
@@ -144,6 +145,7 @@ Public Class clsEntireNetwork
                     If blnGrid Then Return aList
 
                     objMain.trvExplorer.BeginUpdate()
+                    blnUpdating = True
                     For Each it In aList
                         If Not it.Substring(0, 2) = "\\" Then
                             ResChild = objMain.trvExplorer.AppendNode(New Object() {it}, node.Id, -1, 11, 11)
@@ -162,6 +164,7 @@ Public Class clsEntireNetwork
 
                 Case Else
                     objMain.trvExplorer.BeginUpdate()
+                    blnUpdating = True
                     If InStr(node.GetDisplayText(0), "\\", CompareMethod.Text) Then
                         netRes.lpRemoteName = node.Item(1)
                         EnumerateServers(ResourceScope.RESOURCE_GLOBALNET, ResourceType.RESOURCETYPE_DISK, ResourceDisplayType.RESOURCEDISPLAYTYPE_SERVER, ResourceUsage.RESOURCEUSAGE_ALL, netRes)
@@ -191,6 +194,7 @@ Public Class clsEntireNetwork
 
             End Select
         Catch Ex As Exception
+            If blnUpdating Then objMain.trvExplorer.EndUpdate()
             If Show_Error = True Then
                 MsgBox(Ex.ToString)
             End If
