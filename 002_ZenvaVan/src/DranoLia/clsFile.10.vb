@@ -42,7 +42,7 @@ Partial Public Class clsFile
             If blnCreateVersion = False Then
                 strSrcPath = objDB.cmdExecuteScalar("Select Notes from container where fileid = '" & Replace(System.IO.Path.GetFileNameWithoutExtension(dsFile.Tables("Container").Rows(intFileIndex)("SFilePath")), "'", "''") & "'", False)
                 strSrcPath = Replace(strSrcPath, "'", "''")
-                objDB.cmdExecuteNonQuery("Update CONTAINER set FILESIZE =" & dsFile.Tables("Container").Rows(intFileIndex)("FILESIZE").ToString & "," & " FILECREATEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "', FILEMODIFIEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "', FILEACCESSEDDATE = '" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'," & " filedesc='" & Replace(dsFile.Tables("Container").Rows(intFileIndex)("fileDesc"), "'", "''") & "'," & " Notes = '" & IIf(strSrcPath = "-1", "", strSrcPath) & "'," & " VERSIONOWNER = '" & strUserId & "',VERSIONNOTE = '" & Replace(dsFile.Tables("Container").Rows(intFileIndex)("versionnote"), "'", "''") & "'," & " INDEXFLG='N',OCR_FLAG =" & dsFile.Tables("Container").Rows(intFileIndex)("OCR_FLAG") & ", PageCount = " & i & ", thumbnail= @blob_field " & " where fileid = '" & strMaxFileID & "'", param2, blobparam)
+                objDB.cmdExecuteNonQuery("Update CONTAINER set FILESIZE =" & dsFile.Tables("Container").Rows(intFileIndex)("FILESIZE").ToString & "," & " FILECREATEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "', FILEMODIFIEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "', FILEACCESSEDDATE = '" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & " filedesc='" & Replace(dsFile.Tables("Container").Rows(intFileIndex)("fileDesc"), "'", "''") & "'," & " Notes = '" & IIf(strSrcPath = "-1", "", strSrcPath) & "'," & " VERSIONOWNER = '" & strUserId & "',VERSIONNOTE = '" & Replace(dsFile.Tables("Container").Rows(intFileIndex)("versionnote"), "'", "''") & "'," & " INDEXFLG='N',OCR_FLAG =" & dsFile.Tables("Container").Rows(intFileIndex)("OCR_FLAG") & ", PageCount = " & i & ", thumbnail= @blob_field " & " where fileid = '" & strMaxFileID & "'", param2, blobparam)
             End If
             param2 = Nothing
             blobparam = Nothing
@@ -132,6 +132,7 @@ Partial Public Class clsFile
                         obj.TopMost = True
                         blnOWRights = False
                         obj.ShowDialog(objMain)
+                        obj.Dispose()
                     End If
                     strMaxFileID = dtrDupfileinfo("FILEID")
                     DuplicateFile = True
@@ -206,9 +207,10 @@ Partial Public Class clsFile
             If ds.Tables(0).Rows.Count = 0 Then
                 objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing)
             Else
+                objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing)
                 For lnCahrCounter As Integer = 0 To ds.Tables(0).Rows.Count - 1
-                    If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", False).ToString <> "0" Then
-                        objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "' where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing)
+                    If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "' and Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "'", False).ToString <> "0" Then
+                        objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "' where Fileid ='" & strMaxFileID.ToString & "' and Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "'", Nothing, Nothing)
                     Else
                         objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "',Null,'" & strMaxFileID.ToString & "')", Nothing, Nothing)
                     End If
@@ -233,8 +235,8 @@ Partial Public Class clsFile
                         strSrc = IO.Path.GetDirectoryName(sfilepath) & "\" & FileVersionName & Extsn
                         NewVersionName = clsVer.Addversion(NewFileCode, DestPath & Extsn, drFileVersions("filesize"), GetServerDateTime, True, drFileVersions("versionnote"), "")
                         AddEvent(FileCode, AuditEvent.FileVersion, False)
-                        DestPath = IO.Path.GetDirectoryName(DestPath) & "\" & NewVersionName & Extsn
-                        mySocket.FileMove(strDocsPath & "\" & strSrc, strDocsPath & "\" & DestPath)
+                        Dim strVerDest As String = IO.Path.GetDirectoryName(DestPath) & "\" & NewVersionName & Extsn
+                        mySocket.FileMove(strDocsPath & "\" & strSrc, strDocsPath & "\" & strVerDest)
                     Else
                         If firstver = False Then
                             drDestVersions = objDB.cmdExecuteReader("select * from fileversion where substring(fileid from 1 for 10)='" & Replace(NewFileCode, "'", "''") & "'")
@@ -260,8 +262,8 @@ Partial Public Class clsFile
                     strSrc = IO.Path.GetDirectoryName(sfilepath) & "\" & FileVersionName & Extsn
                     NewVersionName = clsVer.Addversion(NewFileCode, DestPath & Extsn, drFileVersions("filesize"), GetServerDateTime, True, drFileVersions("versionnote"), "")
                     AddEvent(NewFileCode, AuditEvent.FileVersion, False)
-                    DestPath = IO.Path.GetDirectoryName(DestPath) & "\" & NewVersionName & Extsn
-                    mySocket.uploadfile(strDocsPath & "\" & strSrc, strDocsPath & "\" & DestPath)
+                    Dim strVerDest As String = IO.Path.GetDirectoryName(DestPath) & "\" & NewVersionName & Extsn
+                    mySocket.uploadfile(strDocsPath & "\" & strSrc, strDocsPath & "\" & strVerDest)
 
                 End If
 
@@ -283,6 +285,9 @@ Partial Public Class clsFile
             End If
             Return True
         Catch ex As Exception
+            If drFileVersions IsNot Nothing Then
+                drFileVersions.Close()
+            End If
             WriteLog(ex.ToString)
             If Show_Error Then
                 MessageBox.Show(ex.ToString)
