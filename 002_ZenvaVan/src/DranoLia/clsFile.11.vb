@@ -35,8 +35,9 @@ Partial Public Class clsFile
             If dt.Tables(0).Rows.Count = 0 Then
                 objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'")
             Else
+                objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'")
                 For I As Integer = 0 To dt.Tables(0).Rows.Count - 1
-                    If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'").ToString <> "0" Then
+                    If I = 0 AndAlso objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'").ToString <> "0" Then
                         objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & dt.Tables(0).Rows(I).Item(0) & "' where Fileid ='" & strMaxFileID.ToString & "'")
                     Else
                         objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & dt.Tables(0).Rows(I).Item(0) & "',Null,'" & strMaxFileID.ToString & "')")
@@ -45,10 +46,11 @@ Partial Public Class clsFile
             End If
         End If
         objDB.cmdExecuteNonQuery("Update auditevent set Fileid ='" & strMaxFileID & "' where fileid ='" & strSourceFileID & "'")
+        Dim drVersion As FbDataReader = Nothing
         Try
             'get all linked sources
             sqlStr = "select fileid, filepath,filesize,filecreatedate,versionnote from FileVersion  where substring(fileid from 1 for 10)='" & strSourceFileID & "' order by fileid"
-            Dim drVersion As FbDataReader = objDB.cmdExecuteReader(sqlStr)
+            drVersion = objDB.cmdExecuteReader(sqlStr)
             While drVersion.Read
                 blnFVersion = True
                 Dim FileID As String = drVersion.Item(0)
@@ -58,8 +60,8 @@ Partial Public Class clsFile
                         Dim strSourceFilePath As String = IO.Path.GetDirectoryName(SfilePath) & "\" & FileID & strExtension
                         strNewFileID = clsVer.Addversion(DestFileID, DestPath & strExtension, CDbl(drVersion.Item("filesize")), GetServerDateTime, True, CStr(drVersion.Item("versionnote")))
                         AddEvent(DestFileID, AuditEvent.CopySource)
-                        DestPath = IO.Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension
-                        mySocket.FileMove(strDocsPath & "\" & strSourceFilePath, strDocsPath & "\" & DestPath)
+                        Dim strNewVersionPath As String = IO.Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension
+                        mySocket.FileMove(strDocsPath & "\" & strSourceFilePath, strDocsPath & "\" & strNewVersionPath)
                         sqlStr = "delete from fileversion where fileid='" & FileID & "'"
                         objDB.cmdExecuteNonQuery(sqlStr)
                     Else ' agar duplicatefile ke liye copy kar rahe hain aur versions ko replace karna hai
@@ -84,8 +86,8 @@ Partial Public Class clsFile
                     Dim strSourceFilePath As String = IO.Path.GetDirectoryName(SfilePath) & "\" & FileID & strExtension
                     strNewFileID = clsVer.Addversion(DestFileID, DestPath, CDbl(drVersion.Item("filesize")), GetServerDateTime, True, CStr(drVersion.Item("versionnote")))
                     AddEvent(DestFileID, AuditEvent.CopySource)
-                    DestPath = IO.Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension
-                    mySocket.FileMove(strDocsPath & "\" & strSourceFilePath, strDocsPath & "\" & DestPath)
+                    Dim strNewVersionPath As String = IO.Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension
+                    mySocket.FileMove(strDocsPath & "\" & strSourceFilePath, strDocsPath & "\" & strNewVersionPath)
                     sqlStr = "delete from fileversion where fileid='" & FileID & "'"
                     objDB.cmdExecuteNonQuery(sqlStr)
                 End If
@@ -104,6 +106,7 @@ Partial Public Class clsFile
             End If
             Return True
         Catch ex As Exception
+            If drVersion IsNot Nothing Then drVersion.Close()
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
             Throw ex
