@@ -336,7 +336,9 @@ Partial Public Class clsFile
                 Dim strIconName As String = "CheckbyMe.ico"
                 ' The resource name is resolved relative to clsFile's namespace. A missing
                 ' resource makes the Icon constructor throw, which ends in the Catch.
-                Dim ico As New Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(GetType(clsFile), strIconName))
+                Dim stmIcon As Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(GetType(clsFile), strIconName)
+                Dim ico As New Drawing.Icon(stmIcon)
+                stmIcon.Dispose()
 
                 If blnfolder Then
                     Dim g As Graphics = Graphics.FromImage(img)
@@ -345,12 +347,14 @@ Partial Public Class clsFile
                     g.DrawIconUnstretched(ico, New Rectangle(img.Width - 16, img.Height - 16, img.Width, img.Height))
                     Dim bmp As System.Drawing.Image = img
                     g.Dispose()
+                    ico.Dispose()
                     Return bmp
                 Else
                     Dim g As Graphics = Graphics.FromImage(img)
                     g.DrawIconUnstretched(ico, New Rectangle(img.Width - 16, img.Height - 16, img.Width, img.Height))
                     Dim bmp As System.Drawing.Image = img
                     g.Dispose()
+                    ico.Dispose()
                     Return bmp
                 End If
             Else
@@ -373,7 +377,7 @@ Partial Public Class clsFile
     'check in file
     Public Shared Function CheckIn(Optional ByVal blnScancheckin As Boolean = False, Optional ByRef blnScankeepCheckout As Boolean = True, Optional ByRef myScanRow As DataRow = Nothing) As Boolean
 
-        Dim objfrmcheck_new As frmCheckin_new
+        Dim objfrmcheck_new As frmCheckin_new = Nothing
         Dim strfolder As Boolean
         Try
             ' The form receives the selection and scan values before it is shown, so it can work
@@ -448,6 +452,8 @@ Partial Public Class clsFile
             ' Unlike CheckOut, errors here are only logged, never shown.
             WriteLog(Ex.ToString)
             Return False
+        Finally
+            If objfrmcheck_new IsNot Nothing Then objfrmcheck_new.Dispose()
         End Try
     End Function
 #End Region
