@@ -134,6 +134,7 @@ Namespace DranoLia
                 End If
                 Return True
             Catch ex As Exception
+                DefaultCursorProf()
                 WriteLog(ex.ToString())
                 ' Errors are always logged. The full exception text is shown only when Show_Error
                 ' is set, and the caller gets False.
@@ -256,6 +257,7 @@ Namespace DranoLia
                                 End If
                             Next
                         Else
+                            ReDim copyStr(0)
                             copyStr(0) = focNode.GetValue("Path").ToString()
                         End If
                         If Not blnDragOrCopy Then
@@ -265,6 +267,7 @@ Namespace DranoLia
                             'for pasting from the exisitng search result
                             arrCutCopyList.Clear()
                         End If
+                        Return True
                     Else
                         If (rootType = "DV") Then
                             copyStr(0) = Nothing
