@@ -152,9 +152,9 @@ Partial Public Class clsFile
                         strDraggedItem = arrFilePaste(intCount).ToString.Substring(arrFilePaste(intCount).ToString.LastIndexOf("\") + 1)
                         If Not IsFileFolderExist(strDraggedItem) Then
                             XtraMessageBox.Show(MainModule.Message("A44"), MainModule.strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                            ' Exit For only ends the checks. UploadFile below still runs for the
-                            ' items collected before the missing one.
-                            Exit For
+                            ' Continue For skips only the missing item. The remaining items are
+                            ' still checked and collected for UploadFile below.
+                            Continue For
                         End If
                         ' A name shorter than 2 characters throws on Substring and ends in the
                         ' catch below.
@@ -274,6 +274,7 @@ Partial Public Class clsFile
                             XtraMessageBox.Show(MainModule.Message("A114"), MainModule.strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Function
                         Else
+                            FilePaste = True
                             If MainModule.blnDragOrCopy = False Then
                                 fp = Clipboard.GetDataObject()
                                 If fp IsNot Nothing AndAlso fp.GetDataPresent(DataFormats.FileDrop) Then
@@ -302,6 +303,7 @@ Partial Public Class clsFile
                                     ' The third argument is False for the clipboard list and True
                                     ' for the dragged list below.
                                     Dim blnPaste As Boolean = Export(objStringArray, strFolderHeaderIDPath, False)         'paste files to dvFilescopied list and to the MelraNex folder
+                                    FilePaste = blnPaste
                                     RefreshLocalComputer(objMain.trvExplorer.FocusedNode)               'TO REFRESH LOCAL COMPUTER FOLDER
                                     ' The clipboard is emptied here for both cut and copy.
                                     Clipboard.SetDataObject(New DataObject())                           '----Clears clipbord
@@ -444,7 +446,7 @@ Partial Public Class clsFile
                                 strDraggedItem = arrFilePaste(intCount).ToString.Substring(arrFilePaste(intCount).ToString.LastIndexOf("\") + 1)
                                 If Not IsFileFolderExist(strDraggedItem) Then
                                     XtraMessageBox.Show(MainModule.Message("A44"), MainModule.strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                                    Exit For
+                                    Continue For
                                 End If
                                 If strDraggedItem.ToString.Substring(0, 2) = "FL" Then
                                     Dim arrTmp As String() = GetPath(strDraggedItem.ToString.Substring(0, 10), "N").Split(">")        ' get the destination path
