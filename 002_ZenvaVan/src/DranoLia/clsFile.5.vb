@@ -50,6 +50,7 @@ Partial Public Class clsFile
                         ' "FD00000001\FL00000002" gives "FL00000002".
                         SDFID = dsDel.Tables(0).Rows(i).Item(0).ToString.Substring(dsDel.Tables(0).Rows(i).Item(0).ToString.LastIndexOf("\") + 1)
                         If SDFID.Substring(0, 2) = "FL" Then
+                            strFileExtension = ""
                             strFileName = MainModule.GetFileName(SDFID)
                             If Not strFileName Is Nothing Then
                                 If InStr(strFileName, ".", CompareMethod.Text) > 0 Then
@@ -257,6 +258,7 @@ Partial Public Class clsFile
                         End If
                     End If
                 End While
+                fbProfilereader.Close()
             Else
                 blnPPUpdate = True
             End If
@@ -424,7 +426,9 @@ Partial Public Class clsFile
             End If
         Finally
             ' The reader is closed even when filling the row throws.
-            fbReader.Close()
+            If Not fbReader Is Nothing Then
+                fbReader.Close()
+            End If
         End Try
 
     End Sub
