@@ -205,6 +205,8 @@ Partial Public Class clsFile
                 strDupMsg = ""
                 For j = 0 To arrNew.Length - 1
                     If blnBurningCancel Then
+                        objProg.Close()
+                        objProg.Dispose()
                         Return False
                     End If
                     objProg.lblMsg.Text = "Exporting files...  "
@@ -295,6 +297,8 @@ Partial Public Class clsFile
 
                                     For r = 0 To dsSubNodes.Tables("Export").Rows.Count - 1
                                         If blnBurningCancel Then
+                                            objProg.Close()
+                                            objProg.Dispose()
                                             Return False
                                         End If
 
@@ -375,6 +379,8 @@ Partial Public Class clsFile
                                                     ' False.
                                                     If (objFolderDlg.SelectedPath & "\" & str(1).ToString).Length > 250 Then
                                                         XtraMessageBox.Show(objMain, Message("A99"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                                        objProg.Close()
+                                                        objProg.Dispose()
                                                         Exit Function
                                                     Else
                                                         Directory.CreateDirectory(objFolderDlg.SelectedPath & "\" & str(1).ToString)
@@ -438,6 +444,10 @@ Partial Public Class clsFile
             Return True
         Catch ex As Exception
             WriteLog(ex.ToString)
+            If Not arrNew Is Nothing AndAlso Not objProg Is Nothing AndAlso Not objProg.IsDisposed Then
+                objProg.Close()
+                objProg.Dispose()
+            End If
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
