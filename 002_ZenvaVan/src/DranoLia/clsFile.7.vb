@@ -45,6 +45,8 @@ Partial Public Class clsFile
         Try
 
             arrPPFolder = New ArrayList
+            ' Started here, since a row whose upload fails no longer reaches DeleteFileFromSource.
+            arrDeleteFolderList = New ArrayList
             ' The bar is incremented once per row at NextFor, including skipped and failed rows.
             ' It falls short only when the loop exits early.
             objProg.pbcFile.Properties.Maximum = dsFile.Tables("Container").Rows.Count
@@ -251,18 +253,6 @@ Partial Public Class clsFile
                                 End If
                                 'END Store into THE CONTAINER
 
-                                ' Delete File from Source Path
-                                If blnDragOrCopy = True And blnFlagDragCopy = False Then 'If Drag & Move
-                                    If blnOuttoIn = False Then
-                                        DeleteFileFromSource(intcntI)
-                                    End If
-
-                                ElseIf strCutorCopy = "Cut" Then
-                                    If blnOuttoIn = False Then
-                                        DeleteFileFromSource(intcntI)
-                                    End If
-                                End If
-
                                 ' If the upload fails, the row is rolled back and recorded by
                                 ' Fileid. This happens only when the transaction is owned here.
                                 If Not Socket(intcntI) Then
@@ -330,12 +320,12 @@ Partial Public Class clsFile
                                 End If
 
                                 If blnDupFile = True And blnImport = False And blnScan = False Then
-                                    If Not arrDestination Is Nothing Or arrDestination.Count > 0 Then
+                                    If Not arrDestination Is Nothing AndAlso arrDestination.Count > 0 Then
                                         For intcntJ = 0 To arrDestination.Count - 1
                                             mySocket.FileDelete(strDocsPath & "\" & arrDestination.Item(intcntJ))
                                         Next
                                     End If
-                                    If Not arrSource Is Nothing Or arrSource.Count > 0 Then
+                                    If Not arrSource Is Nothing AndAlso arrSource.Count > 0 Then
                                         For intcntJ = 0 To arrSource.Count - 1
                                             ' Each arrSource item holds a source and a destination
                                             ' separated by ">". Index 0 is the source and index 1
