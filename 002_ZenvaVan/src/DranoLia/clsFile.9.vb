@@ -304,6 +304,7 @@ Partial Public Class clsFile
                                     Else
                                         XtraMessageBox.Show("The folder '" & arrpar(i) & Message("A94"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         blnCancel = True
+                                        Exit For
                                     End If
                                 End If
 
@@ -326,7 +327,7 @@ Partial Public Class clsFile
                                             ' find the source folder whose description and flag
                                             ' are copied.
                                             strFolderDesc = objDB.cmdExecuteScalar("select FOLDERDESC from FOLDERSTRUCTURE where FOLDERID ='" & Replace(dsFile.Tables("CONTAINER").Rows(intFolderIndex)(12).ToString.Substring(dsFile.Tables("CONTAINER").Rows(intFolderIndex)(12).ToString.LastIndexOf("\") - 10, 10), "'", "''") & "'", False)
-                                            objDB.cmdExecuteNonQuery("Update folderstructure set  INDEXFLG='N', FOLDERDESC='" & Replace(strFolderDesc.ToString.Trim, "'", "''") & "', FOLDERMODIFIEDDATE ='" & Format(GetServerDateTime, "MM-dd-yyyy hh:mm:ss") & "' where folderid ='" & Replace(strFlagID, "'", "''") & "'", Nothing, Nothing)
+                                            objDB.cmdExecuteNonQuery("Update folderstructure set  INDEXFLG='N', FOLDERDESC='" & Replace(strFolderDesc.ToString.Trim, "'", "''") & "', FOLDERMODIFIEDDATE ='" & Format(GetServerDateTime, "MM-dd-yyyy HH:mm:ss") & "' where folderid ='" & Replace(strFlagID, "'", "''") & "'", Nothing, Nothing)
                                             If blnDupFolder = True And blnCreateVersion = False Then
 
                                                 strFlag = objDB.cmdExecuteScalar("Select FlagID from FLAGASSIGN WHERE FOLDERID = '" & Replace(dsFile.Tables("CONTAINER").Rows(intFolderIndex)(12).ToString.Substring(dsFile.Tables("CONTAINER").Rows(intFolderIndex)(12).ToString.LastIndexOf("\") - 10, 10), "'", "''") & "'", False)
@@ -334,15 +335,17 @@ Partial Public Class clsFile
                                                 ' A folder has at most one FlagAssign row here:
                                                 ' insert if none exists, otherwise replace its
                                                 ' FlagID.
+                                                If strFlag <> "-1" Then
                                                 If objDB.cmdExecuteScalar("Select count(*) from FLAGASSIGN where Folderid ='" & Replace(strFlagID, "'", "''") & "'", False) = 0 Then
                                                     objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & Replace(strFlag, "'", "''") & "','" & Replace(strFlagID, "'", "''") & "',Null)", Nothing, Nothing)
                                                 Else
                                                     objDB.cmdExecuteScalar("Update FlagAssign set FlagID ='" & Replace(strFlag, "'", "''") & "' where Folderid = '" & Replace(strFlagID, "'", "''") & "'", False)
                                                 End If
+                                                End If
 
                                             End If
                                         Else
-                                            objDB.cmdExecuteNonQuery("Update folderstructure set  INDEXFLG='N', FOLDERDESC='" & Replace(dsFile.Tables("Container").Rows(intFolderIndex)("fileDesc").ToString, "'", "''") & "', FOLDERMODIFIEDDATE ='" & Format(GetServerDateTime, "MM-dd-yyyy hh:mm:ss") & "' where folderid ='" & Replace(strFlagID, "'", "''") & "'", Nothing, Nothing)
+                                            objDB.cmdExecuteNonQuery("Update folderstructure set  INDEXFLG='N', FOLDERDESC='" & Replace(dsFile.Tables("Container").Rows(intFolderIndex)("fileDesc").ToString, "'", "''") & "', FOLDERMODIFIEDDATE ='" & Format(GetServerDateTime, "MM-dd-yyyy HH:mm:ss") & "' where folderid ='" & Replace(strFlagID, "'", "''") & "'", Nothing, Nothing)
                                         End If
                                     End If
                                     ' On import or scan, the folder's profiles are replaced
