@@ -337,8 +337,15 @@ Partial Public Class clsFile
             If IsFileFolderExist(strID) Then
                 If strID.ToString.Substring(0, 2) = "FD" Then
                     ' The duplicate check only covers folders whose FOLDERHEADER equals the tag of
-                    ' the focused tree node's parent.
-                    If DuplicateValue("FOLDERSTRUCTURE", "FOLDERNAME", strName.ToString, "FOLDERHEADER", CStr(objMain.trvExplorer.FocusedNode.ParentNode.Tag)) = False Then
+                    ' the renamed folder's parent node: the focused tree node for a grid row, or
+                    ' the focused tree node's parent otherwise.
+                    Dim strHeader As String
+                    If blnClickOnGrid Then
+                        strHeader = CStr(objMain.trvExplorer.FocusedNode.Tag)
+                    Else
+                        strHeader = CStr(objMain.trvExplorer.FocusedNode.ParentNode.Tag)
+                    End If
+                    If DuplicateValue("FOLDERSTRUCTURE", "FOLDERNAME", strName.ToString, "FOLDERHEADER", strHeader) = False Then
                         objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FOLDERNAME='" & Replace(strName, "'", "''") & "' where FOLDERID = '" & Replace(strID, "'", "''") & "'", Nothing, Nothing)
                         Return True
                     Else
