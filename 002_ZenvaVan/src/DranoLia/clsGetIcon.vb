@@ -89,6 +89,7 @@ Public Class clsGetIcon
 
     Private nIndex = 0
 
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
     Public Structure SHFILEINFO
         Public hIcon As IntPtr ' : handle to the icon that represents the file
         Public iIcon As Integer ' : index of the icon
@@ -119,6 +120,17 @@ Public Class clsGetIcon
     <DllImport("Shell32", EntryPoint:="SHGetSpecialFolderLocation", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
     Public Shared Function SHGetSpecialFolderLocation(ByVal hWndOwner As Integer, ByVal csidl As Integer, ByRef ppidl As IntPtr) As Integer : End Function
 
+    <DllImport("user32.dll", EntryPoint:="DestroyIcon", SetLastError:=True)>
+    Private Shared Function DestroyIconHandle(ByVal hIcon As IntPtr) As Boolean : End Function
+
+    ' Mono's user32 has no DestroyIcon: there the handle is left as it was before.
+    Private Shared Sub DestroyIcon(ByVal hIcon As IntPtr)
+        Try
+            DestroyIconHandle(hIcon)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+        End Try
+    End Sub
+
     ''' <summary>
     ''' flgMode picks the marker: 0 plain, 3 shortcut only, 1 or 4 checked out by me, 2 or 5 checked
     ''' out by someone else, and 4 or 5 also add the shortcut marker. Any exception is swallowed and
@@ -147,7 +159,8 @@ Public Class clsGetIcon
                     SHGFI_LARGEICON Or SHGFI_ICON Or SHGFI_UseFileAttributes)
             End If
             Dim Img As System.Drawing.Icon
-            Img = System.Drawing.Icon.FromHandle(shfi.hIcon)
+            Img = CType(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(shfi.hIcon)
             ' Case 0 falls through and returns the plain shell icon unchanged.
             Select Case flgMode
                 Case 3
@@ -188,14 +201,17 @@ Public Class clsGetIcon
 
             ' This overload prefixes the resource name with the namespace of Me.GetType(). The
             ' .ico files must be embedded under that namespace.
-            Dim iconOverlay As New System.Drawing.Icon(Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName))
-            bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-            Dim ImgExisting = ExistingIcon.ToBitmap
-            Dim g As Graphics = Graphics.FromImage(ImgExisting)
-            ' The overlay is drawn at its own size in the top-left 16x16 corner. On a larger base
-            ' icon it covers only that corner.
-            g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
-            CustomizeImage = Icon.FromHandle(ImgExisting.GetHicon())
+            Using overlayStream As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName), iconOverlay As New System.Drawing.Icon(overlayStream)
+                bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+                Using ImgExisting As Bitmap = ExistingIcon.ToBitmap, g As Graphics = Graphics.FromImage(ImgExisting)
+                    ' The overlay is drawn at its own size in the top-left 16x16 corner. On a larger base
+                    ' icon it covers only that corner.
+                    g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
+                    Dim hOverlaid As IntPtr = ImgExisting.GetHicon()
+                    CustomizeImage = CType(Icon.FromHandle(hOverlaid).Clone(), Icon)
+                    DestroyIcon(hOverlaid)
+                End Using
+            End Using
             ' The shortcut marker uses the same 0,0,16,16 area, so it is drawn over the checkout
             ' marker.
             If flgMode = 4 Or flgMode = 5 Then CustomizeImage = GetLinkImage(CustomizeImage)
@@ -214,12 +230,15 @@ Public Class clsGetIcon
 
             Dim bitDepth As Integer
             Dim strNameSpace As String = Assembly.GetExecutingAssembly().GetName().Name.ToString()
-            Dim iconOverlay As New System.Drawing.Icon(Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName))
-            bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-            Dim ImgExisting = ExistingIcon.ToBitmap
-            Dim g As Graphics = Graphics.FromImage(ImgExisting)
-            g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
-            GetLinkImage = Icon.FromHandle(ImgExisting.GetHicon())
+            Using overlayStream As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName), iconOverlay As New System.Drawing.Icon(overlayStream)
+                bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+                Using ImgExisting As Bitmap = ExistingIcon.ToBitmap, g As Graphics = Graphics.FromImage(ImgExisting)
+                    g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
+                    Dim hOverlaid As IntPtr = ImgExisting.GetHicon()
+                    GetLinkImage = CType(Icon.FromHandle(hOverlaid).Clone(), Icon)
+                    DestroyIcon(hOverlaid)
+                End Using
+            End Using
         Catch ex As Exception
             If Show_Error Then MsgBox(ex.ToString)
         End Try
@@ -253,12 +272,15 @@ Public Class clsGetIcon
                     shfi, Marshal.SizeOf(shfi),
                     SHGFI_LARGEICON Or SHGFI_SYSICONINDEX Or SHGFI_ICON Or SHGFI_UseFileAttributes Or SHGFI_PIDL)
             End If
-            GetSpecialIcon = System.Drawing.Icon.FromHandle(shfi.hIcon)
+            GetSpecialIcon = CType(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(shfi.hIcon)
 
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
 
+        Finally
+            Marshal.FreeCoTaskMem(pidl)
         End Try
     End Function
 
