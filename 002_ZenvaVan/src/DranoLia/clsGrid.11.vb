@@ -146,7 +146,7 @@ Partial Public Class clsGrid
             ' For example, 120 rows give 3 pages; 0 rows give 0 pages, and all navigation buttons
             ' are disabled below.
             Totpage = CInt(Math.Ceiling(objMain.gvActiveView.RowCount / 50))
-            txtPage.Text = CStr(1)
+            txtPage.Text = CStr(Currpage)
             lblTotPage.Text = "of " & Totpage
 
             If Totpage <= 1 Then
@@ -155,10 +155,11 @@ Partial Public Class clsGrid
                CmdNext.Enabled = False
                CmdLast.Enabled = False
             Else
-               ' With more than one page only First and Prev are turned off; Next and Last keep
-               ' their current state.
-               CmdFirst.Enabled = False
-               CmdPrev.Enabled = False
+               ' With more than one page, each button follows the current page.
+               CmdFirst.Enabled = Currpage > 1
+               CmdPrev.Enabled = Currpage > 1
+               CmdNext.Enabled = Currpage < Totpage
+               CmdLast.Enabled = Currpage < Totpage
             End If
             DrawThumbnail()
          Else
@@ -403,14 +404,14 @@ Partial Public Class clsGrid
       Try
          ' The button is disabled during the work so repeated clicks cannot start a second resize.
          cmdPlus.Enabled = False
-         ' The step is 10 and the cap is 100. At the cap the value is pinned to 100 and nothing is
-         ' saved or redrawn; for example, 95 becomes 100 with no resize.
-         If TrackTh.Value + 10 > 100 Then
+         ' The step is 10 and the cap is 100. A value already at 100 is kept and nothing is
+         ' saved or redrawn; for example, 95 becomes 100 and is resized.
+         If TrackTh.Value >= 100 Then
             TrackTh.Value = 100
             cmdPlus.Enabled = True
             Exit Sub
          Else
-            TrackTh.Value = TrackTh.Value + 10
+            TrackTh.Value = Math.Min(TrackTh.Value + 10, 100)
          End If
          ChangeSizeDB()
          WaitDialogFrm(Nothing)
@@ -419,6 +420,7 @@ Partial Public Class clsGrid
          cmdPlus.Enabled = True
       Catch ex As Exception
          WaitDialogFormClose(True)
+         cmdPlus.Enabled = True
          WriteLog(ex.ToString)
          If Show_Error = True Then MsgBox(ex.ToString)
          Exit Sub
@@ -435,14 +437,14 @@ Partial Public Class clsGrid
    Private Sub CmdMinus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdMinus.Click
       Try
          CmdMinus.Enabled = False
-         ' The step is 10 and the floor is 0. For example, 5 becomes 0 and the sub returns without
-         ' saving or resizing.
-         If TrackTh.Value - 10 < 0 Then
+         ' The step is 10 and the floor is 0. For example, 5 becomes 0 and is saved and resized;
+         ' a value already at 0 returns without saving or resizing.
+         If TrackTh.Value <= 0 Then
             TrackTh.Value = 0
             CmdMinus.Enabled = True
             Exit Sub
          Else
-            TrackTh.Value = TrackTh.Value - 10
+            TrackTh.Value = Math.Max(TrackTh.Value - 10, 0)
          End If
          ChangeSizeDB()
          WaitDialogFrm(Nothing)
@@ -452,6 +454,7 @@ Partial Public Class clsGrid
          CmdMinus.Enabled = True
       Catch ex As Exception
          WaitDialogFormClose(True)
+         CmdMinus.Enabled = True
          WriteLog(ex.ToString)
          If Show_Error = True Then MsgBox(ex.ToString)
          Exit Sub
