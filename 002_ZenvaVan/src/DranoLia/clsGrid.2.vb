@@ -133,7 +133,7 @@ Partial Public Class clsGrid
                     dsColumnChooser = objDB.cmdDataset("Select Description,size1,createddate,modifieddate,accesseddate,versionno,checkout,sortColumn from selcolumn where ID='" & strUserId.Replace("'", "''") & "'")
 
                     blnColumnChooser = False
-                    sortString = dsColumnChooser.Tables(0).Rows(0).Item(7).ToString
+                    If dsColumnChooser.Tables(0).Rows.Count > 0 Then sortString = dsColumnChooser.Tables(0).Rows(0).Item(7).ToString
 
                 End If
 
@@ -247,10 +247,10 @@ Partial Public Class clsGrid
 
                 End If
 
-                If CType(gdExplorer.DataSource, DataTable).Columns.Contains(Trim(sortString.Replace(" asc", ""))) = True Then
+                If CType(gdExplorer.DataSource, DataTable).Columns.Contains(Trim(sortString.Replace(" asc", "").Replace(" desc", ""))) = True Then
                     ' Rows are always sorted on the hidden Tag column first, so grouping by Tag
                     ' survives every sort. The chosen column only applies if its name (with " asc"
-                    ' stripped) is a column of the bound table. Otherwise only the remembered
+                    ' or " desc" stripped) is a column of the bound table. Otherwise only the remembered
                     ' string falls back to "Name asc".
                     CType(gvExplorer.DataSource, DataView).Table.DefaultView.Sort = "Tag," & sortString
                 Else
