@@ -213,7 +213,7 @@ Partial Public Class clsGrid
                 End If
                 dtPropListName.Clear()
                 dtPropListName.Dispose()
-                Dim drReaderDR As FbDataReader = objDB.storeProcedureReader("SELECTDRFL", strParam, arrFolderParam)
+                Using drReaderDR As FbDataReader = objDB.storeProcedureReader("SELECTDRFL", strParam, arrFolderParam)
                 While drReaderDR.Read
                     drExplorer = dtExplorer.NewRow
                     drExplorer("Name") = drReaderDR("DFNAME")
@@ -240,8 +240,7 @@ Partial Public Class clsGrid
                     drExplorer("Picture") = objMain.imglstcardview.Images(1)
 
                     Dim intIconID As Integer = -1
-                    Dim Dr As FbDataReader
-                    Dr = objDB.cmdExecuteReader("select FLAGMASTER.FLAGIMAGEID,FLAGMASTER.FLGNAME from flagmaster ,flagassign  where flagmaster.flagid = flagassign.flagid and flagassign.FOLDERID = '" & drReaderDR("DFID").ToString.Replace("'", "''") & "'")
+                    Using Dr As FbDataReader = objDB.cmdExecuteReader("select FLAGMASTER.FLAGIMAGEID,FLAGMASTER.FLGNAME from flagmaster ,flagassign  where flagmaster.flagid = flagassign.flagid and flagassign.FOLDERID = '" & drReaderDR("DFID").ToString.Replace("'", "''") & "'")
                     ' When several flags are assigned, the last row read sets both FLAGICON and
                     ' FLAGNAME.
                     While Dr.Read
@@ -254,11 +253,11 @@ Partial Public Class clsGrid
                         drExplorer("FLAGICON") = -1
                     End If
 
-                    Dr.Close()
+                    End Using
                     dtExplorer.Rows.Add(drExplorer)
 
                 End While
-                drReaderDR.Close()
+                End Using
                 objDB.fbCmd.Dispose()
 
                 ' The same parameter list is reused with only the second name changed. The values,
@@ -409,7 +408,7 @@ Partial Public Class clsGrid
             Dim strSQL As String
             strSQL = "SELECT PROPERTIES.PROPERTYNAME, PROPERTIES.PROPERTYID, FILEPROFILE.PROPERTYVALUE , PROPERTIES.DATATYPE " & _
              " FROM (FILEPROFILE INNER JOIN FOLDERSETTING ON FILEPROFILE.PROPERTYID = FOLDERSETTING.PROPERTYID) INNER JOIN PROPERTIES ON (FILEPROFILE.PROPERTYID = PROPERTIES.PROPERTYID) AND (FOLDERSETTING.PROPERTYID = PROPERTIES.PROPERTYID) " & _
-             " WHERE(((FILEPROFILE.FILEID) = '" & strFileID.ToString().Replace("'", "''") & "')) " & _
+             " WHERE(((FILEPROFILE.FILEID) = '" & strFileID.ToString().Replace("'", "''") & "')) AND FOLDERSETTING.FOLDERID = '" & strFolderID.Replace("'", "''") & "' AND FOLDERSETTING.USERID = '" & strUserId.Trim.Replace("'", "''") & "' " & _
              " GROUP BY PROPERTIES.PROPERTYNAME, PROPERTIES.PROPERTYID, FILEPROFILE.PROPERTYVALUE, FOLDERSETTING.ORDERID,PROPERTIES.DATATYPE " & _
              " ORDER BY FOLDERSETTING.ORDERID;"
 
@@ -461,10 +460,14 @@ Partial Public Class clsGrid
                             Dim thedate As Date
                             ' The stored text is read as month/day/year split on "/". The Date
                             ' constructor takes year, month, day, so Dates(2), Dates(0), Dates(1)
-                            ' are passed in that order. Text in any other layout throws and ends
-                            ' in the Catch below.
-                            thedate = New Date(CInt(Dates(2)), CInt(Dates(0)), CInt(Dates(1)))
-                            drProperty.Item(dsPropertyList.Tables(0).Rows(j).Item(0).ToString()) = thedate
+                            ' are passed in that order. Text in any other layout throws and is
+                            ' logged in the Catch just below; that value is left empty.
+                            Try
+                                thedate = New Date(CInt(Dates(2)), CInt(Dates(0)), CInt(Dates(1)))
+                                drProperty.Item(dsPropertyList.Tables(0).Rows(j).Item(0).ToString()) = thedate
+                            Catch exDate As Exception
+                                WriteLog(exDate.ToString)
+                            End Try
                         End If
                     Else
                         drProperty.Item(dsPropertyList.Tables(0).Rows(j).Item(0).ToString()) = dsPropertyList.Tables(0).Rows(j).Item(2).ToString()
@@ -475,6 +478,7 @@ Partial Public Class clsGrid
             dsPropertyList.Clear()
             dsPropertyList.Dispose()
         Catch ex As Exception
+            If drProperty Is Nothing OrElse drProperty.RowState <> DataRowState.Detached Then drProperty = dtTab.NewRow()
             WriteLog(ex.ToString)
             If Show_Error Then
                 MsgBox(ex.ToString)
