@@ -242,7 +242,7 @@ Partial Public Class clsGrid
                                 ' Only an InvalidCastException is handled. The
                                 ' check-out-on-double-click setting is written as False to the
                                 ' settings file, and the file is opened instead. Any other
-                                ' exception is swallowed here, and the cursor is still restored.
+                                ' exception is logged, and the cursor is still restored.
                                 If expi.ToString.StartsWith("System.InvalidCastException") Then
                                     doc = New XmlDocument()
                                     doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Melranex\ZenvaVan.xml")
@@ -252,6 +252,11 @@ Partial Public Class clsGrid
                                     If blnOpen = False Then
 
                                         XtraMessageBox.Show(Message("A64"), strDVTitle.ToString, MessageBoxButtons.OK)
+                                    End If
+                                Else
+                                    WriteLog(expi.ToString)
+                                    If Show_Error = True Then
+                                        MsgBox(expi.ToString)
                                     End If
                                 End If
                             End Try
