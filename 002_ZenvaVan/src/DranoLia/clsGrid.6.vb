@@ -199,7 +199,7 @@ Partial Public Class clsGrid
 
                     Else
                         'bu it its different drive then copy -> not to a specific path
-                        If Not node("Path").StartsWith(Mid(gvGridView.GetRowCellValue(rowHandle, gvGridView.Columns("Path")), 1, 2)) Then
+                        If Not node("Path").StartsWith(Mid(If(rowHandle < 0, focNode("Path"), gvGridView.GetRowCellValue(rowHandle, gvGridView.Columns("Path"))), 1, 2)) Then
                             e.Effect = DragDropEffects.Copy
 
                         Else
@@ -220,7 +220,7 @@ Partial Public Class clsGrid
                     If e.KeyState = 9 Then
                         e.Effect = DragDropEffects.Copy
                     Else
-                        If Not node("Path").StartsWith(Mid(gvGridView.GetRowCellValue(rowHandle, gvGridView.Columns("Path")), 1, 2)) Then
+                        If Not node("Path").StartsWith(Mid(If(rowHandle < 0, focNode("Path"), gvGridView.GetRowCellValue(rowHandle, gvGridView.Columns("Path"))), 1, 2)) Then
                             e.Effect = DragDropEffects.Copy
 
                         Else
@@ -285,7 +285,7 @@ Partial Public Class clsGrid
                     If e.KeyState = 9 Then
                         e.Effect = DragDropEffects.Copy
                     Else
-                        If Not node("Path").StartsWith(Mid(gvGridView.GetRowCellValue(rowHandle, gvGridView.Columns("Path")), 1, 2)) Then
+                        If Not node("Path").StartsWith(Mid(If(rowHandle < 0, focNode("Path"), gvGridView.GetRowCellValue(rowHandle, gvGridView.Columns("Path"))), 1, 2)) Then
                             e.Effect = DragDropEffects.Copy
                         Else
                             ' This branch is reached only when the source already starts with the
@@ -369,8 +369,9 @@ Partial Public Class clsGrid
                 If sourceNode.Item("Path") = focNode.Item("Path") Then
                     e.Effect = DragDropEffects.None
                 Else
-                    ' Only the first two characters of the tag are compared, upper-cased.
-                    Select Case UCase(Mid(sourceNode.Tag, 1, 2))
+                    ' Only the first two characters of the tag are compared, upper-cased, except
+                    ' for the MWN tag, which is compared whole.
+                    Select Case If(UCase(sourceNode.Tag) = "MWN", "MWN", UCase(Mid(sourceNode.Tag, 1, 2)))
                         Case "LC", "DV", "MWN", "DR"
                             e.Effect = DragDropEffects.None
                         Case "MN"
