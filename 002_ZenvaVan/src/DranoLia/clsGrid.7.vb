@@ -36,7 +36,7 @@ Partial Public Class clsGrid
                 ' On a "b" row, the drop is refused when the row has the same Path as the dragged
                 ' node. Other rows refuse it when the node is already a child of the focused tree
                 ' node.
-                If gridHitInfo.RowHandle > 0 AndAlso gvExplorer.GetRowCellValue(gridHitInfo.RowHandle, "Tag") = "b" Then
+                If gridHitInfo.RowHandle >= 0 AndAlso gvExplorer.GetRowCellValue(gridHitInfo.RowHandle, "Tag") = "b" Then
                     If dest("Path") = gvExplorer.GetRowCellValue(gridHitInfo.RowHandle, "Path") Then
                         XtraMessageBox.Show(objMain, Message("A58") & dest.GetDisplayText(0) & Message("A59"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
