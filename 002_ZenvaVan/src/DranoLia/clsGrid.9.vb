@@ -47,7 +47,7 @@ Partial Public Class clsGrid
 
                 If strNewName.ToString.Length > 50 Then
                     strNewName = strNewName.ToString.Trim.Substring(0, 46) & Path.GetExtension(objMain.strOldObjName)
-                    gvExplorer.SetFocusedValue(strNewName.ToString.Trim)
+                    gvExplorer.SetFocusedValue(objMain.strOldObjName)
                     gvExplorer.OptionsBehavior.Editable = False
                     gvExplorer.OptionsSelection.InvertSelection = False
                     XtraMessageBox.Show(Message("A86"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -74,7 +74,7 @@ Partial Public Class clsGrid
                 End If
 
                 If (Path.GetDirectoryName(strPath) & "\" & strNewName.ToString).ToString.Length > 250 Then
-                    gvExplorer.SetFocusedValue(strNewName.ToString.Trim)
+                    gvExplorer.SetFocusedValue(objMain.strOldObjName)
                     gvExplorer.OptionsBehavior.Editable = False
                     gvExplorer.OptionsSelection.InvertSelection = False
                     XtraMessageBox.Show(Message("A99"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -103,7 +103,7 @@ Partial Public Class clsGrid
                                 gvExplorer.OptionsSelection.InvertSelection = False
                                 gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
                                 'Start SP-986
-                                objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNewName.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'," & " INDEXFLG='N' where FOLDERID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing)
+                                objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNewName.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & " INDEXFLG='N' where FOLDERID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing)
                                 'End SP-986
 
                             Case gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FL"
@@ -111,7 +111,9 @@ Partial Public Class clsGrid
                                 strDataToArchive = strDataToArchive.Substring(strDataToArchive.LastIndexOf("\") - 10, 10)
 
                                 'If user does not change the extension then we do not expect that he/she has deleted it
-                                If Path.GetExtension(Trim(strNewName.Replace("'", "''").ToUpper)) = "" Then
+                                If Path.GetExtension(objMain.strOldObjName) = "" Then
+                                    strFileID = Trim(Path.GetFileNameWithoutExtension(strNewName.Trim).Replace("'", "''").ToUpper)
+                                ElseIf Path.GetExtension(strNewName.Trim) <> Path.GetExtension(objMain.strOldObjName) Then
                                     strFileID = Trim(strNewName.Replace("'", "''").ToUpper) & Path.GetExtension(objMain.strOldObjName).ToUpper
                                 Else
                                     strFileID = Trim(strNewName.Replace("'", "''").ToUpper)
@@ -137,7 +139,7 @@ Partial Public Class clsGrid
                                 gvExplorer.OptionsSelection.InvertSelection = False
                                 gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
                                 'Start SP-986
-                                objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNewName.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'," & " INDEXFLG='N' where FILEID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing)
+                                objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNewName.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & " INDEXFLG='N' where FILEID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing)
                                 'end
 
                                 AddEvent(gvExplorer.GetRowCellValue(e.RowHandle, "ID"), AuditEvent.RenameDocument, False)
@@ -174,7 +176,7 @@ Partial Public Class clsGrid
 
                         If (gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "DR") Or (gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FD") Then
                             tr = objMain.trvExplorer.FindNodeByFieldValue("Path", gvExplorer.GetRowCellValue(e.RowHandle, "Path"))
-                            tr.SetValue(0, Trim(Replace(strNewName, "'", "''")))
+                            tr.SetValue(0, Trim(strNewName))
                         End If
 
                     Case "LC"
@@ -195,15 +197,14 @@ Partial Public Class clsGrid
                                     For j = 0 To objMain.tcMain.TabPages.Count - 1
                                         If Not objMain.tcMain.TabPages.Item(j).Tag.ToString.StartsWith("<") Then
                                             If objMain.tcMain.TabPages.Item(j).Tag = strOldPath Then
-                                                objMain.tcMain.TabPages.Item(j).Text = Trim(Replace(strNewName, "'", "''"))
+                                                objMain.tcMain.TabPages.Item(j).Text = Trim(strNewName)
                                                 objMain.tcMain.TabPages.Item(j).Tag = strNewPath
-                                                Exit For
-                                            ElseIf InStr(objMain.tcMain.TabPages.Item(j).Tag, strOldPath) > 0 Then
+                                            ElseIf objMain.tcMain.TabPages.Item(j).Tag.ToString.StartsWith(strOldPath & "\") Then
                                                 objMain.tcMain.TabPages.Item(j).Tag = Replace(objMain.tcMain.TabPages.Item(j).Tag, strOldPath, strNewPath)
                                             End If
                                         End If
                                     Next
-                                    oNewtr.SetValue(0, Trim(Replace(strNewName, "'", "''")))
+                                    oNewtr.SetValue(0, Trim(strNewName))
                                 End If
 
                             Case "c"
@@ -213,6 +214,8 @@ Partial Public Class clsGrid
                                 If Path.GetExtension(objMain.strOldObjName) <> "" Then
                                     If Path.GetExtension(strNewPath) <> Path.GetExtension(strOldPath) Then
                                         strNewPath = strNewPath.ToString.Trim & Path.GetExtension(strOldPath)
+                                        strNewName = Path.GetFileName(strNewPath)
+                                        gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
                                     End If
                                 Else
                                     strNewName = Path.GetFileNameWithoutExtension(strNewName.ToString.Trim)
