@@ -286,6 +286,9 @@ Public Class clsTask
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
+        Finally
+            If nfnt IsNot Nothing Then nfnt.Dispose()
+            If fnt IsNot Nothing AndAlso fnt IsNot e.Appearance.Font Then fnt.Dispose()
         End Try
     End Sub
 
@@ -614,8 +617,8 @@ Public Class clsTask
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
         Finally
-            arrParam = Nothing
-            arrValue = Nothing
+            arrParam = New ArrayList
+            arrValue = New ArrayList
         End Try
 
     End Sub
@@ -747,6 +750,8 @@ Public Class clsTask
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
+        Finally
+            If fbreader IsNot Nothing Then fbreader.Close()
         End Try
 
     End Sub
