@@ -63,9 +63,6 @@ Public Class clsTaskManipulation
     Sub New(ByVal blnTaskReminder As Boolean, ByVal TaskID As String)
         Try
             strTaskId = TaskID
-            ' This assigns the shared strUserId, so every later call that reads it sees this
-            ' value.
-            strUserId = "UR0001"
             strTaskType = "Personal"
             If blnTaskReminder Then
                 fromTaskReminder = True
