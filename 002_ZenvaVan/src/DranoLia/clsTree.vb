@@ -181,10 +181,8 @@ Public Class clsTree
                             byIcon = dsIcon.Tables(0).Rows(i).Item("icon")
                             iconStream = New System.IO.MemoryStream(byIcon)
                             folImagelist.Images.Add((System.Drawing.Image.FromStream(iconStream)))
-                            ' The entry index is the row position plus 21; for example, the third
-                            ' row (i = 2) uses image 23. This depends on the drawer icons starting
-                            ' at image 21.
-                            iconCombo.Items.AddRange(New Object() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", 21 + i, 21 + i)})
+                            ' The entry index is the index of the image just added.
+                            iconCombo.Items.AddRange(New Object() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", folImagelist.Images.Count - 1, folImagelist.Images.Count - 1)})
                             IconArrayMain.Add("")
                         End If
                     Next
@@ -257,8 +255,8 @@ Public Class clsTree
     Public Shared Sub FillFolder(ByVal parNode As TreeListNode)
         Dim subSoureArray As ArrayList
         Dim subparamArray As ArrayList
+        Dim dataReader As FirebirdSql.Data.FirebirdClient.FbDataReader = Nothing
         Try
-            Dim dataReader As FirebirdSql.Data.FirebirdClient.FbDataReader
             subSoureArray = New ArrayList
             subSoureArray.Add("INTID")
             subSoureArray.Add("FLID")
@@ -305,6 +303,9 @@ Public Class clsTree
                 MsgBox(ex.ToString())
             End If
         Finally
+            If dataReader IsNot Nothing Then
+                dataReader.Close()
+            End If
             subSoureArray = Nothing
             subparamArray = Nothing
         End Try
@@ -326,8 +327,8 @@ Public Class clsTree
     Public Sub Filldrawer(ByVal parNode As TreeListNode)
         Dim subSoureArray As ArrayList
         Dim subparamArray As ArrayList
+        Dim dataReader As FirebirdSql.Data.FirebirdClient.FbDataReader = Nothing
         Try
-            Dim dataReader As FirebirdSql.Data.FirebirdClient.FbDataReader
             subSoureArray = New ArrayList
             subSoureArray.Add("INTID")
             subSoureArray.Add("FLID")
@@ -355,6 +356,9 @@ Public Class clsTree
                 MsgBox(ex.ToString())
             End If
         Finally
+            If dataReader IsNot Nothing Then
+                dataReader.Close()
+            End If
             subSoureArray = Nothing
             subparamArray = Nothing
         End Try
