@@ -17,6 +17,7 @@ Public Class DataItem
         Try
             Me.Name = NameArgument
             Me.ItemData = Value
+            Me.Name1 = Name1Argument
         Catch ex As Exception
             If Show_Error Then MsgBox(ex.ToString)
         End Try
