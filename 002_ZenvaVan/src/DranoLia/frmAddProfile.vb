@@ -43,7 +43,7 @@ Partial Public Class frmAddProfile
     Dim rpiCombo2 As RepositoryItemComboBox
     Dim rpiSpnNum As RepositoryItemSpinEdit
     ''' <summary>
-    ''' Set together by CustomRowCellEdit for a Date row and read by gvAssgProp_CellValueChanged.
+    ''' Set together by CustomRowCellEdit for a Date row; gvAssgProp_CellValueChanged reads blnhandle.
     ''' </summary>
     Dim intRowhndl As Short
     Dim blnhandle As Boolean
@@ -236,6 +236,12 @@ Partial Public Class frmAddProfile
                 drowProp(3) = fbDataReader("DATATYPE")
                 drowProp(4) = fbDataReader("REQUIREDFIELD")
                 drowProp(5) = fbDataReader("DEFAULTVALUE")
+                ' Date defaults are stored as month/day/year and held in the grid as the current
+                ' culture's short date.
+                Dim datStored As Date
+                If fbDataReader("DATATYPE").ToString = "Date" AndAlso Date.TryParseExact(fbDataReader("DEFAULTVALUE").ToString, "MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, datStored) Then
+                    drowProp(5) = datStored.ToShortDateString
+                End If
                 dtProp.Rows.Add(drowProp)
             End While
             fbDataReader.Close()
@@ -638,9 +644,9 @@ Partial Public Class frmAddProfile
 
                         If (Not gvAssgProp.GetRowCellValue(intLoop, gvAssgProp.Columns("Default Value")) Is DBNull.Value) Or (Not gvAssgProp.GetRowCellValue(intLoop, gvAssgProp.Columns("Default Value")).ToString.Trim = "") Then
                             If Not (gvAssgProp.GetRowCellValue(intLoop, gvAssgProp.Columns("Data Type")) = "Date") Then
-                                ' Unlike the create path, non-date defaults are stored untrimmed
-                                ' here, so the single space set by AddProperty is saved as is.
-                                strDefValue = gvAssgProp.GetRowCellValue(intLoop, gvAssgProp.Columns("Default Value"))
+                                ' As on the create path, non-date defaults are stored trimmed, so
+                                ' the single space set by AddProperty is saved as empty.
+                                strDefValue = Trim(gvAssgProp.GetRowCellValue(intLoop, gvAssgProp.Columns("Default Value")))
                             Else
                                 If Trim(gvAssgProp.GetRowCellValue(intLoop, gvAssgProp.Columns("Default Value"))) = "" Then
                                     strDefValue = ""
@@ -821,22 +827,22 @@ Partial Public Class frmAddProfile
     Private Sub gvAssgProp_CellValueChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs) Handles gvAssgProp.CellValueChanged
         Try
             If gvAssgProp.FocusedColumn Is gvAssgProp.Columns("Default Value") Then
-                If blnhandle = True Then
+                If blnhandle = True AndAlso gvAssgProp.GetRowCellValue(e.RowHandle, gvAssgProp.Columns("Data Type")) = "Date" Then
 
-                    ' blnhandle and intRowhndl are set by CustomRowCellEdit when a date editor is
-                    ' handed out. The date value can carry a time after a space, and only the part
-                    ' before the first space is kept.
-                    If Not IsDBNull(gvAssgProp.GetRowCellValue(CInt(intRowhndl), "Default Value")) Then
+                    ' blnhandle is set by CustomRowCellEdit when a date editor is handed out, and
+                    ' the edited row itself is trimmed. The date value can carry a time after a
+                    ' space, and only the part before the first space is kept.
+                    If Not IsDBNull(gvAssgProp.GetRowCellValue(e.RowHandle, "Default Value")) Then
 
                         Dim strDatevalue As String
-                        strDatevalue = gvAssgProp.GetRowCellValue(CInt(intRowhndl), "Default Value")
+                        strDatevalue = gvAssgProp.GetRowCellValue(e.RowHandle, "Default Value")
                         If Not strDatevalue = Nothing Then
                             Dim strArray(2) As String
                             strArray = strDatevalue.Split(" ")
                             ' Cleared before SetRowCellValue because that call raises this event
                             ' again, and the re-entry must skip this branch.
                             blnhandle = False
-                            gvAssgProp.SetRowCellValue(CInt(intRowhndl), "Default Value", strArray(0))
+                            gvAssgProp.SetRowCellValue(e.RowHandle, "Default Value", strArray(0))
                         End If
                         blnhandle = False
                     End If
