@@ -304,7 +304,7 @@ Public Class frmAddProperties
                     Exit Sub
                 End If
                 lbxValue.Enabled = True
-                dsprop.Tables(0).Rows(lbxValue.SelectedIndex).Item(2) = Trim(txtValue.Text)
+                CType(lbxValue.SelectedItem, DataRowView).Row.Item(2) = Trim(txtValue.Text)
                 txtValue.Text = ""
                 cmdAdd.Text = "&Add"
                 cmdEdit.Text = "&Edit"
@@ -372,7 +372,7 @@ Public Class frmAddProperties
                 Dim selecteditem As Integer = lbxValue.SelectedIndex
                 ' The value is only removed from the working table here. The database changes when
                 ' Save works out the difference against arrold.
-                dsprop.Tables(0).Rows.RemoveAt(selecteditem)
+                dsprop.Tables(0).Rows.Remove(CType(lbxValue.SelectedItem, DataRowView).Row)
                 If lbxValue.ItemCount = 0 Then
                     cmdDelete.Enabled = False
                     cmdEdit.Enabled = False
@@ -509,8 +509,8 @@ Public Class frmAddProperties
                         Call addstaticdata()
                     End If
                 End If
-                ' This line is reached only if every validation passed. The write helpers catch
-                ' and log their own errors.
+                ' This line is reached only if every validation passed. The write helpers log
+                ' their own errors and pass them on, so a failed write skips it.
                 Me.Close()
             End If
         Catch ex As Exception
@@ -563,6 +563,7 @@ Public Class frmAddProperties
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         Finally
             PropertyValues = Nothing
             PropertyFields = Nothing
@@ -593,6 +594,9 @@ Public Class frmAddProperties
 
             objDB.storeProcedureNonQuery("UPDATEPROPERTY", PropertyFields, PropertyValues)
 
+            arrnew.Clear()
+            arradd.Clear()
+            arrrmv.Clear()
             For intLoop = 0 To dsprop.Tables(0).Rows.Count - 1
                 arrnew.Add(Trim(dsprop.Tables(0).Rows(intLoop).Item(2).ToString))
             Next
@@ -630,6 +634,7 @@ Public Class frmAddProperties
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         Finally
             PropertyValues = Nothing
             PropertyFields = Nothing
@@ -667,6 +672,7 @@ Public Class frmAddProperties
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         Finally
             PropertyValues = Nothing
             PropertyFields = Nothing
@@ -696,6 +702,9 @@ Public Class frmAddProperties
 
             objDB.storeProcedureNonQuery("UPDATEPROPERTY", PropertyFields, PropertyValues)
 
+            arrnew.Clear()
+            arradd.Clear()
+            arrrmv.Clear()
             For intLoop = 0 To dsprop.Tables(0).Rows.Count - 1
                 arrnew.Add(Trim(dsprop.Tables(0).Rows(intLoop).Item(2).ToString))
             Next
@@ -728,6 +737,7 @@ Public Class frmAddProperties
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         Finally
             PropertyValues = Nothing
             PropertyFields = Nothing
@@ -791,15 +801,21 @@ Public Class frmAddProperties
                         Exit Sub
                     End If
 
-                    For i = 0 To lbxValue.Items.Count - 1
-                        If Trim(txtValue.Text.ToUpper) = lbxValue.Items.Item(i).ToString.ToUpper Then
+                    For i = 0 To dsprop.Tables(0).Rows.Count - 1
+                        If Trim(txtValue.Text.ToUpper) = dsprop.Tables(0).Rows(i).Item(2).ToString.ToUpper Then
                             XtraMessageBox.Show("Value " & Message("A7"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             txtValue.Text = ""
                             txtValue.Focus()
                             Exit Sub
                         End If
                     Next
-                    lbxValue.Items.Add(Trim(txtValue.Text))
+                    Dim ro As DataRow = dsprop.Tables(0).NewRow
+                    ro.Item(0) = -99999
+                    ro.Item(1) = strPropID
+                    ro.Item(2) = Trim(txtValue.Text)
+                    ro.Item(3) = "0"
+                    dsprop.Tables(0).Rows.Add(ro)
+                    dsprop.Tables(0).AcceptChanges()
                     txtValue.Text = ""
                 Else
                     lbxValue.Enabled = True
@@ -808,7 +824,7 @@ Public Class frmAddProperties
                         txtValue.Focus()
                         Exit Sub
                     End If
-                    lbxValue.SetItemValue(Trim(txtValue.Text), lbxValue.SelectedIndex)
+                    CType(lbxValue.SelectedItem, DataRowView).Row.Item(2) = Trim(txtValue.Text)
                     txtValue.Text = ""
                     cmdAdd.Text = "&Add"
                     If lbxValue.Focus = False Then
@@ -835,7 +851,7 @@ Public Class frmAddProperties
                 selecteditem = lbxDynProp.SelectedIndex
                 ' The row is removed from the working table that is shared with lbxDynProp. The
                 ' stored value is deleted only when the edit is saved.
-                dsprop.Tables(0).Rows.RemoveAt(selecteditem)
+                dsprop.Tables(0).Rows.Remove(CType(lbxDynProp.SelectedItem, DataRowView).Row)
                 If lbxDynProp.ItemCount = 0 Then
                     cmdDynDel.Enabled = False
                     cmdDynDelAll.Enabled = False
