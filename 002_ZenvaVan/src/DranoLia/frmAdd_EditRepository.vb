@@ -95,7 +95,8 @@ Public Class frmAdd_EditRepository
         Try
             Try
 
-                fbConnString = New FbConnectionStringBuilder("Server=" & Environment.MachineName & ";Database=" & strPath & "\Tab\DVPro.FDB;User=SYSDBA;Password=" & dbPwd)
+                fbConnString = New FbConnectionStringBuilder("Server=" & Environment.MachineName & ";Database=" & strPath & "\Tab\DVPro.FDB;User=SYSDBA")
+                fbConnString.Password = dbPwd
 
                 'Clear file if already exists
                 If File.Exists(fbConnString.Database) Then
@@ -151,6 +152,11 @@ Public Class frmAdd_EditRepository
 
                 ' make sure to make the call to execute
                 isqlBatch.Execute()
+
+                ' Release the connection and its pooled handles so the new database file is not held.
+                fbConnect.Close()
+                FbConnection.ClearPool(fbConnect)
+                fbConnect.Dispose()
 
                 ' Success is reported only after the whole batch has executed.
                 NewRepository = True
