@@ -269,7 +269,7 @@ Public Class frmAddinsProfile
             ' Row indexes are used as row handles. Sorting is disabled and the group panel hidden,
             ' so the two stay equal.
             For row = 0 To gvProp.RowCount - 1
-                If gvProp.GetRowCellValue(row, gvProp.Columns("REQUIREDFIELD")) = 1 And gvProp.GetRowCellValue(row, gvProp.Columns(3)) = "" Then
+                If gvProp.GetRowCellValue(row, gvProp.Columns("REQUIREDFIELD")) = 1 And Convert.ToString(gvProp.GetRowCellValue(row, gvProp.Columns(3))) = "" Then
                     Return True
                 End If
             Next
@@ -347,7 +347,7 @@ Public Class frmAddinsProfile
                     End If
                 Else
                     ' Non-date values are passed on with single quotes doubled.
-                    strValue = Replace(gvProp.GetRowCellValue(i, gvProp.Columns("DEFAULTVALUE")), "'", "''")
+                    strValue = Replace(Convert.ToString(gvProp.GetRowCellValue(i, gvProp.Columns("DEFAULTVALUE"))), "'", "''")
                 End If
                 If blnMail = True Then
                     arrMail.Add(New StructureProperty(strPropID, strValue, gvProp.GetRowCellValue(i, gvProp.Columns("DATATYPE"))))
