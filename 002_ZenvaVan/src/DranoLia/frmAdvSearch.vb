@@ -141,10 +141,12 @@ Public Class frmAdvSearch
 
     Private Sub lkupProfile_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles lkupProfile.GotFocus
         Try
-            ' The profile list is requeried on every focus. Clearing first keeps GetProfile's
+            ' The profile list is queried on the first focus. Clearing first keeps GetProfile's
             ' Columns(0) and Columns(1) captions on a two-column list.
-            lkupProfile.Properties.Columns.Clear()
-            GetProfile()
+            If lkupProfile.Properties.DataSource Is Nothing Then
+                lkupProfile.Properties.Columns.Clear()
+                GetProfile()
+            End If
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
@@ -184,7 +186,7 @@ Public Class frmAdvSearch
                     ' Non-empty date values go through formatdate and are shown as short dates in
                     ' the current culture. Empty ones are listed as stored.
                     If strDataType = "Date" Then
-                        If Not dsProptyValue.Tables(0).Rows(k).Item(0) = vbNullString Or dsProptyValue.Tables(0).Rows(k).Item(0).ToString <> "" Then
+                        If dsProptyValue.Tables(0).Rows(k).Item(0).ToString <> "" Then
                             Dim dtemp As Date = Nothing
                             dtemp = formatdate(CStr(dsProptyValue.Tables(0).Rows(k).Item(0)))
                             cmbProptyVal.Properties.Items.Add(dtemp.ToShortDateString)
