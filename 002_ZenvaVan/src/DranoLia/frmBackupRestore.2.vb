@@ -80,6 +80,7 @@ Partial Public Class frmBackupRestore
                 Exit Function
             End If
         Catch ex As Exception
+            If FolderPath = ss Then ss = ""
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
         End Try
@@ -99,6 +100,7 @@ Partial Public Class frmBackupRestore
             Else
                 strPath(0) = ""
                 strPath(1) = txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf"
+                strBackupSubDirectory = ""
                 ' Keep a copy of the config before this run changes it. If the backup fails, the
                 ' catch block puts this copy back, and Finally always deletes it.
                 File.Copy(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf", txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf1.dvf")
@@ -177,11 +179,15 @@ Partial Public Class frmBackupRestore
                 If IO.Directory.Exists(strBackupSubDirectory) Then
                     DeleteFolder(strBackupSubDirectory)
                 End If
-                File.SetAttributes(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf", FileAttributes.Normal)
-                File.SetAttributes(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf1.dvf", FileAttributes.Normal)
-                File.Delete(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf")
-                File.Move(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf1.dvf", txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf")
-                File.SetAttributes(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf", FileAttributes.ReadOnly)
+                If File.Exists(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf1.dvf") Then
+                    If File.Exists(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf") Then
+                        File.SetAttributes(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf", FileAttributes.Normal)
+                    End If
+                    File.SetAttributes(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf1.dvf", FileAttributes.Normal)
+                    File.Delete(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf")
+                    File.Move(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf1.dvf", txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf")
+                    File.SetAttributes(txtBackupLocation.Text & "\" & strBackupFileName & "\" & "DVbackconf.dvf", FileAttributes.ReadOnly)
+                End If
             End If
 
             If Show_Error Then MessageBox.Show(ex.ToString)
@@ -273,7 +279,7 @@ Partial Public Class frmBackupRestore
                 objReader = File.OpenText(ofd.FileName)
                 lblLocFileName.Text = "     File Name: " + objReader.ReadLine()
                 strVal = objReader.ReadLine()
-                If InStr(strVal, "M", CompareMethod.Text) < 0 Then
+                If InStr(strVal, "M", CompareMethod.Text) = 0 Then
                     Dim strBckUpDate As Date = New Date(strVal.Substring(6, 4), strVal.Substring(0, 2), strVal.Substring(3, 2), strVal.Substring(11, 2), strVal.Substring(14, 2), 0)
                     With strBckUpDate
                         strVal = .ToString
@@ -400,14 +406,16 @@ Partial Public Class frmBackupRestore
             Dim Files() As System.IO.FileInfo = folder.GetFiles
 
             For i As Int16 = 0 To Files.Length - 1
+                Dim zip As e.ZipArchive = Nothing
                 Try
-                    Dim zip As New e.ZipArchive(Files(i).FullName, FileMode.Open, FileAccess.Read)
+                    zip = New e.ZipArchive(Files(i).FullName, FileMode.Open, FileAccess.Read)
                     zip.ExtractTo(IO.Path.GetDirectoryName(strDocsLocation) & "\" & dirName.Remove(0, strRestoreSubDirectory.Length))
-                    zip.Close()
                 Catch ex As Exception
                     If TypeOf ex Is Threading.ThreadAbortException Then
                         Throw (ex)
                     End If
+                Finally
+                    If zip IsNot Nothing Then zip.Close()
                 End Try
             Next
             'Now we need to see if there are sub folders in the folder      
@@ -437,6 +445,7 @@ Partial Public Class frmBackupRestore
                     If TypeOf ex Is Threading.ThreadAbortException Then
                         Throw (ex)
                     End If
+                    Throw
                 End Try
             Next
 
@@ -526,9 +535,11 @@ Partial Public Class frmBackupRestore
             WriteLog(ex.ToString)
             If TypeOf ex Is Threading.ThreadAbortException Then
                 XtraMessageBox.Show(Me, Message("BR12"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                lblMessage.Text = "Restore aborted by user."
+                strLabelMessage = "Restore aborted by user."
+                Invoke(wl)
             Else
-                lblMessage.Text = "Restore failed due to errors."
+                strLabelMessage = "Restore failed due to errors."
+                Invoke(wl)
             End If
         End Try
     End Sub
@@ -553,9 +564,11 @@ Partial Public Class frmBackupRestore
             WriteLog(ex.ToString)
             If TypeOf ex Is Threading.ThreadAbortException Then
                 XtraMessageBox.Show(Me, Message("BR12"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                lblMessage.Text = "Restore aborted by user."
+                strLabelMessage = "Restore aborted by user."
+                Invoke(wl)
             Else
-                lblMessage.Text = "Restore failed due to errors."
+                strLabelMessage = "Restore failed due to errors."
+                Invoke(wl)
             End If
         End Try
     End Sub
