@@ -25,12 +25,19 @@ Partial Public Class frmBackupRestore
 
             strLabelMessage = "Restoring data. This may take longer time depending on the size of documents repository."
             Me.Invoke(wl)
-            If blnCreateSafePoint Then
-                CreateSafePoint()
-            End If
+            ' A disc without the config is refused before the safe point is made, so nothing
+            ' has to be put back.
             If File.Exists(strRestoreSubDirectory & "\DVbackconf.dvf") = False Then
                 XtraMessageBox.Show(Me, Message("BR28"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                strLabelMessage = "Restore failed due to errors."
+                Me.Invoke(wl)
+                Me.Invoke(hp)
+                Me.Invoke(cbc)
+                blnRestoreFailed = True
                 Exit Sub
+            End If
+            If blnCreateSafePoint Then
+                CreateSafePoint()
             End If
 
             Dim strm As StreamReader
@@ -41,13 +48,16 @@ Partial Public Class frmBackupRestore
             ' name and size. All four must be read in sequence, but only the disc count is used
             ' below.
             Dim OutputFilePath, OutputFileName As String
-            OutputFilePath = strm.ReadLine()
             Dim Tdisk As Int16
-            Tdisk = CInt(strm.ReadLine())
-            OutputFileName = strm.ReadLine()
             Dim FileSize As Long
-            FileSize = CLng(strm.ReadLine())
-            strm.Close()
+            Try
+                OutputFilePath = strm.ReadLine()
+                Tdisk = CInt(strm.ReadLine())
+                OutputFileName = strm.ReadLine()
+                FileSize = CLng(strm.ReadLine())
+            Finally
+                strm.Close()
+            End Try
 
             ' The index and database are restored only from the first disc's folder, and before
             ' any documents.
@@ -79,7 +89,7 @@ Partial Public Class frmBackupRestore
                         strRestoreSubDirectory = strRestoreSubDirectory.Substring(0, strRestoreSubDirectory.Length - CStr(x).Length)
                     End If
                 Else
-                    picProcessImage.Visible = False
+                    Me.Invoke(hp)
                     strLabelMessage = "Restore requires next disk in the backup set"
                     Me.Invoke(wl)
                     MCDBurner.EjectMedium()
@@ -90,7 +100,7 @@ Partial Public Class frmBackupRestore
                     Do
                     Loop Until MCDBurner.TestUnitReady() = True
 
-                    picProcessImage.Visible = True
+                    Me.Invoke(New dlg(AddressOf dlgShowPicture))
                     strLabelMessage = "Restoring data. This may take longer time depending on the size of documents repository."
                     Me.Invoke(wl)
 
@@ -588,6 +598,15 @@ Partial Public Class frmBackupRestore
     Private Sub dlgHidePicture()
         Try
             picProcessImage.Visible = False
+        Catch ex As Exception
+            WriteLog(ex.ToString())
+            If Show_Error = True Then MessageBox.Show(ex.ToString())
+        End Try
+    End Sub
+
+    Private Sub dlgShowPicture()
+        Try
+            picProcessImage.Visible = True
         Catch ex As Exception
             WriteLog(ex.ToString())
             If Show_Error = True Then MessageBox.Show(ex.ToString())
