@@ -117,7 +117,7 @@ Partial Public Class frmBackupRestore
                     Dim strIN As StreamReader = File.OpenText(txtRestorePath.Text & "\DVbackconf.dvf")
                     lblLocFileName.Text = "     File Name: " & strIN.ReadLine
                     Dim dtDate As String = strIN.ReadLine
-                    If InStr(dtDate, "M", CompareMethod.Text) < 0 Then
+                    If InStr(dtDate, "M", CompareMethod.Text) = 0 Then
                         Dim newdate As New DateTime(CInt(dtDate.Substring(6, 4)), CInt(dtDate.Substring(0, 2)), CInt(dtDate.Substring(3, 2)), CInt(dtDate.Substring(11, 2)), CInt(dtDate.Substring(14, 2)), 0)
                         Dim SortableDateTime As DateTime = newdate
                         dtDate = SortableDateTime.ToString
@@ -194,6 +194,7 @@ Partial Public Class frmBackupRestore
                         ' The list shows the text of each trigger. "<Not Scheduled>" means the
                         ' task exists with no triggers, and "<Not Created>" means OpenTask
                         ' returned Nothing.
+                        cmbFullBackupSchedule.Properties.Items.Clear()
                         tsTask = Scheduler.OpenTask("ZenvaVan Full Backup")
                         If Not tsTask Is Nothing Then
                             txtSchBackupLocation.Text = schBackupLocation
@@ -217,6 +218,7 @@ Partial Public Class frmBackupRestore
                             cmbFullBackupSchedule.Properties.Items.Add("<Not Created>")
                             cmbFullBackupSchedule.SelectedIndex = 0
                         End If
+                        cmbIncrementalBackupSchedule.Properties.Items.Clear()
                         tsTask = Scheduler.OpenTask("ZenvaVan Incremental Backup")
                         If Not tsTask Is Nothing Then
                             For i = 0 To tsTask.Triggers.Count - 1
@@ -350,7 +352,9 @@ Partial Public Class frmBackupRestore
                                     i = 0
                                 End If
                                 If (i And strSoftVersion = "3.5") Then
-                                    CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True), Microsoft.Win32.RegistryKey).SetValue("FirstRun", "True")
+                                    Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                                        If regKey IsNot Nothing Then regKey.SetValue("FirstRun", "True")
+                                    End Using
                                 ElseIf strRestoreDBVer <> strSoftVersion Then
                                     If XtraMessageBox.Show(Me, Message("BR35"), strDVTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                                         Exit Sub
@@ -393,7 +397,9 @@ Partial Public Class frmBackupRestore
                                     i = 0
                                 End If
                                 If (i And strSoftVersion = "3.5") Then
-                                    CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True), Microsoft.Win32.RegistryKey).SetValue("FirstRun", "True")
+                                    Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                                        If regKey IsNot Nothing Then regKey.SetValue("FirstRun", "True")
+                                    End Using
                                 ElseIf strRestoreDBVer <> strSoftVersion Then
                                     If XtraMessageBox.Show(Me, Message("BR35"), strDVTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                                         Exit Sub
