@@ -186,6 +186,7 @@ Public Class frmBurnToCD
                         ' The row keeps the size from the database for later use.
                         dtTable.Rows(k).Item("size") = dr.Item("size2")
                         SelectedSize += dr.Item("size2")
+                        dr.Close()
                     Else
                         SelectedSize += dtTable.Rows(k).Item("Size")
                     End If
@@ -242,17 +243,18 @@ Public Class frmBurnToCD
                 Me.Invoke(wl)
                 blnShowProgresbar = False
                 strDupMsg = "Yes All"
-                ' A False result without the cancel flag does not stop the run; writing continues
-                ' with whatever is in the staging folder.
+                ' A False result ends the run; without the cancel flag it is shown as a failure.
                 If clsFile.Export(arrPath, TmpDir & "\Melranex\Burn\Melranex", True) = False Then
+                    Me.Invoke(hp)
                     If blnBurningCancel = True Then
-                        Me.Invoke(hp)
                         strLabelMessage = "Burning cancelled."
-                        Me.Invoke(wl)
-                        strButtonCaption = "&Close"
-                        Me.Invoke(cbc)
-                        Exit Sub
+                    Else
+                        strLabelMessage = "Preparing data for writing failed."
                     End If
+                    Me.Invoke(wl)
+                    strButtonCaption = "&Close"
+                    Me.Invoke(cbc)
+                    Exit Sub
                 End If
                 Me.Invoke(hp)
             End If
@@ -262,7 +264,7 @@ Public Class frmBurnToCD
                 strLabelMessage = "Importing previous sessions..."
                 Me.Invoke(wl)
                 If MCDBurner.ImportSession(0, "\") = 0 Then
-                    XtraMessageBox.Show(Me, Message("A176"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    XtraMessageBox.Show(Message("A176"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     strButtonCaption = "&Close"
                     Me.Invoke(cbc)
                     Exit Sub
@@ -334,7 +336,7 @@ Public Class frmBurnToCD
             If FreeSizeAvailable = True Then
                 ' This must run before the worker starts, because it sets TmpDir, which
                 ' StartCdburning uses for staging.
-                If chkDriveSpace() = False Then
+                If chkDriveSpace() = False And blnLCFileFolder = False Then
                     XtraMessageBox.Show(Me, Message("A177"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
@@ -569,9 +571,9 @@ Public Class frmBurnToCD
                         lblSelectedSpace.Width = (CDotal / MCDBurner.TotalBlocksOnDisc()) * 400
                         lblSelected.Left = lblUsed.Left + lblUsed.Width + 6
                         lblSelected.Text = "Selected: " & Math.Round(CDotal * 2 / 1024, 2).ToString & " MB"
-                        ' When used plus selected exceeds the bar, the selection is clipped to the
-                        ' remaining width and the red marker is shown.
-                        If lblUsedSpace.Width + lblSelectedSpace.Width > 400 Then
+                        ' When used plus selected exceeds the bar, or the selection exceeds the free
+                        ' blocks, the selection is clipped to the remaining width and the red marker is shown.
+                        If lblUsedSpace.Width + lblSelectedSpace.Width > 400 Or CDotal > MCDBurner.FreeBlocksOnDisc Then
                             lblSelectedSpace.Width = 400 - lblUsedSpace.Width
                             lblExceedSize.Visible = True
                             Return False
@@ -597,8 +599,9 @@ Public Class frmBurnToCD
 
     Private Sub lblUsedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblUsedSpace.Paint
         Try
-            Dim br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Blue, Color.Blue, Drawing2D.LinearGradientMode.Horizontal)
-            e.Graphics.FillRectangle(br, e.ClipRectangle)
+            Using br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Blue, Color.Blue, Drawing2D.LinearGradientMode.Horizontal)
+                e.Graphics.FillRectangle(br, e.ClipRectangle)
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
@@ -609,8 +612,9 @@ Public Class frmBurnToCD
 
     Private Sub lblSelectedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblSelectedSpace.Paint
         Try
-            Dim br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Yellow, Color.Azure, Drawing2D.LinearGradientMode.ForwardDiagonal)
-            e.Graphics.FillRectangle(br, e.ClipRectangle)
+            Using br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Yellow, Color.Azure, Drawing2D.LinearGradientMode.ForwardDiagonal)
+                e.Graphics.FillRectangle(br, e.ClipRectangle)
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
@@ -621,8 +625,9 @@ Public Class frmBurnToCD
 
     Private Sub lblExceedSize_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblExceedSize.Paint
         Try
-            Dim br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Red, Color.Azure, Drawing2D.LinearGradientMode.ForwardDiagonal)
-            e.Graphics.FillRectangle(br, e.ClipRectangle)
+            Using br As New Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Red, Color.Azure, Drawing2D.LinearGradientMode.ForwardDiagonal)
+                e.Graphics.FillRectangle(br, e.ClipRectangle)
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
@@ -709,6 +714,7 @@ Public Class frmBurnToCD
                 Return intFolderSize
             End If
         Catch ex As Exception
+            If FolderPath = totalFolderSize Then totalFolderSize = ""
             WriteLog(ex.ToString)
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
