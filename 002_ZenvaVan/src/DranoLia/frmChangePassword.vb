@@ -60,6 +60,7 @@ Public Class frmChangePassword
                 Dim regKey As RegistryKey
                 regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Melranex\DVPro", True)
                 regKey.SetValue("RemPass", "FALSE")
+                regKey.Close()
                 strPewd = strPassword
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("A96"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.DialogResult = DialogResult.OK
