@@ -238,11 +238,12 @@ Public Class frmCheckin_new
                                     ' the result must contain at least one '>'.
                                     strNme = GetPath(strTempChk, "N").Split(Microsoft.VisualBasic.ChrW(62))
                                     rowChk("Name") = strNme(1)
-                                    objCheckIn.CheckIn(rowChk, blnScancheckin, -1)
-                                    ' The return value of CheckIn is ignored in tree mode, and the
-                                    ' node state image is reset to 0 regardless.
-                                    objMain.trvExplorer.FocusedNode.StateImageIndex = 0
-                                    objMain.RefreshTree(objMain.trvExplorer.FocusedNode)
+                                    ' The node state image is reset to 0 only when CheckIn
+                                    ' succeeds in tree mode.
+                                    If objCheckIn.CheckIn(rowChk, blnScancheckin, -1) Then
+                                        objMain.trvExplorer.FocusedNode.StateImageIndex = 0
+                                        objMain.RefreshTree(objMain.trvExplorer.FocusedNode)
+                                    End If
                                 Else
                                     If objCheckIn.CheckIn(objMain.gvActiveView.GetDataRow(arrCheckInobj(intCount)), blnScancheckin, arrCheckInobj(intCount)) Then ' 20081124
                                         ' IDs starting with "FD" take this branch, and their Check
