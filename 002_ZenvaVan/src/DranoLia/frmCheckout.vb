@@ -68,7 +68,7 @@ Public Class frmCheckOut
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
-            If StrComp(ex.ToString, "Access to the path", CompareMethod.Binary) <> 0 Then
+            If Not TypeOf ex Is UnauthorizedAccessException Then
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("A160"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Question)
                 Dim MyFolder As New FolderBrowserDialog
                 If MyFolder.ShowDialog = Windows.Forms.DialogResult.OK Then
