@@ -60,7 +60,9 @@ Public Class frmDBpwd
                 MessageBox.Show("Password is incorrect", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Else
                 dbpwd = txtpwd.Text.Trim
-                connectionString = "Server=" & strServerName & ";Database=" & strDBPath & "\DVPro.fdb;User=SYSDBA;Password=" & dbpwd
+                Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";Database=" & strDBPath & "\DVPro.fdb;User=SYSDBA;")
+                System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbpwd)
+                connectionString = sbCon.ToString()
                 objDB = New clsDBOperation(connectionString)
                 ' A True blnDBpwd means the login with the typed password failed.
                 If CBool(objDB.blnDBpwd) Then
@@ -75,9 +77,15 @@ Public Class frmDBpwd
                 strenPWD = Encrypt(dbpwd, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
                 ' A missing key makes OpenSubKey return Nothing and the write throw. Earlier
                 ' writes stay and the dialog stays open.
-                Registry.CurrentUser.OpenSubKey("software\Melranex\DVPro", True).SetValue("DBpwd", strenPWD)
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("FirebirdPath", txtFirePath.Text.Trim & "\")
-                Registry.LocalMachine.OpenSubKey("software\Melranex\DVPro", True).SetValue("DBpwd", strenPWD)
+                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("software\Melranex\DVPro", True)
+                    regKey.SetValue("DBpwd", strenPWD)
+                End Using
+                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                    regKey.SetValue("FirebirdPath", txtFirePath.Text.Trim & "\")
+                End Using
+                Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("software\Melranex\DVPro", True)
+                    regKey.SetValue("DBpwd", strenPWD)
+                End Using
                 Me.DialogResult = DialogResult.OK
             End If
         Catch ex As Exception
