@@ -91,7 +91,9 @@ Public Class frmDisconnect
                 ' strServerName is set before the registry write, so it keeps the new name even if
                 ' the write throws.
                 strServerName = Trim(Me.txtSerName.Text)
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("Server", Me.txtSerName.Text.Trim)
+                Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                    key.SetValue("Server", Me.txtSerName.Text.Trim)
+                End Using
                 ' Unchecking raises CheckedChanged, which collapses the name row and re-enables
                 ' Retry.
                 Me.chkServer.CheckState = CheckState.Unchecked
@@ -130,7 +132,9 @@ Public Class frmDisconnect
         Try
             ' The connection string is rebuilt from strServerName, so a name saved with OK is used
             ' on the next retry.
-            connectionString = "Server=" & strServerName & ";Database=DranoLia;User=SYSDBA;Password=" & dbPwd
+            Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";Database=DranoLia;User=SYSDBA;")
+            System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
+            connectionString = sbCon.ToString()
             If checkFirebird_FileServer() = False Then
                 Exit Sub
             End If
@@ -139,9 +143,10 @@ Public Class frmDisconnect
             If Show_Error = True Then
                 MsgBox(ex.ToString, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly)
             End If
+            Exit Sub
         End Try
-        ' This is also reached after a caught exception. Only a False result from
-        ' checkFirebird_FileServer keeps the dialog open.
+        ' A caught exception or a False result from checkFirebird_FileServer keeps the
+        ' dialog open.
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
@@ -163,8 +168,8 @@ Public Class frmDisconnect
     Private Shared WM_QUERYENDSESSION As Integer = &H11
 
     ''' <summary>
-    ''' On WM_QUERYENDSESSION the form sets blnExit and disposes itself, then still passes the
-    ''' message to the base handler.
+    ''' On WM_QUERYENDSESSION the form sets blnExit, passes the message to the base handler and
+    ''' disposes itself once the message has been handled.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
@@ -172,7 +177,7 @@ Public Class frmDisconnect
             Select Case m.Msg
                 Case WM_QUERYENDSESSION
                     blnExit = True
-                    Me.Dispose()
+                    Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
             End Select
         Catch ex As System.Exception
             WriteLog(ex.ToString)
