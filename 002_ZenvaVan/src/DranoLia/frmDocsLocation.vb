@@ -29,11 +29,13 @@ Public Class frmDocsLocation
             Dim reg As Microsoft.Win32.Registry
             ' A missing value returns Nothing, which equals "" under Option Strict Off, so the
             ' default is used.
-            If Not (reg.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation") = "") Then
-                txtPath.Text = reg.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation")
-            Else
-                txtPath.Text = "C:\DVPro Data\".Trim
-            End If
+            Using key As Microsoft.Win32.RegistryKey = reg.CurrentUser.OpenSubKey("Software\Melranex\DVPro")
+                If Not (key.GetValue("DocsLocation") = "") Then
+                    txtPath.Text = key.GetValue("DocsLocation")
+                Else
+                    txtPath.Text = "C:\DVPro Data\".Trim
+                End If
+            End Using
             Me.Text = strDVTitleLong
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -46,8 +48,12 @@ Public Class frmDocsLocation
         Dim reg As Microsoft.Win32.Registry
         ' The key must already exist under both hives, since OpenSubKey returns Nothing for a
         ' missing key.
-        reg.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DocsLocation", txtPath.Text)
-        reg.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DocsLocation", txtPath.Text)
+        Using cuKey As Microsoft.Win32.RegistryKey = reg.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+            cuKey.SetValue("DocsLocation", txtPath.Text)
+        End Using
+        Using lmKey As Microsoft.Win32.RegistryKey = reg.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+            lmKey.SetValue("DocsLocation", txtPath.Text)
+        End Using
 
         Me.Close()
     End Sub
