@@ -243,7 +243,8 @@ Partial Public Class frmEditCabinetFolder
 
 #Region "Display ColoumnChooser "
     ''' <summary>
-    ''' This decides whether the folder already has a per-user column setup. Cabinets are skipped.
+    ''' This decides whether the folder already has a per-user column setup. A cabinet arrives here
+    ''' with its root folder ID, whose setup this handles like a folder's.
     ''' </summary>
     Private Sub SetColoumnChooser()
         Try
@@ -534,7 +535,7 @@ Partial Public Class frmEditCabinetFolder
                     imglist.Images.Add(Image.FromStream(objStream))
                     imgIcon.Properties.Items.Add( _
                                 New DevExpress.XtraEditors.Controls.ImageComboBoxItem(icounter))
-                    Me.imgDIcon.Images.Add(Image.FromStream(objStream))
+                    Me.imgDIcon.Images.Add(Image.FromStream(New MemoryStream(btyeAry)))
                 End If
             Next icounter
             imgIcon.Properties.LargeImages = imglist
