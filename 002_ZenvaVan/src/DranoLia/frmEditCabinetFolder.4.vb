@@ -192,6 +192,8 @@ Partial Public Class frmEditCabinetFolder
                 While frdr.Read
                     lblCkOut.Text = frdr("USERNAME")
                 End While
+                frdr.Close()
+                objDB.fbCmd.Dispose()
             End If
 
         Catch ex As Exception
@@ -237,7 +239,7 @@ Partial Public Class frmEditCabinetFolder
                     If strFLID.Length > 10 Then
                         strFLID = strFLID.Substring(strFLID.LastIndexOf("\") + 1)
                         If strFLID.StartsWith("FL") Then
-                            Dim longFileSize As Integer = objDB.cmdExecuteScalar("Select FILESIZE FROM CONTAINER WHERE FILEID ='" & strFLID.Trim.Replace("'", "''") & "' ", False)
+                            Dim longFileSize As Long = objDB.cmdExecuteScalar("Select FILESIZE FROM CONTAINER WHERE FILEID ='" & strFLID.Trim.Replace("'", "''") & "' ", False)
                             tmpSize += CDbl(longFileSize)
                             filecnt = filecnt + 1
                         Else
@@ -270,7 +272,7 @@ Partial Public Class frmEditCabinetFolder
                         End If
                     Else
                         If strFLID.StartsWith("FL") Then
-                            Dim longFileSize As Integer = objDB.cmdExecuteScalar("Select FILESIZE FROM CONTAINER WHERE FILEID ='" & strFLID.Trim.Replace("'", "''") & "' ", False)
+                            Dim longFileSize As Long = objDB.cmdExecuteScalar("Select FILESIZE FROM CONTAINER WHERE FILEID ='" & strFLID.Trim.Replace("'", "''") & "' ", False)
                             tmpSize += CDbl(longFileSize)
                             filecnt = filecnt + 1
                         Else
