@@ -147,9 +147,9 @@ Partial Public Class frmEditCabinetFolder
                 ' directory.
                 If objDB.cmdExecuteScalar("Select count(*) from container where FOLDERID='" & Replace(Path.GetFileNameWithoutExtension(strDirectoryname), "'", "''") _
                                 & "' and UPPER(FILENAME) ='" & Trim(strFileName.Replace("'", "''").ToUpper) & "' AND FILEDELETEFLAG ='N'", False) > 0 Then
-                    ' A hit is accepted only when the name equals the stored name exactly, because
-                    ' the count then includes the item itself.
-                    If strFileName.Trim <> drObj("Name") Then
+                    ' A hit is accepted only when the name equals the stored name apart from case,
+                    ' because the count then includes the item itself.
+                    If strFileName.Trim.ToUpper <> drObj("Name").ToString.ToUpper Then
                         DevExpress.XtraEditors.XtraMessageBox.Show(Me, Message("A89") & " " & strFileName & " " & Message("A24"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtName.Text = drObj("Name")
                         Exit Function
@@ -162,7 +162,7 @@ Partial Public Class frmEditCabinetFolder
                 Else
                     objDB.cmdExecuteNonQuery("Update container set FILENAME ='" & Replace(strFileName.Trim(), "'", "''") & "',  FILEDESC ='" & Replace(txtDescr.Text.Trim(), "'", "''") & "', INDEXFLG='N',OWNERID ='" & Replace(strOwnID.ToString, "'", "''") & "',  versionnote ='" & Replace(txtVer.Text.Trim(), "'", "''") & "' where fileid='" & Replace(strFileFolderID, "'", "''") & "'", Nothing, Nothing)
                 End If
-                lblLoc.Text = System.IO.Path.GetDirectoryName(lblLoc.Text) & "\" & Replace(strFileName.Trim(), "'", "''")
+                lblLoc.Text = System.IO.Path.GetDirectoryName(lblLoc.Text) & "\" & strFileName.Trim()
                 ' The audit event compares against the text as typed, not the extension-adjusted
                 ' strFileName.
                 If drObj("Name") <> txtName.Text Then
@@ -178,7 +178,7 @@ Partial Public Class frmEditCabinetFolder
                     ' FOLDERHEADER.
                     If objDB.cmdExecuteScalar("Select count(*) from FOLDERSTRUCTURE where FOLDERHEADER='" & Replace(Path.GetFileNameWithoutExtension(strDirectoryname.ToString), "'", "''") _
                               & "' and UPPER(FOLDERNAME) ='" & Trim(strFileName.Replace("'", "''").ToUpper) & "' AND FOLDERDELETEFLAG ='N'", False) > 0 Then
-                        If strFileName.Trim <> drObj("Name") Then
+                        If strFileName.Trim.ToUpper <> drObj("Name").ToString.ToUpper Then
                             stcrArr = {Message("A23"), " ", strFileName, " ", Message("A24")}
                             DevExpress.XtraEditors.XtraMessageBox.Show(String.Concat(stcrArr), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Function
@@ -189,7 +189,7 @@ Partial Public Class frmEditCabinetFolder
                     ' tables in step.
                     objDB.cmdExecuteNonQuery("Update DRAWER SET DRAWERNAME ='" & Replace(strFileName.Trim(), "'", "''") & "', DRAWERDESC ='" & Replace(txtDescr.Text.Trim(), "'", "''") & "'  WHERE FOLDERID='" & Replace(strFileFolderID, "'", "''") & "'", Nothing, Nothing)
 
-                    lblLoc.Text = System.IO.Path.GetDirectoryName(lblLoc.Text) & "\" & Replace(strFileName.Trim(), "'", "''")
+                    lblLoc.Text = System.IO.Path.GetDirectoryName(lblLoc.Text) & "\" & strFileName.Trim()
 
                     strOldObjectName = Replace(strFileName.ToString, "'", "''")
                 End If
@@ -197,7 +197,7 @@ Partial Public Class frmEditCabinetFolder
                     If objDB.cmdExecuteScalar("Select count(*) from DRAWER where DRAWERID <> '" & Replace(strDirectoryname.ToString, "'", "''") _
                                 & "' and UPPER(DRAWERNAME) ='" & Trim(strFileName.Replace("'", "''").ToUpper) & "'", False) > 0 Then
                         ' A hit is ignored when the name matches strOldObjectName apart from case.
-                        If strFileName.Trim.ToUpper <> strOldObjectName.ToString.Trim.ToUpper Then
+                        If strFileName.Trim.ToUpper <> strOldObjectName.ToString.Trim.ToUpper AndAlso strFileName.Trim.Replace("'", "''").ToUpper <> strOldObjectName.ToString.Trim.ToUpper Then
                             stcrArr = {Message("A22"), " ", strFileName, " ", Message("A24")}
                             DevExpress.XtraEditors.XtraMessageBox.Show(String.Concat(stcrArr), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Function
@@ -208,14 +208,14 @@ Partial Public Class frmEditCabinetFolder
                     objDB.cmdExecuteNonQuery("Update DRAWER SET DRAWERNAME ='" & Replace(strFileName.Trim(), "'", "''") & "', DRAWERDESC ='" & Replace(txtDescr.Text.Trim(), "'", "''") & "'  WHERE FOLDERID='" & Replace(strFileFolderID, "'", "''") & "'", Nothing, Nothing)
 
                     objDB.cmdExecuteNonQuery("Update DRAWER SET ICONID = " & Me.imgIcon.SelectedIndex + 21 & "  WHERE FOLDERID='" & Replace(strFileFolderID, "'", "''") & "'", Nothing, Nothing)
-                    lblLoc.Text = System.IO.Path.GetDirectoryName(lblLoc.Text) & "\" & Replace(strFileName.Trim(), "'", "''")
+                    lblLoc.Text = System.IO.Path.GetDirectoryName(lblLoc.Text) & "\" & strFileName.Trim()
 
                     pictFolfil.Image = imgDIcon.Images(Me.imgIcon.SelectedIndex)
                     strOldObjectName = Replace(strFileName.ToString, "'", "''")
                     '----------- New tree code--------------
                     Dim Nd As DevExpress.XtraTreeList.Nodes.TreeListNode = objMain.trvExplorer.FindNodeByFieldValue("Path", drObj("Path"))
                     If Nd IsNot Nothing Then
-                        Nd.SetValue(0, Trim(Replace(strFileName.Trim(), "'", "''")))
+                        Nd.SetValue(0, strFileName.Trim())
                         Nd.StateImageIndex = Me.imgIcon.SelectedIndex + 21
                     End If
                     '----------- New tree code end--------------
@@ -231,7 +231,7 @@ Partial Public Class frmEditCabinetFolder
                     objMain.tcMain.TabPages(intii).ImageIndex = Me.imgIcon.SelectedIndex + 21
                 End If
                 If objMain.tcMain.TabPages(intii).Tag = drObj("Path") Then
-                    objMain.tcMain.TabPages(intii).Text = Replace(strFileName.Trim(), "'", "''")
+                    objMain.tcMain.TabPages(intii).Text = strFileName.Trim()
                 End If
                 If objMain.tcMain.TabPages(intii).Tag = strDirectoryname Then
                     EditHashTable(Path.GetFileName(strDirectoryname), True)
@@ -251,14 +251,14 @@ Partial Public Class frmEditCabinetFolder
                     ' Rows are matched by the old stored name, and only the first match is
                     ' changed.
                     If objMain.gvActiveView.GetRowCellValue(intii, "Name") = drObj.Item("Name") Then
-                        objMain.gvActiveView.SetRowCellValue(intii, "Name", Replace(strFileName.Trim(), "'", "''"))
+                        objMain.gvActiveView.SetRowCellValue(intii, "Name", strFileName.Trim())
                         If blnthumbnail = True Then
                             objMain.ReDrawThumbnail()
                             ' Redrawing thumbnails can move focus to the main window, so focus is
                             ' returned to this dialog.
                             Me.Focus()
                         End If
-                        objMain.gvActiveView.SetRowCellValue(intii, "Description", Replace(txtDescr.Text.Trim(), "'", "''"))
+                        objMain.gvActiveView.SetRowCellValue(intii, "Description", txtDescr.Text.Trim())
                         If drObj("ID").ToString.Substring(0, 2) = "DR" Then
                             objMain.gvActiveView.SetRowCellValue(intii, "Icon", Me.imgIcon.SelectedIndex + 21)
                         End If
