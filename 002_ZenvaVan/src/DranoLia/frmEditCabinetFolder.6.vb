@@ -132,7 +132,7 @@ Partial Public Class frmEditCabinetFolder
                                 objMain.tcMain.TabPages(i).ImageIndex = imgIcon.SelectedIndex + 21
                             End If
                             If (objMain.tcMain.TabPages(i).Tag = drObj.Item("Path")) Then
-                                objMain.tcMain.TabPages(i).Text = Replace(strFileName.Trim, "'", "''")
+                                objMain.tcMain.TabPages(i).Text = strFileName.Trim
                             End If
                             If (objMain.tcMain.TabPages(i).Tag = strActivefilepath) Then
                                 EditHashTable(System.IO.Path.GetFileName(strActivefilepath), True)
@@ -153,7 +153,7 @@ Partial Public Class frmEditCabinetFolder
                             For i As Int16 = startInt To objMain.gvActiveView.RowCount - 1
                                 ' Only the first row whose Name matches is updated.
                                 If objMain.gvActiveView.GetRowCellValue(i, "Name") = drObj.Item("Name") Then
-                                    objMain.gvActiveView.SetRowCellValue(i, gvProfile.GetRowCellValue(introw, "PROPERTYNAME").ToString, Replace(strPropVal, "'", "''"))
+                                    objMain.gvActiveView.SetRowCellValue(i, gvProfile.GetRowCellValue(introw, "PROPERTYNAME").ToString, strPropVal)
                                     Exit For
                                 End If
                             Next
@@ -384,6 +384,7 @@ Partial Public Class frmEditCabinetFolder
         ' Setting the boxes below raises chkAdd_CheckedChanged, which sets blnAudittrail again. It
         ' is cleared after loading, so the loaded state does not count as a user change.
         blnAudittrail = True
+        Dim objReader As FbDataReader = Nothing
         Try
             sqlStr = "select subsettings,Aadd,acopy,amove,changesecurity,changeowner,aviewed,arename,movedtotrash,arestored,versionchanged,ascanned,arouted," & _
                     "checkedin,checkedout,profilechanged,permanentdeleted,subsettings,changeaudit from audittrail"
@@ -394,92 +395,91 @@ Partial Public Class frmEditCabinetFolder
                 sqlStr = sqlStr & " where fileid='" & strFileFolderID & "'"
             End If
 
-            Dim objReader As FbDataReader
             objReader = objDB.cmdExecuteReader(sqlStr)
             While objReader.Read
-                If objReader("aadd") = 0 Then
+                If Convert.ToString(objReader("aadd")) = "0" Then
                     chkAdd.Checked = False
-                ElseIf objReader("aadd") = 1 Then
+                ElseIf Convert.ToString(objReader("aadd")) = "1" Then
                     chkAdd.Checked = True
                 End If
-                If objReader("acopy") = 0 Then
+                If Convert.ToString(objReader("acopy")) = "0" Then
                     chkCopy.Checked = False
-                ElseIf objReader("acopy") = 1 Then
+                ElseIf Convert.ToString(objReader("acopy")) = "1" Then
                     chkCopy.Checked = True
                 End If
-                If objReader("amove") = 0 Then
+                If Convert.ToString(objReader("amove")) = "0" Then
                     chkMove.Checked = False
-                ElseIf objReader("amove") = 1 Then
+                ElseIf Convert.ToString(objReader("amove")) = "1" Then
                     chkMove.Checked = True
                 End If
-                If objReader("changesecurity") = 0 Then
+                If Convert.ToString(objReader("changesecurity")) = "0" Then
                     chkSecurity.Checked = False
-                ElseIf objReader("changesecurity") = 1 Then
+                ElseIf Convert.ToString(objReader("changesecurity")) = "1" Then
                     chkSecurity.Checked = True
                 End If
-                If objReader("changeowner") = 0 Then
+                If Convert.ToString(objReader("changeowner")) = "0" Then
                     chkChangedOwner.Checked = False
-                ElseIf objReader("changeowner") = 1 Then
+                ElseIf Convert.ToString(objReader("changeowner")) = "1" Then
                     chkChangedOwner.Checked = True
                 End If
-                If objReader("aviewed") = 0 Then
+                If Convert.ToString(objReader("aviewed")) = "0" Then
                     chkView.Checked = False
-                ElseIf objReader("aviewed") = 1 Then
+                ElseIf Convert.ToString(objReader("aviewed")) = "1" Then
                     chkView.Checked = True
                 End If
-                If objReader("arename") = 0 Then
+                If Convert.ToString(objReader("arename")) = "0" Then
                     chkRename.Checked = False
-                ElseIf objReader("arename") = 1 Then
+                ElseIf Convert.ToString(objReader("arename")) = "1" Then
                     chkRename.Checked = True
                 End If
-                If objReader("movedtotrash") = 0 Then
+                If Convert.ToString(objReader("movedtotrash")) = "0" Then
                     chkMoved2Trash.Checked = False
-                ElseIf objReader("movedtotrash") = 1 Then
+                ElseIf Convert.ToString(objReader("movedtotrash")) = "1" Then
                     chkMoved2Trash.Checked = True
                 End If
-                If objReader("arestored") = 0 Then
+                If Convert.ToString(objReader("arestored")) = "0" Then
                     chkRestore.Checked = False
-                ElseIf objReader("arestored") = 1 Then
+                ElseIf Convert.ToString(objReader("arestored")) = "1" Then
                     chkRestore.Checked = True
                 End If
-                If objReader("versionchanged") = 0 Then
+                If Convert.ToString(objReader("versionchanged")) = "0" Then
                     chkVersion.Checked = False
-                ElseIf objReader("versionchanged") = 1 Then
+                ElseIf Convert.ToString(objReader("versionchanged")) = "1" Then
                     chkVersion.Checked = True
                 End If
-                If objReader("ascanned") = 0 Then
+                If Convert.ToString(objReader("ascanned")) = "0" Then
                     chkScanned.Checked = False
-                ElseIf objReader("ascanned") = 1 Then
+                ElseIf Convert.ToString(objReader("ascanned")) = "1" Then
                     chkScanned.Checked = True
                 End If
-                If objReader("arouted") = 0 Then
+                If Convert.ToString(objReader("arouted")) = "0" Then
                     chkRoute.Checked = False
-                ElseIf objReader("arouted") = 1 Then
+                ElseIf Convert.ToString(objReader("arouted")) = "1" Then
                     chkRoute.Checked = True
                 End If
-                If objReader("checkedin") = 0 Then
+                If Convert.ToString(objReader("checkedin")) = "0" Then
                     chkCheckedin.Checked = False
-                ElseIf objReader("checkedin") = 1 Then
+                ElseIf Convert.ToString(objReader("checkedin")) = "1" Then
                     chkCheckedin.Checked = True
                 End If
-                If objReader("checkedout") = 0 Then
+                If Convert.ToString(objReader("checkedout")) = "0" Then
                     chkCheckedout.Checked = False
-                ElseIf objReader("checkedout") = 1 Then
+                ElseIf Convert.ToString(objReader("checkedout")) = "1" Then
                     chkCheckedout.Checked = True
                 End If
-                If objReader("profilechanged") = 0 Then
+                If Convert.ToString(objReader("profilechanged")) = "0" Then
                     chkProfile.Checked = False
-                ElseIf objReader("profilechanged") = 1 Then
+                ElseIf Convert.ToString(objReader("profilechanged")) = "1" Then
                     chkProfile.Checked = True
                 End If
-                If objReader("permanentdeleted") = 0 Then
+                If Convert.ToString(objReader("permanentdeleted")) = "0" Then
                     chkPerDeleted.Checked = False
-                ElseIf objReader("permanentdeleted") = 1 Then
+                ElseIf Convert.ToString(objReader("permanentdeleted")) = "1" Then
                     chkPerDeleted.Checked = True
                 End If
-                If objReader("changeaudit") = 0 Then
+                If Convert.ToString(objReader("changeaudit")) = "0" Then
                     ChkAudit.Checked = False
-                ElseIf objReader("changeaudit") = 1 Then
+                ElseIf Convert.ToString(objReader("changeaudit")) = "1" Then
                     ChkAudit.Checked = True
                 End If
             End While
@@ -487,6 +487,8 @@ Partial Public Class frmEditCabinetFolder
             objDB.fbCmd.Dispose()
             blnAudittrail = False
         Catch objExp As Exception
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objDB.fbCmd IsNot Nothing Then objDB.fbCmd.Dispose()
             WriteLog(objExp.ToString)
             If Show_Error = True Then
                 MessageBox.Show(objExp.ToString)
