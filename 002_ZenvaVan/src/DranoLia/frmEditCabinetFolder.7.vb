@@ -182,17 +182,22 @@ Partial Public Class frmEditCabinetFolder
                 End If
                 If Equals(strDType, "Date") Then
 
-                    dte = New DevExpress.XtraEditors.Repository.RepositoryItemDateEdit
-                    dte.EditMask = "d"
+                    If dte Is Nothing Then
+                        dte = New DevExpress.XtraEditors.Repository.RepositoryItemDateEdit
+                        dte.EditMask = "d"
 
-                    gdProfile.RepositoryItems.Add(dte)
+                        gdProfile.RepositoryItems.Add(dte)
+                    End If
                     e.RepositoryItem = dte
 
                 End If
 
                 If Equals(strDType, "Numeric") Then
-                    Dim spn As New RepositoryItemSpinEdit
-                    gdProfile.RepositoryItems.Add(spn)
+                    Static spn As RepositoryItemSpinEdit
+                    If spn Is Nothing Then
+                        spn = New RepositoryItemSpinEdit
+                        gdProfile.RepositoryItems.Add(spn)
+                    End If
                     e.RepositoryItem = spn
                 End If
 
@@ -249,11 +254,15 @@ Partial Public Class frmEditCabinetFolder
                                                      " where folderid=(select folderid from container where fileid='" & Replace(strFileFolderID, "'", "''") & "'))"
             Dim dsr As FbDataReader = objDb.cmdExecuteReader(sSql)
 
-            If dsr.HasRows Then
-                While dsr.Read
-                    cmbProfile.Properties.Items.Add(dsr.GetString(0))
-                End While
-            End If
+            Try
+                If dsr.HasRows Then
+                    While dsr.Read
+                        cmbProfile.Properties.Items.Add(dsr.GetString(0))
+                    End While
+                End If
+            Finally
+                dsr.Close()
+            End Try
 
             FlProfVar = objDb.cmdExecuteScalar("select profilename" & _
                                                         " from profile" & _
@@ -264,7 +273,6 @@ Partial Public Class frmEditCabinetFolder
                 If FlProfVar = cmbProfile.Properties.Items(i).ToString() Then blnProfNotpresent = True
             Next
             If Not blnProfNotpresent Then cmbProfile.Properties.Items.Add(FlProfVar)
-            dsr.Close()
             cmbProfile.Properties.Sorted = True
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -299,13 +307,17 @@ Partial Public Class frmEditCabinetFolder
             If FlProfVar = cmbProfile.Text Then
                 Prop.Rows.Clear()
                 Dim dsrProp As FbDataReader = objDb.cmdExecuteReader(strQuery)
+                Try
                 Dim strSQL = "select propertyid,propertyvalue from fileprofile where fileid='" & Replace(strFileFolderID, "'", "''") & "'"
                 Dim dsr As FbDataReader = objDb.cmdExecuteReader(strSQL)
+                Try
                 While dsr.Read()
 
                     alTemp.Add(dsr(0) & dsr(1))
                 End While
-                dsr.Close()
+                Finally
+                    dsr.Close()
+                End Try
                 If dsrProp.HasRows Then
                     While dsrProp.Read
                         Pr = Prop.NewRow
@@ -322,7 +334,9 @@ Partial Public Class frmEditCabinetFolder
                         Prop.Rows.Add(Pr)
                     End While
                 End If
-                dsrProp.Close()
+                Finally
+                    dsrProp.Close()
+                End Try
                 gdProfile.DataSource = Prop
                 For Each drValue As DataRow In Prop.Rows
                     If drValue("DATATYPE") = "Date" Then
@@ -419,8 +433,8 @@ Partial Public Class frmEditCabinetFolder
             Dim ind As Integer = 0
             For ind = 0 To gvProfile.RowCount - 1
                 If Convert.ToString(gvProfile.GetRowCellValue(ind, gvProfile.Columns(3))) = "1" Then
-                    If Trim(gvProfile.GetRowCellValue(ind, gvProfile.Columns(1))) = "" Or _
-                        Trim(gvProfile.GetRowCellValue(ind, gvProfile.Columns(1))) = Nothing Or _
+                    If Trim(Convert.ToString(gvProfile.GetRowCellValue(ind, gvProfile.Columns(1)))) = "" OrElse _
+                        Trim(gvProfile.GetRowCellValue(ind, gvProfile.Columns(1))) = Nothing OrElse _
                         Trim(gvProfile.GetRowCellValue(ind, gvProfile.Columns(1))) Is DBNull.Value Then
                         CmdApply.Enabled = True
                         blnProfile = True
