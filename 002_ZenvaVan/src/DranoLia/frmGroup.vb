@@ -79,6 +79,7 @@ Public Class frmGroup
                     End If
                 Next
             End If
+            dr.Close()
             dr = objDB.cmdExecuteReader("select a.userID,username from usergroup  a, usermaster b where a.groupid = '" & strgid & "' and a.userid=b.userid and a.delflag='1'")
             Dim Index As Integer
 
@@ -90,6 +91,7 @@ Public Class frmGroup
                 End If
             Loop
 
+            dr.Close()
             dr = objDB.cmdExecuteReader("Select userright from userright where userid='" & strgid & "'")
             Do While (dr.Read())
                 ' Stored rights are 1-based, so 1 checks Audit Query and 2 checks Edit
@@ -101,7 +103,7 @@ Public Class frmGroup
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             objDB.fbCmd.Dispose()
         End Try
     End Sub
