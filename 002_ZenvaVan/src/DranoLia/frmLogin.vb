@@ -55,12 +55,14 @@ Public Class frmLogin
             End If
 
             strUserId = objDB.cmdExecuteScalar("select USERID from USERMASTER where upper(USERNAME)='" & Replace(strUserName.ToUpper, "'", "''") & "' and DelFlag='1'", False)
-            Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("UserID", strUserId.Trim)
-            If cbxRemPass.CheckState = CheckState.Checked Then
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("RemPass", "TRUE")
-            Else
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("RemPass", "FALSE")
-            End If
+            Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                regKey.SetValue("UserID", strUserId.Trim)
+                If cbxRemPass.CheckState = CheckState.Checked Then
+                    regKey.SetValue("RemPass", "TRUE")
+                Else
+                    regKey.SetValue("RemPass", "FALSE")
+                End If
+            End Using
             objDB.cmdExecuteNonQuery("update UserMaster set Login='1', ComputerName='" & System.Environment.MachineName & "',IPAddress = '" & Dns.GetHostByName(System.Environment.MachineName).AddressList(0).ToString & "', LogInTime =CAST('NOW' AS TIMESTAMP) where USERID='" & strUserId & "'", Nothing, Nothing)
             If CStr(objDB.cmdExecuteScalar("select userid from usergroup where userid='" & strUserId & "' and groupid='GR01'", False)) <> "-1" Then
                 blnIsAdmin = True
@@ -153,7 +155,7 @@ Public Class frmLogin
             Select Case m.Msg
                 Case WM_QUERYENDSESSION
                     blnExit = True
-                    Me.Dispose()
+                    Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
             End Select
         Catch ex As Exception
             WriteLog(ex.ToString)
