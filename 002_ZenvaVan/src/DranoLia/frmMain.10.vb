@@ -77,8 +77,8 @@ Partial Public Class frmMain
                 objMain.ActiveTable.Clear()
             End If
             tcMain.TabPages.Remove(tcMain.SelectedTabPage)
-            ' Selects the tab to the left of the one just closed.
-            tcMain.SelectedTabPageIndex = intTabIndex - 1
+            ' Selects the tab to the left of the one just closed, or the first tab when none is left of it.
+            tcMain.SelectedTabPageIndex = Math.Max(0, intTabIndex - 1)
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
