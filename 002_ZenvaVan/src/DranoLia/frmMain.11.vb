@@ -418,6 +418,7 @@ Partial Public Class frmMain
 
                 xfrmBurn = New frmBurnToCD(dtb, False)
                 xfrmBurn.ShowDialog()
+                xfrmBurn.Dispose()
             End If
 
         Catch ex As Exception
