@@ -141,6 +141,7 @@ Partial Public Class frmMain
             If FielID Is Nothing OrElse FielID.TrimEnd() = "" Then Exit Sub
             Dim fAudit As New frmAuditevents(0, FielID)
             fAudit.ShowDialog()
+            fAudit.Dispose()
 
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -347,7 +348,7 @@ Partial Public Class frmMain
                     objSearch.cmdDateMode.Text = "Created Date"
                     objSearch.strDateCond = "FILECREATEDDATE"
                 End If
-                objSearch.rdoDate.SelectedIndex = -2
+                objSearch.rdoDate.SelectedIndex = -1
                 objSearch.rdoDays.SelectedIndex = 0
                 If intSSNo = -2 Then
                     objSearch.spnDays.Value = 15
