@@ -44,9 +44,10 @@ Partial Public Class frmMain
     ''' are no rows, the form is left unchanged.
     ''' </summary>
     Private Sub SetProfileSearch(ByVal ssno As Long, ByRef fobjSearch As frmSearch)
+        Dim objrdr1 As FbDataReader = Nothing
+        Dim objrdr2 As FbDataReader = Nothing
         Try
-            Dim objrdr1 As FbDataReader = objDB.cmdExecuteReader("select * from SSPROFILE where SSNO =" & ssno)
-            Dim objrdr2 As FbDataReader
+            objrdr1 = objDB.cmdExecuteReader("select * from SSPROFILE where SSNO =" & ssno)
             Dim i As Integer = 0
             While objrdr1.Read
                 If i = 0 Then
@@ -72,6 +73,9 @@ Partial Public Class frmMain
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+        Finally
+            If objrdr2 IsNot Nothing AndAlso Not objrdr2.IsClosed Then objrdr2.Close()
+            If objrdr1 IsNot Nothing AndAlso Not objrdr1.IsClosed Then objrdr1.Close()
         End Try
     End Sub
 
