@@ -168,7 +168,7 @@ Partial Public Class frmMain
             ' The Task module keeps its own menu state, so nothing is changed here.
             If strModule = "Task" Then Exit Sub
             Dim strSelect As String
-            Dim intRow As Int16
+            Dim intRow As Integer
             Dim strCheckOut As String
             Dim strType As String
             If gvActiveView.SelectedRowsCount > 1 Then
@@ -401,20 +401,19 @@ Partial Public Class frmMain
             For strCount = 0 To objFiles.Length - 1
                 objFiles(strCount).Delete()
             Next
+            arrSelectedRows = gvActiveView.GetSelectedRows()
+            ' This check runs before the progress form is created.
+            If arrSelectedRows Is Nothing OrElse arrSelectedRows.Length = 0 Then
+                XtraMessageBox.Show("There are no rows selected")
+                Exit Sub
+            End If
             objFrmProgress = New frmProgress(False)
             objFrmProgress.Owner = Me
             objFrmProgress.lblMsg.Text = "Exporting..."
             ' The progress maximum matches the selected row count, with one step per attached row.
-            objFrmProgress.pbcFile.Properties.Maximum = gvActiveView.GetSelectedRows.Length
+            objFrmProgress.pbcFile.Properties.Maximum = arrSelectedRows.Length
             objFrmProgress.Show()
-            arrSelectedRows = gvActiveView.GetSelectedRows()
             Dim blnNotSend As Boolean
-            ' This check runs after the progress form is shown. The Finally block closes the form
-            ' on this early exit.
-            If arrSelectedRows Is Nothing Then
-                XtraMessageBox.Show("There are no rows selected")
-                Exit Sub
-            End If
 
             Try
                 With AxMAPISession1
@@ -422,7 +421,9 @@ Partial Public Class frmMain
                     Application.DoEvents()
                 End With
             Catch ex As Exception
+                WriteLog(ex.ToString)
                 If Show_Error Then MsgBox(ex.ToString)
+                XtraMessageBox.Show(ex.Message, "Email As Attachement")
                 Exit Sub
             End Try
 
@@ -433,7 +434,7 @@ Partial Public Class frmMain
             objclsFile = New clsFile
             For Int32Count As Integer = 0 To arrSelectedRows.Length - 1
                 blnNotSend = False
-                If arrSelectedRows(Int32Count) <> 0 Then
+                If arrSelectedRows(Int32Count) >= 0 AndAlso gvActiveView.GetRowCellValue(arrSelectedRows(Int32Count), "ID") IsNot DBNull.Value Then
                     ' GetPath returns a ">"-separated string. Element 1 gives the attachment file
                     ' name, and only element 0 is passed to Export.
                     Dim strArrPath() As String = GetPath(gvActiveView.GetDataRow(arrSelectedRows(Int32Count)).Item("ID"), "N").Split(">")
@@ -463,7 +464,7 @@ Partial Public Class frmMain
             End If
 
             ' Only these two MAPI error numbers fall back to Outlook. Every other error except 5
-            ' is dropped silently.
+            ' and a cancelled compose dialog (32001) is reported to the user.
             Select Case Err.Number
 
                 Case 32011, 32002
@@ -478,13 +479,16 @@ Partial Public Class frmMain
                     objMailItem = objOutlook.CreateItem(Outlook.OlItemType.olMailItem)
                     ' Attaches every file in the export folder, not the selected rows. This is why
                     ' the folder is emptied before each export.
-                    Dim objDirInfo As New System.IO.DirectoryInfo(System.IO.Path.GetDirectoryName(strFilePath)), objFiles As IO.FileInfo() = objDirInfo.GetFiles
+                    Dim objDirInfo As New System.IO.DirectoryInfo(strDirName), objFiles As IO.FileInfo() = objDirInfo.GetFiles
                     For int32Count As Integer = 0 To objFiles.Length - 1
                         objMailItem.Attachments.Add(objFiles(int32Count).FullName)
                     Next
                     objMailItem.Display()
+                Case 32001
                 Case Else
+                    XtraMessageBox.Show(NotSend.Message, "Email As Attachement")
             End Select
+            WriteLog(NotSend.ToString())
         Finally
             ' Signs off only when SignOn produced a session, which covers exits before or during
             ' SignOn.
