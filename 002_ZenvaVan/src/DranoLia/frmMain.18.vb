@@ -192,6 +192,7 @@ Partial Public Class frmMain
                     End If
                     e.CellValue = ""
                     e.Graphics.DrawString(e.DisplayText, ftTaskTitle, br, niText, BrushText)
+                    If ftTaskTitle IsNot e.Appearance.Font Then ftTaskTitle.Dispose()
                     ' Handled stops the grid from painting its own text over the custom-drawn
                     ' title.
                     e.Handled = True
@@ -338,6 +339,7 @@ Partial Public Class frmMain
         Try
             Dim oTask As clsTaskManipulation
             Try
+                If Mouse_RightClick = True Then Exit Sub
                 If Me.gvTasks.RowCount <> 0 Then
                     strTaskId = Me.gvTasks.GetFocusedRowCellValue("TASKID")
                 End If
