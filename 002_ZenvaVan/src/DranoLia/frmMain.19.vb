@@ -286,7 +286,7 @@ Partial Public Class frmMain
             Else
                 Dim sort As String = "Created "
                 ' Substring(9) removes the 9-character "mnu_btnBy" prefix. "Date" maps to the
-                ' "CreatedDate" column, and the other names are used as column names. For example,
+                ' "Created Date" column, and the other names are used as column names. For example,
                 ' mnu_btnBySize gives "Tag, Size asc".
                 sort = IIf(e.Item.Name.Substring(9) = "Date", sort & e.Item.Name.Substring(9), e.Item.Name.Substring(9))
                 CType(gvActiveView.DataSource, DataView).Table.DefaultView.Sort = "Tag, " & sort & " asc"
@@ -408,6 +408,7 @@ Partial Public Class frmMain
                 editXml("ShowToolBar", "False", False)
             End If
         Catch ex As Exception
+            WriteLog(ex.ToString)
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
             End If
