@@ -41,6 +41,7 @@ Partial Public Class frmMain
         Dim strDVPath As String
         Dim strValues() As String
         Dim frmScan As frmScanner
+        Dim blnCheckedOut As Boolean = False
         Dim strFormType As String
 
         Try
@@ -52,7 +53,7 @@ Partial Public Class frmMain
             If strFormType = "FL" Then
                 strDVPath = GetPath(strRowID, "N")
 
-                If strDVPath.Split(">") Is "False" Then Exit Sub
+                If strDVPath.Split(">")(0) = "False" Then Exit Sub
 
                 strValues = strDVPath.Split(">")
 
@@ -63,6 +64,7 @@ Partial Public Class frmMain
                     ' Scanning only continues when blnCheckoutScan is True after the checkout
                     ' call. Otherwise the method ends with no message.
                     If blnCheckoutScan = True Then
+                        blnCheckedOut = True
 
                         Dim strFullPath As String = getXml("CheckoutPath")
                         Dim intNumPages As Integer
@@ -135,6 +137,7 @@ Partial Public Class frmMain
                         ' joined to the checkout path above.
                         frmScan = New frmScanner(strValues(0), strValues(1), True)
                         frmScan.ShowDialog()
+                        blnCheckedOut = False
                         frmScan.Dispose()
                         FillTabPage()
                     End If
@@ -144,6 +147,7 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
+            If blnCheckedOut = True Then clsFile.UndoCheckOut()
             AxVSPDFEditmain.[New]()
             If Show_Error = True Then
                 MsgBox(ex.ToString)
@@ -161,7 +165,7 @@ Partial Public Class frmMain
             strRowID = gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "ID")
             strDVPath = GetPath(strRowID, "N")
 
-            If strDVPath.Split(">") Is "False" Then Exit Sub
+            If strDVPath.Split(">")(0) = "False" Then Exit Sub
             strValues = strDVPath.Split(">")
             ' Unlike the scan action, preview does not check the row type first.
             frmPrev = New frmPreviewPdf(strDocsPath & "\" & strValues(0) & IO.Path.GetExtension(strValues(1)), 0, False)
