@@ -190,8 +190,8 @@ Partial Public Class frmMain
             tbtnFileTask.Enabled = True
             If blnFilter = False Then
                 ' This reads characters 5 and 6 of the focused task node's first cell. A shorter
-                ' value throws, and the exception is logged by the Catch below.
-                If trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
+                ' value, or no focused node, leaves these buttons as set above.
+                If trvTask.FocusedNode IsNot Nothing AndAlso trvTask.FocusedNode.Item(0).ToString.Length >= 7 AndAlso trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
                     tbtnNewTask.Enabled = False
                     tbtnDeleteTask.Enabled = False
                     tbtnPriority.Enabled = False
@@ -337,12 +337,12 @@ Partial Public Class frmMain
                                         Exit Sub
                                     End If
                                     trvExplorer.SetFocusedNode(tempnode)
-                                    trvExplorer.FocusedNode.SetValue(0, Trim(Replace(strmesg, "'", "''")))
+                                    trvExplorer.FocusedNode.SetValue(0, Trim(strmesg))
                                     trvExplorer.OptionsBehavior.Editable = False
                                     trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
                                     trvExplorer.Columns(0).OptionsColumn.AllowEdit = False
                                     trvExplorer.OptionsSelection.InvertSelection = True
-                                    objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "' where FOLDERID='" & tempnode.GetDisplayText(1).ToString & "'", Nothing, Nothing)
+                                    objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "' where FOLDERID='" & tempnode.GetDisplayText(1).ToString & "'", Nothing, Nothing)
                                     objDB.cmdExecuteNonQuery("UPDATE DRAWER SET DRAWERNAME = @NAME WHERE FOLDERID = @FID", New ArrayList({"NAME", "FID"}), New ArrayList({Trim(strmesg), tempnode.GetDisplayText(1)}))
                                     blnRename = False
 
@@ -352,14 +352,14 @@ Partial Public Class frmMain
                                     If objDB.cmdExecuteScalar("Select count(*) from FOLDERSTRUCTURE where FOLDERHEADER='" & folderid.ToString & "' and UPPER(FOLDERNAME) ='" & Trim(tempnode.GetDisplayText(0).Replace("'", "''").ToUpper) & "' AND FOLDERDELETEFLAG ='N' and Folderid <> '" & System.IO.Path.GetFileName(tempnode.GetDisplayText(1)) & "'", False) > 0 Then 'False:=Docsvault 4.0 connection
                                         XtraMessageBox.Show(Message("A23") & " " & tempnode.GetDisplayText(0) & " " & Message("A24"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                                         trvExplorer.SetFocusedNode(tempnode)
-                                        trvExplorer.FocusedNode.SetValue(0, Trim(Replace(strmesg, "'", "''")))
+                                        trvExplorer.FocusedNode.SetValue(0, Trim(strmesg))
                                         trvExplorer.OptionsBehavior.Editable = True
                                         If blnthumbnail <> True Then
                                             CType(objMain.gvActiveView, GridView).OptionsSelection.InvertSelection = True
                                         End If
                                         Exit Sub
                                     End If
-                                    objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'  where FOLDERID='" & System.IO.Path.GetFileName(tempnode.GetDisplayText(1)) & "'", Nothing, Nothing)
+                                    objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'  where FOLDERID='" & System.IO.Path.GetFileName(tempnode.GetDisplayText(1)) & "'", Nothing, Nothing)
                                     blnRename = False
                                 End If
 
@@ -379,7 +379,7 @@ Partial Public Class frmMain
                                         For j = 0 To gvActiveView.RowCount - 1
                                             If Not IsDBNull(gvActiveView.GetRowCellValue(j, "Path")) Then
                                                 If gvActiveView.GetRowCellValue(j, "Path") = tempnode.GetDisplayText(1) Then
-                                                    gvActiveView.SetRowCellValue(j, "Name", Trim(Replace(strmesg, "'", "''")))
+                                                    gvActiveView.SetRowCellValue(j, "Name", Trim(strmesg))
                                                 End If
                                             End If
                                         Next
@@ -399,15 +399,14 @@ Partial Public Class frmMain
                             For i = 0 To tcmain.TabPages.Count - 1
                                 If tcmain.TabPages.Item(i).Tag.ToString.StartsWith("<") = False Then
                                     If tcmain.TabPages.Item(i).Tag = strOldpath Then
-                                        tcmain.TabPages.Item(i).Text = Trim(Replace(strmesg, "'", "''"))
+                                        tcmain.TabPages.Item(i).Text = Trim(strmesg)
                                         tcmain.TabPages.Item(i).Tag = strNewPath
-                                        Exit For
                                     Else
-                                        If InStr(tcmain.TabPages.Item(i).Tag, strOldpath) > 0 Then tcmain.TabPages.Item(i).Tag = Replace(tcmain.TabPages.Item(i).Tag, strOldpath, strNewPath)
+                                        If tcmain.TabPages.Item(i).Tag.ToString.StartsWith(strOldpath & "\") Then tcmain.TabPages.Item(i).Tag = Replace(tcmain.TabPages.Item(i).Tag, strOldpath, strNewPath)
                                     End If
                                 End If
                             Next
-                            trvExplorer.FocusedNode.SetValue(0, Trim(Replace(strmesg, "'", "''")))
+                            trvExplorer.FocusedNode.SetValue(0, Trim(strmesg))
                         End If
                         trvExplorer.OptionsBehavior.Editable = False
                         trvExplorer.Columns(1).OptionsColumn.AllowEdit = False
