@@ -45,7 +45,7 @@ Partial Public Class frmMain
             Select Case temp.Substring(0, 2)
                 Case "FL"
                     temp = GetPath(temp, "N")
-                    If temp.Split(">") Is "False" Then
+                    If temp.Split(">")(0) = "False" Then
                         Exit Sub
                     End If
                     ' GetPath returns two parts joined by ">". Part 0 goes to the editor and part
@@ -119,6 +119,7 @@ Partial Public Class frmMain
                         flagId = dtrdr.Item("FLAGID")
                         flgImageId = dtrdr.Item("FLAGIMAGEID")
                     End While
+                    dtrdr.Close()
 
 
                     ' Delete-then-insert keeps one flag per item. "DR" rows are keyed by Path in
