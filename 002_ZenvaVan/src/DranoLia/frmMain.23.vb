@@ -46,7 +46,7 @@ Partial Public Class frmMain
                     objMain.BarStaticblnk.Caption = ""
                 End If
 
-                If blnthumbnail = True Then
+                If blnthumbnail = True AndAlso objMain.gvActiveView.GetRowCellValue(sItems(item), objMain.gvActiveView.Columns("ID")).ToString <> "" Then
                     If objMain.gvActiveView.GetRowCellValue(sItems(item), objMain.gvActiveView.Columns("ID")).ToString.Substring(0, 2) = "DR" Then
                         ChangeThumbnail(objMain.gvActiveView.GetRowCellValue(sItems(item), objMain.gvActiveView.Columns("Path")).ToString, "2", sItems(item), 0, "DR")
                     Else
