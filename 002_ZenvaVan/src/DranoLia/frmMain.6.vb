@@ -176,6 +176,8 @@ Partial Public Class frmMain
                                     End If
                                     FillTabPage()
                                 Catch ex As Exception
+                                    WriteLog(ex.ToString)
+                                    trvExplorer.SetFocusedNode(preNode)
                                     If Show_Error Then MsgBox(ex.ToString)
                                 End Try
                             ElseIf psc.CutClick = True Then
