@@ -42,7 +42,7 @@ Partial Public Class frmMain
                         Exit Sub
                     End If
 
-                    Select Case UCase(Mid(CType(davera.Tag, String), 1, 2))
+                    Select Case If(UCase(CType(davera.Tag, String)) = "MWN", "MWN", UCase(Mid(CType(davera.Tag, String), 1, 2)))
                         'no drop support for LC, DV, DR and Entire network as the
                         'dragged node
                         Case "LC", "DV", "DR", "MWN"
@@ -95,7 +95,7 @@ Partial Public Class frmMain
                 'if the drop type is not the drag then its a file drop on the tree...
                 'check for file drop
                 If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-                    Select Case UCase(Mid(destinationnode.Tag.ToString, 1, 2))
+                    Select Case If(UCase(destinationnode.Tag.ToString) = "MWN", "MWN", UCase(Mid(destinationnode.Tag.ToString, 1, 2)))
                         'no drop on DV, LC or MWN nodes
                         Case "DV", "LC", "MWN"
                             e.Effect = DragDropEffects.None
