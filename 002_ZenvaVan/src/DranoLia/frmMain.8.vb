@@ -228,7 +228,7 @@ Partial Public Class frmMain
 
                         ' A ".." row at index 0 is not counted when it is selected. For example, 4
                         ' selected rows including ".." show "3 Objects Selected".
-                        If (Not gvActiveView Is Nothing) And gvActiveView.RowCount > 0 Then
+                        If (Not gvActiveView Is Nothing) AndAlso gvActiveView.RowCount > 0 Then
                             Dim strPath As String = gvActiveView.GetRowCellValue(0, gvActiveView.Columns(0))
                             Dim intIndex As Integer = 0
                             If strPath = ".." And gvActiveView.IsRowSelected(0) Then
@@ -331,7 +331,7 @@ Partial Public Class frmMain
                     Case Else
                         mnuTask.Enabled = True
 
-                        If (Not gvActiveView Is Nothing) And gvActiveView.RowCount > 0 Then
+                        If (Not gvActiveView Is Nothing) AndAlso gvActiveView.RowCount > 0 Then
                             Dim strPath As String = gvActiveView.GetRowCellValue(0, gvActiveView.Columns(0))
                             Dim intIndex As Integer = 0
                             If strPath = ".." And gvActiveView.IsRowSelected(0) Then
