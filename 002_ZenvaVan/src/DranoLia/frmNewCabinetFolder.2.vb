@@ -38,7 +38,7 @@ Partial Public Class frmNewCabinetFolder
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
-                ex.ToString()
+                MessageBox.Show(ex.ToString)
             End If
         End Try
     End Sub
@@ -48,7 +48,7 @@ Partial Public Class frmNewCabinetFolder
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
-                ex.ToString()
+                MessageBox.Show(ex.ToString)
             End If
         End Try
     End Sub
@@ -253,6 +253,7 @@ Partial Public Class frmNewCabinetFolder
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+            blnRollback = True
             Return False
         End Try
     End Function
