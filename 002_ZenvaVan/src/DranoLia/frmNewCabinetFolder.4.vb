@@ -37,8 +37,8 @@ Partial Public Class frmNewCabinetFolder
     ''' Loads the audit check boxes from audittrail for the parent held in StrParentId.
     ''' </summary>
     Private Sub SetAuditSettings()
+        Dim dtrDataReader As FbDataReader = Nothing
         Try
-            Dim dtrDataReader As FbDataReader
             Dim strSQL As String = "select subsettings,Aadd,acopy,amove,changesecurity,changeowner,aviewed,arename,movedtotrash,arestored,versionchanged,ascanned,arouted,checkedin,checkedout,profilechanged,permanentdeleted,subsettings,changeaudit from audittrail"
             ' Only a parent id starting with "FD" filters by folder. Any other id reads every
             ' audittrail row, and each row overwrites the boxes, so the last row returned decides
@@ -52,124 +52,134 @@ Partial Public Class frmNewCabinetFolder
             While dtrDataReader.Read
                 ' Only 0 and 1 change a box. Any other value, including a null, leaves the box as
                 ' it was before the read.
-                Select Case dtrDataReader("aadd")
+                Select Case FlagValue(dtrDataReader("aadd"))
                     Case Is = 0
                         chkAdd.Checked = False
                     Case Is = 1
                         chkAdd.Checked = True
                 End Select
-                Select Case dtrDataReader("acopy")
+                Select Case FlagValue(dtrDataReader("acopy"))
                     Case Is = 0
                         chkCopy.Checked = False
                     Case Is = 1
                         chkCopy.Checked = True
                 End Select
-                Select Case dtrDataReader("amove")
+                Select Case FlagValue(dtrDataReader("amove"))
                     Case Is = 0
                         chkMove.Checked = False
                     Case Is = 1
                         chkMove.Checked = True
                 End Select
-                Select Case dtrDataReader("changesecurity")
+                Select Case FlagValue(dtrDataReader("changesecurity"))
                     Case Is = 0
                         chkSecurity.Checked = False
                     Case Is = 1
                         chkSecurity.Checked = True
                 End Select
-                Select Case dtrDataReader("changeowner")
+                Select Case FlagValue(dtrDataReader("changeowner"))
                     Case Is = 0
                         chkChangedOwner.Checked = False
                     Case Is = 1
                         chkChangedOwner.Checked = True
                 End Select
-                Select Case dtrDataReader("aviewed")
+                Select Case FlagValue(dtrDataReader("aviewed"))
                     Case Is = 0
                         chkView.Checked = False
                     Case Is = 1
                         chkView.Checked = True
                 End Select
-                Select Case dtrDataReader("arename")
+                Select Case FlagValue(dtrDataReader("arename"))
                     Case Is = 0
                         chkRename.Checked = False
                     Case Is = 1
                         chkRename.Checked = True
                 End Select
-                Select Case dtrDataReader("movedtotrash")
+                Select Case FlagValue(dtrDataReader("movedtotrash"))
                     Case Is = 0
                         chkMoved2Trash.Checked = False
                     Case Is = 1
                         chkMoved2Trash.Checked = True
                 End Select
-                Select Case dtrDataReader("arestored")
+                Select Case FlagValue(dtrDataReader("arestored"))
                     Case Is = 0
                         chkRestore.Checked = False
                     Case Is = 1
                         chkRestore.Checked = True
                 End Select
-                Select Case dtrDataReader("versionchanged")
+                Select Case FlagValue(dtrDataReader("versionchanged"))
                     Case Is = 0
                         chkVersion.Checked = False
                     Case Is = 1
                         chkVersion.Checked = True
                 End Select
-                Select Case dtrDataReader("ascanned")
+                Select Case FlagValue(dtrDataReader("ascanned"))
                     Case Is = 0
                         chkScanned.Checked = False
                     Case Is = 1
                         chkScanned.Checked = True
                 End Select
-                Select Case dtrDataReader("arouted")
+                Select Case FlagValue(dtrDataReader("arouted"))
                     Case Is = 0
                         chkRoute.Checked = False
                     Case Is = 1
                         chkRoute.Checked = True
                 End Select
-                Select Case dtrDataReader("checkedin")
+                Select Case FlagValue(dtrDataReader("checkedin"))
                     Case Is = 0
                         chkCheckedin.Checked = False
                     Case Is = 1
                         chkCheckedin.Checked = True
                 End Select
-                Select Case dtrDataReader("checkedout")
+                Select Case FlagValue(dtrDataReader("checkedout"))
                     Case Is = 0
                         chkCheckedout.Checked = False
                     Case Is = 1
                         chkCheckedout.Checked = True
                 End Select
-                Select Case dtrDataReader("profilechanged")
+                Select Case FlagValue(dtrDataReader("profilechanged"))
                     Case Is = 0
                         chkProfile.Checked = False
                     Case Is = 1
                         chkProfile.Checked = True
                 End Select
-                Select Case dtrDataReader("permanentdeleted")
+                Select Case FlagValue(dtrDataReader("permanentdeleted"))
                     Case Is = 0
                         chkPerDeleted.Checked = False
                     Case Is = 1
                         chkPerDeleted.Checked = True
                 End Select
-                Select Case dtrDataReader("subsettings")
+                Select Case FlagValue(dtrDataReader("subsettings"))
                     Case Is = 0
                         chkSubsettings.Checked = False
                     Case Is = 1
                         chkSubsettings.Checked = True
                 End Select
-                Select Case dtrDataReader("changeaudit")
+                Select Case FlagValue(dtrDataReader("changeaudit"))
                     Case Is = 0
                         ChkAudit.Checked = False
                     Case Is = 1
                         ChkAudit.Checked = True
                 End Select
             End While
-            dtrDataReader.Close()
-            objDB.fbCmd.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If dtrDataReader IsNot Nothing Then
+                dtrDataReader.Close()
+                objDB.fbCmd.Dispose()
+            End If
         End Try
     End Sub
+
+    Private Function FlagValue(ByVal value As Object) As Object
+        If IsDBNull(value) Then
+            Return -1
+        End If
+        Return value
+    End Function
 
     Private Sub cmbIcon_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbIcon.SelectedIndexChanged
         Try
