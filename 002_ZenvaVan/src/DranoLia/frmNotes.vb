@@ -30,6 +30,8 @@ Public Class frmNotes
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        Dim strOldNotes As String = txtNotes.Text
+        Dim blnFailed As Boolean
         Try
 
             ' Nothing happens when the combined length passes 4950, the MaxLength of both boxes.
@@ -43,11 +45,11 @@ Public Class frmNotes
                 Else
                     txtNotes.Text = txtNotes.Text + vbNewLine & vbNewLine & strDetail & Me.txtAddNotes.Text
                 End If
-                Me.txtAddNotes.Text = ""
                 If Me.txtNotes.Text.Length > 4950 Then
                     Me.txtNotes.Text = Me.txtNotes.Text.Substring(0, 4950)
                 End If
                 SaveNotes(txtNotes.Text)
+                Me.txtAddNotes.Text = ""
             ElseIf Me.btnOk.Text = "&Save" Then
                 If txtNotes.Text.Trim.Length = 0 Then
                     If Me.txtAddNotes.Text <> "" Then Me.txtNotes.Text = strDetail + txtAddNotes.Text
@@ -62,12 +64,14 @@ Public Class frmNotes
                 Me.txtAddNotes.Text = ""
             End If
         Catch ex As Exception
+            blnFailed = True
+            Me.txtNotes.Text = strOldNotes
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
         Finally
             ' Setting txtNotes.Text above fires TextChanged, which turns Save back on, so it is
-            ' turned off here last. This also runs on the early exit and on errors.
-            Me.btnOk.Enabled = False
+            ' turned off here last unless an error occurred. This also runs on the early exit.
+            Me.btnOk.Enabled = blnFailed
         End Try
     End Sub
 
@@ -96,6 +100,7 @@ Public Class frmNotes
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
             If FlgFromTran Then objDB.RollbackTran()
+            Throw
         End Try
     End Sub
 
