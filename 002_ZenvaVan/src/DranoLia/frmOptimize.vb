@@ -48,6 +48,7 @@ Public Class frmOptimize
                             XtraMessageBox.Show(Message("OP2"), strDVTitle, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
                         End If
                     End If
+                    If Not tTask Is Nothing Then tTask.Close()
                     tsScheduler.Dispose()
 
                 Else
