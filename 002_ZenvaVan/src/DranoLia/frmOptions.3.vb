@@ -47,7 +47,9 @@ Partial Public Class frmOptions
                 If txtChkFld.Text.Trim <> "" Then
                     editXml("CheckoutPath", txtChkFld.Text + "ZenvaVan\", False)
                 End If
-                strCheckoutPathChange = txtChkFld.Text.Trim
+                If txtChkFld.Text.Trim <> "" Then
+                    strCheckoutPathChange = txtChkFld.Text.Trim + "ZenvaVan\"
+                End If
             Else
                 ' The stored path ends in "ZenvaVan\", but the text box may hold either that
                 ' full path or only its parent folder. Both forms count as no change, so saving
@@ -61,20 +63,20 @@ Partial Public Class frmOptions
                         If Directory.Exists(txtChkFld.Text.Trim + "ZenvaVan\") Then
                             If Directory.Exists(strCheckoutPathChange.Trim) Then
                                 copyDirectory(strCheckoutPathChange.Trim, txtChkFld.Text.Trim + "ZenvaVan\")
-                                ' The new path is written to the settings only if blnAccess is
-                                ' still True after the copy. Otherwise A160 is shown and the
-                                ' stored path keeps pointing at the old folder.
-                                If blnAccess Then
-                                    editXml("CheckoutPath", txtChkFld.Text + "ZenvaVan\", False)
-                                Else
-                                    XtraMessageBox.Show(Message("A160"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                                End If
+                            End If
+                            ' The new path is written to the settings only if blnAccess is
+                            ' still True after the copy. Otherwise A160 is shown and the
+                            ' stored path keeps pointing at the old folder.
+                            If blnAccess Then
+                                editXml("CheckoutPath", txtChkFld.Text + "ZenvaVan\", False)
+                            Else
+                                XtraMessageBox.Show(Message("A160"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Else
-                            If Not (Directory.Exists(txtChkFld.Text.ToString + "\ZenvaVan")) Then
-                                Directory.CreateDirectory(txtChkFld.Text.ToString + "\ZenvaVan")
+                            If Not (Directory.Exists(txtChkFld.Text.Trim + "ZenvaVan\")) Then
+                                Directory.CreateDirectory(txtChkFld.Text.Trim + "ZenvaVan\")
                                 If Directory.Exists(strCheckoutPathChange.Trim) Then
-                                    copyDirectory(strCheckoutPathChange.Trim, txtChkFld.Text.ToString + "ZenvaVan")
+                                    copyDirectory(strCheckoutPathChange.Trim, txtChkFld.Text.Trim + "ZenvaVan\")
                                 End If
                                 If blnAccess Then
                                     editXml("CheckoutPath", txtChkFld.Text + "ZenvaVan\", False)
@@ -96,7 +98,7 @@ Partial Public Class frmOptions
                             End If
                             ' This keeps the baseline current, so a second save in the same
                             ' session compares against the folder just moved to.
-                            strCheckoutPathChange = txtChkFld.Text.Trim
+                            strCheckoutPathChange = txtChkFld.Text.Trim + "ZenvaVan\"
                         End If
                     Else
                         XtraMessageBox.Show(Message("A172"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -336,7 +338,7 @@ Partial Public Class frmOptions
             dsProperty = New DataSet()
             dsProperty = objDB.cmdDataset("Select PROPERTYID,PROPERTYNAME, PROPERTYDESC,DATATYPE from PROPERTIES")
             gdProperty.DataSource = dsProperty.Tables(0)
-            gvProfile.RefreshData()
+            gvProperty.RefreshData()
             gdProperty.Focus()
             If gvProperty.SelectedRowsCount > 0 Then
                 cmdEditProp.Enabled = True
@@ -466,7 +468,7 @@ Partial Public Class frmOptions
                 dsProperty = New DataSet
                 dsProperty = objDB.cmdDataset("Select PROPERTYID,PROPERTYNAME, PROPERTYDESC,DATATYPE from PROPERTIES")
                 gdProperty.DataSource = dsProperty.Tables(0)
-                gvProfile.RefreshData()
+                gvProperty.RefreshData()
                 gdProperty.Focus()
                 ' This restores focus to the row at the handle remembered before the reload.
                 gvProperty.FocusedRowHandle = intRowhandle
