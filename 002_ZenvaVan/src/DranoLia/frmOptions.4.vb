@@ -301,13 +301,14 @@ Partial Public Class frmOptions
 	Private Sub cmdEditGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEditGroup.Click
 		Try
 			If gvGroup.SelectedRowsCount > 0 Then
-				Dim objGroup As New frmGroup(2, gvGroup.GetFocusedRowCellValue("GROUPID"))
+				Using objGroup As New frmGroup(2, gvGroup.GetFocusedRowCellValue("GROUPID"))
 				If objGroup.ShowDialog = Windows.Forms.DialogResult.OK Then
 					' Only the focused row is updated in place, and the ID cell is left as it was.
 					gvGroup.SetFocusedRowCellValue(gvGroup.Columns("GROUPNAME"), objGroup.grName)
 					gvGroup.SetFocusedRowCellValue(gvGroup.Columns("GROUPDESC"), objGroup.grDesc)
 				End If
 				objGroup.Close()
+				End Using
 			End If
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -377,7 +378,7 @@ Partial Public Class frmOptions
 	Private Sub cmdEditUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEditUser.Click
 		Try
 			If gvUser.SelectedRowsCount > 0 Then
-				Dim objUser As New frmUser(2, gvUser.GetFocusedRowCellValue("USERID"))
+				Using objUser As New frmUser(2, gvUser.GetFocusedRowCellValue("USERID"))
 				If objUser.ShowDialog = Windows.Forms.DialogResult.OK Then
 					' Only the visible cells of the focused row are rewritten. USERID is
 					' unchanged.
@@ -386,6 +387,7 @@ Partial Public Class frmOptions
 					gvUser.SetFocusedRowCellValue(gvUser.Columns("USERDESC"), objUser.urDesc)
 				End If
 				objUser.Close()
+				End Using
 			End If
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -423,9 +425,10 @@ Partial Public Class frmOptions
     Private Sub cmdViewGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewGroup.Click
         Try
             If gvGroup.SelectedRowsCount > 0 Then
-                Dim objGroup As New frmGroup(3, gvGroup.GetFocusedRowCellValue("GROUPID"))
+                Using objGroup As New frmGroup(3, gvGroup.GetFocusedRowCellValue("GROUPID"))
                 objGroup.ShowDialog()
                 objGroup.Close()
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -438,9 +441,10 @@ Partial Public Class frmOptions
     Private Sub cmdViewUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewUser.Click
         Try
             If gvUser.SelectedRowsCount > 0 Then
-                Dim objUser As New frmUser(4, gvUser.GetFocusedRowCellValue("USERID"))
+                Using objUser As New frmUser(4, gvUser.GetFocusedRowCellValue("USERID"))
                 objUser.ShowDialog()
                 objUser.Close()
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
