@@ -535,7 +535,9 @@ Partial Public Class frmOptions
                             ' The connection must point at the moved database. For example,
                             ' location "D:\Store\DVPro Data\" gives Database "D:\Store\DVPro
                             ' Data\Tab\DVPro.FDB" on this machine.
-                            connectionString = "Server=" & Environment.MachineName & ";Database=" & strDocsLocation & "Tab\" & "DVPro.FDB;User=SYSDBA;Password=" & dbPwd
+                            Dim sbCon As New System.Text.StringBuilder("Server=" & Environment.MachineName & ";Database=" & strDocsLocation & "Tab\" & "DVPro.FDB;User=SYSDBA;")
+                            System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
+                            connectionString = sbCon.ToString()
                             objDB = New clsDBOperation(connectionString)
 
                             txtRepository.Text = destFolRepo
