@@ -395,6 +395,7 @@ Public Class frmArchiveToCD
             Next
             If FolderPath = strChildFolderName Then strChildFolderName = "" : Return lngFolderSize
         Catch ex As Exception
+            If FolderPath = strChildFolderName Then strChildFolderName = ""
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
         End Try
@@ -419,7 +420,7 @@ Public Class frmArchiveToCD
                 ' already has data keeps the earlier content visible.
                 intStatus = MCDBurner.ImportSession(0, "\")
                 If intStatus = False Then
-                    XtraMessageBox.Show(Me, Message("AR3"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    XtraMessageBox.Show(Message("AR3"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     strButtonCaption = "&Close"
                     Me.Invoke(cbc)
                     Exit Sub
