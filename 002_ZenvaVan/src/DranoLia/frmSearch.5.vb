@@ -330,7 +330,7 @@ file:
                             End If
                             drSearchTab.Item("Type") = ""
                             If dsFiles.Tables(0).Rows(m).Item("FileSize").ToString <> "" Then
-                                drSearchTab.Item("Size") = CInt(dsFiles.Tables(0).Rows(m).Item("FileSize"))
+                                drSearchTab.Item("Size") = CDbl(dsFiles.Tables(0).Rows(m).Item("FileSize"))
                             End If
                             If (dsFiles.Tables(0).Rows(m).Item("FileId").ToString.Substring(0, 2) = "FD") Then
                                 drSearchTab.Item("Tag") = "b"

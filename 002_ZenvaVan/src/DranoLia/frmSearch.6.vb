@@ -82,7 +82,7 @@ Partial Public Class frmSearch
                     End If
                     drNew.Item("Type") = ""
                     If objDs.Tables(0).Rows(intRow).Item(4).ToString <> "" Then
-                        drNew.Item("Size") = CInt(objDs.Tables(0).Rows(intRow).Item(4))
+                        drNew.Item("Size") = CDbl(objDs.Tables(0).Rows(intRow).Item(4))
                     End If
                     If objDs.Tables(0).Rows(intRow).Item(0).ToString.Substring(0, 2) = "FD" Then
                         drNew.Item("Tag") = "b"

@@ -234,7 +234,7 @@ Partial Public Class frmSearch
                             End If
                             drow.Item("Type") = ""
                             If dsSearchContainer.Tables(0).Rows(intSearchRow)("FileSize").ToString <> "" Then
-                                drow.Item("Size") = CInt(dsSearchContainer.Tables(0).Rows(intSearchRow)("FileSize"))
+                                drow.Item("Size") = CDbl(dsSearchContainer.Tables(0).Rows(intSearchRow)("FileSize"))
                             End If
 
                             If dsSearchContainer.Tables(0).Rows(intSearchRow)("FileId").ToString.Substring(0, 2) = "FD" Then
@@ -389,7 +389,7 @@ Partial Public Class frmSearch
                                 End If
                                 drow.Item("Type") = ""
                                 If dsSearchContainer.Tables(0).Rows(intContainerRow)("FileSize").ToString <> "" Then
-                                    drow.Item("Size") = CInt(dsSearchContainer.Tables(0).Rows(intContainerRow)("FileSize"))
+                                    drow.Item("Size") = CDbl(dsSearchContainer.Tables(0).Rows(intContainerRow)("FileSize"))
                                 End If
                                 If dsSearchContainer.Tables(0).Rows(intContainerRow)("FileId").ToString.Substring(0, 2) = "FD" Then
                                     drow.Item("Tag") = "b"
