@@ -135,11 +135,11 @@ Partial Public Class frmScanner
     ''' This only logs the exception; it does not end or recover the process.
     ''' </summary>
     Private Sub MYExceptionHandler(ByVal sender As Object, ByVal e As UnhandledExceptionEventArgs)
-        WriteLog(e.ToString)
+        WriteLog(e.ExceptionObject.ToString)
     End Sub
 
     Private Sub UHThreadEX(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
-        WriteLog(e.ToString)
+        WriteLog(e.Exception.ToString)
     End Sub
 
     Private Sub Enable_OCR() 'Enables or disables the OCR options
@@ -467,7 +467,7 @@ Partial Public Class frmScanner
                 While intLoop < gvProfile.RowCount
                     ' Rows whose value at column index 3 is "1" need a DEFAULTVALUE. The first
                     ' empty one stops the check and its PROPERTYNAME is shown.
-                    If gvProfile.GetRowCellValue(intLoop, gvProfile.Columns(3)) = "1" AndAlso gvProfile.GetRowCellValue(intLoop, gvProfile.Columns("DEFAULTVALUE")) = "" Then
+                    If gvProfile.GetRowCellValue(intLoop, gvProfile.Columns(3)) = "1" AndAlso Convert.ToString(gvProfile.GetRowCellValue(intLoop, gvProfile.Columns("DEFAULTVALUE"))) = "" Then
                         XtraMessageBox.Show(Me, MainModule.Message("A73") & " '" & gvProfile.GetRowCellValue(intLoop, gvProfile.Columns("PROPERTYNAME")) & "'", MainModule.strDVTitle, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information) : Exit Function
                     End If
                     intLoop = intLoop + 1
