@@ -744,6 +744,20 @@ Public Class AppDocumentsTests
             NewVersion(cab(1), one, dir & "out", "version two", "second")
             NewVersion(cab(1), one, dir & "out", "version three", "third")
             Assert.Equal(3, CInt(Scalar("select VERSIONS from CONTAINER where FILEID = @p0", one)))
+            ' Copied with Copy and pasted into a new folder, the file takes its versions, each stored under its own name.
+            Assert.Empty(NewFolder(cab(1), "Copies"))
+            Dim copies As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Copies'", cab(1)))
+            OpenFolder(cab(1), one)
+            SelectRows(one)
+            Handler(objMain, "popCopyGrid_ItemClick")
+            objMain.trvExplorer.SetFocusedNode(TreeNode(copies))
+            objMain.FillTabPage()
+            blnClickOnGrid = False
+            Answering(Sub() clsFile.FilePaste())
+            Dim copied As String = FileId(copies, "one.txt")
+            Dim versions As Integer = CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", one))
+            Assert.Equal(versions, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0 and FILEPATH like @p1", copied, "%\" & copied & ".txt")))
+            Assert.Equal(versions + 1, IO.Directory.GetFiles(strDocsPath, copied & "*.txt", IO.SearchOption.AllDirectories).Length)
 
             Dim v As New frmVersionViewer(one)
             v.Show()
@@ -894,6 +908,31 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
+    ' C14: a file in a sub-folder deleted for good loses the store copies of its versions too.
+    <Fact>
+    Public Sub PermanentDeleteRemovesVersionCopies()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c14v" & Guid.NewGuid().ToString("N"))
+        Try
+            cab = NewCabinet(Unique("C14v cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
+            Dim three As String = FileId(subId, "three.txt")
+            NewVersion(subId, three, dir & "out", "three again", "second")
+            Assert.Equal(2, IO.Directory.GetFiles(strDocsPath, three & "*", IO.SearchOption.AllDirectories).Length)
+            Dim del As New clsDeleteFileFolders
+            del.Delete(three)
+            Assert.True(del.PermanentDelete(three))
+            Assert.Empty(IO.Directory.GetFiles(strDocsPath, three & "*", IO.SearchOption.AllDirectories))
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            For Each d As String In {dir, dir & "out"}
+                If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+            Next
+        End Try
+    End Sub
+
     Private Shared Function Events(id As String, Optional type As Integer = -1) As Integer
         Return CInt(Scalar("select count(*) from AUDITEVENT where FILEID = @p0 and (EVENT = @p1 or @p1 = -1)", id, type))
     End Function
@@ -978,4 +1017,31 @@ Public Class AppDocumentsTests
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
+
+    ' A profile property the file has no value for (its FILEPROFILE row missing, e.g. a property
+    ' added to the profile after the import) shows blank in the profile pane, not the value of the
+    ' property before it (ShowProfile).
+    <Fact>
+    Public Sub ProfilePaneShowsNoStaleValue()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "pp" & Guid.NewGuid().ToString("N"))
+        Try
+            cab = NewCabinet(Unique("Profile pane cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            Dim one As String = FileId(cab(1), "one.txt")
+            Exec("update FILEPROFILE set PROPERTYVALUE = 'Ann Author' where FILEID = @p0 and PROPERTYID = 'PR0001'", one)
+            Exec("delete from FILEPROFILE where FILEID = @p0 and PROPERTYID <> 'PR0001'", one)
+            OpenFolder(cab(1), one)
+            SelectRows(one)
+            ShowProfile(one, "")
+            Dim t As DataTable = DirectCast(objMain.gdProperty.DataSource, DataTable)
+            Assert.True(t.Rows.Count >= 4)
+            Assert.Equal(1, t.Rows.Cast(Of DataRow).Count(Function(r) Convert.ToString(r(0)) = "Ann Author"))
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class

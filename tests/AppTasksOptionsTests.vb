@@ -240,6 +240,19 @@ Public Class AppTasksOptionsTests
             Next
             Assert.Equal(2, CInt(AppDocumentsTests.Scalar("select count(*) from TASK where TASKTITLE = @p0", title)))
 
+            ' Edit Task on the reminder leaves the logged-in user as it is.
+            Dim user As String = strUserId
+            strUserId = "UR9999"
+            Try
+                Dim ed As New frmReminder(taskId, title, Today)
+                ed.Show()
+                AppDocumentsTests.Driving("frmTask", Sub(t) t.Close(), Sub() AppDocumentsTests.Handler(ed, "cmdEditTask_Click"))
+                ed.Dispose()
+                Assert.Equal("UR9999", strUserId)
+            Finally
+                strUserId = user
+            End Try
+
             Dim done As New frmReminder(snoozeId, title, Today)
             done.Show()
             done.rbtnMarkDone.SelectedIndex = 0
@@ -674,6 +687,39 @@ Public Class AppTasksOptionsTests
             Catch ex As Exception
             End Try
             IO.Directory.Delete(fbDir, True)
+        End Try
+    End Sub
+
+
+    ' C11: Options, Check In/Out: moving the checkout folder twice in one session moves only its
+    ' ZenvaVan folder; the folder chosen first keeps its other files.
+    <Fact>
+    Public Sub CheckoutFolderMovedTwiceKeepsTheChosenFolder()
+        AppDocumentsTests.Start()
+        Dim before As String = getXml("CheckoutPath")
+        Dim root As String = IO.Path.Combine(IO.Path.GetTempPath(), "co" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Dim a As String = root & "\A\"
+        Dim b As String = root & "\B\"
+        IO.Directory.CreateDirectory(a & "ZenvaVan")
+        IO.Directory.CreateDirectory(b)
+        IO.File.WriteAllText(a & "ZenvaVan\out.txt", "x")
+        IO.File.WriteAllText(b & "keep.txt", "k")
+        editXml("CheckoutPath", a & "ZenvaVan\")
+        Dim f As New frmOptions
+        f.Show()
+        Try
+            Dim save As Reflection.MethodInfo = GetType(frmOptions).GetMethod("UpdateCheckoutCheckin", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            For Each target As String In {b, a}
+                f.txtChkFld.Text = target
+                save.Invoke(f, Nothing)
+            Next
+            Assert.True(IO.File.Exists(b & "keep.txt"))
+            Assert.True(IO.File.Exists(a & "ZenvaVan\out.txt"))
+            Assert.Equal(a & "ZenvaVan\", getXml("CheckoutPath"))
+        Finally
+            f.Dispose()
+            editXml("CheckoutPath", before)
+            If IO.Directory.Exists(root) Then IO.Directory.Delete(root, True)
         End Try
     End Sub
 
