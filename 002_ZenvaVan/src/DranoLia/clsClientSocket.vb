@@ -410,9 +410,9 @@ Public Class clsClientSocket
                     End If
                     Return True
                 Case Action.Rename
-                    ' The target is first set aside with a "MOVE" suffix because File.Move will not
-                    ' overwrite, and is put back if the move fails. A missing source returns True
-                    ' without changes.
+                    ' FileMove sets an existing target aside with a "MOVE" suffix, because File.Move
+                    ' will not overwrite, and puts it back if the move fails. A missing source
+                    ' returns True without changes.
                     If File.Exists(strDocsPath & "\" & srcPath) Then
                         If File.Exists(strDocsPath & "\" & dstPath) Then
                             Try
@@ -420,27 +420,13 @@ Public Class clsClientSocket
                             Catch ex As Exception
                             End Try
                             Application.DoEvents()
-                            File.Move(strDocsPath & "\" & dstPath, strDocsPath & "\" & dstPath & "MOVE")
                         End If
                         Try
                             System.IO.File.SetAttributes(strDocsPath & "\" & srcPath, FileAttributes.Normal)
                         Catch ex As Exception
                         End Try
                         Application.DoEvents()
-                        Try
-                            File.Move(strDocsPath & "\" & srcPath, strDocsPath & "\" & dstPath)
-                        Catch exMove As Exception
-                            If File.Exists(strDocsPath & "\" & dstPath & "MOVE") Then
-                                File.Move(strDocsPath & "\" & dstPath & "MOVE", strDocsPath & "\" & dstPath)
-                            End If
-                            Throw
-                        End Try
-                        If File.Exists(strDocsPath & "\" & dstPath & "MOVE") Then
-                            Try
-                                File.Delete(strDocsPath & "\" & dstPath & "MOVE")
-                            Catch exDel As Exception
-                            End Try
-                        End If
+                        If Not FileMove(strDocsPath & "\" & srcPath, strDocsPath & "\" & dstPath) Then Return False
                         If InStr(dstPath.ToString, "FD00000001") = 0 Then
                             Dim strtxt As String = dstPath.ToString.Substring(dstPath.ToString.LastIndexOf("\") + 1).ToString
                             If InStr(dstPath.ToString.Substring(dstPath.ToString.LastIndexOf("\") + 1).ToString, ".") = 0 Then
