@@ -204,18 +204,13 @@ Partial Public Class clsFile
         If blnDupFile And blnCreateVersion = False Then
             Dim ds As New DataSet
             objDB.cmdDataset("Select * from FlagAssign where fileid = '" & Replace(FileCode, "'", "''") & "'", ds, "Flag")
-            If ds.Tables(0).Rows.Count = 0 Then
-                objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing)
-            Else
-                objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing)
-                For lnCahrCounter As Integer = 0 To ds.Tables(0).Rows.Count - 1
-                    If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "' and Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "'", False).ToString <> "0" Then
-                        objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "' where Fileid ='" & strMaxFileID.ToString & "' and Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "'", Nothing, Nothing)
-                    Else
-                        objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "',Null,'" & strMaxFileID.ToString & "')", Nothing, Nothing)
-                    End If
-                Next
-            End If
+            ' The target's flags become the source's: none when the source has none.
+            objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing)
+            For lnCahrCounter As Integer = 0 To ds.Tables(0).Rows.Count - 1
+                If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "' and Flagid = '" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "'", False).ToString = "0" Then
+                    objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & ds.Tables(0).Rows(lnCahrCounter).Item(0) & "',Null,'" & strMaxFileID.ToString & "')", Nothing, Nothing)
+                End If
+            Next
         End If
 
         Dim readposition As String

@@ -32,18 +32,11 @@ Partial Public Class clsFile
         If blnDupFile And Not blnCreateVersion Then
             Dim dt As New DataSet
             objDB.cmdDataset("Select * from FlagAssign where fileid = '" & strSourceFileID & "'", dt, "Flag")
-            If dt.Tables(0).Rows.Count = 0 Then
-                objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'")
-            Else
-                objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'")
-                For I As Integer = 0 To dt.Tables(0).Rows.Count - 1
-                    If I = 0 AndAlso objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'").ToString <> "0" Then
-                        objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & dt.Tables(0).Rows(I).Item(0) & "' where Fileid ='" & strMaxFileID.ToString & "'")
-                    Else
-                        objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & dt.Tables(0).Rows(I).Item(0) & "',Null,'" & strMaxFileID.ToString & "')")
-                    End If
-                Next
-            End If
+            ' The target's flags become the source's: none when the source has none.
+            objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'")
+            For I As Integer = 0 To dt.Tables(0).Rows.Count - 1
+                objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & dt.Tables(0).Rows(I).Item(0) & "',Null,'" & strMaxFileID.ToString & "')")
+            Next
         End If
         objDB.cmdExecuteNonQuery("Update auditevent set Fileid ='" & strMaxFileID & "' where fileid ='" & strSourceFileID & "'")
         Dim drVersion As FbDataReader = Nothing
