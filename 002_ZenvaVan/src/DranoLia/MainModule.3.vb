@@ -47,6 +47,16 @@ Partial Module MainModule
 
 #Region "Startup Function"
     ''' <summary>
+    ''' The Password pair of a connection string, quoted as the syntax needs when the password holds
+    ''' a ";", "=" or a quote.
+    ''' </summary>
+    Public Function PasswordPair(ByVal strPassword As String) As String
+        Dim sbPair As New System.Text.StringBuilder()
+        System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbPair, "Password", strPassword)
+        Return sbPair.ToString()
+    End Function
+
+    ''' <summary>
     ''' This function is used to check the database connection and gets the appstartup values
     ''' </summary>
     ''' <returns>Boolean</returns>
@@ -66,9 +76,7 @@ Partial Module MainModule
 
             ' Server is this machine's host name, so the database file is opened through the
             ' Firebird server on the local computer.
-            Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";Database=" & strDocsLocation & "Tab\DVPro.FDB;User=SYSDBA;")
-            System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
-            connectionString = sbCon.ToString()
+            connectionString = "Server=" & strServerName & ";Database=" & strDocsLocation & "Tab\DVPro.FDB;User=SYSDBA;" & PasswordPair(dbPwd)
 
             objDB = New clsDBOperation(connectionString)
 

@@ -446,11 +446,10 @@ Partial Module MainModule
                     dbPwd = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
                     ' The server is the local host name, and strDocsLocation must end with a
                     ' separator. For example, "C:\Data\" gives "C:\Data\Tab\DVPro.FDB".
-                    Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";" _
+                    connectionString = _
+                                                        "Server=" & strServerName & ";" _
                                                         & "Database=" & strDocsLocation & "Tab\DVPro.FDB" _
-                                                        & ";User=SYSDBA;")
-                    System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
-                    connectionString = sbCon.ToString()
+                                                        & ";User=SYSDBA;" & PasswordPair(dbPwd)
                     Dim Val As String
                     objDB = New clsDBOperation(connectionString)
                     If objDB.blnConOpen Then

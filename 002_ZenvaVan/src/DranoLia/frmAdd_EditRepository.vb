@@ -95,8 +95,7 @@ Public Class frmAdd_EditRepository
         Try
             Try
 
-                fbConnString = New FbConnectionStringBuilder("Server=" & Environment.MachineName & ";Database=" & strPath & "\Tab\DVPro.FDB;User=SYSDBA")
-                fbConnString.Password = dbPwd
+                fbConnString = New FbConnectionStringBuilder("Server=" & Environment.MachineName & ";Database=" & strPath & "\Tab\DVPro.FDB;User=SYSDBA;" & PasswordPair(dbPwd))
 
                 'Clear file if already exists
                 If File.Exists(fbConnString.Database) Then

@@ -60,9 +60,7 @@ Public Class frmDBpwd
                 MessageBox.Show("Password is incorrect", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Else
                 dbpwd = txtpwd.Text.Trim
-                Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";Database=" & strDBPath & "\DVPro.fdb;User=SYSDBA;")
-                System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbpwd)
-                connectionString = sbCon.ToString()
+                connectionString = "Server=" & strServerName & ";Database=" & strDBPath & "\DVPro.fdb;User=SYSDBA;" & PasswordPair(dbpwd)
                 objDB = New clsDBOperation(connectionString)
                 ' A True blnDBpwd means the login with the typed password failed.
                 If CBool(objDB.blnDBpwd) Then

@@ -132,9 +132,7 @@ Public Class frmDisconnect
         Try
             ' The connection string is rebuilt from strServerName, so a name saved with OK is used
             ' on the next retry.
-            Dim sbCon As New System.Text.StringBuilder("Server=" & strServerName & ";Database=DranoLia;User=SYSDBA;")
-            System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
-            connectionString = sbCon.ToString()
+            connectionString = "Server=" & strServerName & ";Database=DranoLia;User=SYSDBA;" & PasswordPair(dbPwd)
             If checkFirebird_FileServer() = False Then
                 Exit Sub
             End If

@@ -535,9 +535,7 @@ Partial Public Class frmOptions
                             ' The connection must point at the moved database. For example,
                             ' location "D:\Store\DVPro Data\" gives Database "D:\Store\DVPro
                             ' Data\Tab\DVPro.FDB" on this machine.
-                            Dim sbCon As New System.Text.StringBuilder("Server=" & Environment.MachineName & ";Database=" & strDocsLocation & "Tab\" & "DVPro.FDB;User=SYSDBA;")
-                            System.Data.Common.DbConnectionStringBuilder.AppendKeyValuePair(sbCon, "Password", dbPwd)
-                            connectionString = sbCon.ToString()
+                            connectionString = "Server=" & Environment.MachineName & ";Database=" & strDocsLocation & "Tab\" & "DVPro.FDB;User=SYSDBA;" & PasswordPair(dbPwd)
                             objDB = New clsDBOperation(connectionString)
 
                             txtRepository.Text = destFolRepo
