@@ -26,6 +26,7 @@ Partial Public Class frmOptions
 
         Dim pconid(1) As DataColumn
         Dim td1 As Boolean, td2 As Boolean = True 'STAR-52
+        Dim PB As DevExpress.Utils.WaitDialogForm = Nothing
         Try
             If (td1 = True Or td2 = True) = False Then 'STAR-52
                 Exit Sub
@@ -44,7 +45,7 @@ Partial Public Class frmOptions
                 ' DocsLocation must end with a backslash, because "Docs\" is appended straight to
                 ' it here and in ExportDocs.
                 DocFolderPath = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DocsLocation")
-                Dim PB As New DevExpress.Utils.WaitDialogForm("", "Export Repository in progress..." & vbCrLf & "Please wait...", New Size(250, 75), Me)
+                PB = New DevExpress.Utils.WaitDialogForm("", "Export Repository in progress..." & vbCrLf & "Please wait...", New Size(250, 75), Me)
                 Application.DoEvents()
 
                 dtFolder = New DataTable
@@ -96,6 +97,8 @@ Partial Public Class frmOptions
                 Me.Cursor = Cursors.Arrow
             End If
         Catch ex As Exception
+            If PB IsNot Nothing Then PB.Dispose()
+            Me.Cursor = Cursors.Arrow
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString) 'Show_Error
         End Try
@@ -111,6 +114,7 @@ Partial Public Class frmOptions
 
 
         Dim i As Short
+        Dim blnAppended As Boolean
 
         Try
             If dirName <> DocFolderPath Then
@@ -119,6 +123,7 @@ Partial Public Class frmOptions
                 ro = dtFolder.Rows.Find(IO.Path.GetFileName(dirName))
                 If ro IsNot Nothing Then
                     ao = ao & "\" & ro.Item("foldername")
+                    blnAppended = True
                 Else : Exit Sub
                 End If
             Else
@@ -162,14 +167,16 @@ Partial Public Class frmOptions
             Next
             ao = ao.Substring(0, ao.LastIndexOf("\"))
         Catch ex As Exception
+            If blnAppended Then ao = ao.Substring(0, ao.LastIndexOf("\"))
             WriteLog(ex.ToString)
             blnExport = True
         End Try
     End Sub
     Private Sub cmdPurge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPurge.Click
         Try
-            Dim frm As New frmPurgeFiles
-            frm.ShowDialog()
+            Using frm As New frmPurgeFiles
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
