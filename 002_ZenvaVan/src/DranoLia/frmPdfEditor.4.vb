@@ -562,8 +562,12 @@ Partial Public Class frmPdfEditor
             ' If the font cannot be built from the object's name and size, the font button is
             ' disabled instead.
             btnfontstyle.EditValue = objtxt.fontName
+            Dim fntOld As Font = fntText
             fntText = New Font(objtxt.fontName, objtxt.fontSize)
             FontDialog1.Font = fntText
+            If fntOld IsNot Nothing AndAlso fntOld IsNot fntText Then
+                fntOld.Dispose()
+            End If
             btnfontstyle.Enabled = True
         Catch ex As Exception
             btnfontstyle.Enabled = False
