@@ -17,13 +17,11 @@ Partial Public Class frmPdfEditor
     Private Sub btnsave_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnsave.ItemClick, tbtnSave.ItemClick
         Try
             ' The form and the control each get the wait cursor, and both are cleared once Save
-            ' returns.
+            ' returns or fails.
             Me.UseWaitCursor = True
             AxVSPDFEdit1.UseWaitCursor = True
             ' Saves over the path held in strfladrs rather than prompting for a new one.
             AxVSPDFEdit1.Save(strfladrs)
-            AxVSPDFEdit1.UseWaitCursor = False
-            Me.UseWaitCursor = False
         Catch ex As Exception
             ' The exception is always logged. The message box appears only when Show_Error is
             ' True.
@@ -31,6 +29,9 @@ Partial Public Class frmPdfEditor
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+        Finally
+            AxVSPDFEdit1.UseWaitCursor = False
+            Me.UseWaitCursor = False
         End Try
 
     End Sub
