@@ -221,7 +221,7 @@ Partial Public Class frmPdfEditor
                 If TypeOf objpdf Is VSPDFEditorX.IVSPDFTextObj Then
                     AxVSPDFEdit1.beginUpdate()
                     objtxt.strokePenWidth = spnPenWd.EditValue
-                    blnTPenWd = True
+                    blnTPenWd = False
                     AxVSPDFEdit1.endUpdate()
                 ElseIf objpen IsNot Nothing Then
                     AxVSPDFEdit1.beginUpdate()
