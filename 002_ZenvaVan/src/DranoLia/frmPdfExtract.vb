@@ -82,7 +82,13 @@ Public Class frmPdfExtract
                     ' Each number is checked against 1..iPgCnt on its own. With 20 pages,
                     ' "1-19,23" stops at 23 with A195.
                     For Each item In arrpgno
-                        If CInt(item.ToString) > iPgCnt Then
+                        If item.ToString = "" Then
+                            XtraMessageBox.Show(Me, "Invalid page range", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Me.txtpgrng.Focus()
+                            Me.txtpgrng.SelectAll()
+                            arrpgno.Clear()
+                            Exit Sub
+                        ElseIf Val(item.ToString) > iPgCnt Then
                             XtraMessageBox.Show(Me, Message("A195"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Me.txtpgrng.Focus()
                             Me.txtpgrng.SelectAll()
@@ -101,18 +107,16 @@ Public Class frmPdfExtract
 
             ' Split mode takes its page number from the spinner, not the range box.
             If rdgSplt.SelectedIndex = 1 Then
-                If CInt(spnSplit.EditValue) > iPgCnt Then
+                If spnSplit.EditValue Is Nothing OrElse spnSplit.EditValue.ToString = "" Then
+                    XtraMessageBox.Show("Specify page number to split at.", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Me.spnSplit.Focus()
+                    spnSplit.SelectAll()
+                    Exit Sub
+                ElseIf CInt(spnSplit.EditValue) > iPgCnt Then
                     XtraMessageBox.Show(Me, Message("A195"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Me.spnSplit.Focus()
                     spnSplit.SelectAll()
                     Exit Sub
-                Else
-                    If spnSplit.EditValue.ToString = "" Then
-                        XtraMessageBox.Show("Specify page number to split at.", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Me.spnSplit.Focus()
-                        spnSplit.SelectAll()
-                        Exit Sub
-                    End If
                 End If
             End If
             ' The ".pdf" suffix is added before the length check, so it counts toward the 50. A
@@ -198,7 +202,7 @@ Public Class frmPdfExtract
                     Return False
                 End If
 
-                If i = "," Then
+                If Char.IsDigit(i) Then
                     blncomma = False
                 End If
                 If i = "," Then
@@ -263,6 +267,9 @@ Public Class frmPdfExtract
         Try
             ' A new picker is built on each click. Because the field is WithEvents,
             ' NewCabinetFolder follows the new instance.
+            If frmOpVault IsNot Nothing Then
+                frmOpVault.Dispose()
+            End If
             frmOpVault = New frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False)
             If frmOpVault.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Checks the part after the last backslash of the first ID path, e.g. "12\34\56"
