@@ -96,6 +96,7 @@ Public Class frmPdfMerge
             Me.DialogResult = DialogResult.OK
             Me.Close()
         Catch ex As Exception
+            arrPgno.Clear()
             WriteLog(ex.ToString())
             If Show_Error = True Then MsgBox(ex.ToString())
         End Try
@@ -207,6 +208,8 @@ Public Class frmPdfMerge
                     ' folder. A name without a backslash makes Substring throw, and the outer
                     ' Catch handles it.
                     strfladrs = System.IO.Path.GetTempPath() & "Melranex\" & objopenvault.arrNamePath(0).ToString.Substring(objopenvault.arrNamePath(0).ToString.IndexOf("\"))
+                    btnfilename.Text = ""
+                    lblTlPgs.Text = "Total pages: "
                     If System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(strfladrs)) = False Then
                         System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(strfladrs))
                     End If
