@@ -239,7 +239,7 @@ Partial Public Class frmPreviewPdf
                         Else
                             XtraMessageBox.Show(Me, Message("A193"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             AxVSPDFEditViewer.New()
-                            tbstNoOfPage.Caption = "Page: " + (icntr + 1).ToString + " of " + ipgcnt.ToString
+                            tbstNoOfPage.Caption = "Page: " + (icntr).ToString + " of " + ipgcnt.ToString
                             If icntr = ipgcnt Then
                                 tbtnNextPg.Enabled = False
                                 tbtnLastPg.Enabled = False
@@ -352,7 +352,13 @@ Partial Public Class frmPreviewPdf
                             img = objIcon.ToBitmap
                         End If
 
-                        img = System.Drawing.Bitmap.FromFile(strfladrs)
+                        Dim oldImg As System.Drawing.Image = img
+                        Using tmpImg As System.Drawing.Image = System.Drawing.Bitmap.FromFile(strfladrs)
+                            img = New System.Drawing.Bitmap(tmpImg)
+                        End Using
+                        If oldImg IsNot Nothing AndAlso oldImg IsNot pbxpreview.Image Then
+                            oldImg.Dispose()
+                        End If
                     Else
                         XtraMessageBox.Show(Me, Message("A157"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         pbxpreview.Image = Nothing
