@@ -87,28 +87,37 @@ re_print:
                 End If
 
 
-            ElseIf ext = ".tif" Or ext = ".tiff" Then
+            ElseIf ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                 ' EZTwain turns the TIFF page by all introtate quarter turns in one call. For 0
                 ' the page is converted without turning.
                 If introtate > 0 Then
                     Dim hDib As IntPtr
+                    Dim hRot As IntPtr
                     hDib = getimage()
-                    bHandle1 = EZTwain.DIB_ToDibSection(EZTwain.DIB_Rotate90(hDib, introtate))
+                    hRot = EZTwain.DIB_Rotate90(hDib, introtate)
+                    bHandle1 = EZTwain.DIB_ToDibSection(hRot)
                     img = System.Drawing.Image.FromHbitmap(bHandle1)
-                    DeleteObject(hDib)
+                    EZTwain.DIB_Free(hDib)
+                    EZTwain.DIB_Free(hRot)
+                    DeleteObject(bHandle1)
                 ElseIf introtate = 0 Then
                     Dim bmp As IntPtr
                     bmp = getimage()
                     bHandle1 = EZTwain.DIB_ToDibSection(bmp)
                     img = System.Drawing.Image.FromHbitmap(bHandle1)
-                    DeleteObject(bmp)
+                    EZTwain.DIB_Free(bmp)
+                    DeleteObject(bHandle1)
                 End If
             Else
                 If ext.ToLower = ".ico" Then
                     icon1 = New Icon(strfladrs)
                     img = icon1.ToBitmap
+                    img.Dispose()
+                    icon1.Dispose()
                 End If
-                img = Image.FromFile(strfladrs)
+                Using fileImg As Image = Image.FromFile(strfladrs)
+                    img = New Bitmap(fileImg)
+                End Using
                 ' The file is reloaded on every turn and rotated by the whole of introtate, so
                 ' turns never pile up on an image that is already rotated. For 0 the two half
                 ' turns cancel and the image stays as loaded.
@@ -156,6 +165,7 @@ re_print:
 
 
                     pbxpreview.Image = img.GetThumbnailImage(lWd, iHt, AddressOf Thumbnailabort, IntPtr.Zero)
+                    img.Dispose()
 
                 Else
                     ' An image no wider than the preview area is shown unscaled, and newwd and
@@ -221,10 +231,12 @@ re_print:
                 pbxpreview.Height = pbxPrevHt + 30
                 set_Picturebox_size()
                 pbxpreview.Image = img.GetThumbnailImage(newwd, newht, AddressOf Thumbnailabort, IntPtr.Zero)
+                img.Dispose()
             Else
                 iwd = pbxpreview.Image.Width
                 lWd = pbxpreview.Image.Height
                 pbxpreview.Image = img.GetThumbnailImage(lWd, iwd, AddressOf Thumbnailabort, IntPtr.Zero)
+                img.Dispose()
                 newwd = pbxpreview.Image.Width
                 newht = pbxpreview.Image.Height
                 ' The box grows to image + 10 only when the image exceeds the area + 30. Otherwise
@@ -490,7 +502,7 @@ re_print:
 
                 ' The TIFF page is loaded unturned here, and introtate is applied afterwards with
                 ' RotateFlip.
-                If ext = ".tif" Or ext = ".tiff" Then
+                If ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                     tbtnZoomIn.Enabled = True
                     EZTwain.DIB_SelectPageToLoad(icntr)
                     Dim hDib As IntPtr
@@ -498,7 +510,7 @@ re_print:
                     Dim sHmem As IntPtr
                     sHmem = EZTwain.DIB_ToDibSection(hDib)
                     img = System.Drawing.Image.FromHbitmap(sHmem)
-                    DeleteObject(hDib)
+                    EZTwain.DIB_Free(hDib)
                     DeleteObject(sHmem)
 
                 Else
@@ -589,14 +601,18 @@ re_print:
                 If ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                     If introtate > 0 Then
                         Hmem = getimage()
-                        Dim bHandle2 As IntPtr = EZTwain.DIB_ToDibSection(EZTwain.DIB_Rotate90(Hmem, introtate))
+                        Dim hRot As IntPtr = EZTwain.DIB_Rotate90(Hmem, introtate)
+                        Dim bHandle2 As IntPtr = EZTwain.DIB_ToDibSection(hRot)
                         img = System.Drawing.Image.FromHbitmap(bHandle2)
-                        DeleteObject(Hmem)
+                        EZTwain.DIB_Free(Hmem)
+                        EZTwain.DIB_Free(hRot)
+                        DeleteObject(bHandle2)
                     ElseIf introtate = 0 Then
                         sHmem = getimage()
                         Dim bHandle As IntPtr = EZTwain.DIB_ToDibSection(sHmem)
                         img = System.Drawing.Image.FromHbitmap(bHandle)
-                        DeleteObject(sHmem)
+                        EZTwain.DIB_Free(sHmem)
+                        DeleteObject(bHandle)
                     End If
 
                 Else
