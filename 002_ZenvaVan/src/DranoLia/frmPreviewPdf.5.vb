@@ -59,25 +59,33 @@ Partial Public Class frmPreviewPdf
                 End If
 
                 ' TIFF pages come from getimage as a DIB handle. introtate is passed to
-                ' DIB_Rotate90 only when it is above zero. The handle from getimage is deleted
+                ' DIB_Rotate90 only when it is above zero. The handle from getimage is freed
                 ' once the Bitmap has been built from it.
-                If ext = ".tif" Or ext = ".tiff" Then
+                If ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                     Dim p As IntPtr
                     If introtate > 0 Then
                         p = getimage()
-                        newpic = Image.FromHbitmap(EZTwain.DIB_ToDibSection(EZTwain.DIB_Rotate90(p, introtate)))
-                        DeleteObject(p)
+                        Dim pr As IntPtr = EZTwain.DIB_Rotate90(p, introtate)
+                        Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(pr)
+                        newpic = Image.FromHbitmap(hbm)
+                        DeleteObject(hbm)
+                        EZTwain.DIB_Free(pr)
+                        EZTwain.DIB_Free(p)
                     ElseIf introtate = 0 Then
                         Dim p1 As IntPtr
                         p1 = getimage()
-                        newpic = Image.FromHbitmap(EZTwain.DIB_ToDibSection(p1))
-                        DeleteObject(p1)
+                        Dim hbm1 As IntPtr = EZTwain.DIB_ToDibSection(p1)
+                        newpic = Image.FromHbitmap(hbm1)
+                        DeleteObject(hbm1)
+                        EZTwain.DIB_Free(p1)
                     End If
                 Else
                     If ext.ToLower = ".ico" Then
                         Dim ico As Icon
                         ico = New Icon(strfladrs)
                         newpic = ico.ToBitmap()
+                        ico.Dispose()
+                        newpic.Dispose()
                     End If
                     newpic = Image.FromFile(strfladrs)
 
@@ -132,6 +140,7 @@ Partial Public Class frmPreviewPdf
                         End If
 
                         pbxpreview.Image = newpic.GetThumbnailImage(thumbw, ht, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), Nothing)
+                        newpic.Dispose()
                     Else
                         pbxpreview.Image = newpic
                         newwd = newpic.Width
@@ -146,7 +155,7 @@ Partial Public Class frmPreviewPdf
                         Else
                             pbxpreview.Height = newpic.Height + 10
                         End If
-                        pbxpreview.Width = pbxPrevWd + 30
+                        If newpic.Height <= pbxPrevHt + 18 Then pbxpreview.Width = pbxPrevWd + 30
                     End If
 
 
@@ -211,11 +220,13 @@ Partial Public Class frmPreviewPdf
                         pbxpreview.Width = pbxPrevWd + 30
 
                         pbxpreview.Image = newpic.GetThumbnailImage(thumbw, ht, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), Nothing)
+                        newpic.Dispose()
                     End If
 
                 Else
                     ' With neither fit mode, the current image keeps its size. The box grows
                     ' beyond the panel where needed so the panel scrolls.
+                    If newpic IsNot Nothing Then newpic.Dispose()
                     pbxpreview.Height = Panel1.Height - 4
                     pbxpreview.Width = Panel1.Width - 4
                     pbxPrevHt = pbxpreview.Height - 30
@@ -267,7 +278,7 @@ Partial Public Class frmPreviewPdf
 
                     Dim imlang, patt As String
 
-                    If strAfid.Length > 10 AndAlso Not InStr(strAfid, "\") Then
+                    If strAfid.Length > 10 AndAlso InStr(strAfid, "\") = 0 Then
                         patt = arrstr(0).Substring(0, arrstr(0).LastIndexOf("\") + 1)
                         strDocument = patt & strAfid & ext
                     Else
@@ -471,23 +482,31 @@ Partial Public Class frmPreviewPdf
             If ext.ToLower <> ".pdf" AndAlso pbxpreview.Image Is Nothing Then Exit Try
             ' For PDFs, the viewer's own page-width zoom replaces the bitmap scaling below.
             If ext.ToLower = ".pdf" Then AxVSPDFEditViewer.ZoomMode = TxVSZoomMode.vsZoomMode_FIT_PAGE_WIDTH : blnFitWidth = True : Me.Focus() : Exit Try
-            If ext = ".tif" Or ext = ".tiff" Then
+            If ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                 Dim p As IntPtr
                 If introtate > 0 Then
                     p = getimage()
-                    newpic = Image.FromHbitmap(EZTwain.DIB_ToDibSection(EZTwain.DIB_Rotate90(p, introtate)))
-                    DeleteObject(p)
+                    Dim pr As IntPtr = EZTwain.DIB_Rotate90(p, introtate)
+                    Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(pr)
+                    newpic = Image.FromHbitmap(hbm)
+                    DeleteObject(hbm)
+                    EZTwain.DIB_Free(pr)
+                    EZTwain.DIB_Free(p)
                 ElseIf introtate = 0 Then
                     Dim p1 As IntPtr
                     p1 = getimage()
-                    newpic = Image.FromHbitmap(EZTwain.DIB_ToDibSection(p1))
-                    DeleteObject(p1)
+                    Dim hbm1 As IntPtr = EZTwain.DIB_ToDibSection(p1)
+                    newpic = Image.FromHbitmap(hbm1)
+                    DeleteObject(hbm1)
+                    EZTwain.DIB_Free(p1)
                 End If
             Else
                 If ext.ToLower = ".ico" Then
                     Dim ico As Icon
                     ico = New Icon(strfladrs)
                     newpic = ico.ToBitmap()
+                    ico.Dispose()
+                    newpic.Dispose()
                 End If
                 newpic = Image.FromFile(strfladrs)
 
@@ -525,6 +544,7 @@ Partial Public Class frmPreviewPdf
                     pbxpreview.Height = pbxPrevHt + 30
                 End If
                 pbxpreview.Image = newpic.GetThumbnailImage(thumbw, ht, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), Nothing)
+                newpic.Dispose()
                 newwd = thumbw
                 newht = ht
             Else
