@@ -104,13 +104,14 @@ Partial Public Class frmPreviewPdf
             InitializeComponent()
             strflname = strFIlePath
             icntr = intPages
+            blndisable = blnflg
 
             ' MainModule.PreviewSize must hold at least five comma-separated integers: width,
             ' height, left, top, then a maximized flag where 0 means normal. Too few fields or a
-            ' non-numeric one throws here, skipping the rest of the setup, so blndisable keeps its
-            ' default of False.
+            ' non-numeric one throws here, skipping the rest of the setup; blndisable is already
+            ' set by then.
             If CInt(MainModule.PreviewSize.Split(",")(4)) = 0 Then
-                Me.StartPosition = FormStartPosition.CenterParent
+                Me.StartPosition = FormStartPosition.Manual
                 Me.WindowState = FormWindowState.Normal
                 ' Each field is split again on every read, so the order of the fields is all that
                 ' ties them to their meaning.
@@ -126,7 +127,6 @@ Partial Public Class frmPreviewPdf
             ' The saved left and top apply in both branches, so a maximized window still restores
             ' to its saved position.
             Me.Location = New System.Drawing.Point(CInt(MainModule.PreviewSize.Split(",")(2)), CInt(MainModule.PreviewSize.Split(",")(3)))
-            blndisable = blnflg
         Catch ex As Exception
             ' Errors are shown only when Show_Error is True; otherwise the form opens with
             ' whatever setup finished before the failure.
