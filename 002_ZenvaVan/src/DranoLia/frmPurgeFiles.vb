@@ -84,11 +84,15 @@ Public Class frmPurgeFiles
                 strFvFileName = strFilePath & fbReader("fileid").ToString & StrFileExtension
                 mySocket.FileDelete(strDocsPath & "\" & strFvFileName)
             End While
+            fbReader.Close()
             objDB.fbCmd.Dispose()
             objDB.cmdExecuteNonQuery("delete from fileversion where substring(fileid from 1 for 10)='" & FileID & "'", Nothing, Nothing)
         Catch ex As Exception
+            If fbReader IsNot Nothing AndAlso Not fbReader.IsClosed Then fbReader.Close()
+            If objDB.fbCmd IsNot Nothing Then objDB.fbCmd.Dispose()
             WriteLog(ex.ToString)
             If Show_Error = True Then MessageBox.Show(ex.ToString)
+            Throw
         End Try
     End Sub
 
