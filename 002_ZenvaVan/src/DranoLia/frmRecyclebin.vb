@@ -225,22 +225,24 @@ Partial Public Class frmRecyclebin
                 Dim val1File, val2File As String
                 ' Values containing "KB" lose their last three characters, so "12 KB" becomes "12"
                 ' before comparing. Folders have an empty FILESIZE, and Val gives 0 for it.
-                If InStr(CType(e.Value1, String), "KB", CompareMethod.Binary) > 0 Then
+                If InStr(Convert.ToString(e.Value1), "KB", CompareMethod.Binary) > 0 Then
                     val1File = e.Value1.ToString.Substring(0, e.Value1.ToString.Length - 3)
                 Else
-                    val1File = CType(e.Value1, String)
+                    val1File = Convert.ToString(e.Value1)
                 End If
 
-                If InStr(CType(e.Value2, String), "KB", CompareMethod.Binary) > 0 Then
+                If InStr(Convert.ToString(e.Value2), "KB", CompareMethod.Binary) > 0 Then
                     val2File = e.Value2.ToString.Substring(0, e.Value2.ToString.Length - 3)
                 Else
-                    val2File = CType(e.Value2, String)
+                    val2File = Convert.ToString(e.Value2)
                 End If
 
                 If e.Column.FieldName = "FILESIZE" Then
                     ' Size compares numerically, so "9 KB" sorts below "12 KB"; compared as text
                     ' it would sort above.
                     compResult = Comparer.Default.Compare(Val(val1File), Val(val2File))
+                ElseIf e.Column.FieldName = "DELETEDDATE" Then
+                    compResult = Comparer.Default.Compare(e.Value1, e.Value2)
                 Else
                     compResult = Comparer.Default.Compare(val1File, val2File)
                 End If
@@ -548,6 +550,9 @@ Partial Public Class frmRecyclebin
                 MessageBox.Show(ex.ToString)
             End If
             gdRecyclebin.Enabled = True
+            DefaultCursorProf()
+            cmdCancel.Enabled = True
+            EnableDisable(gvRecyclebin.SelectedRowsCount > 0)
         End Try
 
     End Sub
@@ -597,6 +602,8 @@ Partial Public Class frmRecyclebin
                     DefaultCursorProf()
                     objMain.SetRecyclebinIcon()
                     objMain.RefreshTree(objMain.trvExplorer.FocusedNode.RootNode)
+                Else
+                    DefaultCursorProf()
                 End If
             End If
         Catch ex As Exception
