@@ -198,7 +198,7 @@ Public Class frmReminder
             arrColumns.Add("tasktype")
             arrColumns.Add("taskid")
             arrColumns.Add("Recurrence")
-            arrValues.Add("Personal")
+            arrValues.Add(IIf(strTaskId.Substring(0, 2) = "TR", "Task Out", "Personal"))
             If strTaskId.Substring(0, 2) = "TR" Then
                 arrValues.Add(Replace(strTaskId, "TR", "RS"))
             Else
