@@ -109,6 +109,7 @@ Public Class frmRepository
                 dsRep.Clear()
                 Call FillGrid()
             End If
+            myfrmAddEditRep.Dispose()
         Catch ex As Exception
             If Show_Error Then MessageBox.Show(ex.ToString)
         End Try
@@ -124,6 +125,7 @@ Public Class frmRepository
                 dsRep.Clear()
                 Call FillGrid()
             End If
+            myfrmAddEditRep.Dispose()
         Catch ex As Exception
             If Show_Error Then MessageBox.Show(ex.ToString)
         End Try
@@ -139,6 +141,7 @@ Public Class frmRepository
                 dsRep.Clear()
                 Call FillGrid()
             End If
+            myfrmAddEditRep.Dispose()
         Catch ex As Exception
             If Show_Error Then MessageBox.Show(ex.ToString)
         End Try
