@@ -286,7 +286,7 @@ Public Class frmRuleFirst
                 If StrComp(cur_value, "1", CompareMethod.Text) = 0 Then
                     ' When the last enabled incoming rule is switched off, the scan marker is
                     ' reset with INTID 2 and null date and entry id.
-                    If test = 1 Then
+                    If test = 1 AndAlso Me.cbFilter.SelectedIndex = 0 Then
                         Dim sSearchStrings, sSearchValues As ArrayList
 
                         sSearchStrings = New ArrayList
@@ -310,7 +310,7 @@ Public Class frmRuleFirst
                     ' because sorting and filtering are turned off on gvMain, so grid order always
                     ' matches table order.
                     Me.myDataset.Tables("Rules").Rows(Me.gvMain.FocusedRowHandle).Item(1) = "0"
-                    objDB.cmdExecuteNonQuery("Update RuleMaster set RuleStatus= '0' where RuleName= '" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(0)).ToString, "'", "''") & "'", Nothing, Nothing)
+                    objDB.cmdExecuteNonQuery("Update RuleMaster set RuleStatus= '0' where RuleName= '" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(0)).ToString, "'", "''") & "' and Ruleid='" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(2)).ToString, "'", "''") & "' and Olusername = '" & Replace(olUserName, "'", "''") & "'", Nothing, Nothing)
                 Else
 
                     ' When the first incoming rule is switched on, the scan marker restarts from
@@ -320,7 +320,7 @@ Public Class frmRuleFirst
                     End If
 
                     Me.myDataset.Tables("Rules").Rows(Me.gvMain.FocusedRowHandle).Item(1) = "1"
-                    objDB.cmdExecuteNonQuery("Update RuleMaster set RuleStatus= '1' where RuleName= '" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(0)).ToString, "'", "''") & "'", Nothing, Nothing)
+                    objDB.cmdExecuteNonQuery("Update RuleMaster set RuleStatus= '1' where RuleName= '" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(0)).ToString, "'", "''") & "' and Ruleid='" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(2)).ToString, "'", "''") & "' and Olusername = '" & Replace(olUserName, "'", "''") & "'", Nothing, Nothing)
                 End If
             End If
         Catch ex As Exception
@@ -355,7 +355,7 @@ Public Class frmRuleFirst
                 objDB.cmdExecuteNonQuery("Delete from RuleMaster where Ruleid='" & Replace(Me.gvMain.GetRowCellValue(Me.gvMain.FocusedRowHandle, Me.gvMain.Columns(2)).ToString, "'", "''") & "' and Olusername = '" & Replace(olUserName, "'", "''") & "'", Nothing, Nothing)
 
                 ' If no enabled incoming rule is left, the scan marker is reset with INTID 2.
-                test = CInt(objDB.cmdExecuteScalar("Select count(RuleId) from RuleMaster where I_O = 0 and RuleStatus = 1", False))
+                test = CInt(objDB.cmdExecuteScalar("Select count(RuleId) from RuleMaster where I_O = 0 and RuleStatus = 1 and oluserName= '" & Replace(olUserName, "'", "''") & "'", False))
 
                 If test = 0 Then
 
