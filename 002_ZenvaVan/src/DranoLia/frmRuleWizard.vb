@@ -142,6 +142,8 @@ Public Class frmRuleWizard
                     ' that id.
                     fillRules()
                 Catch ex As Exception
+                    WriteLog(ex.ToString)
+                    If Show_Error Then MsgBox(ex.ToString)
                 Finally
                     DR.Close()
                     objDB.fbCmd.Dispose()
@@ -281,10 +283,12 @@ Public Class frmRuleWizard
                         _row(2) = dr(2)
                         dtTable.Rows.Add(_row)
                     End While
-                    dr.Close()
-                    objDB.fbCmd.Dispose()
                 Catch ex As Exception
-
+                    WriteLog(ex.ToString)
+                    If Show_Error Then MsgBox(ex.ToString)
+                Finally
+                    If Not dr Is Nothing Then dr.Close()
+                    objDB.fbCmd.Dispose()
                 End Try
             End If
             GridTable = dtTable
@@ -665,9 +669,6 @@ Public Class frmRuleWizard
                         End If
                     End If
                 Next
-                ' mailProfId is not declared in this form, so it outlives it. Clearing it stops a
-                ' later save from inserting the same profile rows again.
-                mailProfId = Nothing
             End If
 
             If Not attaProfId Is Nothing Then
@@ -682,7 +683,6 @@ Public Class frmRuleWizard
                         End If
                     End If
                 Next
-                attaProfId = Nothing
             End If
 
             ' Loops over view rows. Rows with an empty value are skipped. "From" is saved as
@@ -715,6 +715,10 @@ Public Class frmRuleWizard
             End If
             ' The profile lists are cleared only after a successful save; after a failure they are
             ' kept for another attempt.
+            ' mailProfId is not declared in this form, so it outlives it. Clearing it stops a
+            ' later save from inserting the same profile rows again.
+            mailProfId = Nothing
+            attaProfId = Nothing
             arrMail = Nothing
             arrAtta = Nothing
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -724,6 +728,7 @@ Public Class frmRuleWizard
             If blnFlag Then
                 objDB.RollbackTran()
             End If
+            WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
         End Try
     End Sub
@@ -810,6 +815,7 @@ Public Class frmRuleWizard
                 Dim strFolderName As String = System.IO.Path.GetFileName(mailPath)
                 Dim frmAddins As New frmAddinsProfile(True, strFolderName)
                 frmAddins.ShowDialog()
+                frmAddins.Dispose()
             End If
 
         Catch ex As Exception
@@ -842,6 +848,7 @@ Public Class frmRuleWizard
                 Dim strFolderName As String = System.IO.Path.GetFileName(attPath)
                 Dim frmAddins As New frmAddinsProfile(False, strFolderName)
                 frmAddins.ShowDialog()
+                frmAddins.Dispose()
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
