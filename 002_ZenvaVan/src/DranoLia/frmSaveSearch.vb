@@ -203,14 +203,15 @@ Public Class frmSaveSearch
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         End Try
     End Sub
 
     Public Function DuplicateSaveSearch(ByVal strSSname As String) As Boolean
         Try
             ' Compares the name with the first six child nodes, ignoring case. With fewer than six
-            ' children this throws, and the function returns False.
-            For i As Short = 0 To 5
+            ' children only those present are compared.
+            For i As Short = 0 To Math.Min(5, objMain.trvSearch.Nodes(0).Nodes.Count - 1)
                 If UCase(strSSname) = UCase(objMain.trvSearch.Nodes(0).Nodes(i).Item(0).ToString()) Then
                     Return True
                 End If
@@ -230,8 +231,8 @@ Public Class frmSaveSearch
                     Return False
                 End If
             End If
-            For i As Short = 0 To objMain.trvSearch.Nodes(0).Nodes.Count
-                If UCase(objMain.trvSearch.Nodes(0).Nodes(5).GetDisplayText(0).ToString()) = UCase(strSSname.ToString()) Then
+            For i As Short = 0 To objMain.trvSearch.Nodes(0).Nodes.Count - 1
+                If UCase(objMain.trvSearch.Nodes(0).Nodes(i).GetDisplayText(0).ToString()) = UCase(strSSname.ToString()) Then
                     Return True
                 End If
             Next
