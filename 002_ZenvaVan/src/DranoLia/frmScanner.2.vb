@@ -68,9 +68,7 @@ Partial Public Class frmScanner
                 spnNoOfPages.Value = CInt(getXml("noofpages"))
             End If
 
-            ' The setting text is converted straight to Boolean. Text other than True or False
-            ' throws, and the outer Catch then skips every remaining load step.
-            If (getXml("blnkpgnewfile")) Then
+            If getXml("blnkpgnewfile").ToLower <> "false" Then
                 chkblnkpage.Checked = True
             Else
                 chkblnkpage.Checked = False
@@ -79,9 +77,9 @@ Partial Public Class frmScanner
             intBrightness = getXml("scanbright") : intThreshold = getXml("scanthreashold")
             intContrast = getXml("scancontrast")
 
-            Dim chkskipblnk As String = getXml("skipblankpages") : If chkskipblnk.ToLower = False Then blnchkSkipBlnkPg = False Else blnchkSkipBlnkPg = True
-            Dim chkcrookedpages As String = getXml("correctcrookedpages") : If chkcrookedpages.ToLower = False Then blnChkDeskew = False Else blnChkDeskew = True
-            Dim chkduplexscan As String = getXml("duplexscan") : If chkduplexscan.ToLower = False Then blnChkDuplex = False Else blnChkDuplex = True
+            Dim chkskipblnk As String = getXml("skipblankpages") : If chkskipblnk.ToLower = "false" Then blnchkSkipBlnkPg = False Else blnchkSkipBlnkPg = True
+            Dim chkcrookedpages As String = getXml("correctcrookedpages") : If chkcrookedpages.ToLower = "false" Then blnChkDeskew = False Else blnChkDeskew = True
+            Dim chkduplexscan As String = getXml("duplexscan") : If chkduplexscan.ToLower = "false" Then blnChkDuplex = False Else blnChkDuplex = True
 
             dblInkCoverage = 0.02
 
