@@ -186,7 +186,7 @@ Partial Public Class frmScanner
                                     ' FromHbitmap makes its own GDI+ copy, so the section handle
                                     ' can be released right after the preview is set.
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 Else
                                     ' A blank page is counted and previewed with lblscan, but it
                                     ' is not written to the file.
@@ -196,7 +196,7 @@ Partial Public Class frmScanner
                                     lblscan.Visible = True
                                     blnBlnkPg = True
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 End If
                             Else
                                 Err = EZTwain.DibWritePage(Hdib)
@@ -208,7 +208,7 @@ Partial Public Class frmScanner
                                 Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
                                 Me.pbxImagePreview.Image = System.Drawing.Image.FromHbitmap(hBitmap)
                                 DeleteObject(hBitmap)
-                                DeleteObject(Hdib)
+                                EZTwain.DIB_Free(Hdib)
                             End If
                         Else
                             blnvarFlg = True
@@ -406,7 +406,7 @@ Partial Public Class frmScanner
                                         Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
                                         Me.pbxImagePreview.Image = System.Drawing.Image.FromHbitmap(hBitmap)
                                         DeleteObject(hBitmap)
-                                        DeleteObject(Hdib)
+                                        EZTwain.DIB_Free(Hdib)
                                     Else
                                         intBlnkPgCnt += 1
                                         Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
@@ -416,7 +416,7 @@ Partial Public Class frmScanner
                                         lblscan.Visible = True
                                         blnBlnkPg = True
                                         DeleteObject(hBitmap)
-                                        DeleteObject(Hdib)
+                                        EZTwain.DIB_Free(Hdib)
                                     End If
                                 Else
                                     ' blnNewPg is checked after the continue prompt. The current
@@ -426,7 +426,7 @@ Partial Public Class frmScanner
                                     Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
                                     Me.pbxImagePreview.Image = System.Drawing.Image.FromHbitmap(hBitmap)
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 End If
                             Else
                                 ' With blank skipping off, separator detection still uses the
@@ -442,14 +442,14 @@ Partial Public Class frmScanner
                                     Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
                                     Me.pbxImagePreview.Image = System.Drawing.Image.FromHbitmap(hBitmap)
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 Else
                                     blnNewPg = True
                                     lblscan1.Visible = True
                                     Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
                                     Me.pbxImagePreview.Image = System.Drawing.Image.FromHbitmap(hBitmap)
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 End If
                             End If
                         Else
@@ -634,10 +634,10 @@ Label0:
                                     pbximage = System.Drawing.Image.FromHbitmap(hBitmap)
                                     Me.pbxImagePreview.Image = setImage(pbximage)
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                     disableEnablebarImage(1)
                                 Else
-                                    intBlnkPgCnt = blnBlnkPg + 1
+                                    intBlnkPgCnt += 1
                                     blnBlnkPg = True
                                     Dim hBitmap As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
                                     bitmap2 = System.Drawing.Image.FromHbitmap(hBitmap)
@@ -645,7 +645,7 @@ Label0:
                                     Me.pbxImagePreview.Image = bitmap2
                                     lblscan.Visible = True
                                     DeleteObject(hBitmap)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 End If
                             Else
                                 Err = EZTwain.DibWritePage(Hdib)
@@ -657,7 +657,7 @@ Label0:
                                 pbximage = System.Drawing.Image.FromHbitmap(hBitmap)
                                 Me.pbxImagePreview.Image = setImage(pbximage)
                                 DeleteObject(hBitmap)
-                                DeleteObject(Hdib)
+                                EZTwain.DIB_Free(Hdib)
                                 disableEnablebarImage(1)
                             End If
                         Else
