@@ -80,7 +80,7 @@ Partial Public Class frmScanner
 						Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
 						pbxImagePreview.Image = Bitmap.FromHbitmap(hbm)
 						DeleteObject(hbm)
-						DeleteObject(Hdib)
+						EZTwain.DIB_Free(Hdib)
 
 					Else
 						' A blank page is previewed with a marker but never written, and Save is
@@ -96,7 +96,7 @@ Partial Public Class frmScanner
 						c.Dispose()
 						pbxImagePreview.Image = bit
 						DeleteObject(hbmNew)
-						DeleteObject(Hdib)
+						EZTwain.DIB_Free(Hdib)
 						cmdSave.Enabled = False
 					End If
 				Else
@@ -105,7 +105,7 @@ Partial Public Class frmScanner
 					Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(Hdib)
 					pbxImagePreview.Image = Bitmap.FromHbitmap(hbm)
 					DeleteObject(hbm)
-					DeleteObject(Hdib)
+					EZTwain.DIB_Free(Hdib)
 				End If
 				BarbtnPageCount.Caption = ""
 			End If
@@ -479,6 +479,8 @@ Partial Public Class frmScanner
 						strPFID = readerProfile.GetValue(readerProfile.GetOrdinal("PROFILEID"))
 						cmbProfile.Properties.Items.Add(New DataItem(readerProfile.GetValue(readerProfile.GetOrdinal("PROFILENAME")), readerProfile.GetValue(readerProfile.GetOrdinal("PROFILEID")), Nothing))
 					Loop
+					readerProfile.Close()
+					objDB.fbCmd.Dispose()
 				Else
 					dsprofile.Clear()
 					gdProfile.DataSource = Nothing
