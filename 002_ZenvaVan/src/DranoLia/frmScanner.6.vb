@@ -397,8 +397,8 @@ Partial Public Class frmScanner
                                     FileSystem.Rename(Path.GetTempPath & "Melranex\" & strFiletosave, Path.GetTempPath & "Melranex\_tmpScan.pdf")
                                 End If
                             Case 3
-                                If File.Exists(Path.GetTempPath & "Melranex\_tmpScan.Jpeg") = False Then
-                                    FileSystem.Rename(Path.GetTempPath & "Melranex\" & strFiletosave, Path.GetTempPath & "Melranex\_tmpScan.Jpeg")
+                                If File.Exists(Path.GetTempPath & "Melranex\_tmpScan.jpg") = False Then
+                                    FileSystem.Rename(Path.GetTempPath & "Melranex\" & strFiletosave, Path.GetTempPath & "Melranex\_tmpScan.jpg")
                                 End If
                             Case 4
                                 If File.Exists(Path.GetTempPath & "Melranex\_tmpScan.Bmp") = False Then
