@@ -32,6 +32,7 @@ Partial Public Class frmScanner
 
             Dim intPixel As Integer
             intPixel = EZTwain.DIB_PixelType(pic)
+            EZTwain.DIB_Free(pic)
             If intPixel = 0 Then
                 cmbScanMode.SelectedIndex = 0
             ElseIf intPixel = 1 Then
@@ -241,7 +242,7 @@ Partial Public Class frmScanner
                                         ipgcnt += 1
 
                                         DeleteObject(ip)
-                                        DeleteObject(Hdib)
+                                        EZTwain.DIB_Free(Hdib)
                                     Else
                                         ' Remembers that the last previewed page was blank, so the
                                         ' closing overlay is drawn on it after scanning ends.
@@ -254,7 +255,7 @@ Partial Public Class frmScanner
                                         g.DrawImage(ImglstScan1.Images(0), rec)
                                         pbxImagePreview.Image = bm_img
                                         DeleteObject(dlsd)
-                                        DeleteObject(Hdib)
+                                        EZTwain.DIB_Free(Hdib)
                                         g.Dispose()
 
                                     End If
@@ -271,7 +272,7 @@ Partial Public Class frmScanner
                                     ipgcnt += 1
 
                                     DeleteObject(ip)
-                                    DeleteObject(Hdib)
+                                    EZTwain.DIB_Free(Hdib)
                                 End If
                             Else
                                 ' Marks the empty acquire so that the next pass does not count an
@@ -339,6 +340,7 @@ Partial Public Class frmScanner
 
                                 End If
 
+                                ApndToFile = True
                                 Exit Function
 
                             End If
@@ -375,7 +377,7 @@ End_of_Page:
                     If blnBlnkPg Then
 
                         g2 = Graphics.FromImage(blnkpg_img)
-                        rec = New Rectangle(50, 50, 100, 10)
+                        rec = New Rectangle(50, 50, 1200, 180)
                         g2.DrawImage(Imglstscan2.Images(0), rec)
                         pbxImagePreview.Image = blnkpg_img
                         blnBlnkPg = False
@@ -420,6 +422,7 @@ End_of_Page:
                     Application.DoEvents()
                     OptimizeMemory()
                     intptrScan = 0
+                    ApndToFile = True
 
                 Else           ' if there are no sources available then disable the print,print preview,load preview,select page
 
@@ -775,6 +778,7 @@ End_of_Page:
                     XtraMessageBox.Show(Message("A103"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             End If
+            frmOpVault.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then
