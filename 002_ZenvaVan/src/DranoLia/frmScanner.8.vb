@@ -42,7 +42,11 @@ Partial Public Class frmScanner
             If datasource.Rows.Count = 0 Then
                 propID = 1
             Else
-                propID = 11111
+                Dim maxID As Integer = 0
+                For Each row As DataRow In datasource.Rows
+                    If Not IsDBNull(row.Item("PID")) AndAlso CInt(row.Item("PID")) > maxID Then maxID = CInt(row.Item("PID"))
+                Next
+                propID = maxID + 1
             End If
             rowNew = datasource.NewRow()
             ' Columns 1 and 2 are set by position, so the data source must have at least three
@@ -57,7 +61,7 @@ Partial Public Class frmScanner
             ' The grid cell receives the typed text, and then the editor is pointed at the row
             ' just added.
             Me.gvProfile.SetRowCellValue(Me.gvProfile.FocusedRowHandle, Me.gvProfile.FocusedColumn, e.DisplayValue)
-            lookupedit.EditValue = lookupedit.Properties.GetDataSourceRowByDisplayValue(e.DisplayValue)
+            lookupedit.EditValue = lookupedit.Properties.GetKeyValueByDisplayValue(e.DisplayValue)
             ' Marking the event handled makes the editor accept the new value instead of rejecting
             ' text that is not in the list.
             e.Handled = True
@@ -430,7 +434,7 @@ Partial Public Class frmScanner
                 ' after this.
                 Image = Image.FromHbitmap(hImage)
                 DeleteObject(hImage)
-                DeleteObject(Hdib)
+                EZTwain.DIB_Free(Hdib)
                 Application.DoEvents()
                 Dim rotate As Integer
                 ' Width and height are swapped on every rotate, for each value of introtate. The
