@@ -86,6 +86,7 @@ Partial Public Class frmScanner
                 ' The previous preview bitmap is disposed before a new one is built from the DIB,
                 ' so GDI memory is not held twice.
                 pbxImagePreview.Image.Dispose()
+                pbxImagePreview.Image = Nothing
             End If
             If Hdib.Equals(IntPtr.Zero) = False Then
                 pbxImagePreview.Image = EZTwain.DibToImage(Hdib)
@@ -134,6 +135,7 @@ Partial Public Class frmScanner
     End Sub
 
     Private Sub cmdflname_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles cmdflname.ButtonClick
+        Dim blnChkdOut As Boolean = False
         Try
 
             frmOpVault = New Openvault.frmOpenvault(strUserId, "APPEND_PDF_VISAGE", "", False, "*.msg", "DV", False)
@@ -173,12 +175,14 @@ Partial Public Class frmScanner
                 ' the same test for its own callers.
                 If IsCheckOut(strPTag) = False Then
                     If flchkout(strFullParentIDPath, strflnm) = True Then
+                        blnChkdOut = True
                         If (strfladrs.ToLower.EndsWith(".pdf") Or strfladrs.ToLower.EndsWith(".tif") Or strfladrs.ToLower.EndsWith(".dcx") Or strfladrs.ToLower.EndsWith(".tiff")) Then
                             ' Only the first page is loaded, as a check that the file can be read.
                             ' The DIB is freed right away in both branches.
+                            Dim hdibChk As IntPtr
                             EZTwain.DIB_SelectPageToLoad(0)
-                            Hdib = EZTwain.DIB_LoadFromFilename(strfladrs)
-                            If (Hdib.Equals(IntPtr.Zero)) Then
+                            hdibChk = EZTwain.DIB_LoadFromFilename(strfladrs)
+                            If (hdibChk.Equals(IntPtr.Zero)) Then
                                 If strfladrs.ToLower.EndsWith(".pdf") Then
                                     XtraMessageBox.Show(Me, Message("A169"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
@@ -188,10 +192,10 @@ Partial Public Class frmScanner
                                 ' The file was checked out by flchkout just above, so every
                                 ' rejection path undoes that checkout before leaving.
                                 UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
-                                EZTwain.DIB_Free(Hdib)
+                                EZTwain.DIB_Free(hdibChk)
                                 Exit Sub
                             Else
-                                EZTwain.DIB_Free(Hdib)
+                                EZTwain.DIB_Free(hdibChk)
 
                                 If strfladrs.ToLower.EndsWith(".pdf") Then
                                     Dim A As Integer
@@ -247,8 +251,15 @@ Partial Public Class frmScanner
                     XtraMessageBox.Show("File" & Message("A94"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
 
+            Else
+                frmOpVault.Dispose()
             End If
         Catch ex As Exception
+            WriteLog(ex.ToString)
+            If blnChkdOut = True Then
+                UndoCheckout_fromScanner(Path.GetFileName(strFullParentIDPath))
+                strApndFileId = Nothing
+            End If
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
@@ -371,6 +382,8 @@ Partial Public Class frmScanner
                 End If
                 objfrmAdvancedSettings.Dispose()
 
+            Else
+                objfrmAdvancedSettings.Dispose()
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
