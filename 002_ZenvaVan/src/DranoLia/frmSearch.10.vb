@@ -110,12 +110,12 @@ Partial Public Class frmSearch
                         If strSearchQuery.ToString.StartsWith("((") Or strSearchQuery.StartsWith("(+") Then
                             ' Padding to 10 digits makes the string range compare like numbers.
                             ' Example: 2048 becomes "0000002048".
-                            strSearchQuery = strSearchQuery.ToString & " AND (FILESIZE:[" & spnSize.Text.PadLeft(10, "0"c) & " TO 1000000000])"
+                            strSearchQuery = strSearchQuery.ToString & " AND (FILESIZE:[" & spnSize.Text.PadLeft(10, "0"c) & " TO 9999999999])"
                         Else
-                            strSearchQuery = "(" & strSearchQuery.ToString & ") AND ((FILESIZE:[" & spnSize.Text.PadLeft(10, "0"c) & " TO 1000000000])"
+                            strSearchQuery = "(" & strSearchQuery.ToString & ") AND ((FILESIZE:[" & spnSize.Text.PadLeft(10, "0"c) & " TO 9999999999])"
                         End If
                     Else
-                        strSearchQuery = "+(FILESIZE:[" & spnSize.Text.PadLeft(10, "0"c) & " TO 1000000000])"
+                        strSearchQuery = "+(FILESIZE:[" & spnSize.Text.PadLeft(10, "0"c) & " TO 9999999999])"
                     End If
                 ElseIf cmbSize.Text = "At Most" Then
                     If strSearchQuery.ToString <> "" Then
@@ -238,7 +238,7 @@ Partial Public Class frmSearch
                         ' "87%".
                         drwSearchRec.Item("Type") = CInt(CDbl(strRecords(9)) * 100) & "%"
                         If strRecords(7) <> "" Then
-                            drwSearchRec.Item("Size") = CInt(strRecords(7))
+                            drwSearchRec.Item("Size") = CLng(strRecords(7))
                         End If
                         If strRecords(8).ToString.Substring(0, 2) = "FD" Then
                             drwSearchRec.Item("Tag") = "b"
