@@ -65,7 +65,7 @@ Partial Public Class frmSearch
                 End If
 
                 If strTable <> Nothing Then
-                    If objDB.cmdExecuteScalar("select count(distinct(A.FileID)) from " & strFrom & " where " & strTable & " AND A.FileID='" & Replace(strObjID, "'", "''") & "'", False) > 0 Then
+                    If objDB.cmdExecuteScalar("select count(distinct(A.FileID)) from " & strFrom & " where (" & strTable & ") AND A.FileID='" & Replace(strObjID, "'", "''") & "'", False) > 0 Then
                         Return True
                     Else
                         Return False
