@@ -51,12 +51,13 @@ Partial Public Class frmSearch
 
     Private Sub txtSearchText_EditValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSearchText.EditValueChanged
         Try
-            ' Search is enabled with any text, or without text when blnAdvSearch is set.
+            ' Search is enabled with any text, or without text when blnAdvSearch is set or the
+            ' flag, size or date option is checked.
             If txtSearchText.Text <> "" Then
                 cmdSearch.Enabled = True
                 Exit Sub
             End If
-            If blnAdvSearch = True Then
+            If blnAdvSearch = True Or cbkFlag.Checked = True Or cbkSize.Checked = True Or cbkDate.Checked = True Then
                 cmdSearch.Enabled = True
             Else
                 cmdSearch.Enabled = False
