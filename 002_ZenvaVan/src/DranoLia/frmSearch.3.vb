@@ -45,9 +45,9 @@ Partial Public Class frmSearch
                 cmdProfile.Text = "&Profile Search"
                 Me.Height = 352
                 blnAdvSearch = False
-                ' When collapsing, Search stays enabled only if there is text. This check uses the
-                ' untrimmed text, unlike the date and size handlers.
-                If txtSearchText.Text <> "" Then
+                ' When collapsing, Search stays enabled only while text, a date, a size or a flag
+                ' still gives a criterion.
+                If txtSearchText.Text.Trim <> "" Or cbkDate.Checked Or cbkSize.Checked Or cbkFlag.Checked Then
                     cmdSearch.Enabled = True
                 Else
                     cmdSearch.Enabled = False
@@ -418,8 +418,8 @@ Partial Public Class frmSearch
             Else
                 grpSize.Enabled = False
                 cmbSize.Text = ""
-                ' Search stays enabled while text or a date still gives a criterion.
-                If txtSearchText.Text.Trim <> "" Or cbkDate.Checked Then
+                ' Search stays enabled while text, a date, a flag or profile search still gives a criterion.
+                If txtSearchText.Text.Trim <> "" Or cbkDate.Checked Or cbkFlag.Checked Or blnAdvSearch Then
                     cmdSearch.Enabled = True
                 Else
                     cmdSearch.Enabled = False
@@ -536,7 +536,7 @@ Partial Public Class frmSearch
             ' The text is checked for reserved characters only after the tab is prepared and the
             ' main form is re-enabled. A rejected search therefore still leaves an empty Search
             ' tab, and this dialog stays visible so the text can be corrected.
-            If Checkstring(txtSearchText.Text.Trim(), "!&|^:'{}[()-+") = True Then
+            If Checkstring(txtSearchText.Text.Trim(), "!&|^:'{}[]()~-+") = True Then
                 XtraMessageBox.Show(objMain, Message("A140") & "' + - && || ! () {} [] ^ ~ ? : ", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
