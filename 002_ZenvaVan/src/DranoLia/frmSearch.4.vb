@@ -58,6 +58,7 @@ Partial Public Class frmSearch
             ' search.
             SearchMenuEnableDisable()
             objDB.MemoryRefresh()
+            DefaultCursorProf()
         End Try
     End Sub
 
@@ -268,6 +269,7 @@ Partial Public Class frmSearch
                             rowsfoundNew.Item("Path") = strSearchArray(5)
                             rowsfoundNew.Item("Version") = ""
                             rowsfoundNew.Item("Icon") = ""
+                            strFileName = strSearchArray(0)
                             ' IDs starting with "FD" are treated as folders: icon 0 and tag "b".
                             ' Everything else gets a file icon and tag "C".
                             If strSearchArray(8).StartsWith("FD") = True Then
@@ -415,7 +417,7 @@ Partial Public Class frmSearch
     ''' </summary>
     Private Sub FillStringArrayFromDB(ByRef strArray As String())
         Dim strWhrCond As String = ""
-        Dim rdr As FirebirdSql.Data.FirebirdClient.FbDataReader
+        Dim rdr As FirebirdSql.Data.FirebirdClient.FbDataReader = Nothing
         Try
             If cbkDate.Checked = True Then 'For Date
                 If rdoDate.SelectedIndex = 0 Then
@@ -513,6 +515,8 @@ Partial Public Class frmSearch
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
