@@ -39,7 +39,7 @@ Partial Public Class frmSearch
                                 If (strSearchQuery = "") Then
                                     strSearchQuery = "%" & arrSearchText(p).Substring(1)
                                 Else
-                                    strSearchQuery = strSearchQuery & " Or %" & arrSearchText(p) & "%"
+                                    strSearchQuery = strSearchQuery & " Or %" & arrSearchText(p).Substring(1)
                                 End If
                             Else
                                 If (strSearchQuery = "") Then
@@ -71,7 +71,7 @@ Partial Public Class frmSearch
                                 If (strSearchQuery = "") Then
                                     strSearchQuery = "%" & arrSearchText(p).Substring(1)
                                 Else
-                                    strSearchQuery = "%" & strSearchQuery & " And %" & arrSearchText(p) & "%"
+                                    strSearchQuery = strSearchQuery & " And %" & arrSearchText(p).Substring(1)
                                 End If
                             Else
                                 If (strSearchQuery = "") Then
@@ -380,7 +380,7 @@ file:
                                 drSearchTab.Item("FLAGNAME") = dsFiles.Tables(0).Rows(m).Item("FLGNAME")
                             End If
 
-                            If dsFiles.Tables(0).Rows(m).Item("Notes") IsNot Nothing Then
+                            If Not IsDBNull(dsFiles.Tables(0).Rows(m).Item("Notes")) Then
                                 drSearchTab.Item("Notes") = dsFiles.Tables(0).Rows(m).Item("Notes")
                             Else
                                 drSearchTab.Item("Notes") = ""
