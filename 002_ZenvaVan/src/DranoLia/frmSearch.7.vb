@@ -25,10 +25,10 @@ Partial Public Class frmSearch
                         ' LIKE 'B'). ToUpper runs after Replace, so the generated column text is
                         ' uppercased too.
                         strSearchText = "(upper(FileName) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FileName) LIKE '")).ToUpper & "')"
-                        strSearchFolderQuery = "(upper(FolderName) like '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderName) LIKE '")) & "')"
+                        strSearchFolderQuery = "(upper(FolderName) like '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderName) LIKE '")).ToUpper & "')"
                     Case 1
                         strSearchText = "(upper(FileName) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FileName) LIKE '")).ToUpper & "')"
-                        strSearchFolderQuery = "(upper(FolderName) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FolderName) LIKE '")) & "')"
+                        strSearchFolderQuery = "(upper(FolderName) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FolderName) LIKE '")).ToUpper & "')"
                     Case 2
                         strSearchText = "(upper(FileName) LIKE '" & Trim(strCond.ToString.ToUpper()) & "')"
                         strSearchFolderQuery = "( upper(FolderName) LIKE '" & Trim(strCond.ToString.ToUpper()) & "')"
@@ -55,7 +55,7 @@ Partial Public Class frmSearch
                     Select Case rdoOption.SelectedIndex
                         Case 0
                             strSearchText = strSearchText.Trim & " OR (upper(FileDesc) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FileDesc) LIKE '")).ToUpper & "')"
-                            strSearchFolderQuery = strSearchFolderQuery.Trim & " OR (upper(FolderDesc) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderDesc) LIKE '")) & "')"
+                            strSearchFolderQuery = strSearchFolderQuery.Trim & " OR (upper(FolderDesc) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderDesc) LIKE '")).ToUpper & "')"
                         Case 1
                             strSearchText = strSearchText.Trim & " OR (upper(FileDesc) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FileDesc) LIKE'")).ToUpper & "')"
                             strSearchFolderQuery = strSearchFolderQuery.Trim & " OR (upper(FolderDesc) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FolderDesc) LIKE '")).ToUpper & "')"
@@ -67,7 +67,7 @@ Partial Public Class frmSearch
             End If
 
             ' Notes only change the file query, and the folder query is left as is.
-            If ChkAnnotation.Checked = True Then
+            If ChkAnnotation.Checked = True And strCond <> "" Then
                 If strSearchText = "" Then
                     Select Case rdoOption.SelectedIndex
                         Case 0
@@ -240,7 +240,7 @@ Partial Public Class frmSearch
 
             ' The flag filter is ANDed to both the file query and the folder query.
             If cbkFlag.Checked = True Then
-                If strFlagName Is Nothing = False OrElse strFlagName <> "" Then
+                If strFlagName Is Nothing = False AndAlso strFlagName <> "" Then
                     If strSearchText.ToString <> "" Then
                         strSearchText = strSearchText.ToString & " AND (FLGNAME = '" & strFlagName.Replace("'", "''") & "')"
                     Else
