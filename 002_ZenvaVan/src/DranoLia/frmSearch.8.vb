@@ -163,12 +163,18 @@ Partial Public Class frmSearch
                         End If
                         If intLikevalue = 100 Or counter = dsResultDataset.Tables(0).Rows.Count - 1 Then
                             If strSearchText.Trim() <> "" Then
+                                Dim strTextCond As String
+                                If counter < 100 Then
+                                    strTextCond = "(" & strSearchText & " Or " & "(" & strLikeValue & "))"
+                                Else
+                                    strTextCond = "(" & strLikeValue & ") and CONTAINER.FileID not in (select FileID from container where " & strSearchText & ")"
+                                End If
                                 If Not (cbkFlag.Checked) Then
-                                    objDB.cmdDataset("Select * from container where " & strSearchText & " Or " & "(" & strLikeValue & " and FILEDELETEFLAG <> 'Y') Order by Filename", dsSearchContainer, "Container")
+                                    objDB.cmdDataset("Select * from container where " & strTextCond & " and FILEDELETEFLAG <> 'Y' Order by Filename", dsSearchContainer, "Container")
                                 Else
                                     objDB.cmdDataset("SELECT CONTAINER.*, FLAGMASTER.FLGNAME, FLAGMASTER.FLAGIMAGEID " & _
                                                      " FROM CONTAINER INNER JOIN (FLAGMASTER INNER JOIN FLAGASSIGN ON FLAGMASTER.FLAGID = FLAGASSIGN.FLAGID) ON CONTAINER.FILEID = FLAGASSIGN.FILEID " & _
-                                                     " WHERE " & strSearchText & " Or " & "(" & strLikeValue & " and FILEDELETEFLAG <> 'Y') Order by Filename", dsSearchContainer, "Container")
+                                                     " WHERE " & strTextCond & " and FILEDELETEFLAG <> 'Y' Order by Filename", dsSearchContainer, "Container")
                                 End If
                             Else
                                 objDB.cmdDataset("Select * from container where " & "(" & strLikeValue & ") and FILEDELETEFLAG <> 'Y' Order by Filename", dsSearchContainer, "Container")
@@ -177,6 +183,7 @@ Partial Public Class frmSearch
                             intLikevalue = 0
                         End If
                     Next
+                    If dsSearchContainer.Tables.Count = 0 Then dsSearchContainer.Tables.Add("Container")
                     For intSearchRow = 0 To dsSearchContainer.Tables(0).Rows.Count - 1
                         Dim strPath As String
                         Dim arrSplit() As String
