@@ -144,9 +144,13 @@ Partial Public Class frmSearch
                 drRow = dsSaveSearch.Tables("SSPROFILE").NewRow
                 drRow.Item("SSNO") = ""
                 drRow.Item("PROFILEID") = strProfID
-                ' Clearing empties SSPROFILE for every tab, not just the active one, before the
-                ' grid rows are copied in.
-                dsSaveSearch.Tables("SSPROFILE").Rows.Clear()
+                ' Only the active tab's SSPROFILE rows are removed before the grid rows are
+                ' copied in.
+                For sinCount = dsSaveSearch.Tables("SSPROFILE").Rows.Count - 1 To 0 Step -1
+                    If dsSaveSearch.Tables("SSPROFILE").Rows(sinCount).RowState <> DataRowState.Deleted AndAlso dsSaveSearch.Tables("SSPROFILE").Rows(sinCount).Item("SearchTab") = objMain.tcMain.SelectedTabPage.Name Then
+                        dsSaveSearch.Tables("SSPROFILE").Rows(sinCount).Delete()
+                    End If
+                Next
                 For sinCount = 0 To gvProfileSearch.RowCount - 1
                     ' Only grid rows with a value in the column at index 4 are saved.
                     If gvProfileSearch.GetRowCellValue(sinCount, gvProfileSearch.Columns(4)).ToString <> "" Then
@@ -209,7 +213,7 @@ Partial Public Class frmSearch
                                     End If
                                 Next
                                 For chrUppCase = 0 To 9
-                                    arrSearchText(sinCount) = arrSearchText(sinCount) & " " & CInt(chrUppCase) & "*" & strTemp.ToString.Substring(1)
+                                    arrSearchText(sinCount) = arrSearchText(sinCount) & " OR " & CInt(chrUppCase) & "*" & strTemp.ToString.Substring(1)
                                 Next
                                 arrSearchText(sinCount) = arrSearchText(sinCount) & " OR @*" & strTemp.ToString.Substring(1)
                                 arrSearchText(sinCount) = arrSearchText(sinCount) & " OR $*" & strTemp.ToString.Substring(1)
@@ -239,9 +243,8 @@ Partial Public Class frmSearch
                     For sinCount = 0 To arrSearchText.Length - 1
                         If Not arrSearchText(sinCount).ToString.Trim = "" Then
                             ' In all-words mode every leading star is stripped. A word made only
-                            ' of stars ends up empty, Substring then throws, and the error is
-                            ' logged without reaching SetSearchQuery.
-                            While arrSearchText(sinCount).ToString.Substring(0, 1) = "*"
+                            ' of stars ends up empty and is then given a single trailing star.
+                            While arrSearchText(sinCount).ToString.StartsWith("*")
                                 If arrSearchText(sinCount).ToString.Substring(0, 1) = "*" Then
                                     arrSearchText(sinCount) = arrSearchText(sinCount).Remove(0, 1)
                                 End If
