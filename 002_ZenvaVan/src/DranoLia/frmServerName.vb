@@ -13,11 +13,11 @@ Public Class frmServerName
 
             ' Set before the registry write, so it keeps the new name even if saving fails.
             strServerName = txtServerName.Text.Trim ' Retaining server name in variable
-            Dim reg As RegistryKey
             ' The key must already exist and be writable; otherwise the exception is logged and
             ' DialogResult stays unset, so the dialog remains open.
-            reg = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)                                 ' Open subkey
-            reg.SetValue("Server", strServerName)                                           ' save server name on registry
+            Using reg As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)                                 ' Open subkey
+                reg.SetValue("Server", strServerName)                                           ' save server name on registry
+            End Using
 
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception
