@@ -87,7 +87,8 @@ Partial Class frmTask
         Me.lblReminderDate = New System.Windows.Forms.Label
         Me.dtpReminderDate = New DevExpress.XtraEditors.DateEdit
         Me.cbxReminder = New DevExpress.XtraEditors.CheckEdit
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager
+        Me.components = New System.ComponentModel.Container
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.barDockControlTop = New DevExpress.XtraBars.BarDockControl
         Me.barDockControlBottom = New DevExpress.XtraBars.BarDockControl
         Me.barDockControlLeft = New DevExpress.XtraBars.BarDockControl
@@ -96,7 +97,7 @@ Partial Class frmTask
         Me.miCheckOut = New DevExpress.XtraBars.BarButtonItem
         Me.miCheckIn = New DevExpress.XtraBars.BarButtonItem
         Me.miRequestCheckIn = New DevExpress.XtraBars.BarButtonItem
-        Me.popupDocuments = New DevExpress.XtraBars.PopupMenu
+        Me.popupDocuments = New DevExpress.XtraBars.PopupMenu(Me.components)
         CType(Me.gbxContainer, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.gbxContainer.SuspendLayout()
         CType(Me.cbxDocuments.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
