@@ -490,6 +490,7 @@ Public Class frmTask
                     objDB.storeProcedureNonQuery("mark_read_task_note", param, value)
                     refreshDataSource()
                     NewTaskOutNotes -= 1
+                    chOwnerNoteFlag = "N"c
                     objMain.trvTask.Refresh()
                 End If
                 Dim frmTaskNotes As New frmTaskNotes(strTaskId, "O"c, strUserOROwnerName, chStatus, False)
@@ -603,6 +604,10 @@ Public Class frmTask
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If Not objOpenVault Is Nothing Then
+                objOpenVault.Dispose()
+            End If
         End Try
     End Sub
 
@@ -675,6 +680,7 @@ Public Class frmTask
         Try
             lbDocuments.Items.Clear()
             documents.Clear()
+            cbxDocuments.Properties.ReadOnly = False
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
@@ -704,8 +710,9 @@ Public Class frmTask
             '\\Used to set the checkout parameters
             Dim selectedItem As String
             Dim i As Short
-            ' When ShowCheckoutForm is off, the stored options are used without asking.
-            If Not getXml("ShowCheckoutForm") Then
+            ' When ShowCheckoutForm ("do not show the dialog") is on, the stored options are used
+            ' without asking.
+            If getXml("ShowCheckoutForm") = False Then
                 Dim objCheckOut As New frmCheckOut()
                 objCheckOut.blnSubFld = False
                 objCheckOut.blnFileCheckout = True
@@ -715,10 +722,12 @@ Public Class frmTask
                 ' blnClose is tested before and after the dialog. When it is set, nothing is
                 ' checked out.
                 If objCheckOut.blnClose = True Then
+                    objCheckOut.Dispose()
                     Exit Sub
                 End If
                 objCheckOut.ShowDialog()
                 If objCheckOut.blnClose = True Then
+                    objCheckOut.Dispose()
                     Exit Sub
                 End If
                 ' Option index 0 passes False as the third checkout parameter, and any other index
@@ -728,6 +737,7 @@ Public Class frmTask
                 Else
                     _CheckInCheckOut.SetCheckoutParameter(objCheckOut.blnOpenFile, objCheckOut.blnSubFld, True)
                 End If
+                objCheckOut.Dispose()
 
             Else
                 _CheckInCheckOut.SetCheckoutParameter(getXml("checkoutfileopen"), False, False)
@@ -939,12 +949,15 @@ Public Class frmTask
                 value.Add(documents(slc(i)).ToString.Substring(documents(slc(i)).ToString.LastIndexOf("\") + 1))
                 ' The holder returned by checked_out_by is read before the reader is closed.
                 Dim fbCheckReader As FbDataReader = objDB.storeProcedureReader("checked_out_by", param, value)
-                fbCheckReader.Read()
-                Dim strCheckedOutBy As String = CStr(fbCheckReader!checkedoutby)
-                Dim frmCheckinRequested As frmRequestCheckIn = New frmRequestCheckIn(Item, strCheckedOutBy)
-                ' The request form is shown modeless, so this form stays usable meanwhile.
-                frmCheckinRequested.Show()
-                fbCheckReader.Close()
+                Try
+                    fbCheckReader.Read()
+                    Dim strCheckedOutBy As String = CStr(fbCheckReader!checkedoutby)
+                    Dim frmCheckinRequested As frmRequestCheckIn = New frmRequestCheckIn(Item, strCheckedOutBy)
+                    ' The request form is shown modeless, so this form stays usable meanwhile.
+                    frmCheckinRequested.Show()
+                Finally
+                    fbCheckReader.Close()
+                End Try
             Else
                 XtraMessageBox.Show(Message("A156"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
