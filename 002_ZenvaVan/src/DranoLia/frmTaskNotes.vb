@@ -115,15 +115,13 @@ Public Class frmTaskNotes
 
     Private Sub GridView1_CalcRowHeight(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles gvNotes.CalcRowHeight
         Try
-            Dim g As Graphics = Me.CreateGraphics
-            ' Row handles index dtNotes directly. This matches only while the view is neither
-            ' sorted nor filtered.
-            Dim MyDataRow As SizeF = g.MeasureString(dtNotes.Rows.Item(e.RowHandle).Item("note"), Appearance.Font, gdNotes.Width - gvNotes.Columns.Item(2).Width, New StringFormat)
-            If e.RowHandle = 2 Or e.RowHandle = 6 Then
-                e.RowHeight = e.RowHeight / 8
-            Else
-                e.RowHeight = CInt(MyDataRow.Height + 5)
-            End If
+            Dim MyDataRow As SizeF
+            Using g As Graphics = Me.CreateGraphics
+                ' Row handles index dtNotes directly. This matches only while the view is neither
+                ' sorted nor filtered.
+                MyDataRow = g.MeasureString(dtNotes.Rows.Item(e.RowHandle).Item("note"), Appearance.Font, gdNotes.Width - gvNotes.Columns.Item(2).Width, New StringFormat)
+            End Using
+            e.RowHeight = CInt(MyDataRow.Height + 5)
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then MessageBox.Show(ex.ToString)
