@@ -321,14 +321,14 @@ Public Class frmUser
                 txtName.Text = objData.Item("fullname") & ""
                 txtUser.Text = objData.Item("username") & ""
                 txtDesc.Text = objData.Item("userdesc") & ""
-                txtDesig.Text = objData.Item("designation")
-                txtDept.Text = objData.Item("department")
+                txtDesig.Text = objData.Item("designation") & ""
+                txtDept.Text = objData.Item("department") & ""
                 txtPwd.Text = Decrypt(Trim(objData.Item("passward")), "<PASSPHRASE>", "<SALT>", "MD5", 9, "<INIT_VECTOR>", 192)
                 txtConPwd.Text = Decrypt(Trim(objData.Item("passward")), "<PASSPHRASE>", "<SALT>", "MD5", 9, "<INIT_VECTOR>", 192)
-                txtPhone.Text = objData.Item("phone")
-                txtFax.Text = objData.Item("fax")
-                txtEmail.Text = objData.Item("email")
-                txtMobile.Text = objData.Item("mobile")
+                txtPhone.Text = objData.Item("phone") & ""
+                txtFax.Text = objData.Item("fax") & ""
+                txtEmail.Text = objData.Item("email") & ""
+                txtMobile.Text = objData.Item("mobile") & ""
             Loop
             objData.Close()
 
@@ -354,6 +354,7 @@ Public Class frmUser
                 MsgBox(ex.ToString)
             End If
         Finally
+            If objData IsNot Nothing AndAlso Not objData.IsClosed Then objData.Close()
             objDB.fbCmd.Dispose()
         End Try
     End Sub
@@ -373,6 +374,8 @@ Public Class frmUser
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+        Finally
+            frmcp.Dispose()
         End Try
     End Sub
 
