@@ -72,7 +72,7 @@ Public Class frmWinSearchInstall
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
         Dim fileSize As Long 'size of file, based on response stream
-        Dim downloaded As Integer 'total amount downloaded
+        Dim downloaded As Long 'total amount downloaded
         Dim bytesRead As Integer ' amount downloaded in one loop
         Dim percentDone As Short
         Dim request As Net.HttpWebRequest 'web request
@@ -94,6 +94,8 @@ Public Class frmWinSearchInstall
             MessageBox.Show("An error occurred while downloading file. Possibe causes:" & vbNewLine & "1) File doesn't exist" & vbNewLine & "2) Could not connect to the Internet", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             complete = AddressOf Me.DownloadComplete
             objfrmPrompt.Invoke(complete, True)
+            closing = AddressOf Me.CloseForm
+            objfrmPrompt.Invoke(closing)
             Return
 
 
@@ -109,6 +111,7 @@ Public Class frmWinSearchInstall
 
         'open file to write
         saving = New IO.FileStream(whereToSave, System.IO.FileMode.Create)
+        Try
 
         'loops so long as file isn't fully downloaded and download isn't cancelled
         Do While Not BackgroundWorker1.CancellationPending
@@ -123,7 +126,7 @@ Public Class frmWinSearchInstall
             downloaded += bytesRead
 
             'find percentage
-            percentDone = CType((downloaded * 100) / fileSize, Short)
+            If fileSize > 0 Then percentDone = CType((downloaded * 100) / fileSize, Short)
             objfrmPrompt.Invoke(progress, percentDone)
 
             If bytesRead = 0 Then 'file fully downloaded
@@ -139,9 +142,11 @@ Public Class frmWinSearchInstall
 
         Loop
 
-        'close read streams
-        response.GetResponseStream.Close()
-        saving.Close()
+        Finally
+            'close read streams
+            response.GetResponseStream.Close()
+            saving.Close()
+        End Try
 
         If BackgroundWorker1.CancellationPending Then 'download cancelled
 
@@ -165,6 +170,9 @@ Public Class frmWinSearchInstall
             proc.WaitForExit()
         Catch ex As Exception
 
+            MessageBox.Show("An error occurred while running the installer.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            closing = AddressOf Me.CloseForm
+            objfrmPrompt.Invoke(closing)
             Return
 
         End Try
