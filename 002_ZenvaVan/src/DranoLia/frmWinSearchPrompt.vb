@@ -201,7 +201,8 @@ Public Class frmWinSearchPrompt
             End Select
 
         Catch ex As Exception
-            ' Do nothing
+            ' report the error to the user
+            MessageBox.Show("An error occurred while installing the search component:" & vbNewLine & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
 
