@@ -61,6 +61,7 @@ Public Class frmYesNo
                     waitfrmDeletefile = New DevExpress.Utils.WaitDialogForm("", "Deleting files/folders..." + Chr(13) + Chr(10) + "Please wait...", New Size(250, 75), Me)
                     waitfrmDeletefile.Owner = Me
 
+                    Try
                     frmDelYesNo.Visible = False
 
                     ' Lets the wait dialog paint and the hidden form disappear before the delete
@@ -81,9 +82,14 @@ Public Class frmYesNo
                     End If
 
                     objMain.Activate()
-                    waitfrmDeletefile.Close()
 
                     objDeleteFileFolders = Nothing
+                    Catch
+                        frmDelYesNo.Visible = True
+                        Throw
+                    Finally
+                        waitfrmDeletefile.Close()
+                    End Try
                 Case "Multiple"
                     DeleteFileFolder(arrFileFolderID, arrFileFolderNm, blnShowAgain)
             End Select
@@ -202,7 +208,7 @@ Public Class frmYesNo
                         Dim FrmLft As Int16 = objMain.Width / 2
                         Dim FrmWid As Int16 = Me.Width / 2
                         FrmLft -= FrmWid
-                        Me.Left = FrmLft
+                        Me.Left = objMain.Left + FrmLft
                     Else
                         btnYes.Left = 112
                         btnNo.Left = 192
