@@ -457,7 +457,7 @@ Partial Public Class frmPdfEditor
             Dim RedBase, GreenBase, BlueBase, alphabase As String
 
             Dim colorR, colorG, colorB As Integer
-            Dim frmstamp As New frmPdfCustomStamp
+            Using frmstamp As New frmPdfCustomStamp
             ' If the dialog is cancelled, no stamp is created and blnstamps is left unchanged.
             If frmstamp.ShowDialog = DialogResult.OK Then
 
@@ -537,6 +537,7 @@ Partial Public Class frmPdfEditor
                 AxVSPDFEdit1.CreateDesignStampEx(frmstamp.txtstamp.Text.Trim, frmstamp.txtsub.Text.Trim, colorB, colorG, colorR)
 
             End If
+            End Using
 
         Catch ex As Exception
             WriteLog(ex.ToString)
