@@ -175,7 +175,7 @@ Partial Public Class clsFile
                                             ' gives an empty suffix, so the source is the physical
                                             ' path alone.
                                             Dim srcfilename As String = (objMain.gvActiveView.GetRowCellValue(arrFileSelected(i), objMain.gvActiveView.Columns("Name"))).ToString
-                                            srcfilename = srcfilename.Substring(0, srcfilename.LastIndexOf("."))
+                                            If InStr(srcfilename, ".") Then srcfilename = srcfilename.Substring(0, srcfilename.LastIndexOf("."))
                                             If InStr(srcfilename, ".") Then
                                                 srcfilename = srcfilename.Substring(srcfilename.LastIndexOf("."))
                                             Else
