@@ -75,11 +75,11 @@ Partial Public Class clsFile
                             ' file ends up with only the source's flags, not both sets.
                             tempStr = "DELETE from FLAGASSIGN WHERE FILEID='" + Replace(destId, "'", "''") + "'"
                             objDB.cmdExecuteNonQuery(tempStr, Nothing, Nothing, Nothing, Nothing) 'DELETE THE FLAGS OF THE ORIGINAL FILE
-                            tempStr = "insert into flagassign select flagid,," & "'" & Replace(destId, "'", "''") & "'" & "  from flagassign where fileid=" & "'" & Replace(srcId, "'", "''") & "'"
+                            tempStr = "insert into flagassign (flagid, fileid) select flagid," & "'" & Replace(destId, "'", "''") & "'" & "  from flagassign where fileid=" & "'" & Replace(srcId, "'", "''") & "'"
                             objDB.cmdExecuteNonQuery(tempStr, Nothing, Nothing, Nothing, Nothing) 'COPY THE FLAGS FROM ORGNL FILE TO DUPLICATE FILE
                         End If
                     Else 'IF THE FILE TO BE COPIED IS NOT DUPLICATE FILE
-                        tempStr = "insert into flagassign select flagid,," & "'" & Replace(destId, "'", "''") & "'" & "  from flagassign where fileid=" & "'" & Replace(srcId, "'", "''") & "'"
+                        tempStr = "insert into flagassign (flagid, fileid) select flagid," & "'" & Replace(destId, "'", "''") & "'" & "  from flagassign where fileid=" & "'" & Replace(srcId, "'", "''") & "'"
                         objDB.cmdExecuteNonQuery(tempStr, Nothing, Nothing, Nothing, Nothing) 'COPY THE FLAGS FROM ORGNL FILE TO COPIED FILE
                     End If
                 Case "CUT"
@@ -141,13 +141,15 @@ Partial Public Class clsFile
                 ' Scan, import and a drag with blnFlagDragCopy set are all handled as a copy; the
                 ' target is strDestPath joined with strMaxFileID.
                 If COPY_CUT_VERSION4(CStr(dsFile.Tables("Container").Rows(intFileIndex)("SFilePath")), strDestPath & "\" & strMaxFileID, intFileIndex) = False Then
-                    ' A failed copy or move only shows a message; the database registration below
-                    ' still runs.
+                    ' A failed copy or move shows a message and skips the database registration
+                    ' below.
                     XtraMessageBox.Show(Message("A154"))
+                    Return False
                 End If
             ElseIf (blnDragOrCopy = True AndAlso blnFlagDragCopy = False) OrElse strCutorCopy.ToUpper = "CUT" Then
                 If COPY_CUT_VERSION4(CStr(dsFile.Tables("Container").Rows(intFileIndex)("SFilePath")), strDestPath & "\" & strMaxFileID, intFileIndex) = False Then
                     XtraMessageBox.Show(Message("A155"))
+                    Return False
                 End If
             End If
 
