@@ -2,7 +2,7 @@ Imports GalbeRio
 Namespace ZenvaVan
 ''' <summary>
 ''' Name/value item for lists. ToString returns the name, so a list shows the name while GetData
-''' returns the stored value. GetDesc reads a field the constructor never sets.
+''' returns the stored value. GetDesc returns the optional description passed to the constructor.
 ''' </summary>
 Public Class DataItem
 
@@ -13,6 +13,7 @@ Public Class DataItem
         Try
             Name = NameArgument
             ItemData = Value
+            Name1 = Name1Argument
         Catch ex As Exception
             If show_error = True Then
                 MsgBox(ex.ToString)
