@@ -52,7 +52,7 @@ Partial Public Class frmMain
                     If gvActiveView.GetRowCellValue(b(intcounter), MainModule.objMain.gvActiveView.Columns("ID")).ToString() <> "" Then
                         ' Changing a flag needs the CREATEVERSION right. Rows that fail this check
                         ' are skipped, and the loop goes on with the other selected rows.
-                        If MainModule.FileFolderRight(MainModule.objMain.gvActiveView.GetRowCellValue(MainModule.objMain.gvActiveView.FocusedRowHandle, "SEID"), MainModule.objMain.gvActiveView.GetRowCellValue(MainModule.objMain.gvActiveView.FocusedRowHandle, "OWNERID"), MainModule.RIGHT.CREATEVERSION, Nothing, Nothing) = True Then
+                        If MainModule.FileFolderRight(MainModule.objMain.gvActiveView.GetRowCellValue(b(intcounter), "SEID"), MainModule.objMain.gvActiveView.GetRowCellValue(b(intcounter), "OWNERID"), MainModule.RIGHT.CREATEVERSION, Nothing, Nothing) = True Then
 
 
                             Dim dtFlag As DataTable
@@ -70,6 +70,7 @@ Partial Public Class frmMain
                                 intFlagIcon = dtFlag.Rows(intCount)("FLAGIMAGEID")
                             Next
                             dtFlag.Dispose()
+                            If StrFlagID Is Nothing Then Continue For
                             ' The first two characters of ID pick the key. "DR" rows are stored by
                             ' their Path in FOLDERID, "FD" rows by ID in FOLDERID, and all others
                             ' by ID in FILEID. A non-empty ID shorter than two characters throws
@@ -105,12 +106,12 @@ Partial Public Class frmMain
                             ' The grid cells are updated in place, so the new flag shows without
                             ' reloading the view.
                             MainModule.objMain.gvActiveView.SetRowCellValue(b(intcounter), "FLAGICON", intFlagIcon)
-                            MainModule.objMain.gvActiveView.SetRowCellValue(b(intcounter), "FLAGNAME", e.Item.Caption)
+                            MainModule.objMain.gvActiveView.SetRowCellValue(b(intcounter), "FLAGNAME", Replace(e.Item.Caption, "&&", "&"))
                             MainModule.objMain.BarStaticblnk.Caption = "Flag: " + e.Item.Caption
                             MainModule.objMain.gvActiveView.Invalidate()
                             ' The cached "General" table is removed so TabInformation rebuilds it
                             ' and shows the new flag.
-                            If Not MainModule.objMain.PnlBottom Is Nothing OrElse MainModule.objMain.PnlBottom.Visible = True Then
+                            If Not MainModule.objMain.PnlBottom Is Nothing AndAlso MainModule.objMain.PnlBottom.Visible = True Then
                                 If MainModule.objMain.dsInfo.Tables.Contains("General") = True Then
                                     MainModule.objMain.dsInfo.Tables.Remove("General")
                                 End If
@@ -204,7 +205,7 @@ Partial Public Class frmMain
             b = MainModule.objMain.gvActiveView.GetSelectedRows
             Dim intcounter As Short
             For intcounter = 0 To b.Length - 1
-                If FileFolderRight(gvActiveView.GetRowCellValue(MainModule.objMain.gvActiveView.FocusedRowHandle, "SEID"), MainModule.objMain.gvActiveView.GetRowCellValue(MainModule.objMain.gvActiveView.FocusedRowHandle, "OWNERID"), MainModule.RIGHT.CREATEVERSION, Nothing, Nothing) = True Then
+                If FileFolderRight(gvActiveView.GetRowCellValue(b(intcounter), "SEID"), MainModule.objMain.gvActiveView.GetRowCellValue(b(intcounter), "OWNERID"), MainModule.RIGHT.CREATEVERSION, Nothing, Nothing) = True Then
                     If MainModule.objMain.gvActiveView.GetRowCellValue(b(intcounter), MainModule.objMain.gvActiveView.Columns("ID")).ToString() <> "" Then
                         ' Only "FD", "DR" and "FL" prefixes delete rows. The grid cells are
                         ' cleared for any non-empty ID.
@@ -230,7 +231,7 @@ Partial Public Class frmMain
                         MainModule.objMain.gvActiveView.SetRowCellValue(b(intcounter), "FLAGNAME", System.DBNull.Value)
                         MainModule.objMain.BarStaticblnk.Caption = ""
                         MainModule.objMain.gvActiveView.Invalidate()
-                        If Not MainModule.objMain.PnlBottom Is Nothing OrElse MainModule.objMain.PnlBottom.Visible = True Then
+                        If Not MainModule.objMain.PnlBottom Is Nothing AndAlso MainModule.objMain.PnlBottom.Visible = True Then
                             If MainModule.objMain.dsInfo.Tables.Contains("General") = True Then
                                 MainModule.objMain.dsInfo.Tables.Remove("General")
                             End If
