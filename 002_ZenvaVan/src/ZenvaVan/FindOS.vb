@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Namespace ZenvaVan
 Public Class FindOS
 
-    <DllImport("kernel32.dll", EntryPoint:="GetSystemInfo", CharSet:=CharSet.Auto)> Friend Shared Sub GetSystemInfo(<Out()> ByRef systemInfo As SYSTEM_INFO)
+    <DllImport("kernel32.dll", EntryPoint:="GetNativeSystemInfo", CharSet:=CharSet.Auto)> Friend Shared Sub GetSystemInfo(<Out()> ByRef systemInfo As SYSTEM_INFO)
     End Sub
 
 
@@ -11,8 +11,8 @@ Public Class FindOS
         Dim strTemp As String = ""
         Dim Architecture As Architecture
         Dim CpuInfo As SYSTEM_INFO
-        ' GetSystemInfo reports the architecture seen by this process, so a 32-bit process on
-        ' 64-bit Windows gets INTEL and "32-bit".
+        ' GetSystemInfo is bound to GetNativeSystemInfo, so a 32-bit process on
+        ' 64-bit Windows gets the native architecture and "64-bit".
         GetSystemInfo(CpuInfo)
         Architecture = CpuInfo.ProcessorInformation.wProcessorArchitecture
         If Architecture = ZenvaVan.Architecture.PROCESSOR_ARCHITECTURE_INTEL Then
