@@ -66,8 +66,8 @@ Partial Public Class frmNewFolderTemplate
                             ' A blank first row with pid 0 lets the user pick an empty default.
                             drF = dslkp.Tables(propertyName).NewRow
                             drF("pid") = 0
-                            drF("propertyvalue") = ""
-                            drF("propertyvalue") = ""
+                            drF(1) = ""
+                            drF(2) = ""
                             dslkp.Tables(propertyName).Rows.InsertAt(drF, 0)
 
                         End If
@@ -237,7 +237,7 @@ Partial Public Class frmNewFolderTemplate
             gvProperty.SetRowCellValue(gvProperty.FocusedRowHandle, gvProperty.FocusedColumn, e.DisplayValue)
 
 
-            edit.EditValue = edit.Properties.GetDataSourceRowByDisplayValue(e.DisplayValue)
+            edit.EditValue = e.DisplayValue
 
             e.Handled = True
 
