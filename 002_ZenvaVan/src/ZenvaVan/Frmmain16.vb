@@ -57,7 +57,7 @@ Partial Public Class frmMain
             xPage.Text = "New Tab"
             xPage.Tag = "<New Tab>"
             lbl.TextAlign = ContentAlignment.MiddleCenter
-            lbl.Font = New System.Drawing.Font(Font.ToString, 10, FontStyle.Regular, GraphicsUnit.Point)
+            lbl.Font = New System.Drawing.Font(Font.Name, 10, FontStyle.Regular, GraphicsUnit.Point)
             lbl.Dock = DockStyle.Fill
             lbl.Text = "Select a cabinet/folder in the folder-tree list on the left to view its contents in this tab. You can also start a new search or view tasks by clicking on the appropriate icons above"
             xPage.Tooltip = lbl.Text
@@ -273,7 +273,7 @@ Partial Public Class frmMain
     Private Function SetTreeSearchNode(ByVal TempNode As TreeListNode)
 
         ' Static, so the offset into the search Tag carries across the recursive calls. It goes
-        ' back to 0 only when the last key matches.
+        ' back to 0 when the last key matches, when no key matches, or when reading fails.
         Static i = 0
 
         Try
@@ -304,8 +304,10 @@ Partial Public Class frmMain
                 End If
 
             Next
+            i = 0
 
         Catch ex As Exception
+            i = 0
             WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
         End Try
