@@ -9,6 +9,7 @@ Partial Class ProfileProperties
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        If disposing AndAlso IO.File.Exists(strxmlpath) Then IO.File.Delete(strxmlpath)
         MyBase.Dispose(disposing)
     End Sub
 

@@ -67,7 +67,7 @@ Public Class ProfileProperties
     ''' This one temp file holds the original values for Cancel_prop and for switching back to the
     ''' original profile.
     ''' </summary>
-    Private strxmlpath As String = Path.GetTempPath & "\Docsvault\Profile.xml"
+    Private strxmlpath As String = Path.GetTempPath & "\Docsvault\Profile_" & System.Guid.NewGuid().ToString("N") & ".xml"
 
     ''' <summary>
     ''' These are shared parameter lists for the stored-procedure calls and must be empty before
@@ -317,9 +317,9 @@ Public Class ProfileProperties
         End Get
         Set(ByVal Value As Boolean)
             _GridBorerStyle = Value
-            ' The Boolean is cast directly to a border style value: False gives 0 and True gives
-            ' -1.
-            gvProfile.BorderStyle = CInt(Value)
+            ' The Boolean is converted to a border style value: False gives 0 and True gives
+            ' 1.
+            gvProfile.BorderStyle = Convert.ToInt32(Value)
         End Set
 
     End Property
@@ -541,7 +541,7 @@ Public Class ProfileProperties
             End If
 
             Dim linqrow1 = From m In dsFl_Prof.Tables("Properties")
-                           Where m("DocId") = Replace(docid, "'", "''")
+                           Where m("DocId") = docid
                            Select m
 
             ' With no cached rows for the document, dtProp keeps its current contents.
@@ -891,7 +891,7 @@ Public Class ProfileProperties
                 Next
 
                 'loop thorugh the grid of property values.
-                For numdex As Integer = 0 To gvProfile.RowCount - 1
+                For numdex As Integer = gvProfile.RowCount - 1 To 0 Step -1
 
                     'if conditions to check the rows of grid and get the profileid value
                     If numdex = 0 Then
@@ -907,7 +907,7 @@ Public Class ProfileProperties
 
                             Dim dr As DataRow
 
-                            dr = TryCast(gvProfile.GetRow(gvProfile.FocusedRowHandle), DataRowView).Row
+                            dr = gvProfile.GetDataRow(numdex)
 
                             CType(gdProfile.DataSource, DataTable).Rows.Remove(dr)
                             CType(gdProfile.DataSource, DataTable).AcceptChanges()
@@ -935,13 +935,13 @@ Public Class ProfileProperties
                 'conditional statements to check the flag
                 If blnfalg Then
 
-                    ' Here the prefix test uses strFlFldrId itself, not its last path segment.
+                    ' Here the prefix test uses the last path segment of strFlFldrId, as above.
                     ' Only the "fl" and "fd" prefixes produce an update statement.
-                    If strFlFldrId.ToLower().StartsWith("fl") = True Then
-                        strfileUpdate = "update container set profid= '" & Replace(strselprofid, "'", "''") & "' where fileid= '" & Replace(strFlFldrId, "'", "''") & "'"
+                    If Path.GetFileName(strFlFldrId).ToLower().StartsWith("fl") = True Then
+                        strfileUpdate = "update container set profid= '" & Replace(strselprofid, "'", "''") & "' where fileid= '" & Replace(Path.GetFileName(strFlFldrId), "'", "''") & "'"
 
-                    ElseIf strFlFldrId.ToLower().StartsWith("fd") = True Then
-                        strfileUpdate = "UPDATE FOLDERSTRUCTURE SET PROFID= '" & Replace(strselprofid, "'", "''") & "' WHERE FOLDERID= '" & Replace(strFlFldrId, "'", "''") & "'"
+                    ElseIf Path.GetFileName(strFlFldrId).ToLower().StartsWith("fd") = True Then
+                        strfileUpdate = "UPDATE FOLDERSTRUCTURE SET PROFID= '" & Replace(strselprofid, "'", "''") & "' WHERE FOLDERID= '" & Replace(Path.GetFileName(strFlFldrId), "'", "''") & "'"
 
                     End If
 
@@ -1012,10 +1012,12 @@ Public Class ProfileProperties
                     arrValue1.Add(Path.GetFileName(strFlFldrId))
                     arrValue1.Add(strselprofid)
 
-                    objDB.storeProcedureNonQuery("UPDATEFILEFOLDERPROPERTY", arrParam1, arrValue1)
-
-                    arrParam1.Clear()
-                    arrValue1.Clear()
+                    Try
+                        objDB.storeProcedureNonQuery("UPDATEFILEFOLDERPROPERTY", arrParam1, arrValue1)
+                    Finally
+                        arrParam1.Clear()
+                        arrValue1.Clear()
+                    End Try
 
                     AddEvent(Path.GetFileName(strFlFldrId), AuditEvent.ProfileChanged, 2)
 
@@ -1449,7 +1451,7 @@ Public Class ProfileProperties
             ' caller's table itself, not on a copy.
             dttemp.TableName = "PROPERTIES"
             Dim serializer As New System.Xml.Serialization.XmlSerializer(dttemp.GetType)
-            ' Every instance of the control writes the same temp file, so it holds only the last
+            ' Each instance of the control writes its own temp file, which holds only the last
             ' snapshot taken.
             Dim writer As New StreamWriter(strxmlpath)
             serializer.Serialize(writer, dttemp)
@@ -1546,8 +1548,8 @@ Public Class ProfileProperties
                 clear_lkpProfile()
 
                 lkpProfile.Properties.DataSource = dt
-                lkpProfile.Properties.Columns.Add(New DevExpress.XtraEditors.Controls.LookUpColumnInfo(dt.Columns("PROFILEID").ToString()))
                 lkpProfile.Properties.Columns.Add(New DevExpress.XtraEditors.Controls.LookUpColumnInfo(dt.Columns("PROFILENAME").ToString()))
+                lkpProfile.Properties.Columns.Add(New DevExpress.XtraEditors.Controls.LookUpColumnInfo(dt.Columns("PROFILEID").ToString()))
                 lkpProfile.Properties.DisplayMember = dt.Columns("PROFILENAME").ToString()
                 lkpProfile.Properties.ValueMember = dt.Columns("PROFILEID").ToString()
                 lkpProfile.Properties.Columns(0).Caption = "Profile Name"
