@@ -119,7 +119,7 @@ Public Class XtraForm3
     ''' <summary>
     ''' Next DocId for InsertBlank; it advances by one per document.
     ''' </summary>
-    Private p As Integer = 3
+    Private p As Integer = 4
     Private Sub createChildTable()
 
         dtChild.Columns.Add("PageId", Type.GetType("System.Int32"))
@@ -298,19 +298,25 @@ Public Class XtraForm3
         DvViewer1.MovePosition(DVViewer.MoveTo.Next)
     End Sub
 
+    Private Function DocumentLoaded(ByVal docId As Integer, ByVal firstPageId As Integer) As Boolean
+        Return dtMaster.Select("DocId = " & CStr(docId)).Length > 0 OrElse dtChild.Rows.Find(firstPageId) IsNot Nothing OrElse dtChild.Rows.Find(firstPageId + 1) IsNot Nothing
+    End Function
+
     Private Sub SimpleButton17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton17.Click
+        If DocumentLoaded(1, 1) Then Return
         Dim dtrow = dtMaster.NewRow
         dtrow("DocId") = 1
         dtrow("OrderId") = 1
         dtrow("DocName") = "Document1 - Thumbnail created by GDPicture ThumbnailHQ funtion"
         dtMaster.Rows.Add(dtrow)
-        ' The fixed PageIds mean each Add button can load its pages once; a second click fails on
-        ' the child table after the master row is already added.
+        ' The fixed PageIds mean each Add button can load its pages once; a second click adds
+        ' nothing.
         OpenDocument(1)
         DvViewer1.ViewExpandAll()
     End Sub
 
     Private Sub SimpleButton18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton18.Click
+        If DocumentLoaded(2, 3) Then Return
         Dim dtrow = dtMaster.NewRow
         dtrow("DocId") = 2
         dtrow("OrderId") = 2
@@ -321,6 +327,7 @@ Public Class XtraForm3
     End Sub
 
     Private Sub SimpleButton19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton19.Click
+        If DocumentLoaded(3, 5) Then Return
         Dim dtrow = dtMaster.NewRow
         dtrow("DocId") = 3
         dtrow("OrderId") = 3
