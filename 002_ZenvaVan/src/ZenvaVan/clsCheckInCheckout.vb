@@ -373,7 +373,9 @@ Namespace ZenvaVan
                             drFile("filedesc") = dtbFiles.Rows(i).Item("FileDesc")
                             drFile("size") = dtbFiles.Rows(i).Item("FileSize")
                             drFile("LinkTo") = dtbFiles.Rows(i).Item("LinkTo")
+                            Dim blnRightsBefore As Boolean = blnGlbCheckRights
                             Checkout(drFile)
+                            If blnRightsBefore = False Then blnGlbCheckRights = False
                         End If
                     ElseIf intPara = 1 Then
                         If dtbFiles.Rows(i)("checkoutflg") = True Then
@@ -448,14 +450,14 @@ Namespace ZenvaVan
                                 ' CREATEVERSION on it. A denied subfolder is skipped and
                                 ' blnGlbCheckRights is cleared, but the remaining siblings still
                                 ' run.
-                                If FileFolderRight(strSecurityID, strObjID, RIGHT.OVERWRITEANDDELETE, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) OrElse FileFolderRight(strSecurityID, strObjID, RIGHT.CREATEVERSION, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) Then
+                                If FileFolderRight(strSecurityID, strOwnerId, RIGHT.OVERWRITEANDDELETE, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) OrElse FileFolderRight(strSecurityID, strOwnerId, RIGHT.CREATEVERSION, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) Then
                                     blnRet = True
                                 Else
                                     blnRet = False
                                     blnGlbCheckRights = False
                                 End If
                             Case 1
-                                If FileFolderRight(strSecurityID, strObjID, RIGHT.OVERWRITEANDDELETE, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) OrElse FileFolderRight(strSecurityID, strObjID, RIGHT.CREATEVERSION, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) Then
+                                If FileFolderRight(strSecurityID, strOwnerId, RIGHT.OVERWRITEANDDELETE, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) OrElse FileFolderRight(strSecurityID, strOwnerId, RIGHT.CREATEVERSION, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) Then
                                     blnRet = True
                                 Else
                                     blnRet = False
@@ -466,7 +468,7 @@ Namespace ZenvaVan
                                 ' by UndoCheckout's folder branch. A new instance starts with it
                                 ' False.
                                 If blnCheckinProcess = True Then
-                                    If FileFolderRight(strSecurityID, strObjID, RIGHT.OVERWRITEANDDELETE, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) OrElse FileFolderRight(strSecurityID, strObjID, RIGHT.CREATEVERSION, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) Then
+                                    If FileFolderRight(strSecurityID, strOwnerId, RIGHT.OVERWRITEANDDELETE, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) OrElse FileFolderRight(strSecurityID, strOwnerId, RIGHT.CREATEVERSION, dtbFiles.Rows(intCnt)("FOLDERID").ToString, Nothing) Then
                                         blnRet = True
                                     Else
                                         blnRet = False
@@ -476,7 +478,7 @@ Namespace ZenvaVan
                                     ' Outside a check-in process, mode 2 enters a subfolder when
                                     ' the parent folder is checked out by the current user or the
                                     ' user may undo its checkout.
-                                    If IsCheckoutByMe(strObjID.ToString) = True OrElse FileFolderRight(strSecurityID, strObjID, RIGHT.UNDOCHECKOUT, strObjID.ToString, Nothing) Then
+                                    If IsCheckoutByMe(strObjID.ToString) = True OrElse FileFolderRight(strSecurityID, strOwnerId, RIGHT.UNDOCHECKOUT, strObjID.ToString, Nothing) Then
                                         blnRet = True
                                     Else
                                         blnRet = False
@@ -603,7 +605,7 @@ Namespace ZenvaVan
                                     ''version part
                                     Dim obj As New clsVer_Audit
                                     Dim verid As String
-                                    verid = obj.Addversion4("0"c, dtRow("ID").ToString, strIDPath, "")
+                                    verid = obj.Addversion4("0"c, strfileID.ToString, strIDPath, "")
                                     Dim justName As String
                                     If InStr(dtRow("Name").ToString, ".") <> 0 Then
                                         If dtRow("Name").ToString.Substring(dtRow("Name").ToString.LastIndexOf(".")) = ".lnk" Then
@@ -792,7 +794,9 @@ Namespace ZenvaVan
                                         ' the file's extension.
                                         objMain.gvActiveView.SetRowCellValue(intRowIndex, "Thumbnail", getLargeIcon(rootfilename))
                                         Dim objNewRow As DataRow
-                                        objNewRow = objMain.ActiveTable.Rows(objMain.gvActiveView.FocusedRowHandle)
+                                        If objMain.gvActiveView.FocusedRowHandle >= 0 AndAlso objMain.gvActiveView.FocusedRowHandle < objMain.ActiveTable.Rows.Count Then
+                                            objNewRow = objMain.ActiveTable.Rows(objMain.gvActiveView.FocusedRowHandle)
+                                        End If
                                     End If
                                 End If
 
@@ -928,8 +932,9 @@ Namespace ZenvaVan
                         RemoveCheckOutXML(strIDPath.Substring(strIDPath.LastIndexOf("\") + 1, 10))
                     Else
                         XtraMessageBox.Show(Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        Return True
                     End If
-                    ' This runs whether or not the permission check above passed. The local copy
+                    ' This runs only when the permission check above passed. The local copy
                     ' goes to the Recycle Bin rather than being deleted, and any failure there is
                     ' ignored.
                     If IsFileFolderPhysicallyExist(strCheckoutFilePath & "\" & strFolderName(1)) = True Then
