@@ -252,6 +252,7 @@ Public Class clsClientSocket
 
                 Try
                     bytReceived = clientsocket.Receive(clientData, clientData.Length, 0)
+                    If bytReceived = 0 Then Return False
                     fs.Write(clientData, 0, bytReceived)
                     TotalBytesReceived += bytReceived 'increase the amount of byte received
                     SendMessage(clientsocket, REGULAR.ToString() + "Bytes received properly")
@@ -279,6 +280,7 @@ Public Class clsClientSocket
             End If
             Return False
         Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Function
 
@@ -357,7 +359,7 @@ Public Class clsClientSocket
             End While
             bytesize = 0
 
-            Dim fs As New System.IO.FileStream(strSourcePhysicalPath, System.IO.FileMode.Open, System.IO.FileAccess.Read) 'Create FileStream object with assign  arguments
+            Using fs As New System.IO.FileStream(strSourcePhysicalPath, System.IO.FileMode.Open, System.IO.FileAccess.Read) 'Create FileStream object with assign  arguments
             Dim clientDataa As [Byte]()
             clientDataa = New [Byte](4095) {}
             While TotalBytessend < TotalSize
@@ -366,7 +368,7 @@ Public Class clsClientSocket
 
                 TotalBytessend += bytesize 'increase the amount of byte received
             End While
-            fs.Close() 'close the file stream
+            End Using 'close the file stream
             clientsocket.Receive(clientData, clientData.Length, 0) 'recive the signal from server that the file is received
             Result = True
         Catch ex As Exception
@@ -415,9 +417,11 @@ Public Class clsClientSocket
                         blnIsReceived = True
 
                         SendMessage(clientsocket, "REC5 File!!") 'send reply to server and ready to receive the file
-                    ElseIf strServerCommand = FILENOTEFOUND Then
+                    Else
                         Exit Function
                     End If
+                Else
+                    Exit Function
                 End If
             End While
 
@@ -433,7 +437,7 @@ Public Class clsClientSocket
                     While count < FSize
                         Received = clientsocket.Receive(bytesize2, bytesize2.Length, 0)
                         If Received > 0 Then 'assign the counter
-                            Filenames.Add(System.Text.Encoding.UTF8.GetString(bytesize2)) 'assign file nmae to filenames list
+                            Filenames.Add(System.Text.Encoding.UTF8.GetString(bytesize2, 0, Received)) 'assign file nmae to filenames list
                             count += 1
                         End If
                         If blnSearchThread = False Then SendMessage(clientsocket, "REC5 File!!") Else SendMessage(clientsocket, "SSP5Search Process stop") : Exit While
