@@ -367,6 +367,7 @@ Namespace ZenvaVan
             Dim blnTransaction As Boolean
             Dim strCurrID As String
             Dim strName As String
+            Dim strNoPathName As String
             Dim strParentID As String
             Dim isError As Boolean = False
             Dim isDeleted As Boolean = False
@@ -378,6 +379,8 @@ Namespace ZenvaVan
                     End If
                     If gViewRecyclebin.GetRowCellValue(arrFLF(intI), gViewRecyclebin.Columns("IDPATH")) Is DBNull.Value Then
                         isError = True
+                        strNoPathName = gViewRecyclebin.GetRowCellValue(arrFLF(intI), gViewRecyclebin.Columns("FILEFOLDERNAME"))
+                        If blnTransaction And objDB.blnTran Then objDB.CommitTran()
                         Continue For
                     Else
                         strCurrID = gViewRecyclebin.GetRowCellValue(arrFLF(intI), gViewRecyclebin.Columns("FILE_FOLDERID"))
@@ -409,7 +412,7 @@ Namespace ZenvaVan
                 ' Rows without IDPATH are skipped, and one warning is shown after the loop.
                 If isError Then
                     isError = False
-                    XtraMessageBox.Show("Path for file/folder name '" & strName & "'  not found ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    XtraMessageBox.Show("Path for file/folder name '" & strNoPathName & "'  not found ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
 
                 If isDeleted Then
