@@ -190,9 +190,10 @@ Public Class clsEntireNetwork
                     objMain.trvExplorer.EndUpdate()
                 Case Else
                     objMain.trvExplorer.BeginUpdate()
-                    ' InStr returns 0 when "\\" is absent, so any occurrence selects share
-                    ' enumeration.
-                    If InStr(node.GetDisplayText(0), "\\", CompareMethod.Text) Then
+                    Try
+                    ' InStr returns 0 when "\\" is absent, so any occurrence, or a server node,
+                    ' selects share enumeration.
+                    If InStr(node.GetDisplayText(0), "\\", CompareMethod.Text) > 0 OrElse "MN".Equals(node.Tag) Then
                         objNetRecource.lpRemoteName = node.Item(1)
                         EnumerateServers(ResourceScope.RESOURCE_GLOBALNET, ResourceType.RESOURCETYPE_DISK, ResourceDisplayType.RESOURCEDISPLAYTYPE_SERVER, ResourceUsage.RESOURCEUSAGE_ALL, objNetRecource)
                         For Each argSTR As String In aList
@@ -218,7 +219,9 @@ Public Class clsEntireNetwork
                             nodex.Item(1) = iStr
                         Next
                     End If
-                    objMain.trvExplorer.EndUpdate()
+                    Finally
+                        objMain.trvExplorer.EndUpdate()
+                    End Try
             End Select
         Catch ex As Exception
             ' When show_error is off, the exception is swallowed and the tree is left as built so
@@ -261,6 +264,7 @@ Public Class clsEntireNetwork
                     End If
                 Case Else
                     If InStr(STRnodes, "\\", CompareMethod.Text) Then
+                        objNetRecource.lpRemoteName = STRnodes
                         EnumerateServers(ResourceScope.RESOURCE_GLOBALNET, ResourceType.RESOURCETYPE_DISK, ResourceDisplayType.RESOURCEDISPLAYTYPE_SERVER, ResourceUsage.RESOURCEUSAGE_ALL, objNetRecource)
                         For Each argSTR As String In aList
 
