@@ -36,10 +36,9 @@ Partial Public Class clsFile
                             ' tagged "WF" and the focused node's Notes is 0.
                             If (objMain.trvExplorer.FocusedNode.RootNode.Tag = "WF") Then
                                 If objMain.trvExplorer.FocusedNode("Notes") = 0 Then
-                                    ' Matched on FName alone, so rows for every file with this
-                                    ' name are removed whatever their folder. The folder branch
-                                    ' matches on the full path instead.
-                                    Dim dRs() As DataRow = (From s In objMain.ProfPropWF.dsFl_Prof.Tables("FileDetails") Where s.Field(Of String)("FName") = dsFile.Tables("Container").Rows(i)("Fname") Select s).ToArray
+                                    ' Matched on the full path, as the folder branch does, so
+                                    ' files with the same name in other folders are kept.
+                                    Dim dRs() As DataRow = (From s In objMain.ProfPropWF.dsFl_Prof.Tables("FileDetails") Where s.Field(Of String)("FPath") = dsFile.Tables("Container").Rows(i)("SFilePath").ToString Select s).ToArray
 
                                     ' ToArray takes a snapshot of the matches, so removing them
                                     ' from the table does not disturb this loop.
@@ -49,7 +48,7 @@ Partial Public Class clsFile
                                     ' Commits the removals so later change tracking on the table
                                     ' does not report these rows.
                                     objMain.ProfPropWF.dsFl_Prof.Tables("FileDetails").AcceptChanges()
-                                    Dim dRWFl() As DataRow = (From s In objMain.ProfPropWF.dsFl_Prof.Tables("Properties") Where s.Field(Of String)("FName") = dsFile.Tables("Container").Rows(i)("Fname") Select s).ToArray
+                                    Dim dRWFl() As DataRow = (From s In objMain.ProfPropWF.dsFl_Prof.Tables("Properties") Where s.Field(Of String)("FPATH") = dsFile.Tables("Container").Rows(i)("SFilePath").ToString Select s).ToArray
                                     If Not dRWFl Is Nothing Then
                                         For ind As Int16 = dRWFl.Count - 1 To 0 Step -1
                                             objMain.ProfPropWF.dsFl_Prof.Tables("Properties").Rows.Remove(dRWFl(ind))
@@ -67,11 +66,11 @@ Partial Public Class clsFile
                     Else
 
                         ' A folder row only recycles the folder at the head of the queue once the
-                        ' next row's path no longer contains it, compared case-insensitively.
+                        ' next row's path no longer lies under it, compared case-insensitively.
                         ' Example: with head "C:\In\A", a next row "C:\In\A\x.txt" keeps it queued
                         ' and "C:\In\B\y.txt" recycles it. A blank next path also keeps it queued.
                         If (i + 1) < dsFile.Tables("Container").Rows.Count Then
-                            If InStr(dsFile.Tables("Container").Rows(i + 1)("SFilePath"), frmImport.arrImpFilesFolders.Item(0), CompareMethod.Text) <= 0 Then
+                            If InStr(dsFile.Tables("Container").Rows(i + 1)("SFilePath"), frmImport.arrImpFilesFolders.Item(0).ToString.TrimEnd("\"c) & "\", CompareMethod.Text) <= 0 Then
                                 If (dsFile.Tables("Container").Rows(i + 1)("SFilePath").ToString.Trim <> "") Then
                                     If System.IO.Directory.Exists(frmImport.arrImpFilesFolders.Item(0)) Then
                                         SHFileOperation.MoveToRecycleBinSuppress(frmImport.arrImpFilesFolders.Item(0))
@@ -163,9 +162,9 @@ Partial Public Class clsFile
                         Dim row() As Int32 = objMain.gvActiveView.GetSelectedRows
                         Dim intCount As Int32
                         For intCount = 0 To row.Length - 1 Step 1
-                            ' Compares against the name of the backup target, which differs from
-                            ' the source name when getFilename was applied.
-                            If objMain.gvActiveView.GetRowCellValue(row(intCount), "Name").ToString.ToUpper() = System.IO.Path.GetFileName(strTrgtFile).ToUpper Then
+                            ' Compares against the source name, which the grid shows even when
+                            ' getFilename renamed the backup target.
+                            If objMain.gvActiveView.GetRowCellValue(row(intCount), "Name").ToString.ToUpper() = System.IO.Path.GetFileName(dsFile.Tables("Container").Rows(i)("SFilepath").ToString).ToUpper Then
                                 ' Only one row is deleted, because deleting shifts the handles of
                                 ' the remaining selected rows.
                                 objMain.gvActiveView.DeleteRow(row(intCount))
@@ -175,7 +174,7 @@ Partial Public Class clsFile
                     Else
 
                         If (i + 1) < dsFile.Tables("Container").Rows.Count Then
-                            If InStr(dsFile.Tables("Container").Rows(i + 1)("SFilePath"), frmImport.arrImpFilesFolders.Item(0), CompareMethod.Text) <= 0 Then
+                            If InStr(dsFile.Tables("Container").Rows(i + 1)("SFilePath"), frmImport.arrImpFilesFolders.Item(0).ToString.TrimEnd("\"c) & "\", CompareMethod.Text) <= 0 Then
                                 If (dsFile.Tables("Container").Rows(i + 1)("SFilePath").ToString.Trim <> "") Then
                                     If System.IO.Directory.Exists(frmImport.arrImpFilesFolders.Item(0)) Then
                                         Dim name As String = System.IO.Path.GetFileName(frmImport.arrImpFilesFolders.Item(0))
@@ -275,10 +274,9 @@ Partial Public Class clsFile
                         For intCount = 0 To row.Length - 1 Step 1
                             If objMain.gvActiveView.GetRowCellValue(row(intCount), "Name").ToString.ToUpper() = System.IO.Path.GetFileName(strTempPath).ToUpper Then
                                 objMain.gvActiveView.DeleteRow(row(intCount))
-                                ' Leaves the whole method on a match, so DELETEFILEFOLDER_WFSERVER
-                                ' below runs only when no selected row matched. The file branch
-                                ' uses Exit For instead.
-                                Exit Sub
+                                ' Only one row is deleted, as in the file branch;
+                                ' DELETEFILEFOLDER_WFSERVER below still runs.
+                                Exit For
                             End If
                         Next
                         Dim strCase As String = ""
