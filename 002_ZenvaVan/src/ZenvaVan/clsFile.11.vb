@@ -300,11 +300,11 @@ Partial Public Class clsFile
                     ' backslash decide the message. "FL" sends the destination with strMaxFileID
                     ' appended, and "FD" sends strDestPath alone. Any other prefix sends nothing.
                     ' Fewer than two characters there makes Substring throw, which ends in False.
-                    If InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "?", CompareMethod.Binary) = 0 OrElse _
-                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "\", CompareMethod.Binary) = 0 OrElse _
-                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "/", CompareMethod.Binary) = 0 OrElse InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "*", CompareMethod.Binary) = 0 OrElse _
-                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "<", CompareMethod.Binary) = 0 OrElse _
-                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), ">", CompareMethod.Binary) = 0 OrElse InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "|", CompareMethod.Binary) = 0 Then
+                    If InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "?", CompareMethod.Binary) = 0 AndAlso _
+                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "\", CompareMethod.Binary) = 0 AndAlso _
+                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "/", CompareMethod.Binary) = 0 AndAlso InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "*", CompareMethod.Binary) = 0 AndAlso _
+                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "<", CompareMethod.Binary) = 0 AndAlso _
+                       InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), ">", CompareMethod.Binary) = 0 AndAlso InStr(strDestFileName.Substring(strDestFileName.LastIndexOf(".")), "|", CompareMethod.Binary) = 0 Then
                         ' Cut is chosen when a drag has blnFlagDragCopy False, or when
                         ' strCutorCopy is "Cut". Copy is chosen when a drag has blnFlagDragCopy
                         ' True, or when strCutorCopy is "Copy". If neither holds, no message is
