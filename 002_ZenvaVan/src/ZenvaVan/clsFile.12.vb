@@ -249,7 +249,7 @@ Continue2:
                 ' whatever strCutorCopy holds.
                 If blnDragOrCopy AndAlso blnFlagDragCopy Then
                     strListVal.Add("COPY")
-                ElseIf strCutorCopy.ToUpper() = "COPY" Then
+                ElseIf Not blnDragOrCopy AndAlso strCutorCopy.ToUpper() = "COPY" Then
                     strListVal.Add("COPY")
                 ElseIf blnDragOrCopy AndAlso Not blnFlagDragCopy Then
                     strListVal.Add("CUT")
@@ -490,7 +490,7 @@ Continue2:
                     intListSize.Add(1)
                     intListType.Add(SqlDbType.DateTime)
                     intListSQL.Add(8)
-                ElseIf strCutorCopy.ToUpper() = "COPY" Then
+                ElseIf Not blnDragOrCopy AndAlso strCutorCopy.ToUpper() = "COPY" Then
                     strListOpe.Add("CREATEDDATE")
                     strListVal.Add(DBNull.Value)
                     intListSize.Add(1)
@@ -591,7 +591,7 @@ Continue2:
                         XtraMessageBox.Show(Message("A154"))
                     End If
                 End If
-            ElseIf (strCutorCopy IsNot Nothing AndAlso strCutorCopy.ToUpper() = "COPY") Then
+            ElseIf (Not blnDragOrCopy AndAlso strCutorCopy IsNot Nothing AndAlso strCutorCopy.ToUpper() = "COPY") Then
                 If Not blnImport Then
                     If COPY_CUT_VERSION4(CStr(dsFile.Tables("Container").Rows(intFileIndex)("SFilePath")), strDestPath + "\" + strMaxFileID, intFileIndex) = False Then
                         XtraMessageBox.Show(Message("A154"))
