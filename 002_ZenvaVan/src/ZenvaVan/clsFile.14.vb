@@ -58,6 +58,7 @@ Partial Public Class clsFile
                                 If Not FileFolderRight(strSecurityID, strOwnerId, RIGHT.OVERWRITEANDDELETE, strDestPath.Substring(strDestPath.LastIndexOf("\") + 1), Nothing) Then
                                     If Not FileFolderRight(strSecurityID, strOwnerId, RIGHT.CREATEVERSION, strDestPath.Substring(strDestPath.LastIndexOf("\") + 1), Nothing) Then
                                         blnOWRights = True
+                                        objOverWrite.Dispose()
                                         Dim dr2 As DataRow
                                         dr2 = dsNotDoneFileFolders.Tables(0).NewRow
                                         dr2(0) = dDrDup("FILENAME")
@@ -79,6 +80,7 @@ Partial Public Class clsFile
                                     blnOWRights = False
                                 End If
                                 objOverWrite.ShowDialog(objMain)
+                                objOverWrite.Dispose()
                                 strMaxFileID = dDrDup("FILEID")
                                 Return True
                             End If
@@ -96,7 +98,7 @@ Partial Public Class clsFile
                             If drVDup("CHECKOUTFLG") = 1 Then
                                 Dim dr2 As DataRow
                                 dr2 = dsNotDoneFileFolders.Tables(0).NewRow
-                                dr2(0) = strMaxFileID
+                                dr2(0) = drVDup("FILENAME")
                                 dr2(1) = "File is checked out."
                                 dsNotDoneFileFolders.Tables(0).Rows.Add(dr2)
                                 blnBypass = True
@@ -158,8 +160,8 @@ Partial Public Class clsFile
                     If blnDupFile = True Then
                         If blnCreateVersion = True Then
                             sNewname = clsVer.Addversion4("1"c, sDestFileID, DESTPATH & ext, BACKUPFILEID)
-                            DESTPATH = Path.GetDirectoryName(DESTPATH) & "\" & sNewname & ext
-                            arrSource.Add(SOURCEFILEPATH & ">" & DESTPATH)
+                            DESTPATH = Path.GetDirectoryName(DESTPATH) & "\" & sNewname
+                            arrSource.Add(SOURCEFILEPATH & ">" & DESTPATH & ext)
                         Else
                             If blnAddVersion = True Then
                                 Try
@@ -178,14 +180,14 @@ Partial Public Class clsFile
                                 blnAddVersion = False
                             End If
                             sNewname = clsVer.Addversion4("1"c, sDestFileID, DESTPATH & ext, BACKUPFILEID)
-                            DESTPATH = Path.GetDirectoryName(DESTPATH) & "\" & sNewname & ext
-                            arrSource.Add(SOURCEFILEPATH & ">" & DESTPATH)
+                            DESTPATH = Path.GetDirectoryName(DESTPATH) & "\" & sNewname
+                            arrSource.Add(SOURCEFILEPATH & ">" & DESTPATH & ext)
                         End If
                     Else
                         If mySocket.IsSocketConnected(mySocket.clientsocket) Then
                             sNewname = clsVer.Addversion4("1"c, sDestFileID, DESTPATH & ext, BACKUPFILEID)
-                            DESTPATH = Path.GetDirectoryName(DESTPATH) & "\" & sNewname & ext
-                            arrSource.Add(SOURCEFILEPATH & ">" & DESTPATH)
+                            DESTPATH = Path.GetDirectoryName(DESTPATH) & "\" & sNewname
+                            arrSource.Add(SOURCEFILEPATH & ">" & DESTPATH & ext)
                         End If
                     End If
                 Next
@@ -250,11 +252,10 @@ Partial Public Class clsFile
                 objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing, Nothing, Nothing)
             Else
                 For i As Integer = 0 To Flagds.Tables(0).Rows.Count - 1
-                    If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", False).ToString <> "0" Then
-                        objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & Flagds.Tables(0).Rows(i).Item(0) & "' where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing, Nothing, Nothing)
-                    Else
-                        objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & Flagds.Tables(0).Rows(i).Item(0) & "',Null,'" & strMaxFileID.ToString & "')", Nothing, Nothing, Nothing, Nothing)
+                    If i = 0 AndAlso objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", False).ToString <> "0" Then
+                        objDB.cmdExecuteNonQuery("Delete from FlagAssign where Fileid ='" & strMaxFileID.ToString & "'", Nothing, Nothing, Nothing, Nothing)
                     End If
+                    objDB.cmdExecuteNonQuery("Insert into FlagAssign values ('" & Flagds.Tables(0).Rows(i).Item(0) & "',Null,'" & strMaxFileID.ToString & "')", Nothing, Nothing, Nothing, Nothing)
                 Next
             End If
 
@@ -277,8 +278,8 @@ Partial Public Class clsFile
                         s = clsVer.Addversion(sDestFileID, DestPath & sExtension, dtVer.Rows(i).Item("filesize"), GetServerDateTime(), True, dtVer.Rows(i).Item("versionnote"), "")
                         AddEvent(sFileName, AuditEvent.VersionChanged, 2)
 
-                        DestPath = Path.GetDirectoryName(DestPath) & "\" & s & sExtension
-                        mySocket.SendMessage(mySocket.clientsocket, "COP5" & SOURCEFILEPATH & ">" & DestPath & ">")
+                        DestPath = Path.GetDirectoryName(DestPath) & "\" & s
+                        mySocket.SendMessage(mySocket.clientsocket, "COP5" & SOURCEFILEPATH & ">" & DestPath & sExtension & ">")
                         mySocket.RecevieMessage()
                     Else
                         If bDupFile = False Then
@@ -310,8 +311,8 @@ Partial Public Class clsFile
                         s = clsVer.Addversion(sDestFileID, DestPath & sExtension, dtVer.Rows(i).Item("filesize"), GetServerDateTime(), True, dtVer.Rows(i).Item("versionnote"), "")
                         AddEvent(sDestFileID, AuditEvent.VersionChanged, 2)
 
-                        DestPath = Path.GetDirectoryName(DestPath) & "\" & s & sExtension
-                        mySocket.SendMessage(mySocket.clientsocket, "COP5" & filepath & ">" & DestPath & ">")
+                        DestPath = Path.GetDirectoryName(DestPath) & "\" & s
+                        mySocket.SendMessage(mySocket.clientsocket, "COP5" & filepath & ">" & DestPath & sExtension & ">")
                         mySocket.RecevieMessage()
                     End If
                 End If
