@@ -72,9 +72,9 @@ Partial Public Class clsFile
             Else
 
                 For index = 0 To flags.Tables(0).Rows.Count - 1
-                    ' The count is re-read on every pass, so with several source flags the first
-                    ' is inserted and each later one overwrites it; only the last flag stays.
-                    If objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & SqlText(strMaxFileID.ToString) & "'", False).ToString <> "0" Then
+                    ' Only the first pass replaces the target's existing flag; each later source
+                    ' flag is inserted alongside it.
+                    If index = 0 AndAlso objDB.cmdExecuteScalar("select count(*) from FlagAssign where Fileid ='" & SqlText(strMaxFileID.ToString) & "'", False).ToString <> "0" Then
                         objDB.cmdExecuteNonQuery("Update FlagAssign set Flagid = '" & SqlText(flags.Tables(0).Rows(index)(0)) & "' where Fileid ='" & SqlText(strMaxFileID.ToString) & "'", Nothing, Nothing, Nothing, Nothing)
                     Else
                         ' The insert is positional (flag id, Null, file id), so it depends on the
@@ -113,11 +113,11 @@ Partial Public Class clsFile
 
                         Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), GetServerDateTime(), True, fileversion.Rows(i).Item("versionnote"), "")
                         AddEvent(DestFileName_WithoutExt, AuditEvent.VersionChanged, 2)
-                        ' From here DestPath names the version file just created, and later passes
-                        ' build on it.
-                        DestPath = Path.GetDirectoryName(DestPath) & "\" & Filename & strExtension
+                        ' From here DestPath names the version file just created (without its
+                        ' extension), and later passes build on it.
+                        DestPath = Path.GetDirectoryName(DestPath) & "\" & Filename
 
-                        mySocket.SendMessage(mySocket.clientsocket, ("CUT5" & version_copy & ">" & DestPath & ">"))
+                        mySocket.SendMessage(mySocket.clientsocket, ("CUT5" & version_copy & ">" & DestPath & strExtension & ">"))
                         mySocket.RecevieMessage()
 
                         ' The source version row is removed only after its move request has been
@@ -165,11 +165,11 @@ Partial Public Class clsFile
                         Dim version_copy As String
                         version_copy = Path.GetDirectoryName(SfilePath) & "\" & CurrentFileID & strExtension
 
-                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath, fileversion.Rows(i).Item("filesize"), GetServerDateTime(), True, fileversion.Rows(i).Item("versionnote"), "")
+                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), GetServerDateTime(), True, fileversion.Rows(i).Item("versionnote"), "")
                         AddEvent(DestFileName_WithoutExt, AuditEvent.VersionChanged, 2)
-                        DestPath = Path.GetDirectoryName(DestPath) & "\" & Filename & strExtension
+                        DestPath = Path.GetDirectoryName(DestPath) & "\" & Filename
 
-                        mySocket.SendMessage(mySocket.clientsocket, ("CUT5" & version_copy & ">" & DestPath & ">"))
+                        mySocket.SendMessage(mySocket.clientsocket, ("CUT5" & version_copy & ">" & DestPath & strExtension & ">"))
                         mySocket.RecevieMessage()
 
                         sqlStr = "delete from fileversion where fileid='" & SqlText(CurrentFileID) & "'"
