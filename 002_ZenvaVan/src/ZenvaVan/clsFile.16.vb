@@ -208,7 +208,7 @@ Partial Public Class clsFile
                                         If strDupMsg = "Yes" Or strDupMsg = "Yes All" Or strDupMsg = "" Then
 
                                             'Export FIle(s) from Docsvault Network on Hard disk of Users machine
-                                            If InStr(arrFilePath(1).ToString, ".") Then
+                                            If InStr(arrFilePath(1).ToString.Substring(arrFilePath(1).LastIndexOf("\") + 1), ".") Then
                                                 ' The request is "DOW5", then the id path, then the
                                                 ' extension taken from the last dot of the name
                                                 ' path, then ">". For example, an id path ending
@@ -308,11 +308,12 @@ Partial Public Class clsFile
                                                         'Downlod and add the Specific folder on Grid and All file category on Main Grid
                                                         Dim strExportFolderID As String = FileRowInfo(i).substring(FileRowInfo(i).lastindexof("\") + 1)
                                                         Dim arrExportFolder() As String = GetPath(strExportFolderID, "N").Split(">")
+                                                        Dim strExportFolderNamePath As String = arrExportFolder(1)
                                                         arrExportFolder(1) = arrExportFolder(1).Substring(arrExportFolder(1).LastIndexOf("\") + 1)
-                                                        ' NAMEPATH is cut at the last occurrence of the
-                                                        ' folder's name. For example, name "B" turns
+                                                        ' NAMEPATH is cut after the folder's parent
+                                                        ' prefix. For example, folder "Vault\B" turns
                                                         ' "Vault\B\x.pdf" into "B\x.pdf".
-                                                        ArrSubFiles(1) = ArrSubFiles(1).ToString.Substring(ArrSubFiles(1).LastIndexOf(arrExportFolder(1)))
+                                                        ArrSubFiles(1) = ArrSubFiles(1).ToString.Substring(strExportFolderNamePath.LastIndexOf("\") + 1)
                                                     End If
                                                 Else
                                                     If objMain.trvExplorer.FocusedNode.RootNode.Tag <> "LC" Then
@@ -470,6 +471,7 @@ Partial Public Class clsFile
                 objMain.Invoke(objDig, FilesFolderDoNotExport)
             End If
         Catch ex As Exception
+            blnFailExport = True
             WriteLog(ex.ToString)
             If show_error = True Then MsgBox(ex.ToString)
         End Try
