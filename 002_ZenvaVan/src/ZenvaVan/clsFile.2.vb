@@ -52,7 +52,7 @@ Partial Public Class clsFile
                         ' Every row whose lowered name contains it is pulled in, such as
                         ' "gear.sldprt" or "bevelgear.slddrw", and the assembly itself is among
                         ' them.
-                        Dim rowQuery = From row In dtsel Where (row!Name.ToString.ToLower.Contains(strfilename.Substring(0, strfilename.IndexOf("."))))
+                        Dim rowQuery = From row In dtsel Where (row!Name.ToString.ToLower.Contains(strfilename.Substring(0, strfilename.IndexOf(".")).ToLower))
                         For Each row As DataRow In rowQuery
                             ' LocateByValue returns -1 for rows hidden by the current filter, and
                             ' those rows are not added.
@@ -334,7 +334,7 @@ Partial Public Class clsFile
                                     objMain.trvExplorer.FocusedNode.StateImageIndex = GetIconIDX("AUM" & objMain.trvExplorer.FocusedNode.Item(objMain.trvExplorer.Columns("ICONID")).ToString, 1, False)
                                     objMain.RefreshTree(objMain.trvExplorer.FocusedNode)
                                     ''Update information after finish checkout the file/folder.
-                                    If (objMain.PnlBottom Is Nothing AndAlso objMain.PnlBottom.Visible = False) Then
+                                    If (objMain.PnlBottom Is Nothing OrElse objMain.PnlBottom.Visible = False) Then
                                     Else
                                         ' Removing the cached "General" table makes TabInformation
                                         ' rebuild the info panel with the new checkout state.
@@ -348,10 +348,11 @@ Partial Public Class clsFile
                                         End If
                                     End If
                                 Else
-                                    ' Opening is switched off for a file pulled in as a dependent.
-                                    ' It is set back to True only after a successful checkout, so
-                                    ' the next item starts with opening enabled.
-                                    If (arrdepend_files_Names.Contains(objMain.gvActiveView.GetRowCellValue(CInt(arrCheckOut(i)), "Name").ToString.ToUpper)) AndAlso objclsFile.FileOpen_dependFl = True Then
+                                    ' Opening is switched off for a file pulled in as a dependent
+                                    ' that is not itself selected. It is set back to True only after
+                                    ' a successful checkout, so the next item starts with opening
+                                    ' enabled.
+                                    If (arrdepend_files_Names.Contains(objMain.gvActiveView.GetRowCellValue(CInt(arrCheckOut(i)), "Name").ToString.ToUpper)) AndAlso Not objMain.gvActiveView.IsRowSelected(CInt(arrCheckOut(i))) AndAlso objclsFile.FileOpen_dependFl = True Then
                                         objclsFile.FileOpen_dependFl = False
                                     End If
 
@@ -384,7 +385,7 @@ Partial Public Class clsFile
                                             objMain.gvActiveView.SetRowCellValue(CInt(arrCheckOut(i)), "Check Out", strUserId)
                                             objMain.gvActiveView.SetRowCellValue(CInt(arrCheckOut(i)), "Out By", strUserName)
                                         End If
-                                        If (objMain.PnlBottom Is Nothing AndAlso objMain.PnlBottom.Visible = False) Then
+                                        If (objMain.PnlBottom Is Nothing OrElse objMain.PnlBottom.Visible = False) Then
                                         Else
                                             If objMain.dsInfo.Tables.Contains("General") Then
                                                 objMain.dsInfo.Tables.Remove("General")
@@ -471,7 +472,7 @@ Partial Public Class clsFile
     ''' </summary>
     Public Shared Function customiseImage_forThumbnail(ByVal img As Image, ByVal blnchkout As Boolean, ByVal blnfolder As Boolean, Optional ByVal extn As String = Nothing) As System.Drawing.Image
         Dim checkimagePath As String
-        Dim checkicon As Icon
+        Dim checkicon As Icon = Nothing
         Dim grphc As Graphics
         Dim grphc1 As System.Drawing.Graphics
         Dim fileExt As Image
@@ -483,7 +484,9 @@ Partial Public Class clsFile
                 ' GetManifestResourceStream(Type, name) looks the icon up under clsFile's
                 ' namespace. A missing resource makes the Icon constructor throw, which is caught
                 ' below.
-                checkicon = New Icon(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(GetType(clsFile), checkimagePath))
+                Using resStream As Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(GetType(clsFile), checkimagePath)
+                    checkicon = New Icon(resStream)
+                End Using
                 If blnfolder = True Then
                     ' Graphics.FromImage throws for indexed-pixel-format images, so such
                     ' thumbnails come back as Nothing.
@@ -511,6 +514,10 @@ Partial Public Class clsFile
             WriteLog(ex.ToString)
             If show_error = True Then
                 MsgBox(ex.ToString)
+            End If
+        Finally
+            If checkicon IsNot Nothing Then
+                checkicon.Dispose()
             End If
         End Try
     End Function
