@@ -98,6 +98,7 @@ Partial Public Class clsFile
             ' The caller receives the dialog's keep-checked-out choice through this ByRef
             ' argument.
             blnScankeepCheckout = frmChkin.blnCheckout
+            frmChkin.Dispose()
             CheckIn = True
 
         Catch ex As Exception
@@ -197,9 +198,9 @@ Partial Public Class clsFile
                             objdrw.Item("SEID") = objMain.trvExplorer.FocusedNode.Item(objMain.trvExplorer.Columns("SEID"))
                             objdrw.Item("OWNERID") = objMain.trvExplorer.FocusedNode.Item(objMain.trvExplorer.Columns("OWNERID"))
                             clsUndo.UndoCheckout(objdrw)
-                            objMain.trvExplorer.FocusedNode.StateImageIndex = GetIconIDX(IconArrayMain(CInt(objMain.gvActiveView.GetDataRow(CInt(arrCheckOutobj(intloop)))("Icon"))).ToString.Replace("Me", "").Replace("Others", ""))
+                            objMain.trvExplorer.FocusedNode.StateImageIndex = GetIconIDX(IconArrayMain(objMain.trvExplorer.FocusedNode.StateImageIndex).ToString.Replace("Me", "").Replace("Others", ""))
                             objMain.RefreshTree(objMain.trvExplorer.FocusedNode)
-                            If Not objMain.PnlBottom Is Nothing OrElse Not objMain.PnlBottom.Visible = False Then
+                            If Not objMain.PnlBottom Is Nothing AndAlso Not objMain.PnlBottom.Visible = False Then
                                 If objMain.dsInfo.Tables.Contains("General") Then
                                     objMain.dsInfo.Tables.Remove("General")
                                 End If
