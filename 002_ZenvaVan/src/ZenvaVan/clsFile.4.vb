@@ -221,6 +221,7 @@ Partial Public Class clsFile
 
 
                 Else
+                    ReDim copyStr(0)
                     copyStr(0) = focNode("Path").ToString
 
                 End If
@@ -231,6 +232,7 @@ Partial Public Class clsFile
                     Clipboard.SetDataObject(New DataObject(DataFormats.FileDrop, copyStr))
                     arrCutCopyList.Clear()
                 End If
+                Return True
 
             ElseIf AppName = "DV" Then
                 copyStr(0) = Nothing
@@ -311,8 +313,7 @@ Partial Public Class clsFile
                         strFilename = objMain.gvActiveView.GetRowCellValue(SelectionArray(CopyPath), objMain.gvActiveView.Columns("ID")).ToString
                         Try
                             ' The security and owner IDs are read per row. If reading them throws,
-                            ' the exception is ignored and the rights check runs with whatever
-                            ' values the variables hold.
+                            ' both are cleared and the rights check runs without them.
                             If objMain.gvActiveView.GetRowCellValue(SelectionArray(CopyPath), objMain.gvActiveView.Columns("SEID")) IsNot Nothing Then
                                 SEID = objMain.gvActiveView.GetRowCellValue(SelectionArray(CopyPath), objMain.gvActiveView.Columns("SEID"))
                                 Ownerid = objMain.gvActiveView.GetRowCellValue(SelectionArray(CopyPath), objMain.gvActiveView.Columns("OWNERID"))
@@ -320,6 +321,8 @@ Partial Public Class clsFile
                                 SEID = Nothing
                             End If
                         Catch ex As Exception
+                            SEID = Nothing
+                            Ownerid = Nothing
                         End Try
                         If strFilename <> "" Then
                             If IsFileFolderExist(strFilename) Then
