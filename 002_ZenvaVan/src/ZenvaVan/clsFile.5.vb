@@ -412,6 +412,7 @@ Partial Public Class clsFile
 
                     objMain.FillTabPage()
                 End If
+                Return True
             ElseIf strVault = "DV" Then
                 ' This follows the Search-tab branch. It also reads AUDITINHERIT, empties the
                 ' clipboard after a Cut import, updates the hash table for moved folders, and sets
