@@ -86,6 +86,8 @@ Partial Public Class clsFile
                 ' makes the function return False.
                 If blnBurningCancel = True Then
                     Export = False
+                    objProg.Close()
+                    objProg.Dispose()
                     Exit Function
                 End If
                 objProg.lblMsg.Text = "Exporting files...  "
@@ -163,7 +165,7 @@ Partial Public Class clsFile
                                     ' The extension from the display name is added to the ID path
                                     ' to form the source path. For example, "X\FL7" with
                                     ' "Docs\r.pdf" becomes "X\FL7.pdf".
-                                    If InStr(arrFilePath(1).ToString(), ".") <> 0 Then
+                                    If InStr(arrFilePath(1).ToString().Substring(arrFilePath(1).LastIndexOf("\") + 1), ".") <> 0 Then
                                         mySocket.SendMessage(mySocket.clientsocket, "DOW5" & arrFilePath(0).ToString() & arrFilePath(1).ToString().Substring(arrFilePath(1).LastIndexOf(".")) & ">")
                                         mySocket.strSourcePhysicalPath = arrFilePath(0).ToString() & arrFilePath(1).ToString().Substring(arrFilePath(1).LastIndexOf("."))
                                     Else
@@ -217,6 +219,8 @@ Partial Public Class clsFile
                                     For u As Integer = 1 To dtb1.Rows.Count - 1 'First row is assigned for selected folder
                                         If blnBurningCancel = True Then
                                             Export = False
+                                            objProg.Close()
+                                            objProg.Dispose()
                                             Exit Function
                                         End If
                                         Dim arr(2) As String
@@ -248,9 +252,9 @@ Partial Public Class clsFile
                                                     End Try
                                                 Else
                                                     ' Under an "LC" root the path is cut at the first
-                                                    ' occurrence of the selected folder's name. For
+                                                    ' path segment equal to the selected folder's name. For
                                                     ' example, "X\Sel\b.txt" becomes "Sel\b.txt".
-                                                    arr(1) = arr(1).Substring(arr(1).IndexOf(arrPath(1).Substring(arrPath(1).LastIndexOf("\") + 1)))
+                                                    arr(1) = arr(1).Substring(("\" & arr(1)).IndexOf("\" & arrPath(1).Substring(arrPath(1).LastIndexOf("\") + 1) & "\"))
                                                 End If
                                             Else
                                                 If Not objMain.trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
@@ -262,14 +266,14 @@ Partial Public Class clsFile
                                                             If arrAllFileList(j) = objMain.gvActiveView.GetRowCellValue(arrNew(k), "Path") Then
                                                                 If k = 0 Then
                                                                     If InStr(arrPath(1).ToString(), "\") <> 0 Then
-                                                                        arr(1) = arr(1).ToString.Substring(arr(1).LastIndexOf(objMain.gvActiveView.GetRowCellValue(arrNew(k), objMain.gvActiveView.Columns("Name"))))
+                                                                        arr(1) = arr(1).ToString.Substring(arrPath(1).LastIndexOf("\") + 1)
                                                                     Else
                                                                         arr(1) = arr(1)
                                                                     End If
 
                                                                 Else
                                                                     If InStr(arrPath(1).ToString(), "\") <> 0 Then
-                                                                        arr(1) = arr(1).ToString.Substring(arr(1).LastIndexOf(objMain.gvActiveView.GetRowCellValue(arrNew(k), objMain.gvActiveView.Columns("Name"))))
+                                                                        arr(1) = arr(1).ToString.Substring(arrPath(1).LastIndexOf("\") + 1)
                                                                     Else
                                                                         arr(1) = arr(1)
                                                                     End If
@@ -309,6 +313,8 @@ Partial Public Class clsFile
                                                             ' value, False.
                                                             If (FolderBrowserDialog1.SelectedPath & "\" & arr(1).ToString()).Length > 256 Then
                                                                 XtraMessageBox.Show(objMain, Message("A99"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                                                objProg.Close()
+                                                                objProg.Dispose()
                                                                 Exit Function
                                                             End If
                                                             Directory.CreateDirectory(FolderBrowserDialog1.SelectedPath & "\" & arr(1).ToString())
