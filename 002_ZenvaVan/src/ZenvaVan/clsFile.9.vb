@@ -213,9 +213,9 @@ NextRow:
                 System.Windows.Forms.Application.DoEvents()
             Next
 
-            ' Only a cancel from the progress form stops the source deletion. Leaving the loop
-            ' through blnCancel does not.
-            If Not blnCancelUpload Then
+            ' The source is deleted only when the loop ran through every row. Any early exit
+            ' from the loop keeps the source.
+            If Not blnCancelUpload AndAlso intLoop >= dsFile.Tables("Container").Rows.Count Then
                 'Okay, delete the folder after the upload is complete, only if settings is false
                 If Not blnImport AndAlso _
                  Not blnScan AndAlso _
