@@ -69,7 +69,10 @@ Public Class clsFolderWatch
                 ' With an empty queue the upper bound is -1, giving an empty array; any copy
                 ' failure returns Nothing.
                 Dim BincableArray(htDropFileList.Count - 1) As IO.FileSystemEventArgs
-                htDropFileList.CopyTo(BincableArray)
+                For iItem As Integer = 0 To BincableArray.Length - 1
+                    Dim queued As DropFileList = htDropFileList(iItem)
+                    BincableArray(iItem) = New IO.FileSystemEventArgs(IO.WatcherChangeTypes.Created, IO.Path.GetDirectoryName(queued.SourceFilePath), IO.Path.GetFileName(queued.SourceFilePath))
+                Next
                 Return BincableArray
             Catch ex As Exception
                 Return Nothing
@@ -88,6 +91,7 @@ Public Class clsFolderWatch
 
                     fileLastModified = Fi.LastWriteTime
                     Dim iCount As Integer
+                    SyncLock htDropFileList
                     For iCount = (htDropFileList.Count - 1) To 0 Step -1
                         Dim est As DropFileList = htDropFileList(iCount)
                         If (est.SourceFilePath = e.FullPath) Then
@@ -108,6 +112,7 @@ Public Class clsFolderWatch
                             End If
                         End If
                     Next
+                    End SyncLock
                 End If
                 Fi = Nothing
             End If
@@ -158,7 +163,9 @@ Public Class clsFolderWatch
                     ' dialog.
                     strDropFile.DVFileID = frmImport.filePath(1)
                     strDropFile.DVLocation = frmImport.filePath(0)
-                    htDropFileList.Add(strDropFile)
+                    SyncLock htDropFileList
+                        htDropFileList.Add(strDropFile)
+                    End SyncLock
                 Else
                     'Move File to desktop if cancel is clicked
                     MoveFileToDesktop(e.FullPath, 0)
@@ -176,10 +183,9 @@ Public Class clsFolderWatch
     Private Function isValidFile(ByVal FullPath As String) As Boolean
         Try
             Dim sourceInfo As New IO.FileInfo(FullPath)
-            ' Attributes are compared for equality, so a file is rejected here only when its
-            ' attributes are exactly Temporary or exactly Hidden, not when these are combined with
-            ' other flags.
-            If sourceInfo.Attributes = IO.FileAttributes.Temporary Or sourceInfo.Attributes = IO.FileAttributes.Hidden Then
+            ' A file is rejected here when its attributes include Temporary or Hidden, also when
+            ' these are combined with other flags.
+            If (sourceInfo.Attributes And IO.FileAttributes.Temporary) = IO.FileAttributes.Temporary Or (sourceInfo.Attributes And IO.FileAttributes.Hidden) = IO.FileAttributes.Hidden Then
                 Return False
             End If
             ' A dropped folder is refused: the user is warned and the folder is moved to the
@@ -222,19 +228,27 @@ Public Class clsFolderWatch
                 Dim Dropfile As DropFileList
                 Dim iCount As Integer
                 For iCount = (htDropFileList.Count - 1) To 0 Step -1
-                    strDropfile = htDropFileList(iCount)
+                    SyncLock htDropFileList
+                        If iCount >= htDropFileList.Count Then Continue For
+                        strDropfile = htDropFileList(iCount)
+                    End SyncLock
                     ' A closed file is marked IsClosed and written back before the one second
                     ' wait, so a Changed event during the wait does not upload it again; it is
                     ' then recycled and dropped from the queue. The loop runs backwards because
                     ' entries are removed.
                     If IsClosed(strDropfile.SourceFilePath) Then
-                        Dropfile = htDropFileList(iCount)
-                        Dropfile.IsClosed = True
-                        htDropFileList.RemoveAt(iCount)
-                        htDropFileList.Insert(iCount, Dropfile)
-                        System.Threading.Thread.Sleep(1000)
-                        DeleteFile(strDropfile.SourceFilePath)
-                        htDropFileList.RemoveAt(iCount)
+                        SyncLock htDropFileList
+                            Dim iPos As Integer = IndexOfDropFile(strDropfile.SourceFilePath)
+                            If iPos >= 0 Then
+                                Dropfile = htDropFileList(iPos)
+                                Dropfile.IsClosed = True
+                                htDropFileList.RemoveAt(iPos)
+                                htDropFileList.Insert(iPos, Dropfile)
+                                System.Threading.Thread.Sleep(1000)
+                                DeleteFile(strDropfile.SourceFilePath)
+                                htDropFileList.RemoveAt(iPos)
+                            End If
+                        End SyncLock
                     End If
                 Next
 
@@ -243,6 +257,13 @@ Public Class clsFolderWatch
             Application.DoEvents()
         End While
     End Sub
+
+    Private Function IndexOfDropFile(ByVal sFile As String) As Integer
+        For iPos As Integer = 0 To htDropFileList.Count - 1
+            If CType(htDropFileList(iPos), DropFileList).SourceFilePath = sFile Then Return iPos
+        Next
+        Return -1
+    End Function
 
     ''' <summary>
     ''' A file counts as closed only when no window title matches its name and it can be opened with
@@ -294,14 +315,21 @@ Public Class clsFolderWatch
                     System.Threading.Thread.Sleep(1000)
                     tmpPath = (System.IO.Path.GetTempPath & "Melranex\TempWCD\" & CType(htDropFileList(inx), DropFileList).SourceFileName)
                     WaitDialogFrm("File is too long", Nothing)
+                    Dim copyTries As Short = 0
                     While True
                         Try
                             ' An IOException here means the source is still locked, so the copy is
-                            ' retried every 500 ms with no limit; any other error closes the
-                            ' dialog and goes to the outer retry.
+                            ' retried every 500 ms up to tryCountLimit times, after which the
+                            ' dialog closes and the error goes to the outer retry; any other error
+                            ' closes the dialog and goes to the outer retry.
                             My.Computer.FileSystem.CopyFile(CType(htDropFileList(inx), DropFileList).SourceFilePath, tmpPath, True)
                             Exit While
                         Catch ex As System.IO.IOException
+                            copyTries = copyTries + 1
+                            If copyTries > tryCountLimit Then
+                                WaitDialogFormClose(False)
+                                Throw
+                            End If
                             System.Threading.Thread.Sleep(500)
                         Catch ex As Exception
                             WaitDialogFormClose(False)
@@ -448,6 +476,10 @@ Public Class clsFolderWatch
             Alias "GetWindowLongA" (ByVal hwnd As Long, _
             ByVal nIndex As Long) As Long
 
+    Private Declare Function GetWindowID Lib "user32" _
+            Alias "GetWindowLongA" (ByVal hwnd As IntPtr, _
+            ByVal nIndex As Integer) As Integer
+
     'GetParent
     Public Declare Function GetParent Lib "user32" _
            (ByVal hwnd As Long) As Long
@@ -519,7 +551,7 @@ Public Class clsFolderWatch
 
             'ID ermitteln
             If (GetParent(CType(Looper, Long))) Then
-                RetVal = GetWindowLW(CType(Looper, Long), GWL_ID)
+                RetVal = GetWindowID(Looper, GWL_ID)
                 WinID = CLng("&H" & Hex(RetVal))
             Else
                 WinID = Nothing
