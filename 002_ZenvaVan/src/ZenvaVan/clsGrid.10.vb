@@ -159,12 +159,15 @@ Partial Public Class clsGrid
                             Catch ex As Exception
                                 ' CBool throws InvalidCastException when the stored
                                 ' OnDblClickCheckoutFile value is not boolean text; in that case
-                                ' the file is simply opened. Any other exception is swallowed here
-                                ' without a message.
+                                ' the file is simply opened. Any other exception is logged and
+                                ' shown when error display is on.
                                 If ex.ToString.StartsWith("System.InvalidCastException") = True Then
                                     If clsFile.FileOpen(False, "", Nothing, False) <> True Then
                                         XtraMessageBox.Show(Message("A64"), strDVTitleClient, MessageBoxButtons.OK)
                                     End If
+                                Else
+                                    WriteLog(ex.ToString)
+                                    If show_error = True Then MsgBox(ex.ToString)
                                 End If
                             End Try
 
@@ -346,6 +349,9 @@ Partial Public Class clsGrid
                                         If clsFile.FileOpen(False, "", Nothing, False) <> True Then
                                             XtraMessageBox.Show(Message("A64"), strDVTitleClient, MessageBoxButtons.OK)
                                         End If
+                                    Else
+                                        WriteLog(ex.ToString)
+                                        If show_error = True Then MsgBox(ex.ToString)
                                     End If
                                 End Try
                                 Call DefaultCursorSB()
@@ -438,7 +444,7 @@ Partial Public Class clsGrid
 
         ' Static, so the last toggled row survives between MouseMove calls. Without it every mouse
         ' move inside the same row would flip its selection again.
-        Static row As Int16
+        Static row As Integer
         Try
 
             If e.Button = Windows.Forms.MouseButtons.Left Then
