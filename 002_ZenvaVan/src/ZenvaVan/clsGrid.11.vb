@@ -98,7 +98,7 @@ Partial Public Class clsGrid
                             e.Effect = DragDropEffects.None
                             Exit Sub
                         End If
-                    ElseIf focNode.Item("Folder") = "Entire Network" Then
+                    ElseIf focNode.ParentNode.Item("Folder") = "Entire Network" Then
                         If (rowHandle < 0) Then
                             e.Effect = DragDropEffects.None
                             Exit Sub
@@ -228,7 +228,7 @@ Partial Public Class clsGrid
                             e.Effect = DragDropEffects.None
                             Exit Sub
                         End If
-                    ElseIf focNode.Item("Folder") = "Entire Network" Then
+                    ElseIf focNode.ParentNode.Item("Folder") = "Entire Network" Then
                         If (rowHandle < 0) Then
                             e.Effect = DragDropEffects.None
                             Exit Sub
