@@ -86,9 +86,10 @@ Partial Public Class clsGrid
                     Exit Sub
                 End If
 
-                ' Tree tags are compared by their first two characters, upper-cased. "mnx" and
-                ' "MN" both take the "MN" branch below.
+                ' Tree tags are compared by their first two characters, upper-cased, except the
+                ' three-letter "MWN" prefix. "mnx" and "MN" both take the "MN" branch below.
                 strTag = UCase(Mid(dragTreeNode.Tag, 1, 2))
+                If UCase(Mid(dragTreeNode.Tag, 1, 3)) = "MWN" Then strTag = "MWN"
 
                 Select Case strTag
                     Case "LC", "DV", "MWN", "DR"
@@ -103,7 +104,7 @@ Partial Public Class clsGrid
                         ElseIf dragTreeNode.Level = 2 Then                   ' Case Qualifier At Second Level
                             ' At level 2 the two network qualifier folders are refused; any other
                             ' folder name falls through to TreetoGridEffect.
-                            If dragTreeNode("Folder") = "Computer Near Me" Then
+                            If dragTreeNode("Folder") = "Computers Near Me" Then
                                 e.Effect = DragDropEffects.None
                                 Exit Sub
                             ElseIf dragTreeNode("Folder") = "Entire Network" Then
@@ -119,8 +120,8 @@ Partial Public Class clsGrid
                             End If
                         Else
                             If dragTreeNode.Level = 3 Then
-                                ' At level 3 only children of "Computer Near Me" are refused.
-                                If dragTreeNode.ParentNode("Folder") = "Computer Near Me" Then
+                                ' At level 3 only children of "Computers Near Me" are refused.
+                                If dragTreeNode.ParentNode("Folder") = "Computers Near Me" Then
                                     e.Effect = DragDropEffects.None
                                     Exit Sub
                                 Else
