@@ -61,7 +61,7 @@ Partial Public Class clsGrid
                         objMain.ProfPropWF.getFileDetailsprofiledata(strID)
                         objMain.txtBatDesc.Text = objMain.ProfPropWF.Desc
                         objMain.txtflnmwf.Text = objMain.ProfPropWF.FileName
-                        If objMain.ProfPropWF.FolderPath IsNot "" Then
+                        If objMain.ProfPropWF.FolderPath <> "" Then
                             setTreeFocusNode(objMain.ProfPropWF.FolderPath)
                             ' The last path segment, without extension, is the folder code. For
                             ' example, "A\B\1024" gives "1024".
@@ -76,7 +76,7 @@ Partial Public Class clsGrid
                             setTreeFocusNode("DV")
                             objMain.ProfPropWF.clear_PropGrid()
                         End If
-                        If Not (objMain.ProfPropWF.FolderPath = "DV") AndAlso Not (objMain.ProfPropWF.FolderPath Is "") Then
+                        If Not (objMain.ProfPropWF.FolderPath = "DV") AndAlso Not (objMain.ProfPropWF.FolderPath = "") Then
                             objMain.GetSection_Batch(objMain.ProfPropWF.FolderPath)
                         End If
 
