@@ -34,7 +34,7 @@ Partial Public Class clsGrid
 
             Dim vaultId As String = objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "ID")
             Dim vaultNameId = GetPath(vaultId, "N")
-            If vaultNameId.Split(">") Is "False" Then
+            If vaultNameId.Split(">")(0) = "False" Then
                 Exit Sub
             End If
             Dim vaultNameIdSplit() As String = vaultNameId.Split(">")
@@ -143,6 +143,7 @@ Partial Public Class clsGrid
                 If Not ithumbgdpicid = 0 Then
                     ' The copy makes the returned Bitmap separate from the GdPicture image.
                     createThumbnail_GDPIC = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(ithumbgdpicid))
+                    oGdPictureImaging.ReleaseGdPictureImage(ithumbgdpicid)
 
                 End If
                 oGdPictureImaging.ReleaseGdPictureImage(iGdPictureImageID)
