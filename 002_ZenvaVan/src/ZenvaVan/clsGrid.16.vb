@@ -154,6 +154,13 @@ Partial Public Class clsGrid
                     Dim gvInfo As GridViewInfo
                     Dim ri As GridRowInfo
 
+                    If blnthumbnail = True Then
+                        ' In the thumbnail view the focused card stands in for the row.
+                        For Each card As DevExpress.XtraGrid.Views.Layout.LayoutViewCard In CType(lvexplorer.GetViewInfo(), DevExpress.XtraGrid.Views.Layout.ViewInfo.LayoutViewInfo).VisibleCards
+                            If card.RowHandle = lvexplorer.FocusedRowHandle Then gvExplorer_MouseUp(sender, New MouseEventArgs(MouseButtons.Right, 1, card.Bounds.X + 15, card.Bounds.Y + 10, 0))
+                        Next
+                        Exit Select
+                    End If
                     gvInfo = CType(objMain.gvActiveView, GridView).GetViewInfo
 
                     ri = gvInfo.GetGridRowInfo(objMain.gvActiveView.FocusedRowHandle)
@@ -229,7 +236,8 @@ Partial Public Class clsGrid
                 For I = 0 To irow.Length - 1
                     If objMain.gvActiveView.GetRowCellValue(irow(I), objMain.gvActiveView.Columns("ID")) IsNot DBNull.Value Then
                         If StrComp(objMain.gvActiveView.GetRowCellValue(irow(I), objMain.gvActiveView.Columns("ID")), strFolderID, CompareMethod.Binary) = 0 Then
-
+                            objMain.gvActiveView.DeleteRow(irow(I))
+                            Exit For
                         End If
                     End If
                 Next
