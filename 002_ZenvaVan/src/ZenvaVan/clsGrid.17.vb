@@ -216,7 +216,7 @@ Partial Public Class clsGrid
                                 objMain.txtflnmwf.Text = objMain.ProfPropWF.FileName
 
 
-                                If objMain.ProfPropWF.FolderPath IsNot "" Then
+                                If Not String.IsNullOrEmpty(objMain.ProfPropWF.FolderPath) Then
                                     setTreeFocusNode(objMain.ProfPropWF.FolderPath)
                                     objMain.ProfPropWF.gdProfile.DataSource = objMain.ProfPropWF.dtProp
                                 Else
@@ -228,7 +228,7 @@ Partial Public Class clsGrid
                                 End If
                                 ' Sections are fetched only for a real subfolder, and before
                                 ' Sectionid is applied to the lookup.
-                                If Not objMain.ProfPropWF.FolderPath = "DV" AndAlso Not objMain.ProfPropWF.FolderPath Is "" Then
+                                If Not objMain.ProfPropWF.FolderPath = "DV" AndAlso Not objMain.ProfPropWF.FolderPath = "" Then
                                     objMain.GetSection_Batch(objMain.ProfPropWF.FolderPath)
                                 End If
                                 objMain.lkpBatSection.EditValue = objMain.ProfPropWF.Sectionid
