@@ -208,9 +208,10 @@ Partial Public Class clsGrid
                     ' The standard header is painted first and the icon is drawn over it.
                     ' e.Handled stops the default painting from covering the icon.
                     e.Painter.DrawObject(e.Info)
-                    Dim image = My.Resources.upfolder_16
-                    ' The 16x16 icon is inset 4 pixels from the header's top-left corner.
-                    e.Graphics.DrawImage(image, New Rectangle(e.Bounds.X + 4, e.Bounds.Y + 4, 16, 16))
+                    Using image = My.Resources.upfolder_16
+                        ' The 16x16 icon is inset 4 pixels from the header's top-left corner.
+                        e.Graphics.DrawImage(image, New Rectangle(e.Bounds.X + 4, e.Bounds.Y + 4, 16, 16))
+                    End Using
                     e.Handled = True
                 End If
             End If
