@@ -208,7 +208,7 @@ Partial Public Class clsGrid
                     ElseIf (dsColumnChooser.Tables(0).Rows.Count = 1 AndAlso dsColumnChooser.Tables(0).Rows(0).Item("PROPERTYID") = "TH0000") Then
                         Exit Sub
                     Else
-                        If CType(gdExplorer.DataSource, DataTable).Columns.Contains(Trim(sortString.Replace(" asc", ""))) Then
+                        If CType(gdExplorer.DataSource, DataTable).Columns.Contains(Trim(sortString.Replace(" asc", "").Replace(" desc", ""))) Then
                             CType(gvExplorer.DataSource, DataView).Table.DefaultView.Sort = "Tag," + sortString
                         Else
                             ' This only resets sortString; the view's current sort is left as it
