@@ -339,8 +339,12 @@ Partial Public Class clsGrid
                 oMc = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" + localdrives(j).Substring(0, 2) + "'")
                 ' If this throws, the loop stops and control goes to the catch, so the grid keeps
                 ' its earlier data source and no drive is listed.
-                oMc.Get()
-                dtype = oMc.Item("DriveType").ToString
+                Try
+                    oMc.Get()
+                    dtype = oMc.Item("DriveType").ToString
+                Finally
+                    oMc.Dispose()
+                End Try
                 dr = dt.NewRow()
                 dr("Name") = localdrives(j)
                 ' Only WMI drive types 3 and 4 get a Type text; every other type leaves the column
