@@ -56,6 +56,7 @@ Partial Public Class clsGrid
                 End If
             Next
         Catch ex As Exception
+            ret = False
         End Try
         Return ret
     End Function
