@@ -420,7 +420,6 @@ Partial Public Class clsGrid
                 gvExplorer.Columns("FLAGICON").VisibleIndex = 1
 
             End If
-            objDB.sqlcmd.Dispose()
         Catch ex As Exception
             ' Errors are always logged but shown to the user only when show_error is set.
             GalbeRio.ModMain.WriteLog(ex.ToString())
@@ -430,6 +429,7 @@ Partial Public Class clsGrid
 
             _List = Nothing
             _List2 = Nothing
+            If objDB.sqlcmd IsNot Nothing Then objDB.sqlcmd.Dispose()
 
         End Try
     End Sub
