@@ -331,9 +331,14 @@ Partial Public Class clsGrid
                         Dim painter As DevExpress.Utils.Drawing.ObjectPainter = CType(Me.lvexplorer, DevExpress.XtraLayout.ILayoutControl).PaintStyle.GetPainter(layoutCard)
                         ' The painter draws through this cache into the buffer. It is cleared
                         ' afterwards so the view keeps no reference to the disposed buffer.
-                        layoutCard.ViewInfo.Cache = New DevExpress.Utils.Drawing.GraphicsCache(New DevExpress.Utils.Drawing.DXPaintEventArgs(bi.Graphics, rect))
-                        painter.DrawObject(layoutCard.ViewInfo)
-                        layoutCard.ViewInfo.Cache = Nothing
+                        Using dxCache As New DevExpress.Utils.Drawing.GraphicsCache(New DevExpress.Utils.Drawing.DXPaintEventArgs(bi.Graphics, rect))
+                            Try
+                                layoutCard.ViewInfo.Cache = dxCache
+                                painter.DrawObject(layoutCard.ViewInfo)
+                            Finally
+                                layoutCard.ViewInfo.Cache = Nothing
+                            End Try
+                        End Using
 
                         'Rendering the card
                         bi.Render()
