@@ -28,6 +28,7 @@ Imports ZenvaVan.clsEditors
 Namespace ZenvaVan
 Partial Public Class clsGrid
     Public Sub gvExplorer_CellValueChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs) Handles lvexplorer.CellValueChanged, gvExplorer.CellValueChanged
+        Dim blnApplied As Boolean = False
         Try
             If blnSearchThread = False Then
                 Exit Try
@@ -91,7 +92,7 @@ Partial Public Class clsGrid
                                         gvExplorer.OptionsBehavior.Editable = False
                                         gvExplorer.OptionsSelection.InvertSelection = False
                                         gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
-                                        objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'" & "where FOLDERID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
+                                        objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'" & "where FOLDERID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
                                     End If
                                 ElseIf gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FL" Then
                                     Dim sfolderid As String
@@ -99,7 +100,9 @@ Partial Public Class clsGrid
                                     sfolderid = gvExplorer.GetRowCellValue(e.RowHandle, "Path")
 
                                     sfolderid = sfolderid.Substring(sfolderid.LastIndexOf("\") - 10, 10)
-                                    If Path.GetExtension(Trim(strNode.Replace("'", "''").ToUpper)) = "" Then
+                                    If Path.GetExtension(objMain.strOldObjName) = "" Then
+                                        strNewname = Path.GetFileNameWithoutExtension(Trim(strNode.Replace("'", "''").ToUpper))
+                                    ElseIf Path.GetExtension(Trim(strNode.Replace("'", "''").ToUpper)) <> Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                         strNewname = Trim(strNode.Replace("'", "''").ToUpper) & Path.GetExtension(objMain.strOldObjName).ToUpper
                                     Else
                                         strNewname = Trim(strNode.Replace("'", "''").ToUpper)
@@ -117,7 +120,7 @@ Partial Public Class clsGrid
                                         End If
                                     End If
                                     If Path.GetExtension(objMain.strOldObjName) <> "" Then
-                                        If Path.GetExtension(strNode.Trim) <> Path.GetExtension(objMain.strOldObjName) Then
+                                        If Path.GetExtension(strNode.Trim).ToUpper <> Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                             strNode = strNode.ToString.Trim + Path.GetExtension(objMain.strOldObjName)
                                         End If
                                     Else
@@ -126,7 +129,7 @@ Partial Public Class clsGrid
                                     gvExplorer.OptionsBehavior.Editable = False
                                     gvExplorer.OptionsSelection.InvertSelection = False
                                     gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
-                                    objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'" & " where FILEID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
+                                    objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'" & " where FILEID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
                                 ElseIf gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "DR" Then
                                     Dim sfolderid As String
                                     sfolderid = gvExplorer.GetRowCellValue(e.RowHandle, "Path")
@@ -143,6 +146,7 @@ Partial Public Class clsGrid
                                     gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
                                     objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FOLDERNAME ='" & Trim(strNode.Replace("'", "''")) & "' where folderid='" & sfolderid & "'", Nothing, Nothing, Nothing, Nothing)
                                 End If
+                                blnApplied = True
                                 AddEvent(gvExplorer.GetRowCellValue(e.RowHandle, "ID"), AuditEvent.Renamed, 2)
                                 Dim intcount As Short
                                 For intcount = 0 To objMain.tcmain.TabPages.Count - 1
@@ -156,7 +160,7 @@ Partial Public Class clsGrid
                                 If gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "DR" Or gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FD" Then
                                     Dim nodRenamed As TreeListNode
                                     nodRenamed = objMain.trvExplorer.FindNodeByFieldValue("Path", gvExplorer.GetRowCellValue(e.RowHandle, "Path"))
-                                    nodRenamed.SetValue(0, Trim(Replace(strNode, "'", "''")))
+                                    nodRenamed.SetValue(0, Trim(strNode))
                                 End If
 
 
@@ -170,6 +174,7 @@ Partial Public Class clsGrid
                                         strnewfoldername = Path.GetDirectoryName(strpath) & "\" & strNode
 
                                         System.IO.Directory.Move(strpath, strnewfoldername)
+                                        blnApplied = True
                                         gvExplorer.SetRowCellValue(e.RowHandle, "Path", strnewfoldername)
                                         gvExplorer.SetRowCellValue(e.RowHandle, "ID", strNode)
 
@@ -183,15 +188,14 @@ Partial Public Class clsGrid
                                             For intitr = 0 To objMain.tcmain.TabPages.Count - 1 'Checking all the tabs in the tabcontrol..
                                                 If objMain.tcmain.TabPages(intitr).Tag.ToString.StartsWith("<") = False Then
                                                     If objMain.tcmain.TabPages(intitr).Tag = strpath Then 'if it is found renaming the tab header.
-                                                        objMain.tcmain.TabPages(intitr).Text = Trim(Replace(strNode, "'", "''"))
+                                                        objMain.tcmain.TabPages(intitr).Text = Trim(strNode)
                                                         objMain.tcmain.TabPages(intitr).Tag = strnewfoldername
-                                                        Exit For
-                                                    ElseIf InStr(objMain.tcmain.TabPages(intitr).Tag, strpath) > 0 Then
-                                                        objMain.tcmain.TabPages(intitr).Tag = Replace(objMain.tcmain.TabPages(intitr).Tag, strpath, strnewfoldername)
+                                                    ElseIf objMain.tcmain.TabPages(intitr).Tag.ToString.StartsWith(strpath & "\") Then
+                                                        objMain.tcmain.TabPages(intitr).Tag = strnewfoldername & objMain.tcmain.TabPages(intitr).Tag.ToString.Substring(strpath.Length)
                                                     End If
                                                 End If
                                             Next
-                                            nodcurr.SetValue(0, Trim(Replace(strNode, "'", "''")))
+                                            nodcurr.SetValue(0, Trim(strNode))
                                         End If
                                     Case "c"
                                         Dim strpathoffile As String
@@ -199,7 +203,7 @@ Partial Public Class clsGrid
                                         strpathoffile = gvExplorer.GetRowCellValue(e.RowHandle, "Path")
                                         strnewfilename = Path.GetDirectoryName(strpathoffile) & "\" & strNode
                                         If Path.GetExtension(objMain.strOldObjName) <> "" Then
-                                            If Path.GetExtension(strnewfilename) <> Path.GetExtension(strpathoffile) Then
+                                            If Path.GetExtension(strnewfilename).ToUpper <> Path.GetExtension(strpathoffile).ToUpper Then
                                                 strnewfilename = strnewfilename.ToString.Trim + Path.GetExtension(strpathoffile)
                                             End If
                                         Else
@@ -208,6 +212,7 @@ Partial Public Class clsGrid
                                             gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
                                         End If
                                         File.Move(strpathoffile, strnewfilename)
+                                        blnApplied = True
                                         gvExplorer.SetRowCellValue(e.RowHandle, "Path", strnewfilename)
                                         gvExplorer.SetRowCellValue(e.RowHandle, "ID", strNode)
                                 End Select
@@ -267,7 +272,7 @@ Partial Public Class clsGrid
                                     Else
                                         lvexplorer.OptionsBehavior.Editable = False
                                         lvexplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
-                                        objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'" & "where FOLDERID='" & lvexplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
+                                        objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'" & "where FOLDERID='" & lvexplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
                                     End If
                                 ElseIf lvexplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FL" Then
                                     Dim sfolderid As String
@@ -275,7 +280,9 @@ Partial Public Class clsGrid
                                     sfolderid = lvexplorer.GetRowCellValue(e.RowHandle, "Path")
 
                                     sfolderid = sfolderid.Substring(sfolderid.LastIndexOf("\") - 10, 10)
-                                    If Path.GetExtension(Trim(strNode.Replace("'", "''").ToUpper)) = "" Then
+                                    If Path.GetExtension(objMain.strOldObjName) = "" Then
+                                        strNewname = Path.GetFileNameWithoutExtension(Trim(strNode.Replace("'", "''").ToUpper))
+                                    ElseIf Path.GetExtension(Trim(strNode.Replace("'", "''").ToUpper)) <> Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                         strNewname = Trim(strNode.Replace("'", "''").ToUpper) & Path.GetExtension(objMain.strOldObjName).ToUpper
                                     Else
                                         strNewname = Trim(strNode.Replace("'", "''").ToUpper)
@@ -292,7 +299,7 @@ Partial Public Class clsGrid
                                         End If
                                     End If
                                     If Path.GetExtension(objMain.strOldObjName) <> "" Then
-                                        If Path.GetExtension(strNode.Trim) <> Path.GetExtension(objMain.strOldObjName) Then
+                                        If Path.GetExtension(strNode.Trim).ToUpper <> Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                             strNode = strNode.ToString.Trim + Path.GetExtension(objMain.strOldObjName)
                                         End If
                                     Else
@@ -300,7 +307,7 @@ Partial Public Class clsGrid
                                     End If
                                     lvexplorer.OptionsBehavior.Editable = False
                                     lvexplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
-                                    objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy hh:mm:ss") & "'" & " where FILEID='" & lvexplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
+                                    objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNode.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'" & " where FILEID='" & lvexplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing, Nothing, Nothing)
                                 ElseIf lvexplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "DR" Then
                                     Dim sfolderid As String
                                     sfolderid = lvexplorer.GetRowCellValue(e.RowHandle, "Path")
@@ -315,6 +322,7 @@ Partial Public Class clsGrid
                                     lvexplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNode))
                                     objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FOLDERNAME ='" & Trim(strNode.Replace("'", "''")) & "' where folderid='" & sfolderid & "'", Nothing, Nothing, Nothing, Nothing)
                                 End If
+                                blnApplied = True
                                 AddEvent(lvexplorer.GetRowCellValue(e.RowHandle, "ID"), AuditEvent.Renamed, 2)
                                 Dim intcount As Short
                                 For intcount = 0 To objMain.tcmain.TabPages.Count - 1
@@ -328,7 +336,7 @@ Partial Public Class clsGrid
                                 If lvexplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "DR" Or lvexplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FD" Then
                                     Dim nodRenamed As TreeListNode
                                     nodRenamed = objMain.trvExplorer.FindNodeByFieldValue("Path", lvexplorer.GetRowCellValue(e.RowHandle, "Path"))
-                                    nodRenamed.SetValue(0, Trim(Replace(strNode, "'", "''")))
+                                    nodRenamed.SetValue(0, Trim(strNode))
                                 End If
 
 
@@ -343,6 +351,7 @@ Partial Public Class clsGrid
                                         strnewfoldername = Path.GetDirectoryName(strpath) & "\" & strNode
 
                                         System.IO.Directory.Move(strpath, strnewfoldername)
+                                        blnApplied = True
                                         lvexplorer.SetRowCellValue(e.RowHandle, "Path", strnewfoldername)
                                         lvexplorer.SetRowCellValue(e.RowHandle, "ID", strNode)
 
@@ -356,15 +365,14 @@ Partial Public Class clsGrid
                                             For intitr = 0 To objMain.tcmain.TabPages.Count - 1 'Checking all the tabs in the tabcontrol..
                                                 If objMain.tcmain.TabPages(intitr).Tag.ToString.StartsWith("<") = False Then
                                                     If objMain.tcmain.TabPages(intitr).Tag = strpath Then 'if it is found renaming the tab header.
-                                                        objMain.tcmain.TabPages(intitr).Text = Trim(Replace(strNode, "'", "''"))
+                                                        objMain.tcmain.TabPages(intitr).Text = Trim(strNode)
                                                         objMain.tcmain.TabPages(intitr).Tag = strnewfoldername
-                                                        Exit For
-                                                    ElseIf InStr(objMain.tcmain.TabPages(intitr).Tag, strpath) > 0 Then
-                                                        objMain.tcmain.TabPages(intitr).Tag = Replace(objMain.tcmain.TabPages(intitr).Tag, strpath, strnewfoldername)
+                                                    ElseIf objMain.tcmain.TabPages(intitr).Tag.ToString.StartsWith(strpath & "\") Then
+                                                        objMain.tcmain.TabPages(intitr).Tag = strnewfoldername & objMain.tcmain.TabPages(intitr).Tag.ToString.Substring(strpath.Length)
                                                     End If
                                                 End If
                                             Next
-                                            nodcurr.SetValue(0, Trim(Replace(strNode, "'", "''")))
+                                            nodcurr.SetValue(0, Trim(strNode))
                                         End If
                                     Case "c"
                                         Dim strpathoffile As String
@@ -372,7 +380,7 @@ Partial Public Class clsGrid
                                         strpathoffile = lvexplorer.GetRowCellValue(e.RowHandle, "Path")
                                         strnewfilename = Path.GetDirectoryName(strpathoffile) & "\" & strNode
                                         If Path.GetExtension(objMain.strOldObjName) <> "" Then
-                                            If Path.GetExtension(strnewfilename) <> Path.GetExtension(strpathoffile) Then
+                                            If Path.GetExtension(strnewfilename).ToUpper <> Path.GetExtension(strpathoffile).ToUpper Then
                                                 strnewfilename = strnewfilename.ToString.Trim + Path.GetExtension(strpathoffile)
                                             End If
 
@@ -383,6 +391,7 @@ Partial Public Class clsGrid
 
                                         End If
                                         File.Move(strpathoffile, strnewfilename)
+                                        blnApplied = True
                                         lvexplorer.SetRowCellValue(e.RowHandle, "Path", strnewfilename)
                                         lvexplorer.SetRowCellValue(e.RowHandle, "ID", strNode)
                                 End Select
@@ -393,6 +402,13 @@ Partial Public Class clsGrid
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
+            If Not blnApplied Then
+                If blnthumbnail = True Then
+                    lvexplorer.SetRowCellValue(e.RowHandle, "Name", Trim(objMain.strOldObjName))
+                Else
+                    gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(objMain.strOldObjName))
+                End If
+            End If
             If show_error Then MsgBox(ex.ToString)
         Finally
             blnRename = False
