@@ -104,8 +104,7 @@ Namespace ZenvaVan
         Public Function Reindexing(ByVal strPath As String, Optional ByVal blnFlg As Boolean = False) As Boolean
             Try
                 RemoveIndexing(strPath)
-                CreateIndexing(strPath)
-                Return True
+                Return CreateIndexing(strPath)
             Catch ex As Exception
                 If InStr(ex.ToString, "Access is denied.") Then
                     If blnFlg = False Then
@@ -124,8 +123,10 @@ Namespace ZenvaVan
         ''' limited to the scope of strPath. On error the function returns Nothing.
         ''' </summary>
         Public Function GetContentSearch(ByVal strSearchString As String, ByVal strPath As String, ByVal SearchPara As String) As DataSet
+            Dim ObjOleDbConnection As New OleDbConnection
+            Dim objOleDbCommand As OleDbCommand = Nothing
+            Dim objOleDbDataAdapter As OleDbDataAdapter = Nothing
             Try
-                Dim ObjOleDbConnection As New OleDbConnection
                 ' This opens the Windows Search OLE DB provider, which queries the SystemIndex
                 ' catalog with SQL-like syntax.
                 ObjOleDbConnection.ConnectionString = "provider=Search.CollatorDSO.1;EXTENDED PROPERTIES='Application=Windows';"
@@ -160,8 +161,8 @@ Namespace ZenvaVan
                     strResult = "SELECT System.ItemPathDisplay,System.ItemNameDisplay FROM SYSTEMINDEX WHERE CONTAINS('""" & EscapeQuote(strSearchString.ToString) & """') and scope ='file:" & EscapeQuote(strPath) & "'"
 
                 End If
-                Dim objOleDbCommand As New OleDbCommand(strResult, ObjOleDbConnection)
-                Dim objOleDbDataAdapter As New OleDbDataAdapter(objOleDbCommand.CommandText, ObjOleDbConnection)
+                objOleDbCommand = New OleDbCommand(strResult, ObjOleDbConnection)
+                objOleDbDataAdapter = New OleDbDataAdapter(objOleDbCommand.CommandText, ObjOleDbConnection)
 
                 Dim objDataSet As New DataSet
                 objOleDbDataAdapter.Fill(objDataSet)
@@ -172,6 +173,10 @@ Namespace ZenvaVan
                 If show_error = True Then
                     MessageBox.Show(ex.ToString)
                 End If
+            Finally
+                If objOleDbDataAdapter IsNot Nothing Then objOleDbDataAdapter.Dispose()
+                If objOleDbCommand IsNot Nothing Then objOleDbCommand.Dispose()
+                ObjOleDbConnection.Dispose()
             End Try
         End Function
 
@@ -234,11 +239,12 @@ Namespace ZenvaVan
         End Function
 
         Public Function EnableIndexService() As Boolean
+            Dim objService As System.Management.ManagementObject = Nothing
             Try
                 ' The prompt is shown only while DonotPromptIdx is False. Once the user chooses
                 ' "NO", the flag is stored and no further prompt appears.
                 If Registry.LocalMachine.OpenSubKey("Software\Melranex\TORRIVEL\Server").GetValue("DonotPromptIdx") = False Then
-                    Dim objService As New System.Management.ManagementObject("Win32_Service.Name='WSearch'")
+                    objService = New System.Management.ManagementObject("Win32_Service.Name='WSearch'")
                     objService.Get()
 
                     If objService("StartMode").ToString() = "Disabled" Then
@@ -273,6 +279,8 @@ Namespace ZenvaVan
                 End If
                 WriteLogServer(ex.ToString)
                 Return False
+            Finally
+                If objService IsNot Nothing Then objService.Dispose()
             End Try
         End Function
 
