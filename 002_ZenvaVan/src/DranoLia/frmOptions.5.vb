@@ -46,8 +46,9 @@ Partial Public Class frmOptions
                     End If
             End Select
         Catch ex As Exception
+            WriteLog(ex.ToString)
             If Show_Error Then
-
+                MsgBox(ex.ToString)
             End If
         End Try
     End Sub
@@ -181,6 +182,7 @@ Partial Public Class frmOptions
         Try
             Dim objFrmAuditeventsLogin As New frmAuditevents(1, "")
             objFrmAuditeventsLogin.ShowDialog()
+            objFrmAuditeventsLogin.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then
@@ -487,6 +489,7 @@ Partial Public Class frmOptions
                     ' "C:\Data\DVPro Data\Sub" contains "DVPro Data", so it is rejected. The match
                     ' is a substring test, so any parent path containing that name is refused.
                     If Directory.Exists(destFolRepo) Or InStr(System.IO.Path.GetDirectoryName(System.IO.Path.GetDirectoryName(destFolRepo)), System.IO.Path.GetFileName(System.IO.Path.GetDirectoryName(sourceFolRepo))) Then
+                        DefaultCursorProf()
                         DevExpress.XtraEditors.XtraMessageBox.Show(Message("CR1"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     Else
