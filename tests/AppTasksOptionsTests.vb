@@ -426,6 +426,32 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+    ' C11: a user whose designation is null opens in frmUser for editing with the rest of its row.
+    <Fact>
+    Public Sub UserWithNoDesignationOpensWithItsDetails()
+        AppDocumentsTests.Start()
+        Dim id As String = Nothing
+        Try
+            Dim f As New frmUser(1, "")
+            f.Show()
+            f.txtUser.Text = "un" & Guid.NewGuid().ToString("N").Substring(0, 8)
+            f.txtPwd.Text = "secret"
+            f.txtConPwd.Text = "secret"
+            f.txtPhone.Text = "555"
+            AppDocumentsTests.Handler(f, "cmdSave_Click")
+            id = f.urId
+            f.Dispose()
+            AppDocumentsTests.Exec("update USERMASTER set DESIGNATION = null where USERID = @p0", id)
+            Dim g As New frmUser(2, id)
+            Driving(Of Form)(Sub() g.Show(), Nothing)
+            Assert.Equal("555", g.txtPhone.Text)
+            g.Dispose()
+        Finally
+            AppDocumentsTests.Exec("delete from USERGROUP where USERID = @p0", id)
+            AppDocumentsTests.Exec("delete from USERMASTER where USERID = @p0", id)
+        End Try
+    End Sub
+
     ' C11: Options from the Tools menu: "start with Windows" writes the Run value with the S
     ' argument and clearing it empties the value.
     <Fact>
