@@ -406,4 +406,35 @@ Public Class AppIpcTests
             ipc.Dispose()
                                    End Sub)
     End Sub
+
+    ' Outlook's rule list (the client gets "@#$%" and the Outlook user): switching one of the
+    ' user's rules off leaves another user's rule of the same name on.
+    <Fact>
+    Public Sub RuleSwitchedOffOnlyForItsUser()
+        T.Start()
+        Dim ann As String = "ann" & Guid.NewGuid().ToString("N").Substring(0, 8), bob As String = "bob" & ann.Substring(3)
+        Dim id As Integer = CInt(T.Scalar("select coalesce(max(RULEID), 0) + 1 from RULEMASTER"))
+        Dim lastUser As String = olUserName
+        Try
+            For Each u As String In {ann, bob}
+                T.Exec("insert into RULEMASTER (RULEID, RULENAME, ANDOR, RULESTATUS, I_O, OLUSERNAME) values (@p0, 'Bills', '0', '1', 0, @p1)", If(u = ann, id, id + 1), u)
+            Next
+            Dim ipc As New clsIPC()
+            Acting(Sub() WindowMessages.SendCopyData(ipc, "@#$%" & ann), New Dictionary(Of String, Action(Of Form)) From {
+                       {"frmRuleFirst", Sub(f)
+                                            Dim r As frmRuleFirst = DirectCast(f, frmRuleFirst)
+                                            r.gvMain.FocusedRowHandle = 0
+                                            r.gvMain.FocusedColumn = r.gvMain.Columns(1)
+                                            T.Handler(r, "cbxEnable_Click")
+                                            r.Close()
+                                        End Sub}})
+            ipc.Dispose()
+            Dim status As Func(Of Integer, String) = Function(r) CStr(T.Scalar("select RULESTATUS from RULEMASTER where RULEID = @p0", r))
+            Assert.Equal({"0", "1"}, {status(id), status(id + 1)})
+        Finally
+            olUserName = lastUser
+            T.Exec("delete from RULEMASTER where OLUSERNAME in (@p0, @p1)", ann, bob)
+            T.Exec("delete from OUTLOOKUSERMASTER where USERNAME in (@p0, @p1)", ann, bob)
+        End Try
+    End Sub
 End Class
