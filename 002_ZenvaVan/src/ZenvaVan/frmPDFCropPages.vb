@@ -395,14 +395,14 @@ Partial Public Class frmPDFCropPages
                         End If
                     Next
                     For Each val_inserted In objAList
-                        If CInt(val_inserted.ToString) > PDFViewer.pageCount Then
+                        If Val(val_inserted.ToString) > PDFViewer.pageCount Then
                             XtraMessageBox.Show(Me, Message("A195"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             txtPages.Focus()
                             txtPages.SelectAll()
                             objAList.Clear()
                             Exit Sub
                         End If
-                        If CInt(val_inserted.ToString) <= 0 Then
+                        If Val(val_inserted.ToString) <= 0 Then
                             XtraMessageBox.Show(Me, Message("A200"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             txtPages.Focus()
                             txtPages.SelectAll()

@@ -75,7 +75,14 @@ End Sub
                         End If
                     Next
                     For Each item In arrpgno
-                        If CInt(item.ToString) > iPgCnt Then
+                        If item.ToString = "" Then
+                            XtraMessageBox.Show(Me, "Invalid page range", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            txtpgrng.Focus()
+                            txtpgrng.SelectAll()
+                            arrpgno.Clear()
+                            Exit Sub
+                        End If
+                        If Val(item.ToString) > iPgCnt Then
                             XtraMessageBox.Show(Me, Message("A195"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             txtpgrng.Focus()
                             txtpgrng.SelectAll()
@@ -103,7 +110,7 @@ End Sub
                 End If
             End If
             If rdgSplt.SelectedIndex = 1 Then
-                If spnSplit.EditValue.ToString = "" Then
+                If spnSplit.EditValue Is Nothing OrElse spnSplit.EditValue.ToString = "" Then
                     XtraMessageBox.Show(Message("A315"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     spnSplit.Focus()
                     spnSplit.SelectAll()
@@ -190,6 +197,7 @@ End Sub
 
     Private Sub btnsave_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles btnsave.ButtonClick
         Try
+            If frmopVault IsNot Nothing Then frmopVault.Dispose()
             frmopVault = New frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False, False)
             If frmopVault.ShowDialog = DialogResult.OK Then
 

@@ -72,6 +72,7 @@ Public Class frmPdfMerge
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
+            arrPgno.Clear()
             WriteLog(ex.ToString)
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
@@ -106,6 +107,8 @@ Public Class frmPdfMerge
                     End If
                     If blnFileExist = True Then
                         strfladrs = IO.Path.GetTempPath & strfilename
+                        btnfilename.Text = ""
+                        lblTlPgs.Text = "Total pages: "
                         mySocket.SendMessage(mySocket.clientsocket, "DOW5" & strFileId.ToString & ".pdf" & ">")
                         mySocket.strSourcePhysicalPath = strFileId.ToString & ".pdf"
                         ' This keeps the path from the first backslash onward. "Cab\Folder\a.pdf"

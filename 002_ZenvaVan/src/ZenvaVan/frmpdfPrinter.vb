@@ -14,7 +14,7 @@ Public Class frmpdfPrinter
             If show_error = True Then MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
         End Try
     End Sub
-    Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.ClientSizeChanged
+    Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click
         Try
             Me.DialogResult = DialogResult.Cancel
         Catch ex As Exception
