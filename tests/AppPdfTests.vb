@@ -461,6 +461,37 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
+    ' C16: in Append or Merge, a second vault pick whose PDF does not load leaves no file picked, so OK
+    ' cannot hand on that file with the first pick's name and page count.
+    <Fact>
+    Public Sub MergePickThatDoesNotLoadLeavesNoFilePicked()
+        WithFocusedPdf("first.pdf",
+            Sub(folderId, fileId, other)
+                Dim badId As String = NewPdfInFolder(folderId, "bad.pdf", 501)
+                System.IO.File.WriteAllText(StoreFile(badId), "not a pdf")
+                Dim picks As New Queue(Of String)({fileId, badId})
+                Using ans As New Answerer(), m As New frmPdfMerge(True)
+                    ans.Add(Function(f) TypeOf f Is Openvault.frmOpenvault,
+                            Sub(f)
+                                Dim ov As Openvault.frmOpenvault = DirectCast(f, Openvault.frmOpenvault)
+                                Dim id As String = picks.Dequeue()
+                                ov.arrIDPath.Clear()
+                                ov.arrNamePath.Clear()
+                                ov.arrIDPath.Add(GetPath(id, "N").Split(">"c)(0))
+                                ov.arrNamePath.Add("Accounts Payable\Pdf " & folderId & "\" & id & ".pdf")
+                                ov.DialogResult = DialogResult.OK
+                            End Sub)
+                    Invoke(m, "btnfilename_ButtonClick", Nothing, Nothing)
+                    Assert.Equal("Total pages: 3", m.lblTlPgs.Text)
+                    Invoke(m, "btnfilename_ButtonClick", Nothing, Nothing)
+                    Assert.Empty(ans.Errors)
+                    Assert.Empty(picks)
+                    Assert.Equal("", m.btnfilename.Text)
+                    Assert.Equal("Total pages: ", m.lblTlPgs.Text)
+                End Using
+            End Sub)
+    End Sub
+
     ' C16: a PDF whose owner password is another than its user password, opened with the user password,
     ' takes a rotation and a page deletion, and Check In stores them as a new version that still needs
     ' the user password.
