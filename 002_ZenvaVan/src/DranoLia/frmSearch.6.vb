@@ -57,7 +57,7 @@ Partial Public Class frmSearch
                 If strSearchPath(0).ToString = "Docsvault" OrElse InStr(strSplit(0).ToString, strSearchPath(1).ToString) <> 0 Then
                     drNew = dtSearchTab.NewRow
                     drNew.Item("Name") = objDs.Tables(0).Rows(intRow).Item("FileName")
-                    strVersion = Format(CInt(Val(objDs.Tables(0).Rows(intRow).Item(4)) / 1024), "####").ToString + " KB"
+                    strVersion = Format(CInt(Val(objDs.Tables(0).Rows(intRow).Item("FILESIZE")) / 1024), "####").ToString + " KB"
                     If strVersion < "1 KB" Then
                         drNew.Item("Display Size") = "1 KB"
                     Else
@@ -81,8 +81,8 @@ Partial Public Class frmSearch
                         drNew.Item("Icon") = GetIconIDX(strext, m_intFileIcon, False)
                     End If
                     drNew.Item("Type") = ""
-                    If objDs.Tables(0).Rows(intRow).Item(4).ToString <> "" Then
-                        drNew.Item("Size") = CDbl(objDs.Tables(0).Rows(intRow).Item(4))
+                    If objDs.Tables(0).Rows(intRow).Item("FILESIZE").ToString <> "" Then
+                        drNew.Item("Size") = CDbl(objDs.Tables(0).Rows(intRow).Item("FILESIZE"))
                     End If
                     If objDs.Tables(0).Rows(intRow).Item(0).ToString.Substring(0, 2) = "FD" Then
                         drNew.Item("Tag") = "b"
@@ -103,7 +103,7 @@ Partial Public Class frmSearch
                         drNew.Item("Picture") = objImg
                     End If
 
-                    If Not objDs.Tables(0).Rows(intRow).Item("Notes") Is Nothing Then
+                    If Not IsDBNull(objDs.Tables(0).Rows(intRow).Item("Notes")) Then
                         drNew.Item("Notes") = objDs.Tables(0).Rows(intRow).Item("Notes")
                     Else
                         drNew.Item("Notes") = ""
@@ -134,6 +134,7 @@ Partial Public Class frmSearch
                 End If
             Next
         Catch ex As Exception
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
         End Try
