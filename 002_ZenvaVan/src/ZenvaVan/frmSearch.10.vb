@@ -275,7 +275,7 @@ Partial Public Class frmSearch
                                     End If
                                 Next
                                 For i = 0 To 9
-                                    arrSearchText(j) = arrSearchText(j) & " " & i & "*" & strTempSearch.ToString.Substring(1)
+                                    arrSearchText(j) = arrSearchText(j) & " OR " & i & "*" & strTempSearch.ToString.Substring(1)
                                 Next
 
                                 arrSearchText(j) = arrSearchText(j) + " OR " + "@*" + strTempSearch.ToString.Substring(1)
@@ -311,7 +311,7 @@ Partial Public Class frmSearch
                             ' In all-words mode every leading "*" is removed instead of being
                             ' expanded. For example, "**plan" becomes "plan", which then becomes
                             ' "plan*".
-                            While arrSearchText(j).ToString.Substring(0, 1) = "*"
+                            While arrSearchText(j).ToString.StartsWith("*")
                                 If arrSearchText(j).ToString.Substring(0, 1) = "*" Then
                                     arrSearchText(j) = arrSearchText(j).Remove(0, 1)
                                 End If

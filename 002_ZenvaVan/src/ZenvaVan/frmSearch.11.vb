@@ -115,14 +115,14 @@ Partial Public Class frmSearch
                     If strSearchQuery.ToString <> "" Then
                         If strSearchQuery.ToString.StartsWith("((") Or strSearchQuery.StartsWith("(+") Then
                             ' Sizes are padded to ten digits, the width of the upper bound
-                            ' 1000000000, so range bounds compare in numeric order when compared
+                            ' 9999999999, so range bounds compare in numeric order when compared
                             ' as text. Example: 512 becomes "0000000512".
-                            strSearchQuery = strSearchQuery.ToString + " AND" + " (FILESIZE:[" + spnSize.Text.PadLeft(10, "0") + " TO 1000000000])"
+                            strSearchQuery = strSearchQuery.ToString + " AND" + " (FILESIZE:[" + spnSize.Text.PadLeft(10, "0") + " TO 9999999999])"
                         Else
-                            strSearchQuery = "(" & strSearchQuery.ToString & ") AND" + " ((FILESIZE:[" + spnSize.Text.PadLeft(10, "0") + " TO 1000000000])"
+                            strSearchQuery = "(" & strSearchQuery.ToString & ") AND" + " ((FILESIZE:[" + spnSize.Text.PadLeft(10, "0") + " TO 9999999999])"
                         End If
                     Else
-                        strSearchQuery = "+(FILESIZE:[" & spnSize.Text.PadLeft(10, "0") + " TO 1000000000])"
+                        strSearchQuery = "+(FILESIZE:[" & spnSize.Text.PadLeft(10, "0") + " TO 9999999999])"
                     End If
                 ElseIf cmbSize.Text = "At Most" Then
                     If strSearchQuery.ToString <> "" Then

@@ -196,7 +196,7 @@ Partial Class frmSearch
             ' Text containing any of these query-syntax characters is rejected before the form is
             ' hidden, so the user can still edit it. The Search tab has already been prepared
             ' above, so a rejected query still leaves that tab selected and emptied.
-            If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()-+") = True Then
+            If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()~-+") = True Then
                 XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, _
                       MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub

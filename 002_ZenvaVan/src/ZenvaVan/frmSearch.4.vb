@@ -247,7 +247,7 @@ Partial Public Class frmSearch
                                     If strSearchQuery = "" Then
                                         strSearchQuery = "%" + strsplit(i).Substring(1)
                                     Else
-                                        strSearchQuery = strSearchQuery + " Or %" + strsplit(i) + "%"
+                                        strSearchQuery = strSearchQuery + " Or %" + strsplit(i).Substring(1)
                                     End If
                                 Else
                                     If strSearchQuery = "" Then
@@ -281,7 +281,7 @@ Partial Public Class frmSearch
                                     If strSearchQuery = "" Then
                                         strSearchQuery = "%" + strsplit(j).Substring(1)
                                     Else
-                                        strSearchQuery = "%" + strSearchQuery + " And %" + strsplit(j) + "%"
+                                        strSearchQuery = strSearchQuery + " And %" + strsplit(j).Substring(1)
                                     End If
                                 Else
                                     If strSearchQuery = "" Then

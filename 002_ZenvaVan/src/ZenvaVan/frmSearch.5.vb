@@ -763,7 +763,7 @@ Partial Public Class frmSearch
                                     rowSearchTab("PageCount") = DBNull.Value
                                 End If
                                 rowSearchTab("FLAGICON") = IIf(Datasetrec.Tables("File").Rows(j).Item("FLAGIMAGE") Is DBNull.Value, -1, Datasetrec.Tables("File").Rows(j).Item("FLAGIMAGE"))
-                                If Not Datasetrec.Tables("File").Rows(j).Item("Notes") Is Nothing Then
+                                If Not IsDBNull(Datasetrec.Tables("File").Rows(j).Item("Notes")) Then
                                     rowSearchTab("Notes") = Datasetrec.Tables("File").Rows(j).Item("Notes")
                                 Else
                                     rowSearchTab("Notes") = ""

@@ -183,7 +183,7 @@ Partial Public Class frmSearch
 
 
                             End If
-                            If Not dsSearch.Tables(0).Rows(intCounter).Item("Notes") Is Nothing Then
+                            If Not IsDBNull(dsSearch.Tables(0).Rows(intCounter).Item("Notes")) Then
                                 row.Item("Notes") = dsSearch.Tables(0).Rows(intCounter).Item("Notes")
                             Else
                                 row.Item("Notes") = ""

@@ -25,10 +25,10 @@ Partial Public Class frmSearch
                 Select Case rdoOption.SelectedIndex
                     Case 0
                         strSearchText = "(upper(FileName) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FileName) LIKE '")).ToUpper & "')"
-                        strSearchFolderQuery = "(upper(FolderName) like '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderName) LIKE '")) & "')"
+                        strSearchFolderQuery = "(upper(FolderName) like '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderName) LIKE '")).ToUpper & "')"
                     Case 1
                         strSearchText = "(upper(FileName) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FileName) LIKE '")).ToUpper & "')"
-                        strSearchFolderQuery = "(upper(FolderName) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FolderName) LIKE '")) & "')"
+                        strSearchFolderQuery = "(upper(FolderName) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FolderName) LIKE '")).ToUpper & "')"
                     Case 2
                         strSearchText = "(upper(FileName) LIKE '" & Trim(strCond.ToString.ToUpper) & "')"
                         strSearchFolderQuery = "( upper(FolderName) LIKE '" & Trim(strCond.ToString.ToUpper) & "')"
@@ -39,7 +39,7 @@ Partial Public Class frmSearch
                     Select Case rdoOption.SelectedIndex
                         Case 0
                             strSearchText = strSearchText.Trim & " OR (upper(FileDesc) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FileDesc) LIKE '")).ToUpper & "')"
-                            strSearchFolderQuery = strSearchFolderQuery.Trim & " OR (upper(FolderDesc) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderDesc) LIKE '")) & "')"
+                            strSearchFolderQuery = strSearchFolderQuery.Trim & " OR (upper(FolderDesc) LIKE '" & Trim(strCond.Replace(" Or ", "' Or upper(FolderDesc) LIKE '")).ToUpper & "')"
                         Case 1
                             strSearchText = strSearchText.Trim & " OR (upper(FileDesc) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FileDesc) LIKE'")).ToUpper & "')"
                             strSearchFolderQuery = strSearchFolderQuery.Trim & " OR (upper(FolderDesc) LIKE '" & Trim(strCond.Replace(" And ", "' And upper(FolderDesc) LIKE '")).ToUpper & "')"
@@ -61,7 +61,7 @@ Partial Public Class frmSearch
                     End Select
                 End If
             End If
-            If ChkAnnotation.Checked = True Then
+            If ChkAnnotation.Checked = True And strCond <> "" Then
                 If strSearchText = "" Then
                     Select Case rdoOption.SelectedIndex
                         Case 0
@@ -199,7 +199,7 @@ Partial Public Class frmSearch
             strSearchTextForVN = strSearchText
 
             If cbkflag.Checked = True Then
-                If Not strFlagName Is Nothing OrElse strFlagName <> "" Then
+                If Not strFlagName Is Nothing AndAlso strFlagName <> "" Then
                     If strSearchText.ToString() <> "" Then
                         strSearchText = strSearchText.ToString() & " AND (FLGNAME = '" & strFlagName & "')"
                     Else

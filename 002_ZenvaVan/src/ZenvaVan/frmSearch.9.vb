@@ -250,7 +250,7 @@ Partial Public Class frmSearch
                             dr.Item("ID") = ds.Tables(0).Rows(k).Item("FileId")
                             dr.Item("thumbnail") = ds.Tables(0).Rows(k).Item("thumbnail")
 
-                            If ds.Tables(0).Rows(k).Item("Notes") IsNot Nothing Then
+                            If Not IsDBNull(ds.Tables(0).Rows(k).Item("Notes")) Then
                                 dr.Item("Notes") = ds.Tables(0).Rows(k).Item("Notes")
                             Else
                                 dr.Item("Notes") = ""
