@@ -259,7 +259,7 @@ Label2:             img = New Bitmap(lwidth, lheight)
                         bm.RotateFlip(RotateFlipType.Rotate270FlipNone) '270
                     End If
 
-                ElseIf ext = ".tif" Or ext = ".tiff" Then
+                ElseIf ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                     If introtate > 0 Then
                         Dim dibhand, rotator As IntPtr
                         dibhand = getimage()
@@ -498,7 +498,7 @@ Label1:         img = New Bitmap(lwidth, lheight)
                 ElseIf introtate = 3 Then
                     bm.RotateFlip(RotateFlipType.Rotate270FlipNone) '270
                 End If
-            ElseIf ext = ".tif" Or ext = ".tiff" Then
+            ElseIf ext.ToLower = ".tif" Or ext.ToLower = ".tiff" Then
                 Dim dibhand As IntPtr
 
                 If introtate > 0 Then

@@ -519,7 +519,7 @@ Public Class frmPDFViewer
 
                     ext = Path.GetExtension(arr1(1))
                     Dim shareflnm As String
-                    If strflid.Length > 10 AndAlso Not InStr(strflid, "\", CompareMethod.Binary) Then
+                    If strflid.Length > 10 AndAlso InStr(strflid, "\", CompareMethod.Binary) = 0 Then
                         shareflnm = (arr1(0).Substring(0, arr1(0).LastIndexOf("\") + 1) & strflid & ext)
                     Else
                         shareflnm = arr1(0) & ext

@@ -234,20 +234,22 @@ Public Class frmRecyclebin
             If intResult = 0 Then
                 ' Sizes are stored as text such as "12 KB"; removing the last three characters
                 ' leaves "12". Folder sizes are blank and compare as 0 under Val.
-                If InStr(e.Value1, "KB") > 0 Then
+                If InStr(Convert.ToString(e.Value1), "KB") > 0 Then
                     str1 = e.Value1.ToString.Substring(0, e.Value1.ToString.Length - 3)
                 Else
-                    str1 = e.Value1
+                    str1 = Convert.ToString(e.Value1)
                 End If
-                If InStr(e.Value2, "KB") > 0 Then
+                If InStr(Convert.ToString(e.Value2), "KB") > 0 Then
                     str2 = e.Value2.ToString.Substring(0, e.Value2.ToString.Length - 3)
                 Else
-                    str2 = e.Value2
+                    str2 = Convert.ToString(e.Value2)
                 End If
                 If e.Column.FieldName = "FILESIZE" Then
                     ' Val gives a numeric compare, so "9 KB" sorts before "10 KB", which a string
                     ' compare would reverse.
                     intResult = System.Collections.Comparer.Default.Compare(Val(str1), Val(str2))
+                ElseIf e.Column.FieldName = "DELETEDDATE" Then
+                    intResult = System.Collections.Comparer.Default.Compare(e.Value1, e.Value2)
                 Else
                     intResult = System.Collections.Comparer.Default.Compare(str1, str2)
                 End If
@@ -450,6 +452,9 @@ Public Class frmRecyclebin
             WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
             gdRecyclebin.Enabled = True
+            DefaultCursorSB()
+            cmdCancel.Enabled = True
+            EnableDisable(gvRecyclebin.SelectedRowsCount > 0)
         End Try
     End Sub
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
@@ -489,6 +494,8 @@ Public Class frmRecyclebin
                     DefaultCursorSB()
                     objMain.SetRecyclebinIcon()
                     objMain.RefreshTree(objMain.trvExplorer.FocusedNode.RootNode)
+                Else
+                    DefaultCursorSB()
                 End If
 
             End If

@@ -190,7 +190,7 @@ Public Class frmReminder
             arrColMarkDone.Add("tasktype")
             arrColMarkDone.Add("taskid")
             arrColMarkDone.Add("Recurrence")
-            arrColMarkDoneValue.Add("Personal")
+            arrColMarkDoneValue.Add(IIf(strTaskId.Substring(0, 2) = "TR", "Task Out", "Personal"))
             ' The matching reminder copy is removed so it cannot pop up again.
             If strTaskId.Substring(0, 2) = "TR" Then
                 arrColMarkDoneValue.Add(Replace(strTaskId, "TR", "RS"))
