@@ -452,6 +452,33 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+    ' C10: a task's document checked out from the task form's menu (miCheckOut) while "do not show
+    ' the check-out dialog" is set (ShowCheckoutForm True): it is checked out with the stored
+    ' options, and no dialog opens.
+    <Fact>
+    Public Sub TaskFormChecksOutWithTheStoredOptions()
+        AppDocumentsTests.Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t10c" & Guid.NewGuid().ToString("N"))
+        Try
+            cab = AppDocumentsTests.NewCabinet("T10 checkout " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            AppDocumentsTests.ImportInto(AppDocumentsTests.TreePath(cab(1)), AppDocumentsTests.SourceFiles(dir))
+            Dim one As String = AppDocumentsTests.FileId(cab(1), "one.txt")
+            AppDocumentsTests.UseCheckoutFolder(dir & "out")
+            Dim t As New frmTask("Personal", one)
+            t.Show()
+            t.lbDocuments.SelectedIndex = 0
+            Assert.Empty(AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(t, "miCheckOut_ItemClick")))
+            t.Dispose()
+            Assert.Equal("1" & strUserId, CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG || coalesce(CHECKOUTBY, '') from CONTAINER where FILEID = @p0", one)))
+        Finally
+            If cab IsNot Nothing Then AppDocumentsTests.RemoveCabinet(cab(0))
+            For Each d As String In {dir, dir & "out"}
+                If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+            Next
+        End Try
+    End Sub
+
     ' C11: Options from the Tools menu: "start with Windows" writes the Run value with the S
     ' argument and clearing it empties the value.
     <Fact>
