@@ -71,14 +71,13 @@ Public Class ClsIndexing
         End Try
     End Function
     ''' <summary>
-    ''' Returns True whenever no exception escapes. The False results of RemoveIndexing and
-    ''' CreateIndexing are not passed on. blnFlg suppresses the access-denied warning.
+    ''' Returns the result of CreateIndexing; the False result of RemoveIndexing is not passed
+    ''' on. blnFlg suppresses the access-denied warning.
     ''' </summary>
     Public Function Reindexing(ByVal strPath As String, Optional ByVal blnFlg As Boolean = False) As Boolean
         Try
             RemoveIndexing(strPath)
-            CreateIndexing(strPath)
-            Return True
+            Return CreateIndexing(strPath)
         Catch ex As Exception
             If InStr(ex.ToString, "Access is denied.") <> 0 AndAlso Not blnFlg Then
                 XtraMessageBox.Show(Message("A217"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)

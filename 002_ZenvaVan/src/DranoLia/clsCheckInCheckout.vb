@@ -523,7 +523,9 @@ Public Class clsCheckInCheckout
                 Else
                     objMain.gvActiveView.SetRowCellValue(intRowIndex, "Thumbnail", DBNull.Value)
                     objMain.gvActiveView.SetRowCellValue(intRowIndex, "Picture", DBNull.Value)
-                    Dim dtRowTable As DataRow = objMain.ActiveTable.Rows(objMain.gvActiveView.FocusedRowHandle)
+                    If objMain.gvActiveView.FocusedRowHandle >= 0 AndAlso objMain.gvActiveView.FocusedRowHandle < objMain.ActiveTable.Rows.Count Then
+                        Dim dtRowTable As DataRow = objMain.ActiveTable.Rows(objMain.gvActiveView.FocusedRowHandle)
+                    End If
                 End If
 
                 If blnBeginTrans Then

@@ -111,8 +111,7 @@ Partial Public Class frmMain
                 ' Rows with an empty ID are skipped.
                 If objMain.gvActiveView.GetRowCellValue(strfileId(j), objMain.gvActiveView.Columns("ID")).ToString <> "" Then
                     ' If several flags share this name, the last row read wins. If none match,
-                    ' flagId stays Nothing and the insert raises. The Catch logs it, and rows
-                    ' already done keep their new flag.
+                    ' flagId stays Nothing and the row is skipped, keeping its flag.
                     dtrdr = objDB.cmdExecuteReader("select FLAGID,FLAGIMAGEID from FLAGMASTER where FLGNAME ='" & e.Item.Caption.Replace("'", "''") & "'")
 
                     While (dtrdr.Read())
@@ -120,6 +119,7 @@ Partial Public Class frmMain
                         flgImageId = dtrdr.Item("FLAGIMAGEID")
                     End While
                     dtrdr.Close()
+                    If flagId Is Nothing Then Continue For
 
 
                     ' Delete-then-insert keeps one flag per item. "DR" rows are keyed by Path in

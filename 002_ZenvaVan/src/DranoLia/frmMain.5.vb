@@ -470,7 +470,7 @@ skip:
             ' tbtnExplorer_ItemClick and the "<" prefix checks rely on this exact Tag.
             tbTabPage.Tag = "<New Tab>"
             lblTabPageBlank.TextAlign = ContentAlignment.MiddleCenter
-            lblTabPageBlank.Font = New Font(MyBase.Font.ToString, 10, FontStyle.Regular, GraphicsUnit.Point)
+            lblTabPageBlank.Font = New Font(MyBase.Font.Name, 10, FontStyle.Regular, GraphicsUnit.Point)
             lblTabPageBlank.Dock = DockStyle.Fill
             lblTabPageBlank.Text = "Select a cabinet/folder in the folder-tree list on the left to view its contents in this tab. You can also start a new search or view tasks by clicking on the appropriate icons above"
             tbTabPage.Controls.Add(lblTabPageBlank)
