@@ -1155,7 +1155,7 @@ Public Class frmAddFileFolder
             ' The cell is set to the typed text directly, because the lookup's value member is the
             ' text column.
             gvProp.SetRowCellValue(gvProp.FocusedRowHandle, gvProp.FocusedColumn, e.DisplayValue)
-            edit.EditValue = edit.Properties.GetDataSourceRowByDisplayValue(e.DisplayValue)
+            edit.EditValue = e.DisplayValue
             ' Handled tells the editor the new value was accepted.
             e.Handled = True
 

@@ -389,7 +389,7 @@ Partial Public Class frmEditCabinetFolder
             ' AcceptChanges marks the new row Unchanged rather than Added.
             table.AcceptChanges()
             gvProfile.SetRowCellValue(gvProfile.FocusedRowHandle, gvProfile.FocusedColumn, e.DisplayValue)
-            lookupEdit.EditValue = lookupEdit.Properties.GetDataSourceRowByDisplayValue(e.DisplayValue)
+            lookupEdit.EditValue = e.DisplayValue
             ' Handled tells the editor the new value was dealt with here.
             e.Handled = True
 

@@ -58,7 +58,10 @@ Namespace ZenvaVan
                     ' A list with no items gives a zero-length array. Any failure while copying
                     ' returns Nothing.
                     Dim PendingTasks(htDropFileList.Count - 1) As IO.FileSystemEventArgs
-                    htDropFileList.CopyTo(PendingTasks)
+                    For iItem As Integer = 0 To PendingTasks.Length - 1
+                        Dim queued As DropFileList = htDropFileList(iItem)
+                        PendingTasks(iItem) = New IO.FileSystemEventArgs(IO.WatcherChangeTypes.Created, IO.Path.GetDirectoryName(queued.SourceFilePath), IO.Path.GetFileName(queued.SourceFilePath))
+                    Next
                     Return PendingTasks
                 Catch ex As Exception
                     Return Nothing
@@ -147,7 +150,7 @@ Namespace ZenvaVan
                 'CHECK FOR EXTENSION FIRST
                 If IO.Path.GetExtension(FullPath).ToString.ToLower.StartsWith(".pdf") = False Then
                     Return False
-                ElseIf objFileInfo.Attributes = FileAttributes.Temporary Or objFileInfo.Attributes = FileAttributes.Hidden Then
+                ElseIf (objFileInfo.Attributes And FileAttributes.Temporary) = FileAttributes.Temporary Or (objFileInfo.Attributes And FileAttributes.Hidden) = FileAttributes.Hidden Then
                     Return False
                 ElseIf objFileInfo.Attributes = (FileAttributes.Directory Or FileAttributes.NotContentIndexed) Or _
                     objFileInfo.Attributes = FileAttributes.Directory Then

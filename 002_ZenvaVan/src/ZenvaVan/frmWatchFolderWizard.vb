@@ -519,7 +519,7 @@ Public Class frmWatchFolderWizard
             dsource.Rows.Add(drv)
             dsource.AcceptChanges()
             gvProperty.SetRowCellValue(gvProperty.FocusedRowHandle, gvProperty.FocusedColumn, e.DisplayValue)
-            edit.EditValue = edit.Properties.GetDataSourceRowByDisplayValue(e.DisplayValue)
+            edit.EditValue = e.DisplayValue
             e.Handled = True
 
         Catch ex As Exception
