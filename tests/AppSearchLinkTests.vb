@@ -113,6 +113,11 @@ Public Class AppSearchLinkTests
             objMain.popupClearFlag.PerformClick()
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from FLAGASSIGN where FILEID = @p0", f2)))
             Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from FLAGASSIGN where FILEID = @p0", f1)))
+            ' A flag item whose flag is gone from FLAGMASTER since the menu was built: f1 keeps its flag.
+            item.Caption = flagName & " gone"
+            SelectRows(f1)
+            item.PerformClick()
+            Assert.Equal(flagId, CStr(AppDocumentsTests.Scalar("select FLAGID from FLAGASSIGN where FILEID = @p0", f1)))
         Finally
             AppDocumentsTests.Exec("delete from FLAGASSIGN where FLAGID in (select FLAGID from FLAGMASTER where FLGNAME = @p0)", flagName)
             AppDocumentsTests.Exec("delete from FLAGMASTER where FLGNAME = @p0", flagName)
@@ -220,6 +225,15 @@ Public Class AppSearchLinkTests
             blnClickOnGrid = False
             AppDocumentsTests.Answering(Sub() objMain.popupSaveSearchDelete.PerformClick(), DialogResult.Yes)
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from SAVESEARCH where SSNO = @p0", ssno)))
+            ' A later word starting with a star is a wildcard: "*<token>.txt" finds the file ending so.
+            OpenFolder(cab(0), cab(1))
+            objMain.popSearchTree.PerformClick()
+            frm = OpenSearchForm()
+            frm.cbkFileName.Checked = True
+            frm.rdoOption.SelectedIndex = 0
+            frm.txtSearchText.Text = "nomatch *" & token & ".txt"
+            Assert.Empty(AppDocumentsTests.Answering(Sub() frm.cmdSearch_Click(Nothing, EventArgs.Empty)))
+            Assert.Equal(New List(Of String) From {f2}, GridIds())
         Finally
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If TypeOf f Is frmSearch Then f.Dispose()
