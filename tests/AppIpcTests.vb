@@ -437,4 +437,22 @@ Public Class AppIpcTests
             T.Exec("delete from OUTLOOKUSERMASTER where USERNAME in (@p0, @p1)", ann, bob)
         End Try
     End Sub
+
+    ' Office's check-in as a new version while no grid row has the focus: the version is kept and
+    ' the file is checked in.
+    <Fact>
+    Public Sub CheckInWithNoFocusedRow()
+        WithVaultFile("Nofocus.docx", Sub(cabName, cabId, id, dir)
+                                          Dim ipc As New clsIPC()
+                                          WindowMessages.SendCopyData(ipc, "ADCO?Check out File Path?12?" & id & "??ZENVAVAN_TO_WORD")
+                                          Dim out As String = Sent(ipc.clsSendAddinsIPC).Split("|"c)(2)
+                                          IO.File.WriteAllText(out, "edited in Word")
+                                          T.OpenFolder(cabId, id)
+                                          objMain.gvActiveView.FocusedRowHandle = DevExpress.XtraGrid.GridControl.InvalidRowHandle
+                                          Acting(Sub() WindowMessages.SendCopyData(ipc, "ADCI?" & out & "?" & id & "?SV?ZENVAVAN_TO_WORD"), New Dictionary(Of String, Action(Of Form)) From {{"frmCheckin_new", AddressOf CheckInAsNewVersion}})
+                                          Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                                          Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
+                                          ipc.Dispose()
+                                      End Sub)
+    End Sub
 End Class
