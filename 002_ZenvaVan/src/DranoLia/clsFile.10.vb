@@ -58,7 +58,7 @@ Partial Public Class clsFile
                 If blnCreateVersion = False Then
                     objDB.cmdExecuteNonQuery("Delete from FlagAssign where fileid = '" & strMaxFileID & "'", Nothing, Nothing)
                 End If
-            ElseIf (blnDragOrCopy AndAlso blnFlagDragCopy) OrElse (strCutorCopy = "Copy") Then
+            ElseIf (blnDragOrCopy AndAlso blnFlagDragCopy) OrElse (Not blnDragOrCopy AndAlso strCutorCopy = "Copy") Then
                 Copy_Version(dsFile.Tables("Container").Rows(intFileIndex)("SFilePath"), strDestPath & "\" & strMaxFileID, intFileIndex, CurrentVnotes, CStr(datedate))
                 AddEvent(myfoldid, AuditEvent.FileCopied, False)
                 If blnCreateVersion = False Then

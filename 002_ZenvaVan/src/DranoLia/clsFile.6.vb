@@ -325,9 +325,9 @@ Partial Public Class clsFile
 
                                                 End Try
                                             Else
-                                                ' Under the LC root the path is cut from the first
-                                                ' occurrence of the folder's own name.
-                                                str(1) = str(1).Substring(str(1).IndexOf(arrChildItems(1).Substring(arrChildItems(1).LastIndexOf("\") + 1)))
+                                                ' Under the LC root the path is cut at the first
+                                                ' path segment equal to the folder's own name.
+                                                str(1) = str(1).Substring(("\" & str(1)).IndexOf("\" & arrChildItems(1).Substring(arrChildItems(1).LastIndexOf("\") + 1) & "\"))
                                             End If
                                         Else
                                             If objMain.trvExplorer.FocusedNode.RootNode.Tag <> "LC" Then
@@ -335,19 +335,19 @@ Partial Public Class clsFile
                                                     RowSelected = objMain.gvActiveView.GetSelectedRows()
                                                     For rowcount = 0 To RowSelected.Length - 1
                                                         ' The current item is matched to a selected row by
-                                                        ' Path, and the target path is cut from the last
-                                                        ' occurrence of that row's Name.
+                                                        ' Path, and the target path is cut after the
+                                                        ' folder's parent prefix.
                                                         If arrNew(j) = objMain.gvActiveView.GetRowCellValue(RowSelected(rowcount), "Path") Then
                                                             If rowcount = 0 Then
                                                                 If InStr(arrChildItems(1).ToString, "\") Then
-                                                                    str(1) = str(1).ToString.Substring(str(1).LastIndexOf(objMain.gvActiveView.GetRowCellValue(RowSelected(rowcount), objMain.gvActiveView.Columns("Name"))))
+                                                                    str(1) = str(1).ToString.Substring(arrChildItems(1).LastIndexOf("\") + 1)
                                                                 Else
                                                                     str(1) = str(1)
                                                                 End If
                                                                 Exit For
                                                             Else
                                                                 If InStr(arrChildItems(1).ToString, "\") Then
-                                                                    str(1) = str(1).ToString.Substring(str(1).LastIndexOf(objMain.gvActiveView.GetRowCellValue(RowSelected(rowcount), objMain.gvActiveView.Columns("Name"))))
+                                                                    str(1) = str(1).ToString.Substring(arrChildItems(1).LastIndexOf("\") + 1)
                                                                 Else
                                                                     str(1) = str(1)
                                                                 End If

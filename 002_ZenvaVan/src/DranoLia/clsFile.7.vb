@@ -296,8 +296,8 @@ Partial Public Class clsFile
 
                                                 ' InStr with CompareMethod.Text is a
                                                 ' case-insensitive substring test. A result of zero
-                                                ' means the next row is outside the current folder.
-                                                If InStr(dsFile.Tables("Container").Rows(intcntI + 1).Item("SFilePath"), frmImport.arrImpFilesFolders.Item(0), CompareMethod.Text) <= 0 Then
+                                                ' means the next row does not lie under the current folder.
+                                                If InStr(dsFile.Tables("Container").Rows(intcntI + 1).Item("SFilePath"), frmImport.arrImpFilesFolders.Item(0).ToString.TrimEnd("\"c) & "\", CompareMethod.Text) <= 0 Then
 
                                                     ' A blank path in the next row keeps the folder
                                                     ' entry queued.

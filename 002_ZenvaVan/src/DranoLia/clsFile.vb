@@ -80,10 +80,9 @@ Partial Public Class clsFile
                             If objMain.gvActiveView.GetRowCellValue(selRows(indx), objMain.gvActiveView.Columns("LinkTo")).ToString.Length > 0 Then
                                 strExt = objMain.gvActiveView.GetRowCellValue(selRows(indx), objMain.gvActiveView.Columns("Name")).ToString
                                 ' Drops the shortcut's own extension and keeps the one before it,
-                                ' so "Report.docx.lnk" gives ".docx". A name without a dot makes
-                                ' Substring throw, which ends the whole loop through the outer
-                                ' Catch.
-                                strExt = strExt.Substring(0, strExt.LastIndexOf("."))
+                                ' so "Report.docx.lnk" gives ".docx". A name without a dot gives
+                                ' no extension.
+                                If InStr(strExt, ".") Then strExt = strExt.Substring(0, strExt.LastIndexOf("."))
                                 If InStr(strExt, ".") Then
                                     strExt = strExt.Substring(strExt.LastIndexOf("."))
                                 Else

@@ -213,7 +213,7 @@ Partial Public Class clsFile
                     strFileFolder = System.IO.Path.GetFileNameWithoutExtension(strFileFolder)
                     ' A drag with blnFlagDragCopy set, or a Copy command, copies. A drag without
                     ' the flag, or a Cut command, moves.
-                    If (blnDragOrCopy = True AndAlso blnFlagDragCopy = True) OrElse (strCutorCopy IsNot Nothing AndAlso strCutorCopy.ToUpper = "COPY") Then
+                    If (blnDragOrCopy = True AndAlso blnFlagDragCopy = True) OrElse (blnDragOrCopy = False AndAlso strCutorCopy IsNot Nothing AndAlso strCutorCopy.ToUpper = "COPY") Then
                         'COPY
                         If Copy_Version(dsFile.Tables("Container").Rows(intFileIndex).Item("SFilePath"), strDestPath & "\" & strMaxFileID, intFileIndex, "", "") = False Then
                             XtraMessageBox.Show(Message("A154"))
