@@ -501,6 +501,19 @@ Public Class AppSearchLinkTests
                                               Assert.False(f.cmdBurn.Enabled)
                                           End Sub, Sub() objMain.miArchiveCDDVD.PerformClick())
             Assert.True(seenArchive)
+            ' The burn's first step (StartCdburning: clsFile.Export of the chosen rows' paths) keeps a
+            ' folder's subfolders under it, one whose name holds the folder's name too.
+            AppDocumentsTests.NewFolder(cab(1), "Sub")
+            Dim subId As String = CStr(AppDocumentsTests.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
+            AppDocumentsTests.NewFolder(subId, "SubX")
+            OpenFolder(cab(0), cab(1))
+            SelectRows(subId)
+            blnClickOnGrid = True
+            blnShowProgresbar = False
+            Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), "c18" & Guid.NewGuid().ToString("N"))
+            clsFile.Export(New String() {CStr(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.GetSelectedRows()(0), "Path"))}, dest, True)
+            Assert.True(IO.Directory.Exists(IO.Path.Combine(dest, "Sub", "SubX")))
+            IO.Directory.Delete(dest, True)
         Finally
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
