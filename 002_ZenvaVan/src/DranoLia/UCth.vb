@@ -847,9 +847,11 @@ Public Class UCth
                             FLID = FLID.Substring(FLID.LastIndexOf("\") - 10, 10)
                             Dim tmpName As String
                             ' The duplicate check compares upper-case names with quotes already
-                            ' doubled, and adds the old extension when the new name has none, so
-                            ' renaming "a.pdf" to "b" is checked as "B.PDF".
-                            If System.IO.Path.GetExtension(Trim(Strname.Replace("'", "''").ToUpper)) = "" Then
+                            ' doubled, in the form the name is saved in, so renaming "a.pdf" to
+                            ' "b" is checked as "B.PDF".
+                            If System.IO.Path.GetExtension(objMain.strOldObjName) = "" Then
+                                tmpName = Trim(System.IO.Path.GetFileNameWithoutExtension(Strname.Trim).Replace("'", "''").ToUpper)
+                            ElseIf System.IO.Path.GetExtension(Strname.Trim).ToUpper <> System.IO.Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                 tmpName = Trim(Strname.Replace("'", "''").ToUpper) & System.IO.Path.GetExtension(objMain.strOldObjName).ToUpper
                             Else
                                 tmpName = Trim(Strname.Replace("'", "''").ToUpper)
@@ -869,7 +871,7 @@ Public Class UCth
                                 ' The old extension is kept by appending it, so renaming
                                 ' "report.pdf" to "report.txt" saves "report.txt.pdf". If the old
                                 ' name had no extension, any extension typed is dropped.
-                                If System.IO.Path.GetExtension(Strname.Trim) <> System.IO.Path.GetExtension(objMain.strOldObjName) Then
+                                If System.IO.Path.GetExtension(Strname.Trim).ToUpper <> System.IO.Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                     Strname = Strname.ToString.Trim & System.IO.Path.GetExtension(objMain.strOldObjName)
                                 End If
                             Else
@@ -931,7 +933,7 @@ Public Class UCth
                                 If System.IO.Path.GetExtension(objMain.strOldObjName) <> "" Then
                                     ' Local files follow the same extension rule as stored files,
                                     ' with the extension read from the source path.
-                                    If System.IO.Path.GetExtension(desFile) <> System.IO.Path.GetExtension(strSource) Then
+                                    If System.IO.Path.GetExtension(desFile).ToUpper <> System.IO.Path.GetExtension(strSource).ToUpper Then
                                         desFile = desFile.ToString.Trim & System.IO.Path.GetExtension(strSource)
                                     End If
                                 Else

@@ -218,6 +218,8 @@ Partial Public Class clsGrid
                     ' Rows whose ID is DBNull are skipped.
                     If Not objMain.gvActiveView.GetRowCellValue(strFullString(lngCount), objMain.gvActiveView.Columns("ID")) Is System.DBNull.Value Then
                         If StrComp(objMain.gvActiveView.GetRowCellValue(strFullString(lngCount), objMain.gvActiveView.Columns("ID")), strFolderID) = 0 Then
+                            objMain.gvActiveView.DeleteRow(strFullString(lngCount))
+                            Exit For
                         End If
                     End If
                 Next

@@ -328,8 +328,12 @@ Partial Public Class clsGrid
             For intI = 0 To Letters.Length - 1
                 ' WMI's deviceid key has no trailing backslash, so "C:\" is cut to "C:".
                 TheHardDisk = New System.Management.ManagementObject("win32_logicaldisk.deviceid='" & Letters(intI).Substring(0, 2) & "'")
-                TheHardDisk.Get()
-                DriveName = TheHardDisk("DriveType").ToString()
+                Try
+                    TheHardDisk.Get()
+                    DriveName = TheHardDisk("DriveType").ToString()
+                Finally
+                    TheHardDisk.Dispose()
+                End Try
                 newrow = tbl.NewRow()
                 newrow("Name") = Letters(intI)
                 ' Only DriveType 3 and 4 fill the Type column. Every other value leaves Type null.

@@ -363,6 +363,11 @@ Partial Public Class clsGrid
 
                                                     XtraMessageBox.Show(Message("A64"), strDVTitle.ToString, MessageBoxButtons.OK)
                                                 End If
+                                            Else
+                                                WriteLog(expi.ToString)
+                                                If Show_Error = True Then
+                                                    MsgBox(expi.ToString)
+                                                End If
                                             End If
                                         End Try
                                         DefaultCursorProf()
@@ -440,7 +445,7 @@ Partial Public Class clsGrid
     Private Sub gdExplorer_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gdExplorer.MouseMove
 		' Static, so it keeps the last toggled row between move events. Moving within one row
 		' toggles it only once.
-		Static v As Short
+		Static v As Integer
 		Dim r As Rectangle
 
 		Dim info As GridHitInfo

@@ -114,13 +114,14 @@ Partial Public Class clsGrid
                         Return
                     End If
 
-                    ' Folders under "Computers Near Me" or under an MWN node need a target row.
+                    ' Folders under "Computers Near Me", "Entire Network" or an MWN node need a target
+                    ' row.
                     If focNode.ParentNode("Folder") = "Computers Near Me" Then
                         If rowHandle < 0 Then
                             e.Effect = DragDropEffects.None
                             Return
                         End If
-                    ElseIf focNode("Folder") = "Entire Network" Then
+                    ElseIf focNode.ParentNode("Folder") = "Entire Network" Then
                         If rowHandle < 0 Then
                             e.Effect = DragDropEffects.None
                             Return
@@ -269,7 +270,7 @@ Partial Public Class clsGrid
                             e.Effect = DragDropEffects.None
                             Return
                         End If
-                    ElseIf focNode("Folder") = "Entire Network" Then
+                    ElseIf focNode.ParentNode("Folder") = "Entire Network" Then
                         If rowHandle < 0 Then
                             e.Effect = DragDropEffects.None
                             Return

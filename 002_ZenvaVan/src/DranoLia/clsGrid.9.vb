@@ -21,6 +21,7 @@ Partial Public Class clsGrid
         Dim oNewtr As DevExpress.XtraTreeList.Nodes.TreeListNode
         Dim strPath As String
         Dim j As Short
+        Dim blnApplied As Boolean = False
         Try
             If blnSearchThread = False Then Exit Sub
             'SP-763
@@ -104,6 +105,7 @@ Partial Public Class clsGrid
                                 gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
                                 'Start SP-986
                                 objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strNewName.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & " INDEXFLG='N' where FOLDERID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing)
+                                blnApplied = True
                                 'End SP-986
 
                             Case gvExplorer.GetRowCellValue(e.RowHandle, "ID").substring(0, 2) = "FL"
@@ -113,7 +115,7 @@ Partial Public Class clsGrid
                                 'If user does not change the extension then we do not expect that he/she has deleted it
                                 If Path.GetExtension(objMain.strOldObjName) = "" Then
                                     strFileID = Trim(Path.GetFileNameWithoutExtension(strNewName.Trim).Replace("'", "''").ToUpper)
-                                ElseIf Path.GetExtension(strNewName.Trim) <> Path.GetExtension(objMain.strOldObjName) Then
+                                ElseIf Path.GetExtension(strNewName.Trim).ToUpper <> Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                     strFileID = Trim(strNewName.Replace("'", "''").ToUpper) & Path.GetExtension(objMain.strOldObjName).ToUpper
                                 Else
                                     strFileID = Trim(strNewName.Replace("'", "''").ToUpper)
@@ -129,7 +131,7 @@ Partial Public Class clsGrid
                                 End If
                                 'If user renames a file and delete extension, append the extension back to it
                                 If Path.GetExtension(objMain.strOldObjName) <> "" Then
-                                    If Path.GetExtension(strNewName.Trim) <> Path.GetExtension(objMain.strOldObjName) Then
+                                    If Path.GetExtension(strNewName.Trim).ToUpper <> Path.GetExtension(objMain.strOldObjName).ToUpper Then
                                         strNewName = strNewName.ToString.Trim & Path.GetExtension(objMain.strOldObjName)
                                     End If
                                 Else
@@ -140,6 +142,7 @@ Partial Public Class clsGrid
                                 gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
                                 'Start SP-986
                                 objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & Trim(strNewName.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & " INDEXFLG='N' where FILEID='" & gvExplorer.GetRowCellValue(e.RowHandle, "ID") & "'", Nothing, Nothing)
+                                blnApplied = True
                                 'end
 
                                 AddEvent(gvExplorer.GetRowCellValue(e.RowHandle, "ID"), AuditEvent.RenameDocument, False)
@@ -160,6 +163,7 @@ Partial Public Class clsGrid
 
                                 'drawer name is changed in both drawer table and folderstructure table
                                 objDB.cmdExecuteNonQuery("Update DRAWER set DRAWERNAME ='" & Trim(strNewName.Replace("'", "''")) & "' where DRAWERID='" & strDrawerID & "'", Nothing, Nothing)
+                                blnApplied = True
                                 objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FOLDERNAME ='" & Trim(strNewName.Replace("'", "''")) & "' where FOLDERHEADER='" & strDrawerID & "'", Nothing, Nothing)
 
                         End Select
@@ -188,6 +192,7 @@ Partial Public Class clsGrid
                                 strOldPath = gvExplorer.GetRowCellValue(e.RowHandle, "Path")
                                 strNewPath = Path.GetDirectoryName(strOldPath) & "\" & strNewName
                                 Directory.Move(strOldPath, strNewPath)
+                                blnApplied = True
                                 gvExplorer.SetRowCellValue(e.RowHandle, "Path", strNewPath)
                                 gvExplorer.SetRowCellValue(e.RowHandle, "ID", strNewName)
                                 oNewtr = objMain.trvExplorer.FindNodeByFieldValue("Path", strOldPath)
@@ -212,7 +217,7 @@ Partial Public Class clsGrid
 
                                 strNewPath = Path.GetDirectoryName(strOldPath) & "\" & strNewName
                                 If Path.GetExtension(objMain.strOldObjName) <> "" Then
-                                    If Path.GetExtension(strNewPath) <> Path.GetExtension(strOldPath) Then
+                                    If Path.GetExtension(strNewPath).ToUpper <> Path.GetExtension(strOldPath).ToUpper Then
                                         strNewPath = strNewPath.ToString.Trim & Path.GetExtension(strOldPath)
                                         strNewName = Path.GetFileName(strNewPath)
                                         gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
@@ -223,6 +228,7 @@ Partial Public Class clsGrid
                                     gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(strNewName))
                                 End If
                                 File.Move(strOldPath, strNewPath)
+                                blnApplied = True
                                 gvExplorer.SetRowCellValue(e.RowHandle, "Path", strNewPath)
                                 gvExplorer.SetRowCellValue(e.RowHandle, "ID", strNewName)
                         End Select
@@ -231,6 +237,7 @@ Partial Public Class clsGrid
             End If
         Catch ex As Exception
             WriteLog(ex.ToString())
+            If Not blnApplied Then gvExplorer.SetRowCellValue(e.RowHandle, "Name", Trim(objMain.strOldObjName))
             If Show_Error = True Then
                 MsgBox(ex.ToString())
             End If
