@@ -52,11 +52,13 @@ Public Class AppGridTests
     End Sub
 
     ' C2: Edit > Rename on a folder's grid row (details view) opens the Name cell's editor; the
-    ' name typed there renames the folder.
+    ' name typed there renames the folder. A file renamed there with its extension typed in other
+    ' letters keeps one extension.
     <Fact>
     Public Sub RenameInGrid()
         Start()
         Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c2g" & Guid.NewGuid().ToString("N"))
         Try
             cab = Docs.NewCabinet("C2 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
@@ -66,8 +68,18 @@ Public Class AppGridTests
             Docs.Handler(objMain, "mnuRename_ItemClick")
             Type(objMain.gvActiveView.GridControl, "New name")
             Assert.Equal("New name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+
+            Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
+            id = Docs.FileId(cab(1), "one.txt")
+            Details(cab(1), id)
+            objMain.gvActiveView.GridControl.Focus()
+            blnClickOnGrid = True
+            Docs.Handler(objMain, "mnuRename_ItemClick")
+            Type(objMain.gvActiveView.GridControl, "uno.TXT")
+            Assert.Equal("uno.TXT", CStr(Docs.Scalar("select FILENAME from CONTAINER where FILEID = @p0", id)))
         Finally
             If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
 
