@@ -758,6 +758,17 @@ Public Class AppDocumentsTests
             Dim versions As Integer = CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", one))
             Assert.Equal(versions, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0 and FILEPATH like @p1", copied, "%\" & copied & ".txt")))
             Assert.Equal(versions + 1, IO.Directory.GetFiles(strDocsPath, copied & "*.txt", IO.SearchOption.AllDirectories).Length)
+            ' After that Copy, the copy dragged (Move) from the grid onto the tree's new folder "Moved" is moved: its versions go with it.
+            Assert.Empty(NewFolder(cab(1), "Moved"))
+            Dim moved As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Moved'", cab(1)))
+            OpenFolder(copies, copied)
+            SelectRows(copied)
+            Dim tn As System.Windows.Forms.TreeNode = DirectCast(GetType(DevExpress.XtraTreeList.Nodes.TreeListNode).GetField("tn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(objMain.trvExplorer.FindNode(Function(n) CStr(n.Tag) = moved)), System.Windows.Forms.TreeNode)
+            tn.EnsureVisible()
+            Dim at As Point = tn.TreeView.PointToScreen(New Point(tn.Bounds.X + 2, tn.Bounds.Y + tn.Bounds.Height \ 2))
+            Answering(Sub() Handler(objMain, "trvExplorer_DragDrop", New DragEventArgs(New DataObject("rows"), 0, at.X, at.Y, DragDropEffects.All, DragDropEffects.Move)))
+            Assert.Equal(versions, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", FileId(moved, "one.txt"))))
+            Assert.Equal(0, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", copied)))
 
             Dim v As New frmVersionViewer(one)
             v.Show()
