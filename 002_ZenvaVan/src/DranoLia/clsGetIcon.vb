@@ -123,13 +123,27 @@ Public Class clsGetIcon
     <DllImport("user32.dll", EntryPoint:="DestroyIcon", SetLastError:=True)>
     Private Shared Function DestroyIconHandle(ByVal hIcon As IntPtr) As Boolean : End Function
 
-    ' Mono's user32 has no DestroyIcon: there the handle is left as it was before.
-    Private Shared Sub DestroyIcon(ByVal hIcon As IntPtr)
+    ' A managed copy of a native icon, whose handle is then destroyed. Mono's user32 has no
+    ' DestroyIcon: there the handle is left as it was before.
+    Private Shared Function OwnIcon(ByVal hIcon As IntPtr) As Icon
+        OwnIcon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
         Try
             DestroyIconHandle(hIcon)
         Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
         End Try
-    End Sub
+    End Function
+
+    ' The overlay is drawn at its own size in the top-left 16x16 corner of a copy of ExistingIcon;
+    ' on a larger base icon it covers only that corner. This overload prefixes the resource name
+    ' with the namespace of Me.GetType(). The .ico files must be embedded under that namespace.
+    Private Function DrawOverlay(ByVal ExistingIcon As Icon, ByVal strIconName As String) As Icon
+        Using overlayStream As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName), iconOverlay As New System.Drawing.Icon(overlayStream)
+            Using ImgExisting As Bitmap = ExistingIcon.ToBitmap, g As Graphics = Graphics.FromImage(ImgExisting)
+                g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
+                Return OwnIcon(ImgExisting.GetHicon())
+            End Using
+        End Using
+    End Function
 
     ''' <summary>
     ''' flgMode picks the marker: 0 plain, 3 shortcut only, 1 or 4 checked out by me, 2 or 5 checked
@@ -159,8 +173,7 @@ Public Class clsGetIcon
                     SHGFI_LARGEICON Or SHGFI_ICON Or SHGFI_UseFileAttributes)
             End If
             Dim Img As System.Drawing.Icon
-            Img = CType(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(shfi.hIcon)
+            Img = OwnIcon(shfi.hIcon)
             ' Case 0 falls through and returns the plain shell icon unchanged.
             Select Case flgMode
                 Case 3
@@ -199,19 +212,8 @@ Public Class clsGetIcon
             Dim bitDepth As Integer
             Dim strNameSpace As String = Assembly.GetExecutingAssembly().GetName().Name.ToString()
 
-            ' This overload prefixes the resource name with the namespace of Me.GetType(). The
-            ' .ico files must be embedded under that namespace.
-            Using overlayStream As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName), iconOverlay As New System.Drawing.Icon(overlayStream)
-                bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-                Using ImgExisting As Bitmap = ExistingIcon.ToBitmap, g As Graphics = Graphics.FromImage(ImgExisting)
-                    ' The overlay is drawn at its own size in the top-left 16x16 corner. On a larger base
-                    ' icon it covers only that corner.
-                    g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
-                    Dim hOverlaid As IntPtr = ImgExisting.GetHicon()
-                    CustomizeImage = CType(Icon.FromHandle(hOverlaid).Clone(), Icon)
-                    DestroyIcon(hOverlaid)
-                End Using
-            End Using
+            bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+            CustomizeImage = DrawOverlay(ExistingIcon, strIconName)
             ' The shortcut marker uses the same 0,0,16,16 area, so it is drawn over the checkout
             ' marker.
             If flgMode = 4 Or flgMode = 5 Then CustomizeImage = GetLinkImage(CustomizeImage)
@@ -230,15 +232,8 @@ Public Class clsGetIcon
 
             Dim bitDepth As Integer
             Dim strNameSpace As String = Assembly.GetExecutingAssembly().GetName().Name.ToString()
-            Using overlayStream As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType(), strIconName), iconOverlay As New System.Drawing.Icon(overlayStream)
-                bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-                Using ImgExisting As Bitmap = ExistingIcon.ToBitmap, g As Graphics = Graphics.FromImage(ImgExisting)
-                    g.DrawIconUnstretched(iconOverlay, New Rectangle(0, 0, 16, 16))
-                    Dim hOverlaid As IntPtr = ImgExisting.GetHicon()
-                    GetLinkImage = CType(Icon.FromHandle(hOverlaid).Clone(), Icon)
-                    DestroyIcon(hOverlaid)
-                End Using
-            End Using
+            bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+            GetLinkImage = DrawOverlay(ExistingIcon, strIconName)
         Catch ex As Exception
             If Show_Error Then MsgBox(ex.ToString)
         End Try
@@ -272,8 +267,7 @@ Public Class clsGetIcon
                     shfi, Marshal.SizeOf(shfi),
                     SHGFI_LARGEICON Or SHGFI_SYSICONINDEX Or SHGFI_ICON Or SHGFI_UseFileAttributes Or SHGFI_PIDL)
             End If
-            GetSpecialIcon = CType(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(shfi.hIcon)
+            GetSpecialIcon = OwnIcon(shfi.hIcon)
 
         Catch ex As Exception
             WriteLog(ex.ToString)

@@ -276,17 +276,7 @@ Public Class frmAddProperties
                         Exit Sub
                     End If
                 Next
-                Dim ro As DataRow
-                ro = dsprop.Tables(0).NewRow
-                ' This PID is a placeholder and is never written. Each insert takes a fresh PID
-                ' from Max_ID, and the PROPERTYID is taken from strPropID at save time, not from
-                ' this row.
-                ro.Item(0) = -99999
-                ro.Item(1) = strPropID
-                ro.Item(2) = Trim(txtValue.Text)
-                ro.Item(3) = "0"
-                dsprop.Tables(0).Rows.Add(ro)
-                dsprop.Tables(0).AcceptChanges()
+                AddValueRow()
                 If dsprop.Tables(0).Rows.Count > 0 Then
                     lbxValue.SelectedItem = txtValue.Text
                     cmdEdit.Enabled = True
@@ -324,6 +314,21 @@ Public Class frmAddProperties
                 MsgBox(ex.ToString)
             End If
         End Try
+    End Sub
+
+    ' Adds txtValue's text to the working table that lbxValue is bound to.
+    Private Sub AddValueRow()
+        Dim ro As DataRow
+        ro = dsprop.Tables(0).NewRow
+        ' This PID is a placeholder and is never written. Each insert takes a fresh PID
+        ' from Max_ID, and the PROPERTYID is taken from strPropID at save time, not from
+        ' this row.
+        ro.Item(0) = -99999
+        ro.Item(1) = strPropID
+        ro.Item(2) = Trim(txtValue.Text)
+        ro.Item(3) = "0"
+        dsprop.Tables(0).Rows.Add(ro)
+        dsprop.Tables(0).AcceptChanges()
     End Sub
 #End Region
 
@@ -809,13 +814,7 @@ Public Class frmAddProperties
                             Exit Sub
                         End If
                     Next
-                    Dim ro As DataRow = dsprop.Tables(0).NewRow
-                    ro.Item(0) = -99999
-                    ro.Item(1) = strPropID
-                    ro.Item(2) = Trim(txtValue.Text)
-                    ro.Item(3) = "0"
-                    dsprop.Tables(0).Rows.Add(ro)
-                    dsprop.Tables(0).AcceptChanges()
+                    AddValueRow()
                     txtValue.Text = ""
                 Else
                     lbxValue.Enabled = True
