@@ -504,11 +504,11 @@ Label1:         img = New Bitmap(lwidth, lheight)
                 If introtate > 0 Then
                     dibhand = getimage()
                     bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(EZTwain.DIB_Rotate90(dibhand, introtate)))
-                    DeleteObject(dibhand)
+                    EZTwain.DIB_Free(dibhand)
                 ElseIf introtate = 0 Then
                     dibhand = getimage()
                     bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(dibhand))
-                    DeleteObject(dibhand)
+                    EZTwain.DIB_Free(dibhand)
                 End If
             Else
                 If ext.ToLower = ".ico" Then

@@ -580,7 +580,8 @@ Partial Public Class frmPreviewPdf
 #End Region
 #Region "Save Location and size of Form on form closing"
     ''' <summary>
-    ''' Saves the window size, position and state for the next preview and releases Hdib1.
+    ''' Saves the window size, position and state for the next preview. Each page's handle from
+    ''' getimage is freed where it is used, so Hdib1 is not freed again here.
     ''' </summary>
     Private Sub frmPreviewPdf_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Try
@@ -597,7 +598,6 @@ Partial Public Class frmPreviewPdf
             If Me.WindowState <> FormWindowState.Minimized Then
                 MainModule.PreviewSize = Me.Width.ToString & "," & Me.Height.ToString & "," & Me.Location.X.ToString & "," & Me.Location.Y.ToString & "," & istate
             End If
-            EZTwain.DIB_Free(Hdib1)
             MainModule.OptimizeMemory()
         Catch ex As Exception
             MainModule.WriteLog(ex.ToString)
