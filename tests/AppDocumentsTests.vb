@@ -763,9 +763,10 @@ Public Class AppDocumentsTests
             Dim moved As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Moved'", cab(1)))
             OpenFolder(copies, copied)
             SelectRows(copied)
-            Dim tn As System.Windows.Forms.TreeNode = DirectCast(GetType(DevExpress.XtraTreeList.Nodes.TreeListNode).GetField("tn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(objMain.trvExplorer.FindNode(Function(n) CStr(n.Tag) = moved)), System.Windows.Forms.TreeNode)
-            tn.EnsureVisible()
-            Dim at As Point = tn.TreeView.PointToScreen(New Point(tn.Bounds.X + 2, tn.Bounds.Y + tn.Bounds.Height \ 2))
+            Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = objMain.trvExplorer.FindNode(Function(n) CStr(n.Tag) = moved)
+            objMain.trvExplorer.MakeNodeVisible(node)
+            Dim b As Rectangle = objMain.trvExplorer.ViewInfo.RowsInfo(node).DataBounds
+            Dim at As Point = objMain.trvExplorer.PointToScreen(New Point(b.X + 2, b.Y + b.Height \ 2))
             Answering(Sub() Handler(objMain, "trvExplorer_DragDrop", New DragEventArgs(New DataObject("rows"), 0, at.X, at.Y, DragDropEffects.All, DragDropEffects.Move)))
             Assert.Equal(versions, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", FileId(moved, "one.txt"))))
             Assert.Equal(0, CInt(Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", copied)))

@@ -523,9 +523,6 @@ Public Class clsCheckInCheckout
                 Else
                     objMain.gvActiveView.SetRowCellValue(intRowIndex, "Thumbnail", DBNull.Value)
                     objMain.gvActiveView.SetRowCellValue(intRowIndex, "Picture", DBNull.Value)
-                    If objMain.gvActiveView.FocusedRowHandle >= 0 AndAlso objMain.gvActiveView.FocusedRowHandle < objMain.ActiveTable.Rows.Count Then
-                        Dim dtRowTable As DataRow = objMain.ActiveTable.Rows(objMain.gvActiveView.FocusedRowHandle)
-                    End If
                 End If
 
                 If blnBeginTrans Then

@@ -565,9 +565,7 @@ Partial Public Class frmPdfEditor
             Dim fntOld As Font = fntText
             fntText = New Font(objtxt.fontName, objtxt.fontSize)
             FontDialog1.Font = fntText
-            If fntOld IsNot Nothing AndAlso fntOld IsNot fntText Then
-                fntOld.Dispose()
-            End If
+            If fntOld IsNot Nothing Then fntOld.Dispose()
             btnfontstyle.Enabled = True
         Catch ex As Exception
             btnfontstyle.Enabled = False

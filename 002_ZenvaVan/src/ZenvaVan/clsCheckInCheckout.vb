@@ -793,10 +793,6 @@ Namespace ZenvaVan
                                         ' Without a thumbnail, the cell gets the large icon for
                                         ' the file's extension.
                                         objMain.gvActiveView.SetRowCellValue(intRowIndex, "Thumbnail", getLargeIcon(rootfilename))
-                                        Dim objNewRow As DataRow
-                                        If objMain.gvActiveView.FocusedRowHandle >= 0 AndAlso objMain.gvActiveView.FocusedRowHandle < objMain.ActiveTable.Rows.Count Then
-                                            objNewRow = objMain.ActiveTable.Rows(objMain.gvActiveView.FocusedRowHandle)
-                                        End If
                                     End If
                                 End If
 

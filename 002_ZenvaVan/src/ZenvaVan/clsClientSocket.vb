@@ -265,7 +265,6 @@ Public Class clsClientSocket
                 End Try
 
             End While
-            fs.Close()
             Return True
         Catch ex As Exception
             WriteLog(ex.ToString)
