@@ -71,18 +71,22 @@ Public Class MySkinTabPagePainter
         path.AddArc(arc, 180, 90)
         arc.X = rc.Right - m_diameter
         path.AddArc(arc, 270, 90)
-        arc.Y = rc.Bottom - 0
+        arc.Y = rc.Bottom - m_diameter
         path.AddArc(arc, 0, 90)
         arc.X = rc.Left
         path.AddArc(arc, 90, 90)
         arc.Y = rc.Top
         path.AddArc(arc, 180, 90)
         Dim linearBrush As Drawing2D.LinearGradientBrush
-        If e.State <> ObjectState.Hot Or e.State <> ObjectState.Selected Then
+        If e.State <> ObjectState.Hot AndAlso e.State <> ObjectState.Selected Then
             linearBrush = New Drawing2D.LinearGradientBrush(e.Bounds, Color.White, colors, 90, True)
             e.Graphics.FillPath(bg, path)
+            linearBrush.Dispose()
         End If
         e.Graphics.DrawPath(p, path)
+        bg.Dispose()
+        p.Dispose()
+        path.Dispose()
 
     End Sub
 
