@@ -290,6 +290,7 @@ Namespace ZenvaVan
                             e.Graphics.DrawString(e.DisplayText, fnt, br, r, sf)
                             e.Handled = True
                         End If
+                        If fnt IsNot e.Appearance.Font Then fnt.Dispose()
                     Case "colOWNERNOTEFLAG", "colUSERNOTEFLAG"
                         If strTaskType = "Task In" Then
                             If gvTask.GetRowCellValue(e.RowHandle, "USERNOTEFLAG") IsNot DBNull.Value Then
@@ -344,8 +345,10 @@ Namespace ZenvaVan
                             Dim f As New Font(e.Appearance.Font, FontStyle.Bold)
                             e.Graphics.DrawString(e.DisplayText, f, br, r, sf)
                             e.Handled = True
+                            f.Dispose()
                         End If
                 End Select
+                sf.Dispose()
             Catch ex As Exception
                 WriteLog(ex.ToString)
                 If show_error Then MessageBox.Show(ex.ToString)
@@ -966,6 +969,7 @@ Namespace ZenvaVan
                             task = New clsTaskManipulation(Nothing, Nothing)
                             task.DeleteTask(False)
                         End If
+                        frm.Dispose()
                     Else
                         frm = New frmYesNo("Task", Nothing, Nothing, False, "")
                         frm.TopMost = True
@@ -973,6 +977,7 @@ Namespace ZenvaVan
                             task = New clsTaskManipulation(Nothing, Nothing)
                             task.DeleteTask(True)
                         End If
+                        frm.Dispose()
                     End If
                     ' Once the view is empty, every toolbar item tagged "Task" except New Task is
                     ' disabled.
