@@ -298,7 +298,7 @@ JumpTree:
             ElseIf blnIsAdmin = True Then
                 dsAllFolder = objDB.cmdDataset("SELECT WFID,FOLDERNAME,FOLDERPATH,INCLUDESUBFOL FROM WATCHFOLDER WHERE LOCAL_GLOBALWATCHFOLDER = " & WatchFolerType & " and WF_DELETED_MARKED='FALSE' Order by FOLDERNAME")
             Else ' If Global Watch Folder adn not admin
-                dsAllFolder = objDB.cmdDataset("select distinct(wf.WFID),wf.FOLDERNAME,wf.FOLDERPATH,wf.DESCRIPTION,WF.INCLUDESUBFOL from watchfolder wf join watchfoldersecurity wfs on wfs.wfid=wf.wfid where wf.LOCAL_GLOBALWATCHFOLDER = 1 and wfs.userid='" & Strings.Replace(strUserId, "'", "''") & "'" & " or  wfs.userid in(select groupid from usergroup where userid='" & Strings.Replace(strUserId, "'", "''") & "') and wf.WF_DELETED_MARKED='FALSE' order by FOLDERNAME")
+                dsAllFolder = objDB.cmdDataset("select distinct(wf.WFID),wf.FOLDERNAME,wf.FOLDERPATH,wf.DESCRIPTION,WF.INCLUDESUBFOL from watchfolder wf join watchfoldersecurity wfs on wfs.wfid=wf.wfid where wf.LOCAL_GLOBALWATCHFOLDER = 1 and (wfs.userid='" & Strings.Replace(strUserId, "'", "''") & "'" & " or  wfs.userid in(select groupid from usergroup where userid='" & Strings.Replace(strUserId, "'", "''") & "')) and wf.WF_DELETED_MARKED='FALSE' order by FOLDERNAME")
             End If
 
             objMain.trvExplorer.BeginUnboundLoad()
