@@ -96,8 +96,9 @@ Namespace ZenvaVan
                                     ' drawn. Smaller ones are left to the grid, since Handled
                                     ' stays False.
                                     If myFrom.Height >= e.Bounds.Height Then
-                                        Dim newBitmap As New System.Drawing.Bitmap(myFrom, e.Bounds.Width, e.Bounds.Height)
-                                        e.Graphics.DrawImageUnscaled(newBitmap, e.Bounds)
+                                        Using newBitmap As New System.Drawing.Bitmap(myFrom, e.Bounds.Width, e.Bounds.Height)
+                                            e.Graphics.DrawImageUnscaled(newBitmap, e.Bounds)
+                                        End Using
                                         e.Handled = True
                                         bdrew = True
                                     End If
@@ -122,8 +123,9 @@ Namespace ZenvaVan
 
                                 If Not (myImg Is Nothing) Then
                                     If myImg.Height >= e.Bounds.Height Then
-                                        Dim newBitmap As New System.Drawing.Bitmap(myImg, e.Bounds.Width, e.Bounds.Height)
-                                        e.Graphics.DrawImageUnscaled(newBitmap, e.Bounds)
+                                        Using newBitmap As New System.Drawing.Bitmap(myImg, e.Bounds.Width, e.Bounds.Height)
+                                            e.Graphics.DrawImageUnscaled(newBitmap, e.Bounds)
+                                        End Using
                                         e.Handled = True
 
                                     End If
@@ -150,6 +152,9 @@ Namespace ZenvaVan
                 If show_error Then
                     MsgBox(ex.ToString)
                 End If
+            Finally
+                mypen.Dispose()
+                mypenu.Dispose()
             End Try
         End Sub
 
