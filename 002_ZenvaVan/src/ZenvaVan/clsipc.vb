@@ -190,19 +190,19 @@ Public Class clsIPC
                         If blnCheckout = True Then
                             Dim strExtension As String
                             If splitStrings(5) = "ZENVAVAN_TO_EXCEL" Then
-                                If splitStrings(2) > "11" Then
+                                If Val(splitStrings(2)) > 11 Then
                                     strExtension = "*.xlsx, *.xls"
                                 Else
                                     strExtension = "*.xls"
                                 End If
                             ElseIf splitStrings(5) = "ZENVAVAN_TO_WORD" Then
-                                If splitStrings(2) > "11" Then
+                                If Val(splitStrings(2)) > 11 Then
                                     strExtension = "*.docx, *.doc"
                                 Else
                                     strExtension = "*.doc"
                                 End If
                             ElseIf splitStrings(5) = "ZENVAVAN_TO_POWERPOINT" Then
-                                If splitStrings(2) > "11" Then
+                                If Val(splitStrings(2)) > 11 Then
                                     strExtension = "*.pptx, *.ppt"
                                 Else
                                     strExtension = "*.ppt"
@@ -360,12 +360,12 @@ Public Class clsIPC
                                                     EditHashTable(System.IO.Path.GetFileName(strLocalpath), True)
                                                 End If
                                             End If
-                                            clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & strFilePath & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|", splitStrings(5))
                                         Catch ex As Exception
                                             If show_error = True Then
                                                 MsgBox(ex.ToString)
                                             End If
                                         End Try
+                                        clsSendAddinsIPC.setAndSendMessage("DVCO|1|" & strFilePath & "|" & id & "|" & splitStrings(3) & "|" & splitStrings(4) & "|", splitStrings(5))
 
                                     Else
                                         clsSendAddinsIPC.setAndSendMessage("DVCO|0", splitStrings(5))
@@ -378,14 +378,14 @@ Public Class clsIPC
                         Dim splitStrings() As String = s.Split("?")
                         Select Case splitStrings(3)
                             Case "ZENVAVAN_TO_EXCEL"
-                                If splitStrings(2) > "11" Then
+                                If Val(splitStrings(2)) > 11 Then
                                     strExtension = "*.xlsx, *.xls"
                                 Else
                                     strExtension = "*.xls"
                                 End If
 
                             Case "ZENVAVAN_TO_WORD"
-                                If splitStrings(2) > "11" Then
+                                If Val(splitStrings(2)) > 11 Then
                                     strExtension = "*.docx, *.doc"
                                 Else
                                     strExtension = "*.doc"
@@ -393,7 +393,7 @@ Public Class clsIPC
 
                             Case "ZENVAVAN_TO_POWERPOINT"
 
-                                If splitStrings(2) > "11" Then
+                                If Val(splitStrings(2)) > 11 Then
                                     strExtension = "*.pptx, *.ppt"
                                 Else
                                     strExtension = "*.ppt"
@@ -510,7 +510,7 @@ Public Class clsIPC
 #Region "IDisposable Support"
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Not Handle.Equals(IntPtr.Zero) Then Me.ReleaseHandle()
+        If Not Handle.Equals(IntPtr.Zero) Then Me.DestroyHandle()
     End Sub
 
 
