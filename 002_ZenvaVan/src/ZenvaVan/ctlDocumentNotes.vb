@@ -109,11 +109,13 @@ Public Class ctlDocumentNotes
                     editXml("ShowNote", "False", False)
                     objMain.pnlNotes.Visible = False
                     objMain.SetRightPanel()
+                Else
+                    Exit Sub
                 End If
             Else
                 Me.Visible = False
             End If
-            ' Raised on every path, including when the confirmation is cancelled.
+            ' Raised only when the panel is actually closed.
             RaiseEvent ControlClosed()
         Catch ex As Exception
             WriteLog(ex.ToString)
