@@ -136,9 +136,9 @@ Partial Public Class frmAddFileFolder
         Try
             For i As Integer = 0 To arrFLFD.Count - 1
                 If System.IO.File.Exists(arrFLFD(i).ToString) Then
-                    ' Because of the final Or, a file passes if it is neither a shortcut nor
-                    ' already listed, or if the "source" table has no row for its path.
-                    If Not (IO.Path.GetExtension(arrFLFD(i).ToString).ToUpper = ".LNK" OrElse arrFileFolder.Contains(arrFLFD(i).ToString)) Or dsTree.Tables("source").Rows.Find(arrFLFD(i).ToString) Is Nothing Then
+                    ' A file passes only if it is neither a shortcut nor already listed, and the
+                    ' "source" table has no row for its path.
+                    If Not (IO.Path.GetExtension(arrFLFD(i).ToString).ToUpper = ".LNK" OrElse arrFileFolder.Contains(arrFLFD(i).ToString)) AndAlso dsTree.Tables("source").Rows.Find(arrFLFD(i).ToString) Is Nothing Then
                         ' Attributes are compared for exact equality, so an item with any extra
                         ' bit, such as Archive, is not skipped by these tests.
                         If Not GetAttr(arrFLFD(i).ToString()) = (FileAttribute.Directory Or FileAttribute.Hidden Or FileAttribute.ReadOnly) And Not GetAttr(arrFLFD(i).ToString()) = (FileAttribute.Directory Or FileAttribute.Hidden Or FileAttribute.System) And Not GetAttr(arrFLFD(i).ToString()) = (FileAttribute.Directory Or FileAttribute.Hidden) Then
@@ -345,13 +345,16 @@ Partial Public Class frmAddFileFolder
             Application.DoEvents()
         Catch ex As Exception
             WaitDialogFormClose(False)
+            cmdImport.Enabled = True
+            btnAdd.Enabled = True
+            cmdCancel.Enabled = True
             WriteLog(ex.ToString)
             If show_error = True Then
                 MsgBox(ex.ToString)
             End If
         Finally
-            ' Runs on success and failure alike. Note that on failure the buttons disabled above
-            ' stay disabled.
+            ' Runs on success and failure alike. On failure the buttons disabled above are
+            ' re-enabled in the Catch.
             dsFile = Nothing
             blnImport = False
         End Try
