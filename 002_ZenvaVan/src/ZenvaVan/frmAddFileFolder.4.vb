@@ -84,7 +84,7 @@ Partial Public Class frmAddFileFolder
                             ' A date failure is only logged; the row is still added below with its
                             ' date columns unset.
                             Try
-                                If dr("CreatedDate") IsNot Nothing Then
+                                If dr("CreatedDate") IsNot DBNull.Value Then
                                     drFldStruct("FOLDERCREATEDATE") = dr("CreatedDate")
                                     drFldStruct("FOLDERMODIFIEDDATE") = dr("CreatedDate")
                                     drFldStruct("FOLDERACCESSEDDATE") = dr("CreatedDate")
@@ -305,7 +305,7 @@ Partial Public Class frmAddFileFolder
             Dim drProp As DataRow
 
             For Each dr As DataRow In dsTree.Tables("source").Rows
-                If Not dr("Path") = "" AndAlso Not dr("Path") Is Nothing Then
+                If Not dr("Path") Is Nothing AndAlso Not dr("Path").ToString() = "" Then
                     If dr("FileFolder") = "F" Or dr("FileFolder") = "EF" Then
 
                         ' A property matches when SPATH or PATHID equals the row's Dir or its
