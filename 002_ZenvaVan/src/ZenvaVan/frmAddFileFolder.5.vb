@@ -216,6 +216,7 @@ Repeat:
                 errorCount += 1
                 System.Threading.Thread.Sleep(500)
                 If errorCount > 10 Then
+                    WaitDialogFormClose(False)
                     Call WriteLog(ex.ToString)
                     XtraMessageBox.Show(Message("A330"), CStr(strDVTitleClient), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     Throw ex
