@@ -64,7 +64,8 @@ Partial Public Class frmAddFileFolder
                 If Not pathSplit(k).ToString.Trim() = "" Then
                     ' An existing node with the same Path is reused, so adding several items under
                     ' one folder builds a single shared branch rather than duplicates.
-                    FindNode = trvAdd.FindNodeByFieldValue("Path", strCombined & strcurrent & "\" & pathSplit(k))
+                    Dim strParentPath As String = If(strcurrent = "", strCombined, CStr(newNode("Path")))
+                    FindNode = trvAdd.FindNodeByFieldValue("Path", strParentPath & "\" & pathSplit(k))
                     If FindNode Is Nothing Then
                         trvAdd.BeginUnboundLoad()
                         ' This relies on strDir beginning with "\", which makes element 0 empty
@@ -93,7 +94,7 @@ Partial Public Class frmAddFileFolder
 
                         strcurrent = strcurrent & "\" & pathSplit(k).ToString()
                         inode.Tag = strcurrent
-                        inode("Path") = strCombined & strcurrent
+                        inode("Path") = strParentPath & "\" & pathSplit(k)
                         inode("Dir") = strcurrent
                         trvAdd.EndUnboundLoad()
                         newNode = inode
@@ -276,15 +277,19 @@ Partial Public Class frmAddFileFolder
                         If rowFind IsNot Nothing Then
                             Dim pathIndex As Integer
                             pathIndex = dsTree.Tables("source").Rows.IndexOf(rowFind)
-                            e.Node("Dir") = ReplaceFirstOccurrence(e.Node("Dir").ToString, oldVal, strName)
+                            Dim oldDir As String = e.Node("Dir").ToString
+                            Dim newDir As String = oldDir.Substring(0, oldDir.Length - oldVal.Length) & strName
+                            rowFind("Name") = strName
+                            e.Node("Dir") = newDir
 
-                            RenameNode(e.Node, oldVal, strName)
+                            RenameNode(e.Node, oldDir & "\", newDir & "\")
                             ' This walks forward from the renamed folder's row and stops at the
-                            ' first row whose Path no longer contains the old name. It assumes the
+                            ' first row whose Dir is not the old folder Dir or below it. It assumes the
                             ' folder's descendants sit in consecutive rows right after it.
                             Do
-                                If InStr(CStr(dsTree.Tables("source").Rows(pathIndex).Item("Path")), oldVal, CompareMethod.Text) > 0 Then
-                                    dsTree.Tables("source").Rows(pathIndex).Item("Dir") = ReplaceFirstOccurrence(dsTree.Tables("source").Rows(pathIndex).Item("Dir").ToString, oldVal, strName)
+                                Dim rowDir As String = dsTree.Tables("source").Rows(pathIndex).Item("Dir").ToString
+                                If rowDir = oldDir OrElse rowDir.StartsWith(oldDir & "\") Then
+                                    dsTree.Tables("source").Rows(pathIndex).Item("Dir") = newDir & rowDir.Substring(oldDir.Length)
                                     pathIndex += 1
                                 Else
                                     Exit Do
@@ -294,7 +299,7 @@ Partial Public Class frmAddFileFolder
                     Case "EF"
                         Dim rowFind As DataRow = dsTree.Tables("source").Rows.Find(e.Node("Path"))
                         rowFind("Name") = strName
-                        strdir = ReplaceFirstOccurrence(rowFind("Dir").ToString, oldVal, strName)
+                        strdir = rowFind("Dir").ToString.Substring(0, rowFind("Dir").ToString.Length - oldVal.Length) & strName
                         rowFind("Dir") = strdir
                         e.Node("Dir") = strdir
                     Case Else
@@ -419,9 +424,9 @@ Partial Public Class frmAddFileFolder
 #Region "Apply the profile information to the all subfolder of the folder"
     Private Sub btnApplytoSubFolders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApplytoSubFolders.Click
         Try
-            ' This selects every row whose Path starts with the focused Path. Single quotes are
+            ' This selects the focused Path's row and every row below it. Single quotes are
             ' doubled so the filter string stays valid for paths that contain them.
-            Dim drs() As DataRow = dsTree.Tables("source").Select("Path like '" & Replace(trvAdd.FocusedNode("Path").ToString & "%", "'", "''") & "'")
+            Dim drs() As DataRow = dsTree.Tables("source").Select("Path = '" & Replace(trvAdd.FocusedNode("Path").ToString, "'", "''") & "' OR Path like '" & Replace(trvAdd.FocusedNode("Path").ToString & "\%", "'", "''") & "'")
             Dim dr As DataRow
 
             For Each dr In drs
