@@ -114,7 +114,9 @@ Partial Public Class frmAddFileFolder
     Private Sub gdThumpnailViewer_PageChanged() Handles gdThumpnailViewer.PageDisplayed
         ' Draws "current / count" on each displayed page, starting at 80% of the viewer width,
         ' e.g. x = 400 for a 500 pixel wide viewer.
-        gdThumpnailViewer.Graphics.DrawString(Trim(Str(gdThumpnailViewer.CurrentPage)) & " / " & Trim(Str(gdThumpnailViewer.PageCount)), New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel), Brushes.Red, gdThumpnailViewer.Width - gdThumpnailViewer.Width * 0.2, 10)
+        Using fntPage As New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            gdThumpnailViewer.Graphics.DrawString(Trim(Str(gdThumpnailViewer.CurrentPage)) & " / " & Trim(Str(gdThumpnailViewer.PageCount)), fntPage, Brushes.Red, gdThumpnailViewer.Width - gdThumpnailViewer.Width * 0.2, 10)
+        End Using
     End Sub
 #End Region
 
@@ -151,12 +153,14 @@ Partial Public Class frmAddFileFolder
             Dim drs() As DataRow
             Dim dr As DataRow
             ' The LIKE pattern ends in % so the focused path and every row whose path starts with
-            ' it go, which takes the node's children with it. Quotes are doubled so a path holding
+            ' it are picked; the loop keeps only the path itself and rows beneath it, which takes
+            ' the node's children with it. Quotes are doubled so a path holding
             ' an apostrophe cannot break the filter string.
             drs = Me.dsTree.Tables("source").Select("Path like '" & Replace(trvAdd.FocusedNode.Item("Path").ToString() & "%", "'", "''") & "'")
             If drs.Count > 0 Then
 
                 For Each dr In drs
+                    If Not IsSameOrUnderPath(dr("Path").ToString(), trvAdd.FocusedNode.Item("Path").ToString()) Then Continue For
                     ' Rows marked DF or FF count as files; every other FileFolder value counts as
                     ' a folder, so each deleted row lowers exactly one counter.
                     If dr("FileFolder") = "DF" OrElse dr("FileFolder") = "FF" Then
@@ -199,6 +203,12 @@ Partial Public Class frmAddFileFolder
 
     End Sub
 #End Region
+
+    Private Function IsSameOrUnderPath(ByVal strPath As String, ByVal strRoot As String) As Boolean
+        If strPath.Length <= strRoot.Length OrElse strRoot.EndsWith("\") OrElse strRoot.EndsWith("/") Then Return True
+        Dim chNext As Char = strPath(strRoot.Length)
+        Return chNext = "\"c OrElse chNext = "/"c
+    End Function
 
 #Region "TREE VIEW MOUSE EVENTS"
     Private Sub trvAdd_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles trvAdd.MouseUp
