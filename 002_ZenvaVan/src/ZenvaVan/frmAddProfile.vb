@@ -239,6 +239,10 @@ Public Class frmAddProfile
                 drowProp(3) = drowTemp("DATATYPE")
                 drowProp(4) = drowTemp("REQUIREDFIELD")
                 drowProp(5) = drowTemp("DEFAULTVALUE")
+                Dim dtStoredDate As Date
+                If drowTemp("DATATYPE").ToString.ToUpper = "DATE" AndAlso Date.TryParseExact(drowTemp("DEFAULTVALUE").ToString.Trim, "M/d/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtStoredDate) Then
+                    drowProp(5) = dtStoredDate.ToShortDateString
+                End If
                 dtProp.Rows.Add(drowProp)
             Next
 
@@ -342,6 +346,7 @@ Public Class frmAddProfile
                     ' Rows are deleted from the end of the selection array first, so earlier
                     ' handles in it still point at their rows when the array is in ascending
                     ' order.
+                    Array.Sort(intPropSelectRows)
                     For intDelLoop As Integer = intPropSelectRows.Length - 1 To 0 Step -1
                         gvAvailProp.DeleteRow(intPropSelectRows(intDelLoop))
                     Next
@@ -432,6 +437,7 @@ Public Class frmAddProfile
                         gvAvailProp.SetRowCellValue(gvAvailProp.FocusedRowHandle, "PROPERTYDESC", gvAssgProp.GetRowCellValue(intDeleteRows(intRowLoop), gvAssgProp.Columns("Description")))
                         gvAvailProp.SetRowCellValue(gvAvailProp.FocusedRowHandle, "DATATYPE", gvAssgProp.GetRowCellValue(intDeleteRows(intRowLoop), gvAssgProp.Columns("Data Type")))
                     Next
+                    Array.Sort(intDeleteRows)
                     For intDelLoop As Integer = intDeleteRows.Length - 1 To 0 Step -1
                         gvAssgProp.DeleteRow(intDeleteRows(intDelLoop))
                     Next
@@ -616,6 +622,9 @@ Public Class frmAddProfile
                     ' UPDATEPROFILE and in the Catch block.
                     WaitCursor()
                     Dim intCounter As Integer
+                    arrNew.Clear()
+                    arrAdd.Clear()
+                    arrRmv.Clear()
                     For intCounter = 0 To gvAssgProp.RowCount - 1
                         arrNew.Add(gvAssgProp.GetRowCellValue(intCounter, gvAssgProp.Columns("PropertyID")))
                     Next
@@ -642,6 +651,7 @@ Public Class frmAddProfile
                         If dresults = DialogResult.No Then
                             arrRmv.Clear()
                             arrAdd.Clear()
+                            DefaultCursorSB()
                             Exit Sub
                         End If
                     End If
@@ -969,11 +979,11 @@ Public Class frmAddProfile
         Try
             ' blnhandle is set only when CustomRowCellEdit supplies a date editor, so this
             ' trimming applies only to date rows.
-            If gvAssgProp.FocusedColumn Is gvAssgProp.Columns("Default Value") AndAlso blnhandle Then
-                If IsDBNull(gvAssgProp.GetRowCellValue(intRowhndl, "Default Value")) = False Then
+            If gvAssgProp.FocusedColumn Is gvAssgProp.Columns("Default Value") AndAlso blnhandle AndAlso gvAssgProp.GetRowCellValue(e.RowHandle, "Data Type").ToString.ToUpper = "DATE" Then
+                If IsDBNull(gvAssgProp.GetRowCellValue(e.RowHandle, "Default Value")) = False Then
                     Dim strDate As String
                     Dim dtDate As String()
-                    strDate = gvAssgProp.GetRowCellValue(intRowhndl, "Default Value")
+                    strDate = gvAssgProp.GetRowCellValue(e.RowHandle, "Default Value")
                     If strDate <> String.Empty Then
                         dtDate = New String(2) {}
                         ' Only the text before the first space is kept, which drops any time part
@@ -982,7 +992,7 @@ Public Class frmAddProfile
                         ' Cleared before SetRowCellValue because that call raises this event
                         ' again. The flag stops the value being split a second time.
                         blnhandle = False
-                        gvAssgProp.SetRowCellValue(intRowhndl, "Default Value", dtDate(0))
+                        gvAssgProp.SetRowCellValue(e.RowHandle, "Default Value", dtDate(0))
                     End If
                     blnhandle = False
                 End If
