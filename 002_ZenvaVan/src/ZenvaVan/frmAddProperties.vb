@@ -170,8 +170,8 @@ Public Class frmAddProperties
                     ' This must hold "Text" before the radio group switches to Static below. In
                     ' edit mode that switch raises rdgProp_SelectedIndexChanged, which reverts to
                     ' User Input unless this field is "Text".
-                    strcmbdatatxt = cmbData.Text
                     cmbData.SelectedIndex = 0
+                    strcmbdatatxt = cmbData.Text
                     rdgprop.SelectedIndex = 1
                     txtProperty.Text = (dsprop.Tables(0).Rows(0)("PROPERTYNAME"))
                     If Not dsprop.Tables(0).Rows(0)("PROPERTYDESC") Is System.DBNull.Value Then
@@ -256,10 +256,10 @@ Public Class frmAddProperties
                     txtValue.Focus()
                     Exit Sub
                 End If
-                For intLoop = 0 To lbxValue.Items.Count - 1
+                For intLoop = 0 To lbxValue.ItemCount - 1
                     ' The duplicate check ignores case, so "abc" is refused when "ABC" is already
                     ' listed.
-                    If Trim(txtValue.Text.ToUpper) = (lbxValue.Items.Item(intLoop)).ToString.ToUpper Then
+                    If Trim(txtValue.Text.ToUpper) = lbxValue.GetItemText(intLoop).ToUpper Then
                         DevExpress.XtraEditors.XtraMessageBox.Show("Value " & Message("A7"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtValue.Text = ""
                         txtValue.Focus()
@@ -663,9 +663,9 @@ Public Class frmAddProperties
             arlValue.Add("Static")
             arlValue.Add("0")
             objDB.storeProcedureNonQuery("NEWPROPERTY", arlParam, arlValue)
-            For intLoop = 0 To lbxValue.Items.Count - 1
+            For intLoop = 0 To dsprop.Tables(0).Rows.Count - 1
                 intPropValueID = Max_ID("PID", "PROPERTYVALUE")
-                objDB.cmdExecuteNonQuery("Insert into PROPERTYVALUE (PID,PROPERTYID,PROPERTYVALUE) VALUES (" & intPropValueID & ",'" & Replace(strPropID, "'", "''") & "','" & Replace(Trim(lbxValue.Items.Item(intLoop).ToString), "'", "''") & "')", Nothing, Nothing, Nothing, Nothing)
+                objDB.cmdExecuteNonQuery("Insert into PROPERTYVALUE (PID,PROPERTYID,PROPERTYVALUE) VALUES (" & intPropValueID & ",'" & Replace(strPropID, "'", "''") & "','" & Replace(Trim(dsprop.Tables(0).Rows(intLoop)(2).ToString), "'", "''") & "')", Nothing, Nothing, Nothing, Nothing)
             Next
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -851,15 +851,20 @@ Public Class frmAddProperties
                     End If
                     ' This local intLoop hides the form-level field of the same name.
                     Dim intLoop As Integer
-                    For intLoop = 0 To lbxValue.Items.Count - 1
-                        If Trim(txtValue.Text.ToUpper) = (lbxValue.Items.Item(intLoop)).ToString.ToUpper Then
+                    For intLoop = 0 To lbxValue.ItemCount - 1
+                        If Trim(txtValue.Text.ToUpper) = lbxValue.GetItemText(intLoop).ToUpper Then
                             DevExpress.XtraEditors.XtraMessageBox.Show("Value " & Message("A7"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             txtValue.Text = ""
                             txtValue.Focus()
                             Exit Sub
                         End If
                     Next intLoop
-                    lbxValue.Items.Add(Trim(txtValue.Text))
+                    Dim drownewrow As DataRow = dsprop.Tables(0).NewRow
+                    drownewrow(0) = -99999
+                    drownewrow(1) = strPropID
+                    drownewrow(2) = Trim(txtValue.Text)
+                    dsprop.Tables(0).Rows.Add(drownewrow)
+                    dsprop.Tables(0).AcceptChanges()
                     txtValue.Text = ""
                 Else
                     lbxValue.Enabled = True
