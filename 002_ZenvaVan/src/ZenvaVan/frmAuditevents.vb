@@ -55,6 +55,8 @@ Public Class frmAuditevents
                 cmdPrint.Visible = False
                 ' Fills the grid with audit events of the current document.
                 Fill_Data()
+            Else
+                FillUsers()
             End If
 
         Catch ex As Exception
@@ -266,7 +268,8 @@ Public Class frmAuditevents
     End Sub
     ''' <summary>
     ''' Permanentdeltrail stores the file name and path on each row, so no container or folder joins
-    ''' are needed. The location filter matches e.filepath text against strFileId.
+    ''' are needed. The location filter matches e.filepath text against the displayed location path
+    ''' without its first part (the vault root), as the stored paths start at the cabinet.
     ''' </summary>
     Private Sub Fill_PermanentDel()
         Dim strUser As String = ""
@@ -315,7 +318,7 @@ Public Class frmAuditevents
                 & "when '22' then 'Document Note Changed' " _
                 & "end Event,e.Filepath from Permanentdeltrail e " _
                 & "inner join usermaster u on (u.userid =e.userid)  where " _
-                & strUser & strEvents & " and e.filepath like '%" & Replace(strFileId, "'", "''") & "%' "
+                & strUser & strEvents & " and e.filepath like '%" & Replace(Me.txtDocsLocation.Text.Substring(Me.txtDocsLocation.Text.IndexOf("\") + 1), "'", "''") & "%' "
             ' Gives the events between the selected dates.
             If chkFrom.Checked Then
                 sqlStr &= " and (e.eventtime between '" _
@@ -443,12 +446,14 @@ Public Class frmAuditevents
         Try
             If e.Button.Kind = DevExpress.XtraEditors.Controls.ButtonPredefines.Glyph Then
                 'setting default value from registry
-                strDefaultLocation = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation")
+                Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+                    strDefaultLocation = regKey.GetValue("DocsLocation")
+                End Using
                 objfrmOpenvault = New OpenVault.frmOpenvault(strUserId, "SEARCH", "", False, "*.msg", "DV", False, False)
                 objfrmOpenvault.DefaultLocation = strDefaultLocation
                 If objfrmOpenvault.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' Only the first selected item is used. Its display path goes to the textbox
-                    ' and its ID path to strFileId, which the search queries match with like
+                    ' and its ID path to strFileId. The search queries match these with like
                     ' '%...%'. That way, items anywhere under the chosen location qualify.
                     DisplayNames = objfrmOpenvault.arrNamePath(0)
                     strFileId = objfrmOpenvault.arrIDPath(0)
