@@ -55,6 +55,7 @@ Public Class frmBatesNumber
             ' Unchecking clears txtSuffix, so a suffix typed by hand is lost along with the date.
             If chkdate.Checked = True Then
                 cmbDtFormat.Enabled = True
+                cmbDtFormat.SelectedIndex = -1
                 cmbDtFormat.SelectedIndex = 0
             Else
                 cmbDtFormat.Enabled = False
