@@ -75,7 +75,7 @@ Public Class frmBurnToCD
                 End If
                 ' The close is refused while the worker is still running; only the cancel flag is
                 ' set.
-                If burnThread.ThreadState = System.Threading.ThreadState.Running Then
+                If burnThread.IsAlive Then
                     blnBurningCancel = True
                     e.Cancel = True
                     Exit Sub
@@ -286,6 +286,12 @@ Public Class frmBurnToCD
                         Exit Sub
                     End If
 
+                    Invoke(hp)
+                    strLabelMessage = "Preparing data failed."
+                    Invoke(wl)
+                    strButtonCaption = "&Close"
+                    Invoke(cbc)
+                    Exit Sub
                 End If
 
                 Invoke(hp)
@@ -412,7 +418,7 @@ Public Class frmBurnToCD
         Try
             Dim i As Int16
             Dim CDSpeed As Int16
-            Dim DeviceSpeed As Int16
+            Dim DeviceSpeed As Integer
             Dim media As Int16
             Dim blnFlag As Boolean
             Dim s As String
@@ -655,8 +661,9 @@ Public Class frmBurnToCD
 
     Private Sub lblUsedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Try
-            Dim lington As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Blue, Color.Blue, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
-            e.Graphics.FillRectangle(lington, e.ClipRectangle)
+            Using lington As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Blue, Color.Blue, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
+                e.Graphics.FillRectangle(lington, e.ClipRectangle)
+            End Using
         Catch ex As Exception
             GalbeRio.ModMain.WriteLog(ex.ToString)
             If GalbeRio.ModMain.show_error Then MessageBox.Show(ex.ToString)
@@ -665,8 +672,9 @@ Public Class frmBurnToCD
 
     Private Sub lblSelectedSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Try
-            Dim lington As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Yellow, Color.Azure, System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
-            e.Graphics.FillRectangle(lington, e.ClipRectangle)
+            Using lington As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Yellow, Color.Azure, System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
+                e.Graphics.FillRectangle(lington, e.ClipRectangle)
+            End Using
         Catch ex As Exception
             GalbeRio.ModMain.WriteLog(ex.ToString)
             If GalbeRio.ModMain.show_error Then MessageBox.Show(ex.ToString)
@@ -675,8 +683,9 @@ Public Class frmBurnToCD
 
     Private Sub lblExceedSize_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Try
-            Dim lington As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Red, Color.Azure, System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
-            e.Graphics.FillRectangle(lington, e.ClipRectangle)
+            Using lington As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, Color.Red, Color.Azure, System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
+                e.Graphics.FillRectangle(lington, e.ClipRectangle)
+            End Using
         Catch ex As Exception
             GalbeRio.ModMain.WriteLog(ex.ToString)
             If GalbeRio.ModMain.show_error Then MessageBox.Show(ex.ToString)
@@ -754,6 +763,7 @@ Public Class frmBurnToCD
             End If
 
         Catch ex As Exception
+            If FolderPath = firstFolder Then firstFolder = ""
             GalbeRio.ModMain.WriteLog(ex.ToString)
             If GalbeRio.ModMain.show_error Then MessageBox.Show(ex.ToString)
         End Try
