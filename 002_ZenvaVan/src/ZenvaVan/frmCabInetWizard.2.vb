@@ -230,9 +230,9 @@ Partial Public Class frmCabinetWizard
                 End If
             ElseIf tabbctrlNew.SelectedTabPageIndex = 1 Then ''Profile Tab
                 If chkFromTempProfile.Checked Then
-                    ' Under late binding an unset EditValue compares equal to "", so having no
-                    ' selection counts as empty too.
-                    If Not (lkupProfieTemplate.EditValue = "") Then
+                    ' An unset EditValue converts to "", so having no selection counts as empty
+                    ' too.
+                    If Not (Convert.ToString(lkupProfieTemplate.EditValue) = "") Then
                     Else
                         XtraMessageBox.Show(Me, Message("A223"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         ' Clears the template option so the user has to tick it and pick a
@@ -244,7 +244,7 @@ Partial Public Class frmCabinetWizard
             ElseIf tabbctrlNew.SelectedTabPageIndex = 2 Then   '' Security tab
                 If chkFromTempSec.Checked Then
 
-                    If Not (lkupSecurityTemplate.EditValue = "") Then
+                    If Not (Convert.ToString(lkupSecurityTemplate.EditValue) = "") Then
                     Else
                         XtraMessageBox.Show(Me, Message("A224"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         chkFromTempSec.Checked = False
@@ -253,7 +253,7 @@ Partial Public Class frmCabinetWizard
                 End If
             ElseIf tabbctrlNew.SelectedTabPageIndex = 3 Then '''Auditing tab
                 If chkFromTempAudit.Checked Then
-                    If Not (lkupAuditTemplate.EditValue = "") Then
+                    If Not (Convert.ToString(lkupAuditTemplate.EditValue) = "") Then
                     Else
                         XtraMessageBox.Show(Me, Message("A225"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         chkFromTempAudit.Checked = False
@@ -273,7 +273,7 @@ Partial Public Class frmCabinetWizard
             Else
                 tabbctrlNew.SelectedTabPageIndex = tabbctrlNew.SelectedTabPageIndex + 1
             End If
-            Me.AcceptButton = cmdNext
+            If cmdNext.Enabled Then Me.AcceptButton = cmdNext
             cmdNext.Focus()
             ShowProgress(tabbctrlNew.SelectedTabPage.Tag)
 
