@@ -146,6 +146,7 @@ Partial Public Class frmCabinetWizard
             Next
 
             dtRight.Rows.Add(dr)
+            dtRight.AcceptChanges()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
@@ -182,6 +183,7 @@ Partial Public Class frmCabinetWizard
                 dtRight.Rows.Add(dr)
 
             Next intCount
+            dtRight.AcceptChanges()
             ds.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -235,7 +237,7 @@ Partial Public Class frmCabinetWizard
         Dim emailRect As RectangleF
         Try
             emailRect = New RectangleF(e.Bounds.X + 16, e.Bounds.Y, e.Bounds.Width - 16, e.Bounds.Height)
-            Dim emailFormat As New StringFormat
+            Using emailFormat As New StringFormat
             emailFormat.FormatFlags = StringFormatFlags.NoWrap
             emailFormat.Trimming = StringTrimming.EllipsisCharacter
             If e.Column.Name = "colUser" Then
@@ -249,6 +251,7 @@ Partial Public Class frmCabinetWizard
                 ' Handled stops the grid from drawing the cell again over the custom drawing.
                 e.Handled = True
             End If
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
@@ -374,7 +377,7 @@ Partial Public Class frmCabinetWizard
         Try
             With Me
                 If .chkFromTempAudit.Checked = True Then
-                    .lkupProfieTemplate.Enabled = True
+                    .lkupAuditTemplate.Enabled = True
                     If Not .lkupAuditTemplate.EditValue = "" Then
                         AuditTemplateData(.lkupAuditTemplate.EditValue)
 
