@@ -305,6 +305,10 @@ Partial Public Class frmCabinetWizard
             ' This removes by the focused grid handle, which is taken as the table row index in
             ' the same way as in the edit handler.
             dtSection.Rows.RemoveAt(Me.gvSection.FocusedRowHandle)
+            Dim Cnt As Short
+            For Cnt = 0 To dtSection.Rows.Count - 1
+                dtSection.Rows(Cnt)("OrderIndex") = Cnt + 1
+            Next Cnt
 
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -377,9 +381,9 @@ Partial Public Class frmCabinetWizard
                 ' AcceptChanges commits the edited values so the row is no longer marked as
                 ' modified.
                 dtSection.AcceptChanges()
-                ' After an edit, the next colour index becomes the section count. For example,
-                ' with 5 sections it is 5.
-                CurrentColorIndex = dtSection.Rows.Count
+                ' After an edit, the next colour index becomes the section count, kept within 0
+                ' to 13. For example, with 5 sections it is 5.
+                CurrentColorIndex = dtSection.Rows.Count Mod 14
 
             End If
             frm.Dispose()
