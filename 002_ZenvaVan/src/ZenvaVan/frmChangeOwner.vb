@@ -141,6 +141,7 @@ Public Class frmChangeOwner
         Dim arrParams, arrValues As ArrayList
         Dim intI As Integer
         Try
+            blnselectuser = False
             For intI = 0 To gvUsers.RowCount - 1
                 ' The first row marked "1" wins. The current owner's row starts at "1", so OK
                 ' without any change sends the existing owner as NEWUID.
