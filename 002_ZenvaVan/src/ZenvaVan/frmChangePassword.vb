@@ -59,7 +59,13 @@ Public Class frmChangePassword
 
                 objDB.cmdExecuteNonQuery("Update USERMASTER set passward='" & strPassword & "'where USERID='" & Replace(sUID, "'", "''") & "'", Nothing, Nothing, Nothing, Nothing)
                 ' Try to save string data to a key in HKEY_LOCAL_MACHINE
-                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("Zval", "FALSE")
+                Try
+                    Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                        If regKey IsNot Nothing Then regKey.SetValue("Zval", "FALSE")
+                    End Using
+                Catch regEx As Exception
+                    WriteLog(regEx.ToString)
+                End Try
                 strExistPassword = strPassword
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("A96"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 StrUrPWD = Trim(txtNew.Text)
@@ -68,7 +74,7 @@ Public Class frmChangePassword
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
-            If show_error = True Then MsgBox(ex.ToString)
+            If show_error = True Then MsgBox(ex.ToString) Else DevExpress.XtraEditors.XtraMessageBox.Show("The password could not be changed.", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
