@@ -70,10 +70,10 @@ Public Class frmCheckOut
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
-            If StrComp(ex.ToString, "Access to the path") = 0 Then
+            If InStr(ex.ToString, "Access to the path") > 0 Then
             Else
                 XtraMessageBox.Show(Message("A160"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Question)
-                Dim dialog As New FolderBrowserDialog()
+                Using dialog As New FolderBrowserDialog()
                 If dialog.ShowDialog() = DialogResult.OK Then
                     If Not (dialog.SelectedPath Is Nothing) Then
                         tbxCheckoutPath.Text = dialog.SelectedPath
@@ -86,6 +86,7 @@ Public Class frmCheckOut
                 Else
                     blnClose = True : Me.Close()
                 End If
+                End Using
             End If
         End Try
     End Sub
