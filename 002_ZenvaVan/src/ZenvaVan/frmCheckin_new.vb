@@ -153,9 +153,9 @@ Public Class frmCheckin_new
 
             strOption = getXml("SubFolderFileCheckin")
             If strOption = "True" Then
-                chkDelete.Checked() = True
+                ChkSubFolders.Checked() = True
             Else
-                chkDelete.Checked() = False
+                ChkSubFolders.Checked() = False
             End If
 
             strOption = getXml("NewVersion")
@@ -169,7 +169,7 @@ Public Class frmCheckin_new
                 tbxVersion.Properties.ReadOnly = True
             End If
 
-            ' This overwrites the chkDelete value set from SubFolderFileCheckin above.
+            ' This sets the chkDelete value from DelCheckinFile.
             strOption = getXml("DelCheckinFile")
             If strOption = "True" Then
                 chkDelete.Checked() = True
@@ -422,7 +422,7 @@ Public Class frmCheckin_new
                                             drrowc.Item("OWNERID") = objMain.trvExplorer.FocusedNode(objMain.trvExplorer.Columns("OWNERID"))
                                             iCheckIn.CheckIn(drrowc, blnScancheckin)
                                             objMain.trvExplorer.FocusedNode.StateImageIndex = GetIconIDX("AUM" & objMain.trvExplorer.FocusedNode(objMain.trvExplorer.Columns("ICONID")).ToString)
-                                            Dim intFlag As Integer = If(objMain.PnlBottom Is Nothing AndAlso Not objMain.PnlBottom.Visible, 0, 1)
+                                            Dim intFlag As Integer = If(objMain.PnlBottom Is Nothing OrElse Not objMain.PnlBottom.Visible, 0, 1)
                                             Select Case intFlag
                                                 Case 1
                                                     ' The cached "General" table is removed so
@@ -453,7 +453,7 @@ Public Class frmCheckin_new
                                                     ' A page count of 0 is stored as DBNull, so the cell
                                                     ' shows empty.
                                                     objMain.gvActiveView.SetRowCellValue(arrCheckInobj(pos), "PageCount", IIf(iCheckIn.intPageCount = 0, DBNull.Value, iCheckIn.intPageCount))
-                                                    Dim intFlag As Integer = If(objMain.PnlBottom Is Nothing AndAlso Not objMain.PnlBottom.Visible, 0, 1)
+                                                    Dim intFlag As Integer = If(objMain.PnlBottom Is Nothing OrElse Not objMain.PnlBottom.Visible, 0, 1)
                                                     Select Case intFlag
                                                         Case 1
                                                             If objMain.dsInfo.Tables.Contains("General") Then
@@ -540,7 +540,7 @@ Public Class frmCheckin_new
                                                     ' Removing the cached "General" and "Version" tables
                                                     ' makes TabInformation reload them, not show data
                                                     ' from before the check-in.
-                                                    Dim intFlag As Integer = If(objMain.PnlBottom Is Nothing AndAlso Not objMain.PnlBottom.Visible, 0, 1)
+                                                    Dim intFlag As Integer = If(objMain.PnlBottom Is Nothing OrElse Not objMain.PnlBottom.Visible, 0, 1)
                                                     Select Case intFlag
                                                         Case 1
                                                             If objMain.dsInfo.Tables.Contains("General") Then
