@@ -5,9 +5,9 @@ Public Class frmDeleteRecurrenceTask
         Dim objtask As clsTaskManipulation
 
         Try
-            ' Index 0 deletes this occurrence only; any other index deletes the entire task with
+            ' Index 0 or no selection deletes this occurrence only; any other index deletes the entire task with
             ' its future occurrences.
-            If rbtnDeleteOptions.SelectedIndex = 0 Then
+            If rbtnDeleteOptions.SelectedIndex <= 0 Then
                 'Only this occurrence of the task
                 objtask = New clsTaskManipulation(Nothing, Nothing)
                 ' Both branches build the object alike, so the Boolean alone picks the scope.
