@@ -63,12 +63,13 @@ Public Class frmDisconnect
             LoadApplicationIcon(Me)
 
             Me.Text = strDVTitleClient & " - Disconnected"
-            key = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
-            ' The timers are stopped only after this write succeeds; if the key is missing,
-            ' OpenSubKey returns Nothing and the exception skips them.
-            key.SetValue("LIn", "2")
             objMain.tmrCheckForNewTasks.Enabled = False
             objMain.tmrReminder.Enabled = False
+            key = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+            ' The timers are stopped before this write; if the key is missing,
+            ' OpenSubKey returns Nothing and the exception does not leave them running.
+            key.SetValue("LIn", "2")
+            key.Close()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then
@@ -87,6 +88,7 @@ Public Class frmDisconnect
             strServerName = Trim(txtSerName.Text)
             key = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
             key.SetValue("Server", txtSerName.Text.Trim)
+            key.Close()
             ' Unchecking collapses the panel and re-enables Retry.
             chkServer.CheckState = CheckState.Unchecked
         Catch ex As Exception
@@ -166,10 +168,12 @@ Public Class frmDisconnect
         Try
             Select Case m.Msg
                 ' Windows sends WM_QUERYENDSESSION at logoff or shutdown; blnExit is set and the
-                ' form disposed before the base handler replies.
+                ' base handler replies before the form is disposed.
                 Case WM_QUERYENDSESSION
                     blnExit = True
+                    MyBase.WndProc(m)
                     Dispose()
+                    Return
             End Select
         Catch ex As Exception
             WriteLog(ex.ToString)
