@@ -44,9 +44,10 @@ Partial Public Class frmEditCabinetFolder
             ' The edit only grows to fit its text while it is under 240 px wide. The extra 30 px
             ' leave room for the button. Once it is 240 px or wider it is no longer resized.
             If Not pbxDeleteAT.Width >= 240 Then
-                Dim g As Graphics = pbxDeleteAT.CreateGraphics()
-                Dim textSize As System.Drawing.Size = g.MeasureString(pbxDeleteAT.Text, pbxDeleteAT.Font).ToSize()
-                pbxDeleteAT.Size = New Size(textSize.Width + 30, textSize.Height)
+                Using g As Graphics = pbxDeleteAT.CreateGraphics()
+                    Dim textSize As System.Drawing.Size = g.MeasureString(pbxDeleteAT.Text, pbxDeleteAT.Font).ToSize()
+                    pbxDeleteAT.Size = New Size(textSize.Width + 30, textSize.Height)
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
