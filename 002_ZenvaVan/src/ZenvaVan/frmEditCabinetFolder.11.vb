@@ -44,7 +44,7 @@ Partial Public Class frmEditCabinetFolder
 
                 strSectionDesc = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(1))
 
-                strSectionID = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(2))
+                strSectionID = IIf(IsDBNull(gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(2))) = True, Nothing, gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(2)))
                 Iorder = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(4))
                 strTransType = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(5))
 
@@ -52,7 +52,7 @@ Partial Public Class frmEditCabinetFolder
                 dr(0) = strSectionName
 
                 dr(1) = strSectionDesc
-                dr(2) = strSectionID
+                dr(2) = IIf(strSectionID Is Nothing, DBNull.Value, strSectionID)
                 dr(3) = ""
                 dr(4) = Iorder
                 ' The copied neighbour keeps its TransType, except that "X" becomes "E".
@@ -136,7 +136,7 @@ Partial Public Class frmEditCabinetFolder
 
                 strSectionDesc = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(1))
 
-                strSectionID = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(2))
+                strSectionID = IIf(IsDBNull(gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(2))) = True, Nothing, gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(2)))
                 Iorder = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(4))
                 strTransType = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(5))
 
@@ -144,7 +144,7 @@ Partial Public Class frmEditCabinetFolder
                 dr(0) = strSectionName
 
                 dr(1) = strSectionDesc
-                dr(2) = strSectionID
+                dr(2) = IIf(strSectionID Is Nothing, DBNull.Value, strSectionID)
                 dr(3) = ""
                 dr(4) = Iorder
                 dr(5) = IIf(strTransType = "X", "E", strTransType)
@@ -204,8 +204,13 @@ Partial Public Class frmEditCabinetFolder
                 dr("Color") = ""
                 dr("ColorNo") = objAddSection.colorSection.EditValue
                 dr("TransType") = "N"
-                ' New sections go last. With 3 rows, the new row gets OrderIndex 4.
-                dr("OrderIndex") = dsSection.Tables("Section").Rows.Count + 1
+                ' New sections go last, one past the highest OrderIndex.
+                Dim objMaxOrder As Object = dsSection.Tables("Section").Compute("Max(OrderIndex)", "")
+                If IsDBNull(objMaxOrder) Then
+                    dr("OrderIndex") = 1
+                Else
+                    dr("OrderIndex") = objMaxOrder + 1
+                End If
                 dsSection.Tables("Section").Rows.Add(dr)
                 ' The default colour for the next added section cycles 0 to 13. Example: 13
                 ' becomes 14 and wraps to 0.
@@ -243,9 +248,8 @@ Partial Public Class frmEditCabinetFolder
                     dr("TransType") = "E"
                 End If
                 dsSection.Tables("Section").AcceptChanges()
-                ' The next colour becomes the row count, so 5 rows gives 5. It is not wrapped
-                ' here.
-                CurrentColorIndex = dsSection.Tables("Section").Rows.Count
+                ' The next colour becomes the row count, kept within 0 to 13, so 5 rows gives 5.
+                CurrentColorIndex = dsSection.Tables("Section").Rows.Count Mod 14
                 CmdApply.Enabled = True
                 blnSectionChange = True
             End If
@@ -262,9 +266,9 @@ Partial Public Class frmEditCabinetFolder
         blnremove = False
         Try
             If gvSection.SelectedRowsCount > 0 Then
-                ' Rows whose TransMode is "N" are removed without asking and are not recorded. Any
+                ' Rows whose TransType is "N" are removed without asking and are not recorded. Any
                 ' other row needs confirmation first.
-                If gvSection.GetRowCellValue(gvSection.FocusedRowHandle, "TransMode") = "N" Then
+                If gvSection.GetRowCellValue(gvSection.FocusedRowHandle, "TransType") = "N" Then
                     blnremove = True
                 Else
                     If XtraMessageBox.Show(Message("A14") & " section?", strDVTitleClient, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -274,7 +278,7 @@ Partial Public Class frmEditCabinetFolder
                 If blnremove = True Then
                     ' Removed rows that are not "N" are kept in DeletedSec with TransType "D" for
                     ' later deletion.
-                    If gvSection.GetRowCellValue(gvSection.FocusedRowHandle, "TransMode") <> "N" Then
+                    If gvSection.GetRowCellValue(gvSection.FocusedRowHandle, "TransType") <> "N" Then
                         Dim dr As DataRow
                         ' DeletedSec is created on the first recorded removal, so it may be absent
                         ' from the data set. Its column order matches the dr(0) to dr(6)
