@@ -111,9 +111,10 @@ Partial Public Class frmEditCabinetFolder
                     Dim row As DataRow = dsDefProp.Tables(0).NewRow
                     row(0) = gvAssgProp.GetRowCellValue(gvAssgProp.FocusedRowHandle, gvAssgProp.Columns(0))
                     row(1) = gvAssgProp.GetRowCellValue(gvAssgProp.FocusedRowHandle, gvAssgProp.Columns(1))
-                    ' Appended at the end of the default list: with 4 default rows, the returned
-                    ' column gets 5.
-                    row(2) = gvDefCol.RowCount + 1
+                    ' Appended at the end of the default list: the returned column gets the highest
+                    ' sequence in the list plus one, or 1 when no row in the list has a sequence.
+                    Dim objMaxSeq As Object = dsDefProp.Tables(0).Compute("MAX([" & dsDefProp.Tables(0).Columns(2).ColumnName & "])", "")
+                    row(2) = If(IsDBNull(objMaxSeq), 1, objMaxSeq + 1)
                     dsDefProp.Tables(0).Rows.Add(row)
                     blnCCSet = True
                 End If
@@ -121,7 +122,7 @@ Partial Public Class frmEditCabinetFolder
                 gvDefCol.RefreshData()
                 ' The values are copied out above before this delete, because afterwards the
                 ' focused handle refers to a different row.
-                gvAssgProp.DeleteRow(gvAssgProp.FocusedRowHandle)
+                dsAssgProp.Tables(0).Rows.Remove(gvAssgProp.GetDataRow(gvAssgProp.FocusedRowHandle))
                 gvAssgProp.RefreshData()
                 CmdApply.Enabled = True
                 blnColoumnChoser = True
@@ -312,9 +313,9 @@ Partial Public Class frmEditCabinetFolder
         chkNotesE.Checked = False
         ' Set after the resets above, because clearing the name raises EditValueChanged, which
         ' sets this flag to True.
-        blnEmailAlertSettingCheck = False
         chkSubsettingsEmail.Checked = False
         chkSubsettingsEmail.Tag = Nothing
+        blnEmailAlertSettingCheck = False
     End Sub
 
     ''' <summary>
