@@ -199,13 +199,15 @@ Partial Public Class frmEditCabinetFolder
 
                     ' The ownership label for a file shows the FILEFOLDEROWNER entry of its
                     ' containing folder.
-                    Dim FileCollection As String = dtEditFile.Rows(0)("folderid")
-                    dtEditFile.Clear()
-                    dtEditFile = objDB.cmdDataTable("Select F.OWNERID,U.UserName from FILEFOLDEROWNER F,Usermaster U " & _
-                                                    "where F.FOLDERID='" & Replace(FileCollection, "'", "''") & "' and U.userid=F.OWNERID")
                     If dtEditFile.Rows.Count > 0 Then
-                        lblOwnershipText.Text = dtEditFile.Rows(0)("UserName")
-                        lblOwnershipText.Tag = dtEditFile.Rows(0)("OWNERID")
+                        Dim FileCollection As String = dtEditFile.Rows(0)("folderid")
+                        dtEditFile.Clear()
+                        dtEditFile = objDB.cmdDataTable("Select F.OWNERID,U.UserName from FILEFOLDEROWNER F,Usermaster U " & _
+                                                        "where F.FOLDERID='" & Replace(FileCollection, "'", "''") & "' and U.userid=F.OWNERID")
+                        If dtEditFile.Rows.Count > 0 Then
+                            lblOwnershipText.Text = dtEditFile.Rows(0)("UserName")
+                            lblOwnershipText.Tag = dtEditFile.Rows(0)("OWNERID")
+                        End If
                     End If
 
                     dtEditFile.Dispose()
