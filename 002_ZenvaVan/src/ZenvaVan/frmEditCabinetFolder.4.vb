@@ -16,6 +16,7 @@ Partial Public Class frmEditCabinetFolder
 #Region "Form Events"
 
     Private Sub frmEditCabinetFolder_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim blnCheckRqrdFld As Boolean = False
         Try
             LoadApplicationIcon(Me)
             lblFileFol.Text = ""
@@ -31,6 +32,7 @@ Partial Public Class frmEditCabinetFolder
             ' DisplaySize.
             objDBSize = New clsSQLDBOperation(connectionStringSize)
             sizeThread = New Thread(AddressOf dw)
+            sizeThread.IsBackground = True
             sizeThread.Start()
 
             ' The multiple-selection load applies only when the click came from the grid with more
@@ -177,7 +179,7 @@ Partial Public Class frmEditCabinetFolder
 
                 Else
                     'Display Asrteris to required field (if any)
-                    Call RqrdFld_Present()
+                    blnCheckRqrdFld = True
                 End If
 
                 If FileFolderRight(SecurityTid, strOwnID, RIGHT.CHANGEOWNER) Then
@@ -247,8 +249,8 @@ Partial Public Class frmEditCabinetFolder
             WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
         Finally
-            ' This runs even when loading fails, so the dialog always opens with every change flag
-            ' cleared and Apply disabled. Any change made by the load code itself is not kept as
+            ' This runs even when loading fails, so the dialog opens with every change flag cleared
+            ' and Apply disabled, unless a required profile field is empty. Any change made by the load code itself is not kept as
             ' pending.
             blnGeneral = False
             blnProfile = False
@@ -262,6 +264,7 @@ Partial Public Class frmEditCabinetFolder
             blnSectionChange = False
 
             CmdApply.Enabled = False
+            If blnCheckRqrdFld Then Call RqrdFld_Present()
             lblLoc.ToolTip = lblLoc.Text
 
             AppyZenvaVan4()
@@ -441,7 +444,7 @@ Partial Public Class frmEditCabinetFolder
         blnStopFileSizeThread = True
         If Not sizeThread Is Nothing Then
             If Not sizeThread.ThreadState = ThreadState.Stopped Then
-                sizeThread.Suspend()
+                ' The thread returns on its own at its next check of the flag.
             End If
         End If
         Me.Close()
