@@ -205,9 +205,9 @@ Partial Public Class frmEditCabinetFolder
                         cmdUpSec.Enabled = True
                         cmdDownSec.Enabled = True
                         RdoSectype.Enabled = True
-                        ' The audit sub-settings checkbox is also enabled or disabled by the
-                        ' create-sections right.
-                        chkSubsettingsAudit.Enabled = True
+                        ' The audit sub-settings checkbox is enabled here only when the
+                        ' audit-settings right is also held.
+                        chkSubsettingsAudit.Enabled = Applicationright(APPRIGHT.SETAUDITSETTINGS)
                     Else
                         cmdAddSection.Enabled = False
                         cmdRemoveSection.Enabled = False
