@@ -181,7 +181,7 @@ Partial Public Class frmEditCabinetFolder
             End If
             trvFolder = objMain.trvExplorer.FindNodeByFieldValue("Path", drObj("Path"))
             If Not trvFolder Is Nothing Then
-                trvFolder.SetValue(0, Trim(Replace(txtName.Text.Trim, Chr(39), Chr(39) + Chr(39))))
+                trvFolder.SetValue(0, txtName.Text.Trim)
 
                 ' The tree, the tab page and the grid all use the key "AUM" plus the icon tag, so
                 ' their icons stay in step.
