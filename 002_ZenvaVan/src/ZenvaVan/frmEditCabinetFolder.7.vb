@@ -16,12 +16,12 @@ Partial Public Class frmEditCabinetFolder
         Dim strProfiledValue As String
         Dim strDefaultValue As String
         Try
-            ' The file size thread is paused before saving, so it does not keep running while the
-            ' dialog saves or closes.
+            ' The file size thread is told to stop before saving, so it does not keep running while
+            ' the dialog saves or closes.
             blnStopFileSizeThread = True
             If IsNothing(sizeThread) = False Then
                 If sizeThread.ThreadState <> Threading.ThreadState.Stopped Then
-                    sizeThread.Suspend()
+                    ' The thread returns on its own at its next check of the flag.
                 End If
             End If
 
@@ -784,6 +784,7 @@ Partial Public Class frmEditCabinetFolder
                                 mySocket.SendMessage(mySocket.clientsocket, "REN5" & strPath(0) & System.IO.Path.GetExtension(txtName.Tag.Trim) & ">" & strPath(0) & System.IO.Path.GetExtension(txtName.Text.Trim) & ">")
                                 If mySocket.RecevieMessage() = False Then
                                     objDB.RollbackTran()
+                                    Exit Sub
                                 End If
                                 txtName.Tag = txtName.Text.Trim
                             End If
