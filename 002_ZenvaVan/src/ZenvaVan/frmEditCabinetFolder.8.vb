@@ -119,11 +119,6 @@ Partial Public Class frmEditCabinetFolder
                 strIndex = strIndex & 7
                 strRec = strRec & 0
             End If
-
-            If blnGeneral = True Then
-                strIndex = strIndex & 0
-                strRec = strRec & 0
-            End If
         Catch Exp As Exception
             WriteLog(Exp.ToString)
             If show_error = True Then
@@ -223,7 +218,9 @@ Partial Public Class frmEditCabinetFolder
             ' The border is drawn 2 pixels outside the field on every side, so a 20x20 icon gets a
             ' 24x24 frame.
             If layoutIcon.IsRowSelected(e.RowHandle) Then
-                e.Graphics.DrawRectangle(New Pen(Color.Blue, 2), New Rectangle(e.Bounds.X - 2, e.Bounds.Y - 2, e.Bounds.Width + 4, e.Bounds.Height + 4))
+                Using borderPen As New Pen(Color.Blue, 2)
+                    e.Graphics.DrawRectangle(borderPen, New Rectangle(e.Bounds.X - 2, e.Bounds.Y - 2, e.Bounds.Width + 4, e.Bounds.Height + 4))
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
