@@ -556,9 +556,10 @@ Partial Public Class frmEditCabinetFolder
             ' text measuring 150 gives a width of 180, but text measuring 300 gives 330 in one
             ' step.
             If pbxDeletePT.Width >= 240 Then Exit Sub
-            Dim g As Graphics = pbxDeletePT.CreateGraphics
-            Dim textWidth As Size = g.MeasureString(pbxDeletePT.Text, pbxDeletePT.Font).ToSize
-            pbxDeletePT.Size = New Size((textWidth.Width + 30), textWidth.Height)
+            Using g As Graphics = pbxDeletePT.CreateGraphics
+                Dim textWidth As Size = g.MeasureString(pbxDeletePT.Text, pbxDeletePT.Font).ToSize
+                pbxDeletePT.Size = New Size((textWidth.Width + 30), textWidth.Height)
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then
@@ -572,9 +573,10 @@ Partial Public Class frmEditCabinetFolder
     Private Sub pbxDeleteST_EditValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxDeleteST.EditValueChanged
         Try
             If pbxDeleteST.Width >= 240 Then Exit Sub
-            Dim g As Graphics = pbxDeleteST.CreateGraphics
-            Dim textWidth As Size = g.MeasureString(pbxDeleteST.Text, pbxDeleteST.Font).ToSize
-            pbxDeleteST.Size = New Size((textWidth.Width + 30), textWidth.Height)
+            Using g As Graphics = pbxDeleteST.CreateGraphics
+                Dim textWidth As Size = g.MeasureString(pbxDeleteST.Text, pbxDeleteST.Font).ToSize
+                pbxDeleteST.Size = New Size((textWidth.Width + 30), textWidth.Height)
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then
