@@ -93,7 +93,7 @@ Partial Public Class frmEditPropertyTemplate
             lkupObj.Properties.Columns.Add(New LookUpColumnInfo(dsLkup.Tables(0).Columns(1).ToString))
 
             If strFld <> "" Then
-                lkupObj.Properties.Columns.Add(New LookUpColumnInfo(dsLkup.Tables(0).Columns(1).ToString))
+                lkupObj.Properties.Columns.Add(New LookUpColumnInfo(dsLkup.Tables(0).Columns(2).ToString))
             End If
 
             lkupObj.Properties.DataSource = dsLkup.Tables(0)
