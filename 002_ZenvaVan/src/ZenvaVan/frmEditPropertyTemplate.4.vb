@@ -91,10 +91,11 @@ Partial Public Class frmEditPropertyTemplate
             dtFlag = objDB.cmdDataTable("select AUDITFLG from audittemplate where AUDITTEMPID ='" & Replace(strAuditTemplate, "'", "''") & "'")
             ' When no audit row exists, every checkbox keeps its current state.
             If dtFlag.Rows.Count > 0 Then
-                ' Index 0 is not read here. Each Substring needs AUDITFLG to be at least 22
+                ' Index 0 holds the subsettings flag. Each Substring needs AUDITFLG to be at least 22
                 ' characters long, and each character must be a digit, since any non-zero digit
                 ' reads as checked. A short or non-numeric value throws at that position, so the
                 ' checkboxes after it keep their old state.
+                chkSubsettings.Checked = Convert.ToBoolean(Convert.ToInt32(dtFlag.Rows(0)("AUDITFLG").ToString().Substring(0, 1)))
                 chkView.Checked = Convert.ToBoolean(Convert.ToInt32(dtFlag.Rows(0)("AUDITFLG").ToString().Substring(1, 1)))
                 chkAdd.Checked = Convert.ToBoolean(Convert.ToInt32(dtFlag.Rows(0)("AUDITFLG").ToString().Substring(2, 1)))
                 chkCopy.Checked = Convert.ToBoolean(Convert.ToInt32(dtFlag.Rows(0)("AUDITFLG").ToString().Substring(3, 1)))
@@ -418,6 +419,8 @@ Partial Public Class frmEditPropertyTemplate
             ' schema is kept.
             If dtRight.Columns.Count > 0 Then
                 dtRight.Clear()
+                If dtRight.DataSet IsNot Nothing Then dtRight.DataSet.Tables.Remove(dtRight)
+                dsFileright.Tables.Add(dtRight)
             Else
                 dtRight = MakeSecurityTable()
                 dsFileright.Tables.Add(dtRight)
@@ -523,9 +526,10 @@ Partial Public Class frmEditPropertyTemplate
     ' The User column shows the user (image 0) or group (image 1) icon before the name.
     Private Sub gvRight_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles gvRight.CustomDrawCell
         If e.Column.Name <> "colUser" Then Exit Sub
-        Dim sf As New StringFormat With {.FormatFlags = StringFormatFlags.NoWrap, .Trimming = StringTrimming.EllipsisCharacter}
+        Using sf As New StringFormat With {.FormatFlags = StringFormatFlags.NoWrap, .Trimming = StringTrimming.EllipsisCharacter}
         e.Graphics.DrawImage(imgUser.Images(If(gvRight.GetRowCellValue(e.RowHandle, "GUID").ToString.StartsWith("UR"), 0, 1)), New Rectangle(e.Bounds.X, e.Bounds.Y, 16, 16))
         e.Graphics.DrawString(e.DisplayText, e.Appearance.Font, Brushes.Black, New RectangleF(e.Bounds.X + 16, e.Bounds.Y, e.Bounds.Width - 16, e.Bounds.Height), sf)
+        End Using
         e.Handled = True
     End Sub
 End Class
