@@ -240,7 +240,9 @@ Public Class frmFlag
                 cmdUpdate.Text = "&Edit"
                 strFlagID = gvFlg.GetRowCellValue((gvFlg.GetSelectedRows)(0), "flagid")
                 txtFlgName.Text = gvFlg.GetRowCellValue((gvFlg.GetSelectedRows)(0), "FLGNAME")
-                cmbIcon.SelectedIndex = gvFlg.GetRowCellValue(gvFlg.FocusedRowHandle, "FLAGIMAGEID")
+                cmbIcon.Properties.Items.Clear()
+                cmbIcon.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", CInt(gvFlg.GetRowCellValue(gvFlg.FocusedRowHandle, "FLAGIMAGEID")), CInt(gvFlg.GetRowCellValue(gvFlg.FocusedRowHandle, "FLAGIMAGEID"))))
+                cmbIcon.SelectedIndex = 0
                 cmdDelete.Enabled = True
                 cmdUpdate.Enabled = True
                 cmdAddNew.Enabled = True
@@ -313,7 +315,7 @@ Public Class frmFlag
                     ' A name or an image already used by any flag rejects the add, keeping both
                     ' unique.
                     c = objDB.cmdExecuteScalar("Select count(*) from FLAGMASTER WHERE FLGNAME ='" & _
-                    Replace(txtFlgName.Text, "'", "''") & "' OR FLAGIMAGEID =" & cmbIcon.Tag)
+                    Replace(txtFlgName.Text.Trim, "'", "''") & "' OR FLAGIMAGEID =" & cmbIcon.Tag)
                     If CDbl(c) > 0 Then
                         DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A194"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
@@ -335,7 +337,7 @@ Public Class frmFlag
                     ' Every flag except the one being edited is checked, so the flag may keep its
                     ' own name and image.
                     c = objDB.cmdExecuteScalar("Select count(*) from FLAGMASTER WHERE FLAGID <> '" & Replace(gvFlg.GetRowCellValue(gvFlg.FocusedRowHandle, "flagid").ToString, "'", "''") & "'AND (FLGNAME ='" & _
-                Replace(txtFlgName.Text, "'", "''") & "' OR FLAGIMAGEID =" & cmbIcon.Tag & ")")
+                Replace(txtFlgName.Text.Trim, "'", "''") & "' OR FLAGIMAGEID =" & cmbIcon.Tag & ")")
                     If CDbl(c) > 0 Then
                         DevExpress.XtraEditors.XtraMessageBox.Show(MainModule.Message("A194"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
