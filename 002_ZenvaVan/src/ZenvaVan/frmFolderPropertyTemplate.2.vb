@@ -106,7 +106,7 @@ Partial Public Class frmFolderPropertyTemplate
         Try
             ' Delete acts only when at least one row is selected, and always on the focused row,
             ' never on every selected row.
-            If gvFolderTemplate.SelectedRowsCount > 0 Then
+            If gvFolderTemplate.SelectedRowsCount > 0 AndAlso CanEdit(gvFolderTemplate.GetRowCellValue(gvFolderTemplate.FocusedRowHandle, gvFolderTemplate.Columns("ALLOWEDIT")).ToString, gvFolderTemplate.GetRowCellValue(gvFolderTemplate.FocusedRowHandle, gvFolderTemplate.Columns("OWNERID")).ToString) Then
                 If XtraMessageBox.Show(Message("A14") & " Folder Template?", strDVTitleClient, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     arrParam = New ArrayList
                     arrValue = New ArrayList
@@ -140,6 +140,7 @@ Partial Public Class frmFolderPropertyTemplate
                 FillTemplate()
                 FillOtherTemplate(OtherTemplate.Profile)
             End If
+            f.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
@@ -158,6 +159,7 @@ Partial Public Class frmFolderPropertyTemplate
                         FillTemplate()
                         FillOtherTemplate(OtherTemplate.Profile)
                     End If
+                    f.Dispose()
                 End If
             End If
         Catch ex As Exception
