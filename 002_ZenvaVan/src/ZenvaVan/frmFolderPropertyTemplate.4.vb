@@ -23,7 +23,7 @@ Partial Public Class frmFolderPropertyTemplate
             ' The text is moved 16 pixels right so it starts after the 16x16 icon drawn at the
             ' cell's left edge.
             Dim r As New RectangleF(e.Bounds.X + 16, e.Bounds.Y, e.Bounds.Width - 16, e.Bounds.Height)
-            Dim sf As New StringFormat
+            Using sf As New StringFormat
             sf.FormatFlags = StringFormatFlags.NoWrap
             sf.Trimming = StringTrimming.EllipsisCharacter
             If e.Column.Name = "colUser" Then
@@ -41,6 +41,7 @@ Partial Public Class frmFolderPropertyTemplate
                 ' keep the default drawing.
                 e.Handled = True
             End If
+            End Using
         Catch ex As Exception
             WriteLog(ex.ToString)
             If (show_error) Then MessageBox.Show(ex.ToString)
