@@ -458,7 +458,7 @@ Namespace ZenvaVan
                 objForm2.StartPosition = FormStartPosition.CenterScreen
 
                 Dim sz As Rectangle = SystemInformation.VirtualScreen
-                objForm2.Location = New Point(sz.Bottom + 10, sz.Right + 10)
+                objForm2.Location = New Point(sz.Right + 10, sz.Bottom + 10)
                 objForm2.ControlBox = False
                 objForm2.ShowInTaskbar = False
                 objForm2.Opacity = 0
@@ -527,6 +527,7 @@ Namespace ZenvaVan
 
                 Application.DoEvents()
                 objUninstall.Dispose()
+                objForm2.Dispose()
                 ' AppPath already ends in "\", so this path has a doubled separator, which Windows
                 ' path APIs accept.
                 DeleteFolder(AppPath & "\bin")
@@ -571,7 +572,7 @@ Namespace ZenvaVan
             ' The connection uses integrated security, so it runs as the account running the
             ' uninstall.
             Dim connMD1 As String = "Data Source=" + sqlInstanceName + ";Initial Catalog=" + dbName + ";" + "Integrated Security=True"
-            Dim SqlConnectionMD1 As New System.Data.SqlClient.SqlConnection(connMD1)
+            Using SqlConnectionMD1 As New System.Data.SqlClient.SqlConnection(connMD1)
             Dim sc1 As New Microsoft.SqlServer.Management.Common.ServerConnection(SqlConnectionMD1)
             Dim serverMD1 As New Microsoft.SqlServer.Management.Smo.Server(sc1)
             Dim dbck1 As Microsoft.SqlServer.Management.Smo.Database = serverMD1.Databases(dbName)
@@ -582,6 +583,8 @@ Namespace ZenvaVan
                 ' happens if the database doesn't exist.
                 serverMD1.KillAllProcesses(dbName)
             End If
+            System.Data.SqlClient.SqlConnection.ClearPool(SqlConnectionMD1)
+            End Using
 
         Catch ex As Exception
             WriteLogServer(ex.ToString)
@@ -639,12 +642,9 @@ Namespace ZenvaVan
                 deskTop = deskTop.Substring(0, deskTop.LastIndexOf("\"))
                 deskTop = deskTop.Substring(0, deskTop.LastIndexOf("\") + 1) & "All Users\Desktop"
                 ShortcutDelete(deskTop & "\" & "Melranex Professional.lnk")
-                ' Example: "C:\Documents and Settings\name\Start Menu\Programs" becomes
-                ' "C:\Documents and Settings\All Users\Start Menu\Programs".
-                startProgram = Environment.GetFolderPath(Environment.SpecialFolder.Programs)
-                startProgram = startProgram.Substring(0, startProgram.LastIndexOf("\"))
-                startProgram = startProgram.Substring(0, startProgram.LastIndexOf("\"))
-                startProgram = startProgram.Substring(0, startProgram.LastIndexOf("\") + 1) & "All Users\Start Menu\Programs"
+                ' The common Start Menu Programs folder is found the same way as in AddProgramFiles.
+                startProgram = GetAllUsersMenuFolder()
+                startProgram = startProgram & "\Programs"
                 StartupProgramDelete(startProgram & "\Melranex Professional")
             End If
             ' Per-user shortcuts are removed in every case, including all-users installs.
