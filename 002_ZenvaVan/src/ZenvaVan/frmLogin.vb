@@ -62,7 +62,7 @@ Public Class frmLogin
                 End If
             End If
             WaitCursor()
-            Dim enPwd As String = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("Adminpwd")
+            Dim enPwd As String = dtControl.Rows(0)("PASSWARD").ToString
             If StrComp(strpwd, enPwd) <> 0 Then
                 XtraMessageBox.Show(Message("A4"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 txtPasswd.Text = ""
@@ -141,11 +141,13 @@ Public Class frmLogin
             Me.Text = strDVTitleClient & " - Login"
             regkey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False)
             Me.txtDocsServer.Text = regkey.GetValue("Server")
+            regkey.Close()
             Me.txtDocsServer.Tag = Me.txtDocsServer.Text
             If blnDontShow = True Then
                 Me.Visible = False
                 regkey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
                 regkey.SetValue("DVHandle", Me.Handle)
+                regkey.Close()
             End If
             Me.Height = Me.Height - pnlServerName.Height - 15
             Dim dcSkinName As New DataColumn("SkinName", Type.GetType("System.String"))
