@@ -211,6 +211,7 @@ Partial Public Class frmMain
                     pnlTab.Visible = True
                     If selectTabPage("<Search>") = True Then
                         If tcmain.SelectedTabPage.Controls.Count > 0 Then
+                            cntrlMEGnrlDtls = tcmain.SelectedTabPage.Controls(0)
                             gvActiveView = CType(CType(cntrlMEGnrlDtls, DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Base.ColumnView)
                             ActiveTable = CType(CType(cntrlMEGnrlDtls, DevExpress.XtraGrid.GridControl).DataSource, DataTable)
                             Exit Sub
@@ -460,7 +461,7 @@ a:
 
                     strfileName = objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "ID")
                     strNewPath = GetPath(strfileName, "N")
-                    If CObj(strNewPath.Split(">")) Is "False" Then
+                    If strNewPath.Split(">")(0) = "False" Then
                         Exit Sub
                     End If
                     ' The GetPath result is split on ">". arry(0) supplies the file name and
@@ -541,7 +542,10 @@ a:
                         bitThumbnailImage = ByteImageConverter.FromByteArray(CreateThumbnailNew(filepath, HT, WT, 0, intNoOfPages))
 
                         If Not bitThumbnailImage Is Nothing Then
+                            Dim imgOld As Image = pictbtmpanel.Image
                             pictbtmpanel.Image = bitThumbnailImage
+                            ' A preview that is the row's own Thumbnail stays with the grid.
+                            If imgOld IsNot Nothing AndAlso imgOld IsNot objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "Thumbnail") Then imgOld.Dispose()
                         End If
 
                     End If
