@@ -105,7 +105,7 @@ Partial Public Class frmMain
                     ' For files from outside the tree, the effect depends only on the target's
                     ' tag. The source is not inspected.
                     Select Case UCase(Mid(dropNode.Tag.ToString(), 1, 2))
-                        Case "DV", "LC", "MWN", "WF"
+                        Case "DV", "LC", "MW", "WF"
                             e.Effect = DragDropEffects.None
                             Exit Sub
                         Case "MC"
@@ -404,6 +404,7 @@ Partial Public Class frmMain
                 If FileFolderRight(CStr(trvExplorer.FocusedNode!SEID), trvExplorer.FocusedNode!OWNERID, RIGHT.NEWFOLDER, Nothing, Nothing) Then
                     Dim obj As New frmNewfolder(trvExplorer.FocusedNode!Path)
                     obj.ShowDialog()
+                    obj.Dispose()
                 Else
                     XtraMessageBox.Show(Message("A49"), GalbeRio.ModMain.strDVTitleClient, MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
                     Exit Sub
@@ -418,6 +419,7 @@ Partial Public Class frmMain
                 If FileFolderRight(CStr(trvExplorer.FocusedNode!SEID), trvExplorer.FocusedNode!OWNERID, RIGHT.NEWFOLDER, Nothing, Nothing) Then
                     Dim obj As New frmNewfolder(trvExplorer.FocusedNode!Path)
                     obj.ShowDialog()
+                    obj.Dispose()
                 Else
                     XtraMessageBox.Show(Message("A49"), GalbeRio.ModMain.strDVTitleClient, MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
                     Exit Sub
