@@ -229,16 +229,18 @@ Partial Public Class frmMain
                                         End If
                                         Try
                                             ' A child grid may be bound to a DataView, in which
-                                            ' case its underlying Table is used. If the cast
-                                            ' fails, the error is swallowed and ActiveTable keeps
-                                            ' the table from the previous tab.
-                                            If TypeOf CType(tcChild.SelectedTabPage.Controls(0), DevExpress.XtraGrid.GridControl).DataSource Is DataView Then
+                                            ' case its underlying Table is used. Any other data
+                                            ' source leaves ActiveTable empty, and errors are
+                                            ' logged.
+                                            If TypeOf CType(ctl2, DevExpress.XtraGrid.GridControl).DataSource Is DataView Then
 
-                                                ActiveTable = CType(CType(tcChild.SelectedTabPage.Controls(0), DevExpress.XtraGrid.GridControl).DataSource, DataView).Table
+                                                ActiveTable = CType(CType(ctl2, DevExpress.XtraGrid.GridControl).DataSource, DataView).Table
                                             Else
-                                                ActiveTable = CType(CType(tcChild.SelectedTabPage.Controls(0), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                                ActiveTable = TryCast(CType(ctl2, DevExpress.XtraGrid.GridControl).DataSource, DataTable)
                                             End If
                                         Catch ex As Exception
+                                            ActiveTable = Nothing
+                                            WriteLog(ex.ToString)
                                         End Try
 
                                         If gvActiveView.SelectedRowsCount > 0 Then
@@ -524,7 +526,7 @@ Partial Public Class frmMain
 
                         FillTabPage()
 
-                        If trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
+                        If trvExplorer.FocusedNode IsNot Nothing AndAlso trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
 
 
                             pnlProfile.Visible = False
@@ -556,7 +558,7 @@ Partial Public Class frmMain
                 If blnClickOnGrid = False Then
                     MenuOnKeyUp(trvExplorer.FocusedNode, "E")
                 Else
-                    If trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
+                    If trvExplorer.FocusedNode IsNot Nothing AndAlso trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
                         ClickOnLocalGrid()
                     Else
                         GridSelectionMenu(False, "E", "N", False)
