@@ -116,11 +116,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tmrReminder_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrReminder.Tick
-        ShowHiddenFolder = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced").GetValue("Hidden")
         ' Only hours and minutes are kept: a tick at 10:35:47 is stored as 10:35.
         timeLastTimerReminderTick = FormatDateTime(Now, DateFormat.ShortTime)
         Dim dt As New DataTable
         Try
+            Using keyAdvanced As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced")
+                ShowHiddenFolder = keyAdvanced.GetValue("Hidden")
+            End Using
             ' The loop runs over a snapshot, so changes to dtPersonalTask during it do not move
             ' the rows.
             dt = dtPersonalTask.Copy
