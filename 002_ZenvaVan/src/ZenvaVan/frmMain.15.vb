@@ -245,9 +245,9 @@ Partial Public Class frmMain
             ' forward index would skip the child after each removed one.
             For i = node.Nodes.Count - 1 To 0 Step -1
 
-                ' Children tagged exactly "DR" are keyed by their Path, and all others by their
-                ' Tag.
-                If node.Nodes(i).Tag.ToString().Trim() = "DR" Then
+                ' Children whose tag starts with "DR" are keyed by their Path, and all others by
+                ' their Tag.
+                If node.Nodes(i).Tag.ToString().Trim().StartsWith("DR") Then
                     j = node.Nodes(i).Item("Path")
                 Else
                     j = node.Nodes(i).Tag
