@@ -56,10 +56,11 @@ Partial Public Class frmMain
                     blnDragOrCopy = False
                     Exit Sub
 
-                ElseIf InStr(CType(objhitinfo.Node.Item(1), String), CType(oldNode.Item(1), String), CompareMethod.Text) Then
+                ElseIf IsSameOrInside(CType(objhitinfo.Node.Item(1), String), CType(oldNode.Item(1), String)) Then
 
-                    ' Reached when the target's column 1 text contains the source's column 1 text
-                    ' (case-insensitive), e.g. target "C:\Docs\Sub" with source "C:\Docs". A
+                    ' Reached when the target's column 1 text equals the source's column 1 text or
+                    ' continues it after a path separator (case-insensitive), e.g. target
+                    ' "C:\Docs\Sub" with source "C:\Docs". A
                     ' folder cannot go inside itself, so the drop is refused.
                     DevExpress.XtraEditors.XtraMessageBox.Show(Me, Message("A58") & oldNode.GetDisplayText(0) & Message("A60"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     blnDragOrCopy = False
@@ -153,9 +154,9 @@ Partial Public Class frmMain
                 For x = 0 To aryIndex.Length - 1
                     If gvActiveView.GetRowCellValue(aryIndex(x), gvActiveView.Columns.Item("Path")) IsNot DBNull.Value Then
                         copyPath = CType(gvActiveView.GetRowCellValue(aryIndex(x), gvActiveView.Columns.Item("Path")), String)
-                        ' One selected row whose path is contained in the target's column 1 text
-                        ' rejects the whole drop before anything is pasted.
-                        If InStr(CType(objhitinfo.Node.Item(1), String), copyPath, CompareMethod.Text) Then
+                        ' One selected row whose path is the target's column 1 text, or a folder
+                        ' above it, rejects the whole drop before anything is pasted.
+                        If IsSameOrInside(CType(objhitinfo.Node.Item(1), String), copyPath) Then
                             If objhitinfo.Node.RootNode.Tag = "DV" Then
                                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("A58") & gvActiveView.GetRowCellValue(aryIndex(x), gvActiveView.Columns.Item("Name")) & Message("A59"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
@@ -268,6 +269,14 @@ Partial Public Class frmMain
             Application.DoEvents()
         End Try
     End Sub
+    Private Function IsSameOrInside(ByVal strTarget As String, ByVal strSource As String) As Boolean
+        If String.IsNullOrEmpty(strSource) OrElse strTarget Is Nothing Then
+            Return InStr(strTarget, strSource, CompareMethod.Text) <> 0
+        End If
+        If String.Compare(strTarget, strSource, True) = 0 Then Return True
+        Dim strPrefix As String = strSource.TrimEnd("\"c, "/"c)
+        Return strTarget.StartsWith(strPrefix & "\", StringComparison.OrdinalIgnoreCase) OrElse strTarget.StartsWith(strPrefix & "/", StringComparison.OrdinalIgnoreCase)
+    End Function
     Private Sub trvExplorer_AfterCollapse(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.NodeEventArgs) Handles trvExplorer.AfterCollapse
         Try
 
@@ -347,10 +356,9 @@ Partial Public Class frmMain
                     If gvActiveView.GetRowCellValue(aryIndex(i), "ID") IsNot DBNull.Value Then
                         strPath = CType(gvActiveView.GetRowCellValue(aryIndex(i), gvActiveView.Columns.Item(6)), String)
 
-                        ' The export right is tested with the focused row's SEID and OWNERID, not
-                        ' the current loop row's. Every selected row therefore gets the same
-                        ' result.
-                        If FileFolderRight(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), RIGHT.EXPORT, Nothing, Nothing) Then
+                        ' The export right is tested with the current loop row's own SEID and
+                        ' OWNERID, so each selected row gets its own result.
+                        If FileFolderRight(gvActiveView.GetRowCellValue(aryIndex(i), "SEID"), gvActiveView.GetRowCellValue(aryIndex(i), "OWNERID"), RIGHT.EXPORT, Nothing, Nothing) Then
 
                             params(0) = gvActiveView.GetRowCellValue(aryIndex(i), "Name")
                             params(1) = gvActiveView.GetRowCellValue(aryIndex(i), "Path")
@@ -372,6 +380,7 @@ Partial Public Class frmMain
                     End If
                     frmBurn = New frmBurnToCD(dtBurn, False)
                     frmBurn.ShowDialog()
+                    frmBurn.Dispose()
                 Else
                     DevExpress.XtraEditors.XtraMessageBox.Show(Message("A135"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
