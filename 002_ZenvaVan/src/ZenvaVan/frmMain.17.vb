@@ -86,6 +86,7 @@ Partial Public Class frmMain
                 strModule = "Search"
                 ' The form is kept in objSearch so that trvSearch_DoubleClick can dispose it
                 ' later.
+                If objSearch IsNot Nothing Then objSearch.Dispose()
                 objSearch = New frmSearch("Docsvault\" & objInfo(1).ToString & ">" & objInfo(0).ToString, False, False)
 
                 objSearch.ShowDialog()
@@ -168,6 +169,7 @@ Partial Public Class frmMain
             End If
             Dim objAudit As New frmAuditevents(0, strFileId)
             objAudit.ShowDialog()
+            objAudit.Dispose()
         Catch ex As Exception
             GalbeRio.ModMain.WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
@@ -337,7 +339,7 @@ Partial Public Class frmMain
                 ' on, including on the early exits below.
                 trvSearch.Enabled = False
                 tbtnSearch.Enabled = False
-                If trvSearch.FocusedNode.Tag Is Nothing Then
+                If trvSearch.FocusedNode Is Nothing OrElse trvSearch.FocusedNode.Tag Is Nothing Then
                     Exit Sub
                 End If
                 If trvSearch.FocusedNode Is Nothing OrElse trvSearch.FocusedNode.Tag = Nothing Then Exit Sub
