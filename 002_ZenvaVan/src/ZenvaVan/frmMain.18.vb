@@ -279,7 +279,7 @@ Partial Public Class frmMain
                     Dim spRows() As DataRow
                     Dim tempTable As DataTable
                     tempTable = objsearch.lkupProfile.Properties.DataSource
-                    spRows = tempTable.Select("PROFILEID='" & tempRead.Tables(0).Rows(0).Item("SEARCHTEXT") & "'", "PROFILEID DESC")
+                    spRows = tempTable.Select("PROFILEID='" & tempRead.Tables(0).Rows(0).Item("SEARCHTEXT").ToString.Replace("'", "''") & "'", "PROFILEID DESC")
                     If spRows.Count < 1 Then
                         objsearch.lkupProfile.EditValue = "-99"
                     Else
@@ -290,7 +290,7 @@ Partial Public Class frmMain
                     Dim sRows() As DataRow
                     Dim temtable1 As DataTable
                     temtable1 = objsearch.lkupProperty.Properties.DataSource
-                    sRows = temtable1.Select("PROPERTYID='" & tempRead.Tables(0).Rows(0).Item("SEARCHTEXT") & "'", "PROPERTYID DESC")
+                    sRows = temtable1.Select("PROPERTYID='" & tempRead.Tables(0).Rows(0).Item("SEARCHTEXT").ToString.Replace("'", "''") & "'", "PROPERTYID DESC")
                     If sRows.Count < 1 Then
                         objsearch.lkupProperty.EditValue = "-99"
                     Else
