@@ -59,8 +59,10 @@ Partial Public Class frmMain
             If (folDlg.ShowDialog() = DialogResult.OK) Then
                 objExport = New frmExport()
                 objExport.ShowDialog()
+                objExport.Dispose()
                 objExport = Nothing
             End If
+            folDlg.Dispose()
             folDlg = Nothing
         Catch myerror As Exception
             WriteLog(myerror.ToString())
@@ -354,9 +356,13 @@ Partial Public Class frmMain
             ' Application.Exit closes the form.
             blnExit = True
             UpdateUserSetting()    'Insert user setting data at exit
-            ' OpenSubKey returns Nothing when the key is missing. The resulting exception lands in
-            ' the Catch, so the icon cleanup and Application.Exit below are skipped.
-            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("LIn", "2")
+            ' OpenSubKey returns Nothing when the key is missing. A failed write is logged and the
+            ' icon cleanup and Application.Exit below still run.
+            Try
+                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("LIn", "2")
+            Catch regError As Exception
+                WriteLog(regError.ToString())
+            End Try
             ' Hidden before Dispose so the icon does not stay in the notification area.
             dvNotify.Visible = False
             dvNotify.Dispose()
@@ -416,6 +422,7 @@ Partial Public Class frmMain
                 intPageCount = CInt(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, gvActiveView.Columns("PageCount")))
             End If
             frmOpVault = New OpenVault.frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False, False)
+            Try
             If frmOpVault.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 strNewFilePath = frmOpVault.LastID
 
@@ -448,7 +455,9 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-            frmOpVault.Dispose()
+            Finally
+                frmOpVault.Dispose()
+            End Try
         Catch myerror As Exception
             WriteLog(myerror.ToString())
             If show_error Then MessageBox.Show(myerror.ToString())
