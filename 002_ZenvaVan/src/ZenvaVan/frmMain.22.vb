@@ -63,7 +63,8 @@ Partial Public Class frmMain
 
             Dim bmp As New Bitmap(objMain.imgNotifyIcon.Images.Item("LogOut"))
             handle = bmp.GetHicon()
-            dvNotify.Icon = System.Drawing.Icon.FromHandle(handle)
+            bmp.Dispose()
+            dvNotify.Icon = CType(System.Drawing.Icon.FromHandle(handle).Clone(), System.Drawing.Icon)
             DestroyIcon(handle)
 
             blnIsAdmin = False
