@@ -56,6 +56,7 @@ Partial Public Class frmMain
                     popSearchGrid.Visibility = BarItemVisibility.Always
                     popCutGrid.Visibility = BarItemVisibility.Never
                     popCopyGrid.Visibility = BarItemVisibility.Never
+                    popPasteGrid.Visibility = BarItemVisibility.Always
                     popDeleteGrid.Visibility = BarItemVisibility.Always
                     popAudittrailGrid.Visibility = BarItemVisibility.Always
                     popVersionGrid.Visibility = BarItemVisibility.Never
@@ -170,6 +171,7 @@ Partial Public Class frmMain
                     popEmailWith.Enabled = False
                     popSearchGrid.Visibility = BarItemVisibility.Always
                     popCopyGrid.Visibility = BarItemVisibility.Always
+                    popPasteGrid.Visibility = BarItemVisibility.Always
                     popDeleteGrid.Visibility = BarItemVisibility.Always
                     popAudittrailGrid.Visibility = BarItemVisibility.Always
                     popVersionGrid.Visibility = BarItemVisibility.Never
@@ -296,6 +298,7 @@ Partial Public Class frmMain
                     popPasteGrid.Enabled = False
                     popSearchGrid.Visibility = BarItemVisibility.Never
                     popCopyGrid.Visibility = BarItemVisibility.Always
+                    popPasteGrid.Visibility = BarItemVisibility.Always
                     popDeleteGrid.Visibility = BarItemVisibility.Always
                     popPropertiesGrid.Visibility = BarItemVisibility.Always
 
@@ -432,6 +435,7 @@ Partial Public Class frmMain
                     popEmailWith.Enabled = False
                     popSearchGrid.Visibility = BarItemVisibility.Never
                     popCopyGrid.Visibility = BarItemVisibility.Always
+                    popPasteGrid.Visibility = BarItemVisibility.Always
                     popDeleteGrid.Visibility = BarItemVisibility.Always
                     popRenameGrid.Visibility = BarItemVisibility.Never
                     popAudittrailGrid.Visibility = BarItemVisibility.Never
@@ -447,6 +451,7 @@ Partial Public Class frmMain
                 ' Workflow items take the caption from strMode, then get a fixed menu with almost
                 ' everything hidden.
                 Case "WF" '******************************************* FROM WORKFLOW ASSOCIATION
+                    popViewGrid.Visibility = BarItemVisibility.Always
                     If strMode = "O" Then
                         If strVer = "X" Then
                             popViewGrid.Visibility = BarItemVisibility.Never
@@ -461,7 +466,6 @@ Partial Public Class frmMain
                         popViewGrid.Visibility = BarItemVisibility.Never
                     End If
 
-                    popViewGrid.Visibility = BarItemVisibility.Always
                     popDeleteGrid.Visibility = BarItemVisibility.Always
                     popOpenWithGrid.Visibility = BarItemVisibility.Never
                     popOpenNewTabGrid.Visibility = BarItemVisibility.Never
@@ -477,8 +481,8 @@ Partial Public Class frmMain
 
                     popEmailTo.Visibility = BarItemVisibility.Never
                     popFlag.Visibility = BarItemVisibility.Never
-                    ' Only this case changes the Visibility of Paste and popEmailTo. The other
-                    ' cases set only Paste's Enabled, so its Visibility stays as last set.
+                    ' Only this case hides Paste and popEmailTo. The other cases show Paste
+                    ' again, while popEmailTo stays as last set.
                     popPasteGrid.Visibility = BarItemVisibility.Never
                     popSearchGrid.Visibility = BarItemVisibility.Never
                     popCopyGrid.Visibility = BarItemVisibility.Never
