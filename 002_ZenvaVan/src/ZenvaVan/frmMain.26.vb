@@ -78,8 +78,8 @@ Partial Public Class frmMain
 
                 Dim strFilepath() As String = GetPath((gvActiveView.GetDataRow(rowhandle(Rows)))("ID"), "N").Split(">")
 
-                ' The attachment slot follows the row's position in the selection.
-                AxMAPIMessages1.AttachmentIndex = Rows
+                ' The attachment slot follows the attachments already added.
+                AxMAPIMessages1.AttachmentIndex = AxMAPIMessages1.AttachmentCount
                 ' Under a root tagged "LC", the grid's Path value is attached as it is. Otherwise
                 ' the file is first exported to the temp folder.
                 If trvExplorer.FocusedNode.RootNode.Tag <> "LC" Then
@@ -108,7 +108,7 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             ' Error 5 is rethrown, and codes 32011 and 32002 switch to an Outlook draft. Any other
-            ' error ends the handler without a message.
+            ' error except a cancelled send (32001) is logged and shown.
             If Err.Number = 5 Then
                 Throw ex
             ElseIf Err.Number = 32011 Or Err.Number = 32002 Then
@@ -136,6 +136,9 @@ Partial Public Class frmMain
                 Next
                 mailItem1.Display()
 
+            ElseIf Err.Number <> 32001 Then
+                WriteLog(ex.ToString)
+                DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, "Email As Attachment")
             End If
         Finally
             ' SessionID is nonzero only after a successful SignOn. Signing off here covers every
