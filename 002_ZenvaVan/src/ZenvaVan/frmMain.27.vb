@@ -31,7 +31,7 @@ Partial Public Class frmMain
 
             Dim strMultipleSelect As String
             Dim intRow As Integer
-            Dim intcol As Int16
+            Dim intcol As Integer
             Dim strTemp As String
             Dim strVersion As String
             Dim strFolder As String
