@@ -109,8 +109,12 @@ Partial Public Class frmMain
                     ' title a second time over the custom text.
                     e.CellValue = ""
                     e.Graphics.DrawString(e.DisplayText, fnt, br, r, strFormat)
+                    If fnt IsNot e.Appearance.Font Then
+                        fnt.Dispose()
+                    End If
                     e.Handled = True
             End Select
+            strFormat.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then
@@ -172,11 +176,11 @@ Partial Public Class frmMain
             Else
                 gvActiveView.SelectAll()
             End If
-            ' Outside the search tab the caption shows one less than SelectedRowsCount.
+            ' Outside the search tab a ".." row 0 that stays selected is not counted.
             If Me.tcmain.SelectedTabPage.Tag = "<Search>" Then
                 Me.BarStaticLeftPane.Caption = CStr(gvActiveView.SelectedRowsCount) + " Objects Selected"
             Else
-                Me.BarStaticLeftPane.Caption = CStr(gvActiveView.SelectedRowsCount - 1) + " Objects Selected"
+                Me.BarStaticLeftPane.Caption = CStr(gvActiveView.SelectedRowsCount - If(gvActiveView.GetRowCellValue(0, gvActiveView.Columns("Name")) = ".." AndAlso gvActiveView.IsRowSelected(0), 1, 0)) + " Objects Selected"
             End If
             blnClickOnGrid = True
             gvActiveView.Focus()
