@@ -76,7 +76,7 @@ Partial Public Class frmMain
                 ' A row qualifies with the READ right, or with the PREVIEW right when its
                 ' extension can be opened by the GdPicture viewer. Rows that fail are left out and
                 ' the loop carries on.
-                If FileFolderRight(CType(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), String), CType(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), String), MainModule.RIGHT.READ, Nothing, Nothing) OrElse (canOpenbyGDPictureViewer(System.IO.Path.GetExtension(gvActiveView.GetRowCellValue(arrintRowHandle(intIndex), "Name").ToString)) AndAlso FileFolderRight(CType(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), String), CType(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), String), MainModule.RIGHT.PREVIEW, Nothing, Nothing)) Then
+                If FileFolderRight(CType(gvActiveView.GetRowCellValue(arrintRowHandle(intIndex), "SEID"), String), CType(gvActiveView.GetRowCellValue(arrintRowHandle(intIndex), "OWNERID"), String), MainModule.RIGHT.READ, Nothing, Nothing) OrElse (canOpenbyGDPictureViewer(System.IO.Path.GetExtension(gvActiveView.GetRowCellValue(arrintRowHandle(intIndex), "Name").ToString)) AndAlso FileFolderRight(CType(gvActiveView.GetRowCellValue(arrintRowHandle(intIndex), "SEID"), String), CType(gvActiveView.GetRowCellValue(arrintRowHandle(intIndex), "OWNERID"), String), MainModule.RIGHT.PREVIEW, Nothing, Nothing)) Then
                     strNode = strNode & strDRID & ","
                 Else
                     blnRight = False
@@ -220,7 +220,7 @@ Nextrecord:
                     XtraMessageBox.Show(Message("A103"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
                 End If
-                If Not FileFolderRight(CType(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), String), CType(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "OWNERID"), String), MainModule.RIGHT.NEWFILE, Nothing, Nothing) Then
+                If Not FileFolderRight(CType(trvExplorer.FocusedNode("SEID"), String), CType(trvExplorer.FocusedNode("OWNERID"), String), MainModule.RIGHT.NEWFILE, Nothing, Nothing) Then
                     XtraMessageBox.Show(Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
