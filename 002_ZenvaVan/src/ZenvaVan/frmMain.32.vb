@@ -443,6 +443,7 @@ Partial Public Class frmMain
 			If about Is Nothing Then
 				about = New frmAbout()
 				about.ShowDialog()
+				about.Dispose()
 				about = Nothing
 			Else
 				' If the handler runs again while the box is open, the existing box is brought to
