@@ -205,6 +205,8 @@ Partial Public Class frmMain
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            DefaultCursorSB()
         End Try
     End Sub
 
