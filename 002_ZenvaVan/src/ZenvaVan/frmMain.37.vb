@@ -58,6 +58,7 @@ Partial Public Class frmMain
         Return True
     End Function
     Private Sub popmnuSplitPdf_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popmnuSplitPdf.ItemClick
+        Dim fExtract As frmPdfExtract = Nothing, blnSpltChkOut As Boolean = False
         Try
             Dim strPath, strfrmid, strPathInfo, strpgrng, strfldrpth, strfldrnm, fldr_id, strfrmsplt As String, RowIndx As Integer, Page_Count As Integer, strAryPath() As String, strIDPath() As String, bytarr() As Byte, output_stream As MemoryStream, img As Image, filsize As Double, strFilesize As String, intFileSize As Integer
             Dim pswrd_split As Boolean
@@ -70,7 +71,7 @@ Partial Public Class frmMain
             ' Only IDs starting with "FL" are handled; anything else does nothing.
             If strfrmid.Substring(0, 2) = "FL" Then
                 strPathInfo = MainModule.GetPath(strfrmid, "N")
-                If strPathInfo.Split(CType(">", Char)) Is "False" Then Exit Sub
+                If strPathInfo.Split(CType(">", Char))(0) = "False" Then Exit Sub
                 strAryPath = strPathInfo.Split(CType(">", Char))
                 ' strAryPath(1) is the file name part of the GetPath result, and only names ending
                 ' in .pdf are edited.
@@ -78,6 +79,7 @@ Partial Public Class frmMain
                     Call clsFile.CheckOut(True)
                     ' Edits go ahead only when blnCheckoutScan is set after CheckOut.
                     If blnCheckoutScan Then
+                        blnSpltChkOut = True
                         strfldrpth = gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "Path")
                         strfladrs_pdf = getXml("CheckoutPath")
                         strfladrs_pdf = strfladrs_pdf & strAryPath(1)
@@ -100,7 +102,7 @@ Partial Public Class frmMain
                         ' A document with no pages shows A165 and undoes the checkout instead of
                         ' opening the dialog.
                         If AxVSPDFEditmain.pageCount > 0 Then
-                            Dim fExtract As New frmPdfExtract(AxVSPDFEditmain.pageCount)
+                            fExtract = New frmPdfExtract(AxVSPDFEditmain.pageCount)
                             If fExtract.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 WaitCursor()
                                 ' Only a custom range in extract mode needs checking. The
@@ -224,6 +226,7 @@ Partial Public Class frmMain
                                 ' Single quotes are doubled so the ID stays inside the SQL string
                                 ' literal.
                                 drSplit("Size") = objDB.cmdExecuteScalar("select filesize from container where fileid='" & Convert.ToString(drSplit("ID")).Replace("'", "''") & "'", False)
+                                blnSpltChkOut = False
                                 If clsFile.CheckIn(True, pswrd_split, drSplit, clsFile.OpenMode.Split, strfrmid) Then
                                     Dim i As Integer = 0
                                     If Not clsFile.blnCheckinClose Then
@@ -287,7 +290,7 @@ Partial Public Class frmMain
                                                     ' A blank version becomes 2, and any other version
                                                     ' is incremented, e.g. 3 becomes 4.
                                                     If blnCreateVersion Then
-                                                        If MainModule.objMain.gvActiveView.GetRowCellValue(i, MainModule.objMain.gvActiveView.Columns("Version")).ToString = " " Or MainModule.objMain.gvActiveView.GetRowCellValue(RowIndx, MainModule.objMain.gvActiveView.Columns("Version")).ToString = "" Then
+                                                        If MainModule.objMain.gvActiveView.GetRowCellValue(i, MainModule.objMain.gvActiveView.Columns("Version")).ToString = " " Or MainModule.objMain.gvActiveView.GetRowCellValue(i, MainModule.objMain.gvActiveView.Columns("Version")).ToString = "" Then
                                                             MainModule.objMain.gvActiveView.SetRowCellValue(i, "Version", 2)
                                                         Else
                                                             MainModule.objMain.gvActiveView.SetRowCellValue(i, "Version", CDbl(MainModule.objMain.gvActiveView.GetRowCellValue(i, MainModule.objMain.gvActiveView.Columns("Version")).ToString) + 1)
@@ -316,7 +319,12 @@ Partial Public Class frmMain
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then MessageBox.Show(ex.ToString)
+            If blnSpltChkOut Then
+                AxVSPDFEditmain.New()
+                Call clsFile.UndoCheckOut()
+            End If
         Finally
+            If fExtract IsNot Nothing Then fExtract.Dispose()
             DefaultCursorSB()
             ' Finally also runs on every Exit Sub inside the Try and after exceptions. The editor
             ' is therefore always emptied, whatever path was taken.
@@ -326,7 +334,7 @@ Partial Public Class frmMain
 
     Private Sub popmnuApndPdf_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles popmnuApndPdf.ItemClick
         Dim strAryPath() As String
-        Dim strfrmid As String, fMerge As frmPdfMerge = Nothing
+        Dim strfrmid As String, fMerge As frmPdfMerge = Nothing, blnMrgChkOut As Boolean = False
         Try
             Dim strPathInfo, strfladrs_pdf_temp, strPgrngOnPath As String
             Dim strIDPath() As String
@@ -334,7 +342,7 @@ Partial Public Class frmMain
             Select Case strfrmid.Substring(0, 2)
                 Case "FL"
                     strPathInfo = MainModule.GetPath(strfrmid, "N")
-                    If strPathInfo.Split(CType(">", Char)) Is "False" Then Exit Sub
+                    If strPathInfo.Split(CType(">", Char))(0) = "False" Then Exit Sub
                     strAryPath = strPathInfo.Split(CType(">", Char))
                     fMerge = New frmPdfMerge(True, IO.Path.GetFileName(IO.Path.GetDirectoryName(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "Path"))))
                     ' Inserting pages requires the CREATEVERSION right on the row's SEID and
@@ -343,6 +351,7 @@ Partial Public Class frmMain
                         If strAryPath(1).ToLower.EndsWith(".pdf") Then
                             Call clsFile.CheckOut(True)
                             If blnCheckoutScan Then
+                                blnMrgChkOut = True
                                 Dim strfrmpath As String
                                 strfladrs_pdf_temp = getXml("CheckoutPath")
                                 strfrmpath = gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "Path")
@@ -410,6 +419,7 @@ Partial Public Class frmMain
                                     strIDPath = MainModule.GetPath(drmerge("ID"), "N").Split(CType(">", Char))
                                     drmerge("Path") = strIDPath(0)
                                     drmerge("Size") = objDB.cmdExecuteScalar("select filesize from container where fileid='" & Convert.ToString(drmerge("ID")).Replace("'", "''") & "'", False)
+                                    blnMrgChkOut = False
                                     Call clsFile.CheckIn(False, True, Nothing, clsFile.OpenMode.Append, "")
                                 Else
                                     AxVSPDFEditmain.New()
@@ -424,6 +434,10 @@ Partial Public Class frmMain
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then MessageBox.Show(ex.ToString)
+            If blnMrgChkOut Then
+                AxVSPDFEditmain.New()
+                Call clsFile.UndoCheckOut()
+            End If
         Finally
             ' The merge dialog is disposed here on every exit path, including early Exit Sub and
             ' exceptions.
