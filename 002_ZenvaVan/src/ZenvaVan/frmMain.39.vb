@@ -150,9 +150,9 @@ Partial Public Class frmMain
                     ' otherwise it keeps its previous visibility.
                     If blnClickOnGrid Then
                         ' Shown only for a row with no LinkTo value whose ID starts with "FL"
-                        ' (case-sensitive here, unlike the FD/DR checks below). And evaluates both
-                        ' sides, so ID is read even when LinkTo has a value.
-                        If gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "LinkTo") Is DBNull.Value And gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "ID").ToString.StartsWith("FL") Then
+                        ' (case-sensitive here, unlike the FD/DR checks below). ID is read only
+                        ' when LinkTo has no value and ID can be read.
+                        If gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "LinkTo") Is DBNull.Value AndAlso gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "ID") IsNot Nothing AndAlso gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "ID").ToString.StartsWith("FL") Then
                             Me.PanelControl1.Visible = True
                             Me.hypbtmpnl.Text = "Create Link"
                             Me.hypbtmpnl.ToolTip = "Create Link"
