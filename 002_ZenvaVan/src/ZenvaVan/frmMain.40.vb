@@ -238,8 +238,8 @@ Partial Public Class frmMain
                                             End If
 
                                             drFlgImg("FlagImg") = ilCntr
+                                            ilCntr += 1
                                         End If
-                                        ilCntr += 1
 
                                     Next
 
@@ -254,7 +254,7 @@ Partial Public Class frmMain
                                 End If
                                 ' Folder details come from the first General row only; with no
                                 ' rows, the fields keep their earlier values.
-                                If (dsInfo.Tables("General").Rows.Count > 0) Then
+                                If Not dsInfo.Tables("General") Is Nothing AndAlso dsInfo.Tables("General").Rows.Count > 0 Then
                                     txtVer.Text = ""
                                     txtOwner.Text = IIf(dsInfo.Tables("General").Rows(0)("USERNAME") Is System.DBNull.Value, "", dsInfo.Tables("General").Rows(0)("USERNAME"))
                                     txtTarget.Text = ""
