@@ -409,6 +409,8 @@ Partial Public Class frmMain
             WriteLog(ex.ToString)
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
+            Else
+                XtraMessageBox.Show(ex.Message, strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
