@@ -49,6 +49,10 @@ Partial Public Class frmMain
                     Dim arr As New System.Text.ASCIIEncoding()
                     Dim temp As String = arr.GetString(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILECONTENT"))
                     Dim data As Byte() = dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILECONTENT")
+                    If InStr(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME").ToString, ".") > 0 AndAlso (Checkstring(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME"), "\/:*?<>|") OrElse dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME").ToString.Trim.StartsWith(".")) Then
+                        XtraMessageBox.Show(Message("A62") & ControlChars.CrLf & "\/:*?<>| ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Continue For
+                    End If
                     ' The temp copy is named after the template entry. Each copy is uploaded and
                     ' removed before the next row, so entries with the same name do not meet here
                     ' unless an upload fails.
@@ -214,6 +218,9 @@ Partial Public Class frmMain
                     isIdentityCol.Add(SqlDbType.Char)
                     vSizeArr.Add(10)
 
+                    If dsSub.Tables.Contains("PropertyTable") Then
+                        dsSub.Tables.Remove("PropertyTable")
+                    End If
                     objDB.cmdDataset("select FF.FILEFOLDERID AS FolderFileID,FP.PropertyID,FP.PropertyValue,FP.PROFILEID " & _
                                " from FOLDERTEMPLATEPROPERTIES FP,FOLDERTEMPLATESTRUCTURE FF WHERE FF.FILEFOLDERID = FP.FILEFOLDERID AND FF.FILEFOLDERID ='" & dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERID").ToString.Replace("'", "''") & "'", dsSub, "PropertyTable")
                     Dim pIDs As String = ""
@@ -324,9 +331,8 @@ Partial Public Class frmMain
                     ' InStr returns 0 only when there is no dot. The name check and the extension
                     ' segment apply only to names that contain a dot.
                     If InStr(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME"), ".") Then
-                        ' Exit Sub here skips every remaining row at this level. The NEWFILE
-                        ' record created above stays without an upload, and the temp copy is not
-                        ' deleted.
+                        ' Names that fail this check are skipped before the temp copy and the
+                        ' NEWFILE record are made, so this Exit Sub is not reached for them.
                         If Checkstring(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME"), "\/:*?<>|") OrElse dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME").ToString.Trim.StartsWith(".") Then
                             XtraMessageBox.Show(Message("A62") & ControlChars.CrLf & "\/:*?<>| ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Sub
