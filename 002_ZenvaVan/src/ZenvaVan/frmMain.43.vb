@@ -51,11 +51,6 @@ Namespace ZenvaVan
             Dim introw As Integer = 3
             Try
 
-                If trvExplorer.FocusedNode.RootNode.Tag <> "DV" Then
-                    gvexplorerMain.Columns("Version").VisibleIndex = -1
-                    gvexplorerMain.Columns("Out By").VisibleIndex = -1
-                    gvexplorerMain.Columns("SectionName").Visible = True
-                End If
                 stdocbarmain.Visible = False
                 ' VisibleIndex -1 hides a column but keeps it in the view, so row values such as
                 ' Path or ID can still be read by field name.
@@ -285,6 +280,12 @@ Namespace ZenvaVan
                                 End Select
                             Next
                         End If
+                    End If
+
+                    If trvExplorer.FocusedNode.RootNode.Tag <> "DV" Then
+                        gvexplorerMain.Columns("Version").VisibleIndex = -1
+                        gvexplorerMain.Columns("Out By").VisibleIndex = -1
+                        gvexplorerMain.Columns("SectionName").Visible = True
                     End If
                 End If
 
