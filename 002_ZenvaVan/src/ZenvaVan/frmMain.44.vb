@@ -28,6 +28,7 @@ Partial Public Class frmMain
     ''' previous arrow, page number and next arrow below it.
     ''' </summary>
     Public Sub setlayoutview_Columns(ByRef lvexplorerMain As DevExpress.XtraGrid.Views.Layout.LayoutView, Optional ByVal j As Integer = 0)
+        Dim updating As Boolean = False
         Try
             If lvexplorerMain Is Nothing Then Exit Sub
             Dim h As Integer
@@ -42,6 +43,7 @@ Partial Public Class frmMain
             ' BeginUpdate batches all the size and layout changes below into one redraw at
             ' EndUpdate.
             lvexplorerMain.BeginUpdate()
+            updating = True
             lvexplorerMain.CardMinSize = New Size(width, h)
             fieldPhoto = lvexplorerMain.Columns("Thumbnail").LayoutViewField
             fieldNext = lvexplorerMain.Columns("Next").LayoutViewField
@@ -211,9 +213,12 @@ Partial Public Class frmMain
             End If
             lvexplorerMain.OptionsBehavior.ScrollVisibility = DevExpress.XtraGrid.Views.Base.ScrollVisibility.Auto
             lvexplorerMain.EndUpdate()
+            updating = False
             lvexplorerMain.Invalidate()
             DefaultCursorSB()
         Catch ex As Exception
+            If updating Then lvexplorerMain.EndUpdate()
+            DefaultCursorSB()
             WriteLog(ex.ToString)
             If show_error Then MessageBox.Show(ex.ToString)
         End Try
