@@ -268,6 +268,7 @@ Partial Public Class frmMain
         Try
             Dim Frm As New frmStaticWFSetting(False, Nothing)
             Frm.ShowDialog()
+            Frm.Dispose()
 
         Catch ex As Exception
             WriteLog(ex.ToString)
