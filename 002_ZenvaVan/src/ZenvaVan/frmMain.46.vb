@@ -58,6 +58,7 @@ Partial Public Class frmMain
             MainModule.dsSecurityRight.Merge(dtSecurity1)
             Dim dn As TreeListNode
             trvFillingLoc.BeginUnboundLoad()
+            Try
 
             ' The loop reads Tables(0) and Tables("FolderST") with the same index j, so both must
             ' be the same result table.
@@ -86,7 +87,9 @@ Partial Public Class frmMain
                 dn("OWNERID") = dsFileCabinet.Tables(0).Rows(j)("OWNERID")
                 dn("ICONID") = dsFileCabinet.Tables(0).Rows(j)("ICONID")
             Next
-            trvFillingLoc.EndUnboundLoad()
+            Finally
+                trvFillingLoc.EndUnboundLoad()
+            End Try
         Catch ex As Exception
             WriteLog(ex.ToString())
             If show_error Then MessageBox.Show(ex.ToString())
@@ -167,9 +170,9 @@ Partial Public Class frmMain
 
     Private Sub trvFillingLoc_AfterExpand(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.NodeEventArgs) Handles trvFillingLoc.AfterExpand
         Try
-            If trvFillingLoc.Nodes.Count > 1 Then
-                If trvFillingLoc.FocusedNode(0) = "DV" Then
-                    trvFillingLoc.FocusedNode = trvFillingLoc.Nodes.Item(1)
+            If trvFillingLoc.Nodes.Count > 0 AndAlso trvFillingLoc.Nodes.Item(0).Nodes.Count > 0 Then
+                If trvFillingLoc.FocusedNode("Path") = "DV" Then
+                    trvFillingLoc.FocusedNode = trvFillingLoc.Nodes.Item(0).FirstNode
                 End If
             End If
             trvFillingLoc.Columns(0).BestFit()
