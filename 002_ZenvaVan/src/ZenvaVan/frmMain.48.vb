@@ -169,7 +169,12 @@ Partial Public Class frmMain
 
                     Next
                 Else
-                    arrLOCDOCIDPath(0) = 1
+                    Dim roSel As Array = gvActiveView.GetSelectedRows()
+                    For rowSel As Integer = 0 To roSel.Length - 1
+                        If IsDBNull(gvActiveView.GetRowCellValue(roSel(rowSel), "Path")) = False Then
+                            arrLOCDOCIDPath.Add(gvActiveView.GetRowCellValue(roSel(rowSel), "Path").ToString & "Š" & gvActiveView.GetRowCellValue(roSel(rowSel), "ID").ToString())
+                        End If
+                    Next
                 End If
 
                 Dim aproid = (From result As DataRow In dsFl_Prof.Tables("FileDetails")
@@ -226,13 +231,13 @@ Partial Public Class frmMain
 
                     ' A FileDetails row whose chosen NAME differs from its DOCID file name renames
                     ' tree "File" rows. The match is any FFNAME containing the DOCID base name,
-                    ' lowercased and with quotes doubled. So DOCID "C:\x\report.pdf" gives the
+                    ' both compared in lowercase. So DOCID "C:\x\report.pdf" gives the
                     ' pattern "*report*", and every matching row gets the new name.
                     For Each dr In dsFl_Prof.Tables("FileDetails").Rows
                         If dr("NAME") <> "" Then
                             If dr("NAME") <> Path.GetFileName(dr("DOCID").ToString()) Then
                                 Dim drTree = From tree As DataRow In frmImport.dsTree.Tables(0)
-                                             Where tree.Item("FFNAME") Like "*" + Path.GetFileNameWithoutExtension(dr("DOCID").ToString().ToLower.Replace("'", "''")) + "*" And tree.Item("IsFolder") = "File"
+                                             Where tree.Item("FFNAME").ToString().ToLower Like "*" + Path.GetFileNameWithoutExtension(dr("DOCID").ToString().ToLower) + "*" And tree.Item("IsFolder") = "File"
                                              Select tree
                                 If drTree.Count() > 0 Then
                                     For Each tempRow As DataRow In drTree
