@@ -99,7 +99,7 @@ Partial Public Class frmMain
             ' Only file rows ("FL") are handled. Other rows are ignored without a message.
             If idpart = "FL" Then
                 path = GetPath(ID, "N")
-                If CObj(path.Split(">")) Is CObj("False") Then
+                If path.Split(">")(0) = "False" Then
                     Exit Sub
                 End If
                 fpathArr = path.Split(">")
