@@ -327,11 +327,14 @@ Partial Public Class frmMain
                             clstree.FillFolder(_parentNode)
                         End If
                     Next
-                    ' Any missing ancestor makes _parentNode Nothing, and the empty Catch leaves
-                    ' _Node Nothing.
+                    ' Any missing ancestor makes _parentNode Nothing, and the Catch logs it and
+                    ' leaves _Node Nothing.
                     _Node = trvExplorer.FindNodeByFieldValue("Path", _strPath)
                 Catch ex As Exception
-
+                    WriteLog(ex.ToString)
+                    If show_error Then
+                        MessageBox.Show(ex.ToString)
+                    End If
                 End Try
 
             End If
