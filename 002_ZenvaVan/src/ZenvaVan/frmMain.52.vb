@@ -65,6 +65,7 @@ Partial Public Class frmMain
                 Else
                     If blnIsFolder = True Then
                         frmCheckOutObj.blnOpenFile = False
+                        frmCheckOutObj.blnSubFld = getXml("SubFolderFileCheckout")
                     Else
                         frmCheckOutObj.blnOpenFile = getXml("checkoutfileopen") 'checkout file needs to open after check out?
 
@@ -144,6 +145,8 @@ Partial Public Class frmMain
             If show_error Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            frmCheckOutObj.Dispose()
         End Try
     End Sub
 
