@@ -232,6 +232,7 @@ Partial Public Class frmMain
             clsFile.FileOpen(notes, "", Nothing, False)
             DefaultCursorSB()
         Catch ex As Exception
+            DefaultCursorSB()
             WriteLog(ex.ToString)
             If show_error Then
                 MessageBox.Show(ex.ToString)
@@ -261,7 +262,7 @@ Partial Public Class frmMain
             ' GetPath returns two parts joined by ">". The second part is appended to
             ' strCheckoutFilePath to find the local copy.
             Dim strAdvEdit As String = GetPath(gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "ID"), "N")
-            If strAdvEdit.Split(">") Is "False" Then
+            If strAdvEdit.Split(">")(0) = "False" Then
                 Exit Sub
             End If
             Dim arrAdvEdit() As String = strAdvEdit.Split(">")
@@ -517,6 +518,7 @@ Partial Public Class frmMain
                 If FileFolderRight(trvFillingLoc.FocusedNode("SEID"), trvFillingLoc.FocusedNode("OWNERID"), RIGHT.NEWFOLDER, Nothing, Nothing) Then
                     Dim objnewfolder As New frmNewfolder(trvFillingLoc.FocusedNode("Path"), True)
                     objnewfolder.ShowDialog()
+                    objnewfolder.Dispose()
                 Else
                     XtraMessageBox.Show(Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
@@ -530,6 +532,7 @@ Partial Public Class frmMain
                 If FileFolderRight(trvFillingLoc.FocusedNode("SEID"), trvFillingLoc.FocusedNode("OWNERID"), RIGHT.NEWFOLDER, Nothing, Nothing) Then
                     Dim objnewfolder As New frmNewfolder(trvFillingLoc.FocusedNode("Path"), True)
                     objnewfolder.ShowDialog()
+                    objnewfolder.Dispose()
                 Else
                     XtraMessageBox.Show(Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
