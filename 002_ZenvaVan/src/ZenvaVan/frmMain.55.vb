@@ -150,15 +150,16 @@ Partial Public Class frmMain
                     ' ends the handler.
                     If xpage.Tag.ToString = "<Task In>" Or xpage.Tag.ToString = "<Task Out>" Or xpage.Tag.ToString = "<Personal>" Then
                         If xpage.Tag.ToString = "<Task In>" Then
-                            tcmain.SelectedTabPage = xpage
+                            PersonalTab = xpage
+                            Exit For
                         ElseIf PersonalTab Is Nothing Then
                             PersonalTab = xpage
                         End If
 
                     End If
                 Next
-                ' Task In is selected during the loop, but the first Task Out or Personal tab
-                ' found replaces that selection. When neither exists, the last tab is selected.
+                ' The Task In tab is chosen when present, else the first Task Out or Personal tab
+                ' found. When none exists, the last tab is selected.
                 If PersonalTab IsNot Nothing Then
                     tcmain.SelectedTabPage = PersonalTab
                 Else
@@ -227,6 +228,7 @@ Partial Public Class frmMain
                 strSaveSearchNo = trvSearch.FocusedNode.Tag.ToString
                 Dim objSaveSearchTitle As New frmSaveSearch(True, True)
                 objSaveSearchTitle.ShowDialog()
+                objSaveSearchTitle.Dispose()
             Else
                 XtraMessageBox.Show(MainModule.Message("A49"), strDVTitleClient, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             End If
