@@ -168,8 +168,9 @@ Partial Public Class frmMain
             ' even if the HKLM key cannot be opened for writing.
             DefaultLookAndFeel_Skins.LookAndFeel.SetSkinStyle(e.Item.Caption)
             strSkinName = e.Item.Caption
-            Dim objectkey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True)
-            objectkey.SetValue("Skin", strSkinName)
+            Using objectkey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True)
+                objectkey.SetValue("Skin", strSkinName)
+            End Using
             change_skin()
         Catch excep As Exception
             GalbeRio.ModMain.WriteLog(excep.ToString)
@@ -270,7 +271,10 @@ Partial Public Class frmMain
             End If
             ' The idle timer needs both the registry Zval value and the SysIdle setting to be
             ' true. IdleInterval is multiplied by 60, so 5 becomes 300.
-            If Convert.ToBoolean(Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", False).GetValue("Zval")) = True Then
+            Dim zKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", False)
+            Dim zVal As Object = zKey.GetValue("Zval")
+            zKey.Close()
+            If Convert.ToBoolean(zVal) = True Then
                 If Convert.ToBoolean(getXml("SysIdle")) = True Then
                     tmrSystemIdle.Enabled = True
                     tmIdle = getXml("IdleInterval")
@@ -300,9 +304,10 @@ Partial Public Class frmMain
             ' it does not exist yet.
             Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\NorlaRel", True)
             regKey.SetValue("DVHandle", Me.Handle)
+            regKey.Close()
             Dim icoIcon As Bitmap = New Bitmap(objMain.imgNotifyIcon.Images.Item("AppIcon"))
             Dim Hicon As IntPtr = icoIcon.GetHicon()
-            dvNotify.Icon = System.Drawing.Icon.FromHandle(Hicon)
+            dvNotify.Icon = CType(System.Drawing.Icon.FromHandle(Hicon).Clone(), System.Drawing.Icon)
             DestroyIcon(Hicon)
             Filling_ImageCombo_AssgintoTree()
             objtree = New clsTree
