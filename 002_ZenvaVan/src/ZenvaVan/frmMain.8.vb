@@ -46,10 +46,10 @@ Namespace ZenvaVan
                 trvExplorer.StateImageList = imglstMain
                 TrvTop.StateImageList = imglstMain
 
-                ' p is the count of built-in images, taken before any database icon is appended,
-                ' so a database row j lands at image index p + j. With 10 built-in images, row 0
-                ' gets index 10 and row 3 gets index 13, as long as every earlier row was
-                ' appended.
+                ' p is the count of built-in images, taken before any database icon is appended.
+                ' Each appended database icon takes the next image index, so with 10 built-in
+                ' images the first appended icon gets index 10 and the fourth gets index 13, even
+                ' when earlier rows were skipped.
                 p = imglstMain.Images.Count 'it is for getting index of main image cotain images
                 DefaultIconCount = imglstMain.Images.Count
 
@@ -94,7 +94,7 @@ Namespace ZenvaVan
                             bytImage = ds.Tables(0).Rows(j)("icon")
                             ms = New MemoryStream(bytImage)
                             imglstMain.Images.Add(Image.FromStream(ms))
-                            iconCombo.Items.AddRange(New Object() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", p + j, p + j)})
+                            iconCombo.Items.AddRange(New Object() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", imglstMain.Images.Count - 1, imglstMain.Images.Count - 1)})
                             ' Database icons are tagged "AUM" plus their iconid, which sets them
                             ' apart from the built-in entries holding 0 or "".
                             IconArrayMain.Add("AUM" & ds.Tables(0).Rows(j)("iconid"))
@@ -202,7 +202,7 @@ Namespace ZenvaVan
                         Dim imgIcon As New Bitmap(objMain.imgNotifyIcon.Images("Disconnect"))
                         Dim hIcon As IntPtr = imgIcon.GetHicon()
 
-                        dvNotify.Icon = Icon.FromHandle(hIcon)
+                        dvNotify.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
                         DestroyIcon(hIcon)
                         connectionLost(False, True)
                     Case 3
@@ -210,7 +210,7 @@ Namespace ZenvaVan
                         Dim imgIcon As New Bitmap(objMain.imgNotifyIcon.Images("LogOut"))
                         Dim hIcon As IntPtr = imgIcon.GetHicon()
 
-                        dvNotify.Icon = Icon.FromHandle(hIcon)
+                        dvNotify.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
                         DestroyIcon(hIcon)
 
                 End Select
