@@ -39,9 +39,8 @@ Partial Public Class frmMain
                     If Not blnTaskDet Then
                         ' Task folders whose first-column text has "In" at characters 6–7 allow
                         ' only Mark Done, Reports and Edit Task. Text shorter than 7 characters,
-                        ' or no focused folder, throws here, and the outer handler then skips the
-                        ' remaining links and DrawAlertCaption.
-                        If trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
+                        ' or no focused folder, is treated as not an "In" folder.
+                        If Not trvTask.FocusedNode Is Nothing AndAlso trvTask.FocusedNode.Item(0).ToString.Length >= 7 AndAlso trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
                             If Not (link.Item.Name = "tbtnMarkDone" _
                               Or link.Item.Name = "tbtnReports" _
                               Or link.Item.Name = "tbtnEditTask") Then
@@ -71,7 +70,7 @@ Partial Public Class frmMain
                     ' Task stays enabled, and not even that in an "In" folder.
                     If Not gvActiveView Is Nothing Then
                         If gvActiveView.RowCount = 0 Then
-                            If link.Item.Name <> "tbtnNewTask" Or trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
+                            If link.Item.Name <> "tbtnNewTask" Or (Not trvTask.FocusedNode Is Nothing AndAlso trvTask.FocusedNode.Item(0).ToString.Length >= 7 AndAlso trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In") Then
                                 link.Item.Enabled = False
                             Else
                                 link.Item.Enabled = True
