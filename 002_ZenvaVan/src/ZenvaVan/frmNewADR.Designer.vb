@@ -114,7 +114,7 @@ Partial Class frmNewADR
         'OFD1
         '
         Me.OFD1.Filter = "All Files (*.*)|*.*|BMP file (*.bmp)|*.bmp|JPG file (*.jpg)|*.jpg|PDF file (*.pdf" & _
-            ")|*.pdf|PNG file (*.png)|*.png|TIF file (*.tif,*.tiff)|*.tif,*.tiff"
+            ")|*.pdf|PNG file (*.png)|*.png|TIF file (*.tif,*.tiff)|*.tif;*.tiff"
         '
         'btnClose
         '
