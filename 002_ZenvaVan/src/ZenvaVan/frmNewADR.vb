@@ -38,13 +38,17 @@ Public Class frmNewADR
                             Dim i As Integer = oGdPictureImaging.PdfReaderRenderPageToGdPictureImage(iPdf, 300, True)
                             If i Then
                                 oGdPictureImaging.TiffSaveAsMultiPageFile(i, System.IO.Path.GetTempPath & "\Docsvault\ADR\ADRTIFF.tif", GdPicture.TiffCompression.TiffCompressionAUTO)
-                                PictureEdit1.Image = oGdPictureImaging.GetBitmapFromGdPictureImage(i)
+                                PictureEdit1.Image = New Bitmap(DirectCast((oGdPictureImaging.GetBitmapFromGdPictureImage(i)), Image))
                             End If
                             oGdPictureImaging.TiffCloseMultiPageFile(i)
+                            If i Then oGdPictureImaging.ReleaseGdPictureImage(i)
                             oGdPictureImaging.PdfReaderCloseDocument(iPdf)
+                            If i = 0 Then Exit Sub
                             ' For a PDF, the bytes stored later come from this rendered TIFF, not
                             ' from the PDF itself.
                             strflnm = System.IO.Path.GetTempPath & "\Docsvault\ADR\ADRTIFF.tif"
+                        Else
+                            Exit Sub
                         End If
                     End If
                     btnSave.Enabled = True
@@ -110,7 +114,6 @@ Public Class frmNewADR
             drow(2) = txtName.Text
             drow(3) = PictureEdit1.Image
             drow(4) = My.Resources.icon_cross
-            dtADR.Rows.Add(drow)
 
             ' Parameter names and values are paired by position. arlValue must be filled in this
             ' same order.
@@ -128,12 +131,13 @@ Public Class frmNewADR
 
             ' The stored thumbnail is the preview image encoded as PNG.
             PictureEdit1.Image.Save(ms2, System.Drawing.Imaging.ImageFormat.Png)
-            Dim trrb(CInt(ms2.Length)) As Byte
+            Dim trrb(CInt(ms2.Length) - 1) As Byte
             ms2.Position = 0
             ms2.Read(trrb, 0, Convert.ToInt32(ms2.Length))
             ms2.Close()
             arlValue.Add(trrb)
             objDB.storeProcedureNonQuery("ADD_ADR", arlParams, arlValue)
+            dtADR.Rows.Add(drow)
             btnSave.Enabled = False
 
             btnClose.Text = "&Close"
