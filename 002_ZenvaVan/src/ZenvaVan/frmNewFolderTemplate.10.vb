@@ -696,6 +696,9 @@ Partial Public Class frmNewFolderTemplate
                             arrOutValues.Add(10)
 
                             ' Loads the properties of this template row only.
+                            If dsData.Tables.Contains("PropertyTable") Then
+                                dsData.Tables.Remove("PropertyTable")
+                            End If
                             objDB.cmdDataset("select FF.FILEFOLDERID AS FolderFileID,FP.PropertyID,FP.PropertyValue,FP.PROFILEID  from FOLDERTEMPLATEPROPERTIES FP,FOLDERTEMPLATESTRUCTURE FF WHERE FF.FILEFOLDERID = FP.FILEFOLDERID AND FF.FILEFOLDERID ='" & dsData.Tables("FolderTemplate").Rows(sel).Item("FILEFOLDERID").ToString.Replace("'", "''") & "'", dsData, "PropertyTable")
 
 
@@ -816,10 +819,9 @@ Partial Public Class frmNewFolderTemplate
                                     End If
                                 End If
                                 XtraMessageBox.Show(Message("A62") & Chr(13) & Chr(10) & "\/:*?<>| ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                                ' This leaves without an exception. The record made by NEWFILE
-                                ' above stays, no template link is recorded for it, and the
-                                ' remaining template rows and linked folders are not processed.
-                                Exit Sub
+                                ' The exception reaches the save, whose rollback also undoes
+                                ' the record made by NEWFILE above.
+                                Throw New Exception(Message("A62"))
 1:
                                 ' The extension is everything from the last dot, so
                                 ' "Report.v2.pdf" gives ".pdf". With new id X and size 2048 the
