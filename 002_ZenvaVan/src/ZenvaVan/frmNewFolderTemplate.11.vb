@@ -54,9 +54,10 @@ Partial Public Class frmNewFolderTemplate
                 If XtraMessageBox.Show(Message("A14") & " File or Folder?", strDVTitleClient, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     ' The node to focus after the delete is chosen now, before DeleteFolder clears
                     ' the focus. It is the previous sibling, or the parent when the node is first
-                    ' among its siblings.
+                    ' among its siblings, or the next sibling when a top-level node has neither.
                     If trvFolder.FocusedNode.PrevNode Is Nothing Then
                         oParentNode = trvFolder.FocusedNode.ParentNode
+                        If oParentNode Is Nothing Then oParentNode = trvFolder.FocusedNode.NextNode
                     Else
                         oParentNode = trvFolder.FocusedNode.PrevNode
                     End If
@@ -64,7 +65,7 @@ Partial Public Class frmNewFolderTemplate
                     trvFolder.FocusedNode = oParentNode
                     ' strFolderID follows the new focus, so later edits apply to the surviving
                     ' node and not the deleted one.
-                    strFolderID = oParentNode.Item("FolTemplateID").ToString
+                    If Not oParentNode Is Nothing Then strFolderID = oParentNode.Item("FolTemplateID").ToString
                 End If
             End If
         Catch ex As Exception
@@ -295,7 +296,7 @@ Partial Public Class frmNewFolderTemplate
             ' pixels in and is 16 narrower. Text is kept to one line and ends in an ellipsis when
             ' too long.
             Dim rectbounds As New RectangleF(e.Bounds.X + 16, e.Bounds.Y, e.Bounds.Width - 16, e.Bounds.Height)
-            Dim sf As New StringFormat
+            Using sf As New StringFormat
             sf.FormatFlags = StringFormatFlags.NoWrap
             sf.Trimming = StringTrimming.EllipsisCharacter
 
@@ -312,6 +313,7 @@ Partial Public Class frmNewFolderTemplate
                 ' icon. Other columns keep the default drawing.
                 e.Handled = True
             End If
+            End Using
 
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -344,6 +346,7 @@ Partial Public Class frmNewFolderTemplate
             If pbxDeletePT.Width >= 240 Then Exit Sub
             g = pbxDeletePT.CreateGraphics
             s = g.MeasureString(pbxDeletePT.Text, pbxDeletePT.Font).ToSize
+            g.Dispose()
             pbxDeletePT.Size = New Size(s.Width + 30, s.Height)
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -360,6 +363,7 @@ Partial Public Class frmNewFolderTemplate
             If pbxDeleteST.Width >= 240 Then Exit Sub
             g = pbxDeleteST.CreateGraphics
             s = g.MeasureString(pbxDeleteST.Text, pbxDeleteST.Font).ToSize
+            g.Dispose()
             pbxDeleteST.Size = New Size(s.Width + 30, s.Height)
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -376,6 +380,7 @@ Partial Public Class frmNewFolderTemplate
             If pbxDeleteAT.Width >= 240 Then Exit Sub
             g = pbxDeleteAT.CreateGraphics
             s = g.MeasureString(pbxDeleteAT.Text, pbxDeleteAT.Font).ToSize
+            g.Dispose()
             pbxDeleteAT.Size = New Size(s.Width + 30, s.Height)
         Catch ex As Exception
             WriteLog(ex.ToString)
