@@ -352,6 +352,7 @@ Partial Public Class frmNewFolderTemplate
 
     Private Sub chkAdd_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkAudit.CheckedChanged, chkVersion.CheckedChanged, chkView.CheckedChanged, chkRoute.CheckedChanged, chkRestore.CheckedChanged, chkRename.CheckedChanged, chkPerDeleted.CheckedChanged, chkProfile.CheckedChanged, chkMoved2Trash.CheckedChanged, chkCheckedout.CheckedChanged, chkMove.CheckedChanged, chkCopy.CheckedChanged, chkCheckedin.CheckedChanged, chkChangedOwner.CheckedChanged, chkSecurity.CheckedChanged, chkAdd.CheckedChanged, chkExport.CheckedChanged, chkNotes.CheckedChanged, chkPrint.CheckedChanged, chkOverWrite.CheckedChanged
         Try
+            Dim blnInBatch As Boolean = ExitEvent
             ' Keeps chkAll in step with the 20 boxes this handler watches. Setting chkAll raises
             ' chkAll_CheckedChanged, and that handler relies on the check at its own start to
             ' avoid undoing a single cleared box.
@@ -370,11 +371,9 @@ Partial Public Class frmNewFolderTemplate
                     trvFolder.FocusedNode.Item("ApplyChange") = True
                 End If
             End If
-            ' When ExitEvent is True, this skips the chkSubsettings reset once and clears the
-            ' flag. Each change raised inside a batch that sets ExitEvent therefore resets it to
-            ' False.
-            If ExitEvent Then
-                ExitEvent = False
+            ' When ExitEvent was True on entry, this skips the chkSubsettings reset and leaves
+            ' the flag as it is, so every change raised inside the batch is skipped.
+            If blnInBatch Then
                 Return
             End If
             ' A change made to any event box directly unchecks chkSubsettings. chkSubsettings is
