@@ -415,6 +415,8 @@ Partial Public Class frmNewFolderTemplate
                 Else
                     intRoot = GetIconIDX(System.IO.Path.GetExtension(currentNode(i).Item("FolderName")))
                 End If
+                currentNode(i).ImageIndex = intRoot
+                currentNode(i).SelectImageIndex = intRoot
                 GetChildNode(currentNode(i).Nodes)
             Next i
         Catch ex As Exception
