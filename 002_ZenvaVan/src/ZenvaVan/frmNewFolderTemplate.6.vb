@@ -150,6 +150,9 @@ NewLine:
                     Me.rdoProfileOption.SelectedIndex = 1
                     Me.gdProfile.Enabled = True
                     Me.rdoProfileOption.Visible = True
+                    Me.pbxDeletePT.Visible = False
+                    Me.lblPTTitle.Visible = False
+                    Me.pbxDeletePT.Tag = Nothing
                     drFind = dsFolderTemplate.Tables("ProfileTemplate").Select("FolTemplateID ='" & trvFolder.FocusedNode("FolTemplateID").ToString & "'")
                     ' Add and Default flags are cleared first so profiles marked for the
                     ' previously focused folder do not stay marked; AcceptChanges leaves dtProfile
