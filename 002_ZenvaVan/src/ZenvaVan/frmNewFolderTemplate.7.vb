@@ -442,6 +442,7 @@ Partial Public Class frmNewFolderTemplate
             End If
 
         Catch ex As Exception
+            blnFillTemplate = False
             WriteLog(ex.ToString)
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
@@ -484,7 +485,7 @@ Partial Public Class frmNewFolderTemplate
                     If i = 0 Then
                         Me.trvFolder.SetFocusedNode(Me.trvFolder.FocusedNode.Nodes.LastNode)
                     Else
-                        Me.trvFolder.SetFocusedNode(Me.trvFolder.FocusedNode.LastNode)
+                        Me.trvFolder.SetFocusedNode(Me.trvFolder.FocusedNode.ParentNode.Nodes.LastNode)
                     End If
 
                 Next
