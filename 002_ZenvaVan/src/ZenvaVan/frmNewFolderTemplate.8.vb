@@ -37,11 +37,12 @@ Partial Public Class frmNewFolderTemplate
 
             '-------Duplicate Checking 31/01/2011.............
             iCount = 0
-            ' Counts children of the focused node whose name equals the focused node's own,
-            ' ignoring case. The loop stops at the second match, since only a count above one
-            ' matters.
-            For n As Integer = 0 To mtnFolder.Nodes.Count - 1
-                If mtnFolder.Nodes(n)("FolderName").ToString.ToLower = trvFolder.FocusedNode("FolderName").ToString.ToLower Then
+            ' Counts siblings of the focused node, itself included, whose name equals the focused
+            ' node's own, ignoring case. The loop stops at the second match, since only a count
+            ' above one matters.
+            Dim siblingNodes As TreeListNodes = If(mtnFolder.ParentNode Is Nothing, trvFolder.Nodes, mtnFolder.ParentNode.Nodes)
+            For n As Integer = 0 To siblingNodes.Count - 1
+                If siblingNodes(n)("FolderName").ToString.ToLower = trvFolder.FocusedNode("FolderName").ToString.ToLower Then
                     iCount += 1
                     If iCount > 1 Then Exit For
                 End If
@@ -541,6 +542,8 @@ Partial Public Class frmNewFolderTemplate
 
                     ElseIf dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("ApplyParentAudit") = True Then
                         VArrValues.Add(DBNull.Value)
+                    Else
+                        VArrValues.Add(DBNull.Value)
                     End If
                     VArrCrypt.Add(1)
                     VArrTypes.Add(SqlDbType.VarChar)
@@ -743,13 +746,15 @@ Partial Public Class frmNewFolderTemplate
                     If Not IsDBNull(dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("FilePath")) AndAlso Not dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("FilePath") = "" Then
                         Dim FTI As New System.IO.FileInfo(dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("FilePath"))
                         Dim NumBytes As Long = FTI.Length
-                        Dim FStream As New System.IO.FileStream(dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("FilePath"), FileMode.Open)
-                        Dim BReader As New System.IO.BinaryReader(FStream)
-                        ' ReadBytes takes an Integer count, so a file longer than Integer.MaxValue
-                        ' bytes fails the conversion from NumBytes and rolls back the save.
-                        CONTENTBLOB = BReader.ReadBytes(NumBytes)
-                        BReader.Close()
-                        FStream.Close()
+                        Using FStream As New System.IO.FileStream(dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("FilePath"), FileMode.Open)
+                            Using BReader As New System.IO.BinaryReader(FStream)
+                                ' ReadBytes takes an Integer count, so a file longer than Integer.MaxValue
+                                ' bytes fails the conversion from NumBytes and rolls back the save.
+                                CONTENTBLOB = BReader.ReadBytes(NumBytes)
+                                BReader.Close()
+                            End Using
+                            FStream.Close()
+                        End Using
 
                         VArrValues.Add(CONTENTBLOB)
                     Else
@@ -762,7 +767,7 @@ Partial Public Class frmNewFolderTemplate
                     If CONTENTBLOB Is Nothing Then
                         VArrLen.Add(0)
                     Else
-                        VArrLen.Add(UBound(CONTENTBLOB))
+                        VArrLen.Add(CONTENTBLOB.Length)
                     End If
 
                     VArrFields.Add("APPLYPARENTPROFILE")
