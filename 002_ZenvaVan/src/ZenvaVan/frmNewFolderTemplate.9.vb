@@ -37,11 +37,12 @@ Partial Public Class frmNewFolderTemplate
 
 
         Catch ex As Exception
-            ' After an error the function still returns Nothing, just as when no match exists.
+            ' After an error the exception is logged and passed on to the caller.
             WriteLog(ex.ToString)
             If show_error Then
                 MessageBox.Show(ex.ToString)
             End If
+            Throw
 
         End Try
 
