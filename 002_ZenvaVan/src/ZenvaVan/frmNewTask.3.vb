@@ -54,7 +54,7 @@ Partial Public Class frmNewTask
                             XtraMessageBox.Show(Message("A145"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Sub
                         ElseIf cbxReminder.Checked = True Then
-                            If dtpReminderDate.EditValue < tpCreateDate AndAlso dtpReminderDate.EditValue <> Nothing Then
+                            If dtpReminderDate.EditValue < tpCreateDate.Date AndAlso dtpReminderDate.EditValue <> Nothing Then
                                 XtraMessageBox.Show(Message("A146"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Exit Sub
                             End If
