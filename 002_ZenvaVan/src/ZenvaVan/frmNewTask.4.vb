@@ -191,7 +191,7 @@ Partial Public Class frmNewTask
                     ' joined with ">" in the same layout.
                     If fileName = "False>False" Then
                         fileName = dtable.Rows(k).Item("FILEID") & ">" & dtable.Rows(k).Item("FILENAME")
-                        AddDocs(fileName.Substring(fileName.LastIndexOf("\") + 1), fileName.Substring(0, fileName.IndexOf(">")), False)
+                        AddDocs(fileName.Substring(fileName.LastIndexOf(">") + 1), fileName.Substring(0, fileName.IndexOf(">")), False)
                     Else
                         AddDocs(fileName.Substring(fileName.LastIndexOf(">") + 1), fileName.Substring(0, fileName.IndexOf(">")), False)
                     End If
@@ -375,7 +375,7 @@ Partial Public Class frmNewTask
     Private Sub clbUsers_ItemCheck(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ItemCheckEventArgs) Handles clbUsers.ItemCheck
         Try
             If e.State = CheckState.Checked Then
-                If rbtnUsers.Properties.Items(rbtnUsers.SelectedIndex).Description = "All Users" Then
+                If rbtnUsers.Properties.Items(rbtnUsers.SelectedIndex).Description = "All" Then
                     ' e.Index is used as a row index into the table, so clbUsers items must stay
                     ' in the same order as the table rows.
                     lbTaskMembers.Items.Add(dsetTask.Tables("All Users").Rows(e.Index).Item("USERNAME"))
@@ -387,7 +387,7 @@ Partial Public Class frmNewTask
                     TaskMemberId.Add(dsetTask.Tables("Member Users").Rows(e.Index).Item("MEMBERID"), CStr(dsetTask.Tables("Member Users").Rows(e.Index).Item("MEMBERID")))
                 End If
             Else
-                If rbtnUsers.Properties.Items(rbtnUsers.SelectedIndex).Description = "All Users" Then
+                If rbtnUsers.Properties.Items(rbtnUsers.SelectedIndex).Description = "All" Then
                     lbTaskMembers.Items.Remove(dsetTask.Tables("All Users").Rows(e.Index).Item("USERNAME"))
                     TaskMember.Remove(clbUsers.Items(e.Index).ToString)
                     TaskMemberId.Remove(CStr(dsetTask.Tables("All Users").Rows(e.Index).Item("USERID")))
