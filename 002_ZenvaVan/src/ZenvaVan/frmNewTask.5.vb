@@ -38,10 +38,10 @@ Partial Public Class frmNewTask
 
     Private Sub miCheckOut_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles miCheckOut.ItemClick
         Dim blnClos As Boolean = True
+        Dim frm As frmCheckOut = Nothing
 
         Try
             Dim objCheckOut As New clsCheckInCheckout(False, "", "")
-            Dim frm As frmCheckOut
             ' When the ShowCheckoutForm setting is False, the user picks the options in a dialog.
             ' Otherwise the stored checkoutfileopen setting decides whether the file opens, and
             ' subfolders are never included.
@@ -128,6 +128,8 @@ Partial Public Class frmNewTask
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
+        Finally
+            If frm IsNot Nothing Then frm.Dispose()
         End Try
     End Sub
 
@@ -299,7 +301,7 @@ Partial Public Class frmNewTask
                 arrFilePath = GetPath(strTempFileName, "N").Split(">")
                 Dim intFlag As Integer
                 If FileFolderRight("", "", MainModule.RIGHT.READ, strTempFileName, Nothing) = False Then
-                    If System.IO.Path.GetExtension(Path.GetExtension(arrFilePath(1).ToString)) Then
+                    If System.IO.Path.HasExtension(arrFilePath(1).ToString) Then
                         If FileFolderRight("", "", MainModule.RIGHT.PREVIEW, strTempFileName, Nothing) Then
                             intFlag = 1
                         End If
@@ -346,7 +348,7 @@ Partial Public Class frmNewTask
                             ' The editor uses the path of MovedFileID, which can differ from the
                             ' file that was viewed.
                             arrFilePath = GetPath(movedFileID, "N").Split(">")
-                            frmobjpdfeditor = New frmPdfEditor(arrFilePath(0), strCheckoutFilePath & arrFilePath(1), False, "")
+                            frmobjpdfeditor = New frmPdfEditor(arrFilePath(0), strCheckoutFilePath & "\" & arrFilePath(1), False, "")
 
                             frmobjpdfeditor.ShowDialog()
                             objMain.DocNoteWindow.Notes = frmobjpdfeditor.DocNotesWindow.Notes
