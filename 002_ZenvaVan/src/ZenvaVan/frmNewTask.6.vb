@@ -246,6 +246,7 @@ Partial Public Class frmNewTask
                 ' The border is drawn one pixel outside the field bounds on each side, so it adds
                 ' 2 to both width and height.
                 e.Graphics.DrawRectangle(objPen, New Rectangle(e.Bounds.X - 1, e.Bounds.Y - 1, e.Bounds.Width + 2, e.Bounds.Height + 2))
+                objPen.Dispose()
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
