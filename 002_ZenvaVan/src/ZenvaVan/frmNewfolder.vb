@@ -605,6 +605,7 @@ Public Class frmNewfolder
                 InsertTemplateSubFolder(Ds.Tables("FolderTemplate").Rows(i).Item("FILEFOLDERID").ToString, strNewFolderID)
             Next
         Catch ex As Exception
+            blnRollback = True
             WriteLog(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
         End Try
@@ -753,6 +754,9 @@ Public Class frmNewfolder
                         arrSize.Add(1)
                         arrField.Add(SqlDbType.Char)
                         arrCount.Add(10)
+                        If dsTemplateFolder.Tables.Contains("PropertyTable") Then
+                            dsTemplateFolder.Tables.Remove("PropertyTable")
+                        End If
                         objDB.cmdDataset("select FF.FILEFOLDERID AS FolderFileID,FP.PropertyID,FP.PropertyValue,FP.PROFILEID  from FOLDERTEMPLATEPROPERTIES FP,FOLDERTEMPLATESTRUCTURE FF WHERE FF.FILEFOLDERID = FP.FILEFOLDERID AND FF.FILEFOLDERID ='" + dsTemplateFolder.Tables("FolderTemplate").Rows(i).Item("FILEFOLDERID").ToString + "'", dsTemplateFolder, "PropertyTable")
                         Dim arrProperty, arrValue, arrStrCustomise As String
                         arrProperty = ""
@@ -1159,6 +1163,7 @@ Public Class frmNewfolder
                 Next
             End If
         Catch ex As Exception
+            blnRollback = True
             WriteLog(ex.ToString)
             If show_error = True Then MsgBox(ex.ToString)
         End Try
@@ -1279,7 +1284,9 @@ Public Class frmNewfolder
     Private Sub layoutIcon_CustomDrawCardFieldValue(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles layoutIcon.CustomDrawCardFieldValue
         Try
             If layoutIcon.IsRowSelected(e.RowHandle) Then
-                e.Graphics.DrawRectangle(New Pen(Color.Blue, 2), New Rectangle(e.Bounds.X - 2, e.Bounds.Y - 2, e.Bounds.Width + 4, e.Bounds.Height + 4))
+                Using penSel As New Pen(Color.Blue, 2)
+                    e.Graphics.DrawRectangle(penSel, New Rectangle(e.Bounds.X - 2, e.Bounds.Y - 2, e.Bounds.Width + 4, e.Bounds.Height + 4))
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
