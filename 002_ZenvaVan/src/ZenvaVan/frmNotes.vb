@@ -59,12 +59,22 @@ Public Class frmNotes
     Dim Securityid As String
     Dim OwnId As String
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        Dim strOldNotes As String = txtNotes.Text
+        Dim blnSaved As Boolean = False
         Try
 
-            ' 4950 matches MaxLength on both memo edits. Over the limit, nothing is saved and no
-            ' message is shown.
-            If txtAddNotes.Text.Length + txtNotes.Text.Length > 4950 Then
-
+            ' 4950 matches MaxLength on both memo edits. The length counted includes the stamp and
+            ' separators added below. Over the limit, nothing is saved and a message is shown.
+            Dim intNewLength As Integer = txtNotes.Text.Length
+            If btnOk.Text = "&Add" OrElse txtAddNotes.Text <> "" Then
+                If txtNotes.Text.Trim.Length = 0 Then
+                    intNewLength = strDetail.Length + txtAddNotes.Text.Length
+                Else
+                    intNewLength += (vbCrLf & vbCrLf).Length + strDetail.Length + txtAddNotes.Text.Length
+                End If
+            End If
+            If intNewLength > 4950 Then
+                MessageBox.Show("The notes cannot be longer than 4950 characters.")
                 Exit Sub
             End If
             ' Dispatch depends on the caption set in Load, so changing either caption text breaks
@@ -77,14 +87,13 @@ Public Class frmNotes
                     txtNotes.Text = txtNotes.Text & vbCrLf & vbCrLf & strDetail & txtAddNotes.Text
                 End If
 
-                txtAddNotes.Text = ""
-                ' The stamp and separator add length after the check above. For example, 4900
-                ' existing plus 40 new passes, but the extra characters push it past 4950, so the
-                ' tail of the new entry is cut.
+                ' The check above already counts the stamp and separator, so this cut is not
+                ' normally reached.
                 If txtNotes.Text.Length > 4950 Then
                     txtNotes.Text = txtNotes.Text.Substring(0, 4950)
                 End If
                 SaveNotes(txtNotes.Text)
+                txtAddNotes.Text = ""
             ElseIf btnOk.Text = "&Save" Then
 
                 If txtNotes.Text.Trim.Length = 0 Then
@@ -103,14 +112,16 @@ Public Class frmNotes
                 SaveNotes(txtNotes.Text)
                 txtAddNotes.Text = ""
             End If
+            blnSaved = True
 
         Catch ex As Exception
             WriteLog(ex.ToString)
-            If show_error Then MessageBox.Show(ex.ToString)
+            If show_error Then MessageBox.Show(ex.ToString) Else MessageBox.Show("The notes could not be saved.")
+            txtNotes.Text = strOldNotes
         Finally
-            ' Runs after every attempt, including the early exit, and undoes the enable fired by
-            ' setting txtNotes.Text above.
-            btnOk.Enabled = False
+            ' Runs after a completed save and undoes the enable fired by setting txtNotes.Text
+            ' above. After an early exit or a failure the button is left enabled.
+            If blnSaved Then btnOk.Enabled = False
         End Try
     End Sub
     Private Sub SaveNotes(ByVal strNotes As String)
@@ -150,10 +161,11 @@ Public Class frmNotes
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then MessageBox.Show(ex.ToString)
-            ' The caller is not told of the failure.
+            ' The failure is passed on to the caller.
             If blnIsTrans Then
                 objDB.RollbackTran()
             End If
+            Throw
         End Try
     End Sub
 
