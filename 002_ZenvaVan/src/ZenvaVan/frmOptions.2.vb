@@ -43,7 +43,9 @@ Namespace ZenvaVan
 
                 ' A missing value and an empty string both read as off, matching the empty value
                 ' GeneralSettings writes.
-                cbxStartMelranex.Checked = IIf(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).GetValue("DVPro") = "", False, True)
+                Using runKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True)
+                    cbxStartMelranex.Checked = IIf(runKey.GetValue("DVPro") = "", False, True)
+                End Using
                 chkPdfOpen.Checked = useDVPDFView
                 chkEvenRows.Checked = alternateRow
                 chkOddRows.Checked = colorOddrows
@@ -228,11 +230,11 @@ Namespace ZenvaVan
                             lblSelectedBar.Text = "Import"
                             lblIcon.Appearance.Image = imglstOption.Images(5)
                             tcOptions.SelectedTabPageIndex = 6
-                            ' The index is reset on every visit. The stored DropLoc text is
-                            ' applied only on the first visit.
-                            cmbDropLoc.SelectedIndex = 0
+                            ' The index is reset and the stored DropLoc text is applied only on
+                            ' the first visit.
                             If blnImport = False Then
                                 blnImport = True
+                                cmbDropLoc.SelectedIndex = 0
                                 ' Under Option Strict Off the stored text is converted to Boolean.
                                 ' "True" and "False" work; other text throws.
                                 chkDropfolder.Checked = getXml("DropFolder")
@@ -341,12 +343,16 @@ Namespace ZenvaVan
                 If cbxStartMelranex.Checked = True Then
                     ' The value is the quoted executable path followed by a quoted S argument,
                     ' e.g. "...\DVPro.exe" "S".
-                    Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).SetValue("DVPro", Chr(34) & Application.StartupPath.ToString & "\DVPro.exe" & Chr(34) & " " & Chr(34) & "S" & Chr(34))
+                    Using runKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True)
+                        runKey.SetValue("DVPro", Chr(34) & Application.StartupPath.ToString & "\DVPro.exe" & Chr(34) & " " & Chr(34) & "S" & Chr(34))
+                    End Using
                     editXml("Startdocs", "True", False)
                 Else
                     ' An empty value is written instead of deleting it. Load treats an empty or
                     ' missing value as "do not start with Windows".
-                    Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).SetValue("DVPro", "")
+                    Using runKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True)
+                        runKey.SetValue("DVPro", "")
+                    End Using
                     editXml("Startdocs", "False", False)
                 End If
                 Try
@@ -378,11 +384,19 @@ Namespace ZenvaVan
                 Catch ex As Exception
                     WriteLog(ex.ToString)
                 End Try
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("ShowOpenDV", showDvOnOpen.ToString)
+                Try
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("ShowOpenDV", showDvOnOpen.ToString)
+                Catch ex As Exception
+                    WriteLog(ex.ToString)
+                End Try
                 alternateRow = chkEvenRows.Checked
                 colorOddrows = chkOddRows.Checked
                 useDVPDFView = chkPdfOpen.Checked
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("Skin", strSkinName)
+                Try
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("Skin", strSkinName)
+                Catch ex As Exception
+                    WriteLog(ex.ToString)
+                End Try
                 ' Rows are deleted only when the chosen view differs from the current one. Index 0
                 ' is LayoutView and index 1 is GridView.
                 If rdoView.SelectedIndex = 0 And strDefView <> "LayoutView" Then
@@ -398,7 +412,7 @@ Namespace ZenvaVan
                 SkinSettings(strSkinName, objMain.DefaultLookAndFeel_Skins)
             Catch ex As Exception
                 WriteLog(ex.ToString)
-                If show_error Then System.Windows.Forms.MessageBox.Show(ex.ToString)
+                Throw
             End Try
         End Sub
 
