@@ -84,11 +84,11 @@ Partial Public Class frmOptions
 
 
                         ' The old folder is removed only after its contents went to the new
-                        ' location, and only if it still exists. The last character of the stored
+                        ' location, and only if it still exists. A trailing separator of the stored
                         ' path is dropped before the call; for example, "C:\Out\" is passed as
                         ' "C:\Out".
                         If IO.Directory.Exists(strCheckoutPathChange.Trim) Then
-                            DeleteFolderRep(strCheckoutPathChange.Trim.ToString.Substring(0, strCheckoutPathChange.ToString.Length - 1))
+                            DeleteFolderRep(strCheckoutPathChange.Trim.TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar))
                         End If
                         ' The new path becomes the baseline, so saving again in the same session
                         ' does not try to move the folder a second time.
