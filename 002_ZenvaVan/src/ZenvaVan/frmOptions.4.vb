@@ -270,7 +270,7 @@ Partial Public Class frmOptions
     ''' Swaps the Normal.dot template between two saved copies in the user's Templates folder. False
     ''' saves the current template as Normal_DVProPost and restores Normal_DVProPre; True does the
     ''' reverse. Each copy is skipped when its source is missing, overwrites its target, and errors
-    ''' are swallowed without logging.
+    ''' are logged.
     ''' </summary>
     Private Sub NormalDotSetting(ByVal boolEnable As Boolean)
         Try
@@ -300,7 +300,9 @@ Partial Public Class frmOptions
             End Select
 
         Catch ex As Exception
+            WriteLog(ex.ToString)
             If show_error = True Then
+                MsgBox(ex.ToString)
             End If
         End Try
 
