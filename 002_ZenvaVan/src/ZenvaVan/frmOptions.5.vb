@@ -107,6 +107,7 @@ Partial Public Class frmOptions
             If Applicationright(APPRIGHT.QUERYAUDITTRAIL) Then
                 Dim _frmAE As frmAuditevents = New frmAuditevents(1, "")
                 _frmAE.ShowDialog()
+                _frmAE.Dispose()
             Else
                 Call XtraMessageBox.Show(Me, Message("A49"), strDVTitleClient, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
             End If
@@ -180,6 +181,7 @@ Partial Public Class frmOptions
 
             Next
 
+            Return True
         Catch ex As Exception
             ' A failure stops the copy part way. Files already copied stay in newDir.
             WriteLog(ex.ToString())
@@ -197,9 +199,12 @@ Partial Public Class frmOptions
                     ' OPlugins values "0", "1" and "4" go through Office detection, "2" goes
                     ' straight to "3", and a missing value matches none of them, so nothing is
                     ' written.
-                    If (Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("OPlugins") = "1") OrElse _
-                        (Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("OPlugins") = "0") OrElse _
-                        (Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("OPlugins") = "4") Then
+                    Dim oPluginsKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro")
+                    Dim oPlugins As Object = oPluginsKey.GetValue("OPlugins")
+                    oPluginsKey.Close()
+                    If (oPlugins = "1") OrElse _
+                        (oPlugins = "0") OrElse _
+                        (oPlugins = "4") Then
                         Try
 
                             ' Reads the default value of Word's CurVer key. If the key is absent,
@@ -396,6 +401,7 @@ Partial Public Class frmOptions
                     e.Graphics.DrawString(e.DisplayText, bf, _
                         System.Drawing.Brushes.Black, New System.Drawing.Rectangle(e.Bounds.X, _
                         e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
+                    bf.Dispose()
                     ' Stops the grid drawing the cell text again over the bold text.
                     e.Handled = True
 
@@ -493,6 +499,7 @@ Partial Public Class frmOptions
                 gdCollectFolder.DataSource = Nothing
                 Call getwatchfolderdata()
             End If
+            _watchfolders.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString())
             If show_error Then MsgBox(ex.ToString)
