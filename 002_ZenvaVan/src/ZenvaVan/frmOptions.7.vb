@@ -236,8 +236,10 @@ Partial Public Class frmOptions : Inherits DevExpress.XtraEditors.XtraForm
                 Dim epwd As String = Encrypt(Trim(txtpwd.Text), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192)
                 ' Opening the HKLM key writable needs write access to that hive; on failure the
                 ' handler logs and the mode stays Apply.
-                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("Zval", "TRUE")
-                Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("adminpwd", epwd)
+                Using dvKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                    dvKey.SetValue("Zval", "TRUE")
+                    dvKey.SetValue("adminpwd", epwd)
+                End Using
                 btnChangePwd.Text = "Change"
                 btnChangePwd.Left = txtpwd.Left + txtpwd.Width + 10
                 btnChangePwd.Top = txtpwd.Top - 1
@@ -283,9 +285,9 @@ Partial Public Class frmOptions : Inherits DevExpress.XtraEditors.XtraForm
             Exit Sub
         End If
 
-        ' Checking and unchecking both set the four boxes from OPlugins alone; the master box's
-        ' new state is not read.
-        If Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("OPlugins") = "3" Then
+        ' Checking the master box sets the four boxes from OPlugins; unchecking it clears and
+        ' disables them.
+        If chkIntegrateMSOffice.Checked = True AndAlso Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("OPlugins") = "3" Then
             chkWord.Checked = True
             chkWord.Enabled = True
             chkExcel.Checked = True
