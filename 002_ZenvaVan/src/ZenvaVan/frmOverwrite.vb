@@ -124,9 +124,9 @@ Public Class frmOverwrite
                         pbxImgSource.Image = imlImage.Images(2)
                         pbxImageDest.Image = imlImage.Images(2)
                         lblDet1.Text = r("FOLDERNAME")
-                        lblDet2.Text = "Date created: " & fdCreatedDate
+                        lblDet2.Text = "Date created: " & r("FOLDERCREATEDATE")
                         lblDet3.Text = r("FOLDERNAME")
-                        lblDet4.Text = "Date created: " & r("FOLDERCREATEDATE")
+                        lblDet4.Text = "Date created: " & fdCreatedDate
                         pnlFile.Visible = True
                         pnlFolder.Visible = False
                     End If
