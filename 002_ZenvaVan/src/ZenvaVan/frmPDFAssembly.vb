@@ -10,6 +10,7 @@ Public Class frmPDFAssembly
 
     Private Sub frmPDFAssembly_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadApplicationIcon(Me)
+        Setdvscan()
         LoadDocuments()
     End Sub
 
