@@ -117,7 +117,7 @@ Partial Public Class frmPDFCropPages
 
             Dim imgAttr As New Drawing.Imaging.ImageAttributes
             Dim myCM As New Drawing.Imaging.ColorMatrix
-            myCM.Matrix30 = 0.3921569
+            myCM.Matrix33 = 0.3921569
             imgAttr.SetColorMatrix(myCM)
 
             Using grD As Drawing.Graphics = Drawing.Graphics.FromImage(img)
@@ -329,7 +329,9 @@ Partial Public Class frmPDFCropPages
             ' A TextureBrush tiles from the surface origin, so filling only the frame shows the
             ' part of PreviImage that lies under it, and the page stays in place while the frame
             ' moves.
-            e.Graphics.FillRectangle(New TextureBrush(PreviImage), rect)
+            Using tb As New TextureBrush(PreviImage)
+                e.Graphics.FillRectangle(tb, rect)
+            End Using
             DrawGrabHandle(e.Graphics, X1, Y1)
             DrawGrabHandle(e.Graphics, X1, Y2)
             DrawGrabHandle(e.Graphics, X2, Y2)
@@ -359,12 +361,12 @@ Partial Public Class frmPDFCropPages
         Y1 += dy
         If Y1 < 0 Then Y1 = 0
         X2 += dx
-        If X2 > picCanvas.Width Then X2 = picCanvas.Width
+        If X2 > picCanvas.Width - 2 Then X2 = picCanvas.Width - 2
         ' Each edge is clamped on its own, so at the border the frame shrinks instead of stopping.
         ' With X1 = 5 and dx = -10, X1 becomes 0 but X2 still moves 10 left, so the width drops by
         ' 5.
         Y2 += dy
-        If Y2 > picCanvas.Height Then Y2 = picCanvas.Height
+        If Y2 > picCanvas.Height - 2 Then Y2 = picCanvas.Height - 2
 
     End Sub
 
@@ -433,7 +435,7 @@ Partial Public Class frmPDFCropPages
                 End If
 
             End If
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            If Me.DialogResult <> Windows.Forms.DialogResult.OK OrElse blnCrop = False Then Me.DialogResult = Windows.Forms.DialogResult.None
 
         Catch ex As Exception
             WriteLog(ex.ToString)
