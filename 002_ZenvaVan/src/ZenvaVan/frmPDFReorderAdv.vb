@@ -73,7 +73,7 @@ Public Class frmPDFReorderAdv
             End If
 
 
-            If dtChild.Rows.Count = 1 Then btnDelete.Enabled = False
+            If PDFViewer.pageCount = 1 Then btnDelete.Enabled = False
 
 
             ' Thumbnails are rendered on a worker thread so the dialog opens before every page is
@@ -119,7 +119,9 @@ Public Class frmPDFReorderAdv
                 dr("OrderId") = i
                 dr("FileName") = 1
                 ' 170x220 matches the viewer's 1.7:2.2 aspect ratio.
-                dr("img") = CreateThumbnailFromVisage(PDFViewer, i, 170, 220, 0, 0).GetThumbnailImage(170, 220, Nothing, Nothing)
+                Using imgPage As System.Drawing.Image = CreateThumbnailFromVisage(PDFViewer, i, 170, 220, 0, 0)
+                    dr("img") = imgPage.GetThumbnailImage(170, 220, Nothing, Nothing)
+                End Using
                 ' dtChild is bound to DvReorder, so rows are added on the UI thread through
                 ' Invoke.
                 Me.Invoke(addThumb, dr)
@@ -208,9 +210,9 @@ Public Class frmPDFReorderAdv
     End Sub
     Dim th As Thread
     Private Sub frmPDFReorderAdv_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The flag ends the loading loop, and Suspend halts a thread that is still running.
+        ' The flag ends the loading loop, and a thread suspended by OK or Cancel is resumed so it can exit.
         blnThreadStoped = True
-        If th.ThreadState <> ThreadState.Stopped Then th.Suspend()
+        If (th.ThreadState And (ThreadState.Suspended Or ThreadState.SuspendRequested)) <> 0 Then th.Resume()
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
