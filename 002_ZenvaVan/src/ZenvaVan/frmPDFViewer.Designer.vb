@@ -187,7 +187,7 @@ Partial Class frmPDFViewer
         Me.btnActualSize.ButtonStyle = DevExpress.XtraBars.BarButtonStyle.Check
         Me.btnActualSize.Hint = "Actual Size"
         Me.btnActualSize.Id = 5
-        Me.btnActualSize.ImageIndex = 4
+        Me.btnActualSize.ImageIndex = 5
         Me.btnActualSize.Name = "btnActualSize"
         '
         'btnFitPage
@@ -195,7 +195,7 @@ Partial Class frmPDFViewer
         Me.btnFitPage.ButtonStyle = DevExpress.XtraBars.BarButtonStyle.Check
         Me.btnFitPage.Hint = "Fit Window"
         Me.btnFitPage.Id = 6
-        Me.btnFitPage.ImageIndex = 5
+        Me.btnFitPage.ImageIndex = 4
         Me.btnFitPage.Name = "btnFitPage"
         '
         'btnFind
