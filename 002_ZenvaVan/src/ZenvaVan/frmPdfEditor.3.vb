@@ -89,7 +89,19 @@ Partial Public Class frmPdfEditor
                         If DR = System.Windows.Forms.DialogResult.Yes Then
                             ' Yes writes the edits back over strfladrs. No drops them and lets the
                             ' close go on.
-                            AxVSPDFEdit1.SaveEx(strfladrs, CType(1, VSPDFEditorX.TxVSPDFSaveMode))
+                            Try
+                                AxVSPDFEdit1.SaveEx(strfladrs, CType(1, VSPDFEditorX.TxVSPDFSaveMode))
+                            Catch ex As Exception
+                                WriteLog(ex.ToString)
+                                If GalbeRio.ModMain.show_error = True Then
+                                    MessageBox.Show(ex.ToString)
+                                End If
+                                ' The editor stays open to save again, unless exiting or logging out.
+                                If Not blnExit AndAlso Not objMain.blnLogOut Then
+                                    e.Cancel = True
+                                    Exit Sub
+                                End If
+                            End Try
 
                         ElseIf DR = System.Windows.Forms.DialogResult.Cancel Then
                             e.Cancel = True
