@@ -437,7 +437,7 @@ Partial Public Class frmPdfEditor
 #End Region
     Private Sub btnImgFrmFile_ButtonClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles btnImgFrmFile.ButtonClick
         Try
-            Dim opendlg = New OpenFileDialog
+            Using opendlg As New OpenFileDialog
             If opendlg.ShowDialog() = DialogResult.OK Then
                 ' The chosen path is shown even when no image is selected. TryCast yields Nothing
                 ' for other selections, so nothing is loaded then.
@@ -448,11 +448,14 @@ Partial Public Class frmPdfEditor
                     ' Loading is bracketed by beginUpdate/endUpdate so the control redraws once
                     ' after the image is replaced.
                     AxVSPDFEdit1.beginUpdate()
-                    objpdf.loadFromFile(opendlg.FileName)
-                    AxVSPDFEdit1.endUpdate()
+                    Try
+                        objpdf.loadFromFile(opendlg.FileName)
+                    Finally
+                        AxVSPDFEdit1.endUpdate()
+                    End Try
                 End If
             End If
-            opendlg.Dispose()
+            End Using
 
         Catch ex As Exception
             WriteLog(ex.ToString)
