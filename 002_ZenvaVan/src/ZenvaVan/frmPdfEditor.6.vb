@@ -291,6 +291,9 @@ Partial Public Class frmPdfEditor
     ''' </summary>
     Private Function open_pswdDFile_merge(ByVal strflnm As String) As String
         Try
+            If objfrmpswd IsNot Nothing Then
+                objfrmpswd.Dispose()
+            End If
             objfrmpswd = New frmPdfPswd
             objfrmpswd.Textbox1.Text = ""
             If objfrmpswd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -368,6 +371,10 @@ Partial Public Class frmPdfEditor
             If show_error Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If frmobj IsNot Nothing Then
+                frmobj.Dispose()
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -427,6 +434,11 @@ Partial Public Class frmPdfEditor
                     End If
                     If CInt(objfrmextract.spnSplit.EditValue) <= 0 Then
                         XtraMessageBox.Show(Me, Message("A200"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Exit Sub
+                    End If
+                    ' Splitting from page 1 would move every page, so at least one page must remain.
+                    If CInt(objfrmextract.spnSplit.EditValue) = 1 Then
+                        XtraMessageBox.Show(Me, Message("A214"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
 
