@@ -97,6 +97,8 @@ Partial Public Class frmPdfEditor
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            objpage.Dispose()
         End Try
     End Sub
 
@@ -170,8 +172,8 @@ Partial Public Class frmPdfEditor
     End Sub
 
     Private Sub btnexprtJPG_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnexprtJPG.ItemClick, tbtnExportJpg.ItemClick
+        Dim objsav As New SaveFileDialog
         Try
-            Dim objsav As New SaveFileDialog
             objsav.Filter = "JPEG Files(*.jpg)|*.jpg|Bitmap(*.bmp)|*.bmp|Png Files(*.png)|*.png|Icon Files(*.ico)|*.ico|Gif Files(*.gif)|*.gif|Tiff Files(*.tiff)|*.tiff"
             objsav.DefaultExt = "Jpg"
             If objsav.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -210,16 +212,20 @@ Partial Public Class frmPdfEditor
                 ' A Bitmap loaded from a file keeps that file open until Dispose. It has to be
                 ' released before the next export can overwrite PDFExp.bmp.
                 objbmp = New System.Drawing.Bitmap(System.IO.Path.GetTempPath & "\Melranex\PDFExp.bmp")
-                objbmp.Save(objsav.FileName, Format)
-                Application.DoEvents()
-                objbmp.Dispose()
+                Try
+                    objbmp.Save(objsav.FileName, Format)
+                    Application.DoEvents()
+                Finally
+                    objbmp.Dispose()
+                End Try
             End If
-            objsav.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            objsav.Dispose()
         End Try
     End Sub
 
@@ -473,6 +479,8 @@ v:
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            objprnt.Dispose()
         End Try
     End Sub
 
