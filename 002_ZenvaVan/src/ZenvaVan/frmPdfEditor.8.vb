@@ -368,6 +368,7 @@ Partial Public Class frmPdfEditor
                 MainModule.WaitDialogFrm("Exporting...", Nothing)
 
                 AxVSPDFEdit1.beginUpdate()
+                Try
                 For i As Integer = 1 To AxVSPDFEdit1.pageCount
                     AxVSPDFEdit1.CurrentPage() = i
                     ' Every page is rendered to one temporary BMP, overwritten for each page, and
@@ -377,10 +378,10 @@ Partial Public Class frmPdfEditor
                     im_obj = New Bitmap(IO.Path.GetTempPath & "\Melranex\pdfExp.bmp")
 
                     If IO.Path.GetExtension(strFilter.FileName).ToUpper = ".TIFF" Then
-                        ' For TIFF output each page is saved in the temp folder, JPEG-encoded
+                        ' For TIFF output each page is saved in the temp folder, TIFF-encoded
                         ' under a numbered name with the chosen extension, and collected for the
                         ' merge below.
-                        im_obj.Save(IO.Path.GetTempPath & "\Melranex\" & IO.Path.GetFileNameWithoutExtension(strFilter.FileName) & i.ToString & IO.Path.GetExtension(strFilter.FileName), System.Drawing.Imaging.ImageFormat.Jpeg)
+                        im_obj.Save(IO.Path.GetTempPath & "\Melranex\" & IO.Path.GetFileNameWithoutExtension(strFilter.FileName) & i.ToString & IO.Path.GetExtension(strFilter.FileName), im)
                         ' The array grows by one per page, so strImgPaths(i - 1) holds page i.
                         ' With zero pages it stays Nothing.
                         ReDim Preserve strImgPaths(i - 1)
@@ -399,10 +400,15 @@ Partial Public Class frmPdfEditor
                     ' savePageAsBitmap runs again.
                     im_obj.Dispose()
                 Next
+                Finally
+                If im_obj IsNot Nothing Then im_obj.Dispose()
                 AxVSPDFEdit1.endUpdate()
                 AxVSPDFEdit1.CurrentPage() = citi
+                End Try
                 If IO.Path.GetExtension(strFilter.FileName).ToUpper = ".TIFF" Then
-                    mergeTiffPages(strImgPaths, strFilter.FileName)
+                    If Not mergeTiffPages(strImgPaths, strFilter.FileName) Then
+                        MessageBox.Show("The TIFF file could not be created.")
+                    End If
                 End If
             End If
 
@@ -453,6 +459,9 @@ Partial Public Class frmPdfEditor
             ' Nothing or empty sourceFiles also ends here.
             Console.WriteLine(ex.Message)
             bRet = False
+        Finally
+            If imgPage IsNot Nothing Then imgPage.Dispose()
+            If img IsNot Nothing Then img.Dispose()
         End Try
         Return bRet
     End Function
