@@ -161,7 +161,7 @@ Partial Public Class frmPdfEditor
                 objMain.cmdEditProfile.Image = My.Resources.editProfile
                 objMain.cmdEditProfile.ToolTip = "Edit Profile"
                 objMain.ProfPropRightPanel.Show_lkpProfile = False
-                If ProfileProperties1.dtProp.Rows.Count > 0 Then
+                If objMain.ProfPropRightPanel.dtProp.Rows.Count > 0 Then
                     objMain.grpProfile.Text = "Profile: " & Replace(objMain.ProfPropRightPanel.dtProp.Rows(0).Item("ProfileName"), "&", "&&")
                 End If
                 objMain.ProfPropRightPanel.RightPanelProfile = True
