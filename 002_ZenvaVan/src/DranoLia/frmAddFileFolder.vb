@@ -412,6 +412,9 @@ Public Class frmAddFileFolder
         Catch ex As Exception
             ' The wait dialog may still be open if the error came before its normal close.
             WaitDialogFormClose(False)
+            cmdImport.Enabled = True
+            LinkLabel1.Enabled = True
+            cmdCancel.Enabled = True
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
         Finally

@@ -338,6 +338,7 @@ Partial Public Class frmAddProfile
                     dtProp.AcceptChanges()
                     ' Deleting from the last selected handle back keeps the earlier handles
                     ' pointing at the same rows.
+                    Array.Sort(intPropSelectRows)
                     For i = intPropSelectRows.Length - 1 To 0 Step -1
                         gvAvailProp.DeleteRow(intPropSelectRows(i))
                     Next
@@ -424,6 +425,7 @@ Partial Public Class frmAddProfile
                         gvAvailProp.SetRowCellValue(gvAvailProp.FocusedRowHandle, "PROPERTYDESC", gvAssgProp.GetRowCellValue(intSelRows(i), gvAssgProp.Columns("Description")))
                         gvAvailProp.SetRowCellValue(gvAvailProp.FocusedRowHandle, "DATATYPE", gvAssgProp.GetRowCellValue(intSelRows(i), gvAssgProp.Columns("Data Type")))
                     Next i
+                    Array.Sort(intSelRows)
                     For intRow = intSelRows.Length - 1 To 0 Step -1
                         gvAssgProp.DeleteRow(intSelRows(intRow))
                     Next

@@ -97,9 +97,10 @@ Partial Public Class frmEditCabinetFolder
                     drPro = dsDefProp.Tables(0).NewRow
                     drPro(0) = gvAssgProp.GetRowCellValue(gvAssgProp.FocusedRowHandle, gvAssgProp.Columns(0))
                     drPro(1) = gvAssgProp.GetRowCellValue(gvAssgProp.FocusedRowHandle, gvAssgProp.Columns(1))
-                    ' A returned default column is placed after the rows already in gvDefCol. For
-                    ' example, with 3 rows it gets order 4.
-                    drPro(2) = gvDefCol.RowCount + 1
+                    ' A returned default column is placed after the rows already in gvDefCol: it
+                    ' gets the highest order there plus one, or 1 when no row there has an order.
+                    Dim objMaxOrder As Object = dsDefProp.Tables(0).Compute("MAX([" & dsDefProp.Tables(0).Columns(2).ColumnName & "])", "")
+                    drPro(2) = If(IsDBNull(objMaxOrder), 1, objMaxOrder + 1)
                     dsDefProp.Tables(0).Rows.Add(drPro)
                     blnCCSet = True
                 End If
