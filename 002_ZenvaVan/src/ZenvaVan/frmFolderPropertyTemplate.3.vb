@@ -73,6 +73,7 @@ Partial Public Class frmFolderPropertyTemplate
                 FillTemplate()
                 FillOtherTemplate(OtherTemplate.Security)
             End If
+            frmEditTemp.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
@@ -95,6 +96,7 @@ Partial Public Class frmFolderPropertyTemplate
                         FillTemplate()
                         FillOtherTemplate(OtherTemplate.Security)
                     End If
+                    frmEditTemp.Dispose()
                 End If
             End If
         Catch ex As Exception
@@ -155,6 +157,7 @@ Partial Public Class frmFolderPropertyTemplate
                 ' refresh. Deleting one does not.
                 AuditTrailData(True)
             End If
+            frmEditTemp.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
@@ -174,6 +177,7 @@ Partial Public Class frmFolderPropertyTemplate
                         FillOtherTemplate(OtherTemplate.Audit)
                         AuditTrailData(True)
                     End If
+                    frmEditTemp.Dispose()
                 End If
             End If
         Catch ex As Exception
