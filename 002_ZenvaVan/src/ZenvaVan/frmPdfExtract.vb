@@ -261,11 +261,12 @@ End Sub
 
             ' Blocks two separators in a row, e.g. "3-" becoming "3-," or "3,,". This keeps empty
             ' pieces from appearing between separators when btnOK_Click splits the text.
-            If ((e.OldValue.ToString.EndsWith(",")) Or (e.OldValue.ToString.EndsWith("-"))) And _
-            ((e.NewValue.ToString.EndsWith(",")) Or (e.NewValue.ToString.EndsWith("-"))) Then
+            If e.OldValue IsNot Nothing AndAlso (((e.OldValue.ToString.EndsWith(",")) Or (e.OldValue.ToString.EndsWith("-"))) And _
+            ((e.NewValue.ToString.EndsWith(",")) Or (e.NewValue.ToString.EndsWith("-")))) Then
                 XtraMessageBox.Show(sTxt & Message("A196") & " at this position", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 txtpgrng.Focus()
                 e.Cancel = True
+                Exit Sub
             End If
 
             If sTxt = "" Then Exit Sub
