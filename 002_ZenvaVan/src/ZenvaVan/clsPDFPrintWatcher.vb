@@ -46,7 +46,7 @@ Namespace ZenvaVan
                     Watcherthread.Start()
                 Else
                     RunWatcher = False
-                    Watcherthread.Abort()
+                    If Watcherthread IsNot Nothing Then Watcherthread.Abort()
                 End If
                 MyBase.EnableRaisingEvents = value
             End Set
@@ -79,12 +79,14 @@ Namespace ZenvaVan
                 'suspend the created for 1 sec. 
                 System.Threading.Thread.Sleep(1000)
                 'If file name found in the htDropFilelist then return
-                For Each FileName As DropFileList In htDropFileList
-                    ' A path already queued for removal is not offered for import again.
-                    If FileName.SourceFilePath = e.FullPath Then
-                        Exit Sub
-                    End If
-                Next
+                SyncLock htDropFileList
+                    For Each FileName As DropFileList In htDropFileList
+                        ' A path already queued for removal is not offered for import again.
+                        If FileName.SourceFilePath = e.FullPath Then
+                            Exit Sub
+                        End If
+                    Next
+                End SyncLock
 
                 If isValidFile(e.FullPath) = False Then Exit Sub
                 'GET FILE SIZE         
@@ -129,7 +131,9 @@ Namespace ZenvaVan
                     ' the import dialog.
                     strDropFile.DVFileID = frmImport.filePath(1)
                     strDropFile.DVLocation = frmImport.filePath(0)
-                    htDropFileList.Add(strDropFile)
+                    SyncLock htDropFileList
+                        htDropFileList.Add(strDropFile)
+                    End SyncLock
                 Else
                     DeleteFile(e.FullPath)
                     System.Windows.Forms.Application.DoEvents()
@@ -185,11 +189,15 @@ Namespace ZenvaVan
                     ' Walking the list backwards keeps RemoveAt from shifting the indexes that are
                     ' still to be visited.
                     For hIndex = htDropFileList.Count - 1 To 0 Step -1
-                        strDropFile = htDropFileList.Item(hIndex)
+                        SyncLock htDropFileList
+                            strDropFile = htDropFileList.Item(hIndex)
+                        End SyncLock
                         ' Each queued file gets one more second before it is recycled.
                         System.Threading.Thread.Sleep(1000)
                         DeleteFile(strDropFile.SourceFilePath)
-                        htDropFileList.RemoveAt(hIndex)
+                        SyncLock htDropFileList
+                            htDropFileList.RemoveAt(hIndex)
+                        End SyncLock
                     Next
                 End If
                 System.Threading.Thread.Sleep(200)
