@@ -60,9 +60,6 @@ Public Class frmPDFViewer
             ' Set before the document is closed so the thumbnail loop stops at its next page.
             blnThreadStoped = True
 
-            If Not th Is Nothing Then
-                If th.ThreadState <> Threading.ThreadState.Stopped Then th.Suspend()
-            End If
             GdViewer1.CloseDocument()
 
             Dim strvalue As String
@@ -350,8 +347,6 @@ Public Class frmPDFViewer
             ElseIf strvalue.Substring(0, 1) = "A" Then
                 dcProfileProp.Visibility = DevExpress.XtraBars.Docking.DockVisibility.Visible
                 dcProfileProp.Visibility = DevExpress.XtraBars.Docking.DockVisibility.AutoHide
-                miDocNotes.Checked = True
-                miProfile.Checked = True
             End If
             GdViewer1.BringToFront()
             ' The thumbnails start only after the panel layout is restored.
@@ -684,7 +679,11 @@ Public Class frmPDFViewer
         Try
             GdViewer1.PrintSetDocumentName(tbtnFileName.Caption)
             GdViewer1.PrintDialogFit(Me)
-            AddEvent(arrPictureFiles(ipic), AuditEvent.PrintPreview, 2)
+            If arrPictureFiles.Count > 0 Then
+                AddEvent(arrPictureFiles(ipic), AuditEvent.PrintPreview, 2)
+            ElseIf Not blnlc Then
+                AddEvent(DocNotesWindow.FileFolderId, AuditEvent.PrintPreview, 2)
+            End If
         Catch ex As Exception
             WriteLog(ex.ToString())
             If show_error = True Then
@@ -914,12 +913,17 @@ Public Class frmPDFViewer
     Private Sub GdViewer1_PdfPasswordRequest(ByRef PassWord As String) Handles GdViewer1.PdfPasswordRequest
 
         Try
-            Dim frmPDFPassword As New frmPdfPswd
-            If frmPDFPassword.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                ' On Cancel, PassWord is left as the viewer passed it.
-                PassWord = frmPDFPassword.Textbox1.Text.Trim
-            End If
+            Using frmPDFPassword As New frmPdfPswd
+                If frmPDFPassword.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    ' On Cancel, PassWord is left as the viewer passed it.
+                    PassWord = frmPDFPassword.Textbox1.Text.Trim
+                End If
+            End Using
         Catch ex As Exception
+            WriteLog(ex.ToString())
+            If show_error = True Then
+                System.Windows.Forms.MessageBox.Show(ex.ToString())
+            End If
         End Try
 
     End Sub
@@ -936,7 +940,7 @@ Public Class frmPDFViewer
 
         Try
             If IsCheckOut(strFileId) Then
-                If Not IsCheckoutByMe(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "ID")) Then
+                If Not IsCheckoutByMe(strFileId) Then
                     XtraMessageBox.Show(Message("A137"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
@@ -1013,15 +1017,15 @@ Public Class frmPDFViewer
         Try
             If Not blndisable Then
                 If objMain.ActiveTable.DefaultView(0).Item("ID").ToString = "DR" Then
-                    objMain.ActiveTable.DefaultView.RowFilter = "Path='" & DocNotesWindow.FileFolderId & "'"
+                    objMain.ActiveTable.DefaultView.RowFilter = "Path='" & Replace(DocNotesWindow.FileFolderId, "'", "''") & "'"
                 Else
-                    objMain.ActiveTable.DefaultView.RowFilter = "ID='" & DocNotesWindow.FileFolderId & "'"
+                    objMain.ActiveTable.DefaultView.RowFilter = "ID='" & Replace(DocNotesWindow.FileFolderId, "'", "''") & "'"
                 End If
 
                 If objMain.ActiveTable.DefaultView.Count > 0 Then
                     objMain.ActiveTable.DefaultView(0).Row("Notes") = DocNotesWindow.Notes
-                    objMain.ActiveTable.DefaultView.RowFilter = "Name<>'???'"
                 End If
+                objMain.ActiveTable.DefaultView.RowFilter = "Name<>'???'"
             End If
         Catch ex As Exception
             WriteLog(ex.ToString())
