@@ -174,7 +174,17 @@ Partial Public Class frmPdfEditor
                     End If
 
                     If dr = Windows.Forms.DialogResult.Yes Then
-                        AxVSPDFEdit1.Save(strfladrs)
+                        Try
+                            AxVSPDFEdit1.Save(strfladrs)
+                        Catch ex As Exception
+                            WriteLog(ex.ToString)
+                            If Show_Error = True Then MsgBox(ex.ToString)
+                            ' The editor stays open to save again, unless exiting or logging out.
+                            If blnExit = False AndAlso objMain.blnLogOut = False Then
+                                e.Cancel = True
+                                Exit Sub
+                            End If
+                        End Try
                     ElseIf dr = Windows.Forms.DialogResult.Cancel Then
                         e.Cancel = True
                         ' Leaving here keeps the window open and registered in hstfrmPdfEditor.

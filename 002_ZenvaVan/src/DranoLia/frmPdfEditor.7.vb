@@ -424,8 +424,11 @@ Partial Public Class frmPdfEditor
                 btnImgFrmFile.Text = fldimage.FileName
                 If objimg Is Nothing Then Exit Sub
                 AxVSPDFEdit1.beginUpdate()
-                objimg.loadFromFile(fldimage.FileName)
-                AxVSPDFEdit1.endUpdate()
+                Try
+                    objimg.loadFromFile(fldimage.FileName)
+                Finally
+                    AxVSPDFEdit1.endUpdate()
+                End Try
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)

@@ -116,6 +116,8 @@ Partial Public Class frmPdfEditor
                 MsgBox(ex.ToString)
             End If
 
+        Finally
+            If FileDialog IsNot Nothing Then FileDialog.Dispose()
         End Try
 
     End Sub
@@ -175,7 +177,7 @@ Partial Public Class frmPdfEditor
                         End If
                     End If
                 ElseIf objfrmspltpg.rdgSplt.SelectedIndex = 1 Then   ''''     splitting file from page no
-                    ' The split page must lie between 1 and pageCount. From there to the last page
+                    ' The split page must lie between 2 and pageCount. From there to the last page
                     ' is extracted.
                     If CInt(objfrmspltpg.spnSplit.EditValue) > AxVSPDFEdit1.pageCount Then
                         XtraMessageBox.Show(Me, Message("A195"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -184,6 +186,10 @@ Partial Public Class frmPdfEditor
                     ElseIf CInt(objfrmspltpg.spnSplit.EditValue) <= 0 Then
                         XtraMessageBox.Show(Me, Message("A200"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+                        Exit Sub
+                    ElseIf CInt(objfrmspltpg.spnSplit.EditValue) = 1 Then
+                        ' Splitting from page 1 would move every page, so at least one page must remain.
+                        XtraMessageBox.Show(Me, Message("A214"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                 End If
@@ -423,6 +429,8 @@ Partial Public Class frmPdfEditor
             End If
 
 
+        Finally
+            objfrmpgSize.Dispose()
         End Try
 
     End Sub

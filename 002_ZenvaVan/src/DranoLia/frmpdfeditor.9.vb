@@ -209,6 +209,8 @@ Partial Public Class frmPdfEditor
         Catch exp As Exception
             WriteLog(exp.ToString)
             If Show_Error Then MsgBox(exp.ToString)
+        Finally
+            printOptions.Dispose()
         End Try
     End Sub
 
