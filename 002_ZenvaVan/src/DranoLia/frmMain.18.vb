@@ -197,6 +197,7 @@ Partial Public Class frmMain
                     ' title.
                     e.Handled = True
             End Select
+            BrushText.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
@@ -274,9 +275,9 @@ Partial Public Class frmMain
                 If Me.tcMain.SelectedTabPage.Tag = "<Search>" Then
                     Me.BarStaticLeftPane.Caption = gvActiveView.SelectedRowsCount & " " & "Objects Selected"
                 Else
-                    ' Outside search tabs the count shown is one less than the grid's selected-row
-                    ' count. Search tabs show the full count.
-                    Me.BarStaticLeftPane.Caption = gvActiveView.SelectedRowsCount - 1 & " " & "Objects Selected"
+                    ' Outside search tabs a ".." row 0 that stays selected is not counted. Search
+                    ' tabs show the full count.
+                    Me.BarStaticLeftPane.Caption = gvActiveView.SelectedRowsCount - If(gvActiveView.GetRowCellValue(0, gvActiveView.Columns("Name")) = ".." AndAlso gvActiveView.IsRowSelected(0), 1, 0) & " " & "Objects Selected"
                 End If
                 blnClickOnGrid = True
                 Me.gvActiveView.Focus()
@@ -301,7 +302,7 @@ Partial Public Class frmMain
                 If Me.tcMain.SelectedTabPage.Tag = "<Search>" Then
                     Me.BarStaticLeftPane.Caption = gvActiveView.SelectedRowsCount & " " & "Objects Selected"
                 Else
-                    Me.BarStaticLeftPane.Caption = gvActiveView.SelectedRowsCount - 1 & " " & "Objects Selected"
+                    Me.BarStaticLeftPane.Caption = gvActiveView.SelectedRowsCount - If(gvActiveView.GetRowCellValue(0, gvActiveView.Columns("Name")) = ".." AndAlso gvActiveView.IsRowSelected(0), 1, 0) & " " & "Objects Selected"
                 End If
                 blnClickOnGrid = True
                 Me.gvActiveView.Focus()

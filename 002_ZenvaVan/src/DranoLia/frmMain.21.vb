@@ -489,6 +489,7 @@ Partial Public Class frmMain
             If about Is Nothing Then
                 about = New frmAbout
                 about.ShowDialog()
+                about.Dispose()
                 about = Nothing
             Else
                 about.Activate()
