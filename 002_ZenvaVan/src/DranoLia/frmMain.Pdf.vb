@@ -22,7 +22,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub EditPdfPages(ByVal strAction As String)
-        Dim blnChanged As Boolean = False
+        Dim blnChanged As Boolean = False, strChkOutId As String = Nothing
         Try
             Dim strfileid As String = gvActiveView.GetRowCellValue(gvActiveView.FocusedRowHandle, "ID")
             If strfileid.Substring(0, 2) <> "FL" Then Exit Sub
@@ -33,6 +33,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
             If clsFile.CheckOut(True) = False OrElse blnCheckoutScan = False Then Exit Sub
+            strChkOutId = strfileid
             Dim strPdfPath As String = getXml("CheckoutPath") & "\" & arrPath(1)
             File.SetAttributes(strPdfPath, FileAttributes.Normal)
             If AxVSPDFEditmain.Load(strPdfPath, "") <> 0 Then
@@ -53,7 +54,10 @@ Partial Public Class frmMain
                 fReorder.Dispose()
             Else
                 Dim fExtract As New frmPdfExtract(AxVSPDFEditmain.pageCount)
-                If fExtract.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                If fExtract.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso fExtract.rdgSplt.SelectedIndex = 1 AndAlso CInt(fExtract.spnSplit.EditValue) = 1 Then
+                    ' Splitting from page 1 would move every page, so at least one page must remain.
+                    XtraMessageBox.Show(Me, Message("A214"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                ElseIf fExtract.DialogResult = Windows.Forms.DialogResult.OK Then
                     ' The part goes into a folder of the temp path named as the target and is imported there.
                     If Not Directory.Exists(IO.Path.GetTempPath & fExtract.btnsave.Text.Trim) Then Directory.CreateDirectory(IO.Path.GetTempPath & fExtract.btnsave.Text.Trim)
                     Dim strPart As String = IO.Path.GetTempPath & fExtract.btnsave.Text.Trim & "\" & fExtract.txtFileName.Text.Trim
@@ -61,6 +65,10 @@ Partial Public Class frmMain
                         AxVSPDFEditmain.extractPagesToFile(strPart, IIf(fExtract.rgppgrng.SelectedIndex = 0, "1", fExtract.txtpgrng.Text.Trim))
                     Else
                         AxVSPDFEditmain.extractPagesToFile(strPart, fExtract.spnSplit.EditValue.ToString & "-" & AxVSPDFEditmain.pageCount)
+                        ' Split: the pages from the split page on leave this file, saved before the
+                        ' import, which loads the part into the same editor.
+                        AxVSPDFEditmain.deletePages(CInt(fExtract.spnSplit.EditValue.ToString), AxVSPDFEditmain.pageCount - CInt(fExtract.spnSplit.EditValue.ToString) + 1)
+                        AxVSPDFEditmain.SaveEx(strPdfPath, TxVSPDFSaveMode.vspdModePreserve)
                     End If
                     Dim arrfiles As New ArrayList
                     arrfiles.Add(strPart)
@@ -72,8 +80,6 @@ Partial Public Class frmMain
                     blnActivate = True
                     arrNotDeleted.Clear()
                     If frmImport.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso blnStatusScan AndAlso fExtract.rdgSplt.SelectedIndex = 1 Then
-                        ' Split: the pages from the split page on leave this file.
-                        AxVSPDFEditmain.deletePages(CInt(fExtract.spnSplit.EditValue.ToString), AxVSPDFEditmain.pageCount - CInt(fExtract.spnSplit.EditValue.ToString) + 1)
                         blnChanged = True
                     End If
                 End If
@@ -81,7 +87,7 @@ Partial Public Class frmMain
             End If
 
             If blnChanged Then
-                AxVSPDFEditmain.SaveEx(strPdfPath, TxVSPDFSaveMode.vspdModePreserve)
+                If strAction <> "Split" Then AxVSPDFEditmain.SaveEx(strPdfPath, TxVSPDFSaveMode.vspdModePreserve)
                 AxVSPDFEditmain.New()
                 Dim tblfile As New DataTable
                 tblfile.Columns.Add("Name", GetType(String))
@@ -98,14 +104,26 @@ Partial Public Class frmMain
                 nrowfile("Size") = objDB.cmdDataset(fbCmd, New DataSet, Nothing, "S").Tables("S").Rows(0)(0)
                 nrowfile("OCR") = 0
                 Dim blnKeep As Boolean
+                strChkOutId = Nothing
                 If clsFile.CheckIn(True, blnKeep, nrowfile) Then FillTabPage()
             Else
                 AxVSPDFEditmain.New()
+                strChkOutId = Nothing
                 clsFile.UndoCheckOut()
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
+            ' A failure after the checkout (extract, save ...) undoes it, on the file's row again
+            ' (the import refills the grid).
+            If strChkOutId IsNot Nothing Then
+                AxVSPDFEditmain.New()
+                blnClickOnGrid = True
+                gvActiveView.ClearSelection()
+                gvActiveView.FocusedRowHandle = gvActiveView.LocateByValue(0, gvActiveView.Columns("ID"), strChkOutId)
+                gvActiveView.SelectRow(gvActiveView.FocusedRowHandle)
+                clsFile.UndoCheckOut()
+            End If
         Finally
             AxVSPDFEditmain.New()
         End Try
