@@ -269,6 +269,7 @@ Public Class AppPdfTests
         WithFocusedPdf("try.pdf",
             Sub(folderId, fileId, other)
                 Dim versionsBefore As Integer = CInt(AppDocumentsTests.Scalar("select count(*) from FILEVERSION where FILEID starting with @p0", fileId))
+                Dim splitAt As New Queue(Of Integer)({1, 4})
 
                 Using ans As New Answerer()
                     ' The editor: merge, delete the current page, move a page, check in.
@@ -282,6 +283,9 @@ Public Class AppPdfTests
                                 Invoke(ed, "btndeletepg_ItemClick", Nothing, Nothing)
                                 Assert.Equal(4, ed.AxVSPDFEdit1.pageCount)
                                 Invoke(ed, "btnreorder_ItemClick", Nothing, Nothing)
+                                ' A split at page 1 would move every page: it is refused and all four stay.
+                                Invoke(ed, "btnSpltfl_ItemClick", Nothing, Nothing)
+                                Assert.Equal(4, ed.AxVSPDFEdit1.pageCount)
                                 Invoke(ed, "btnSpltfl_ItemClick", Nothing, Nothing)
                                 Assert.Equal(3, ed.AxVSPDFEdit1.pageCount)
                                 Invoke(ed, "tbtnCheckin_Click", Nothing, Nothing)
@@ -302,12 +306,12 @@ Public Class AppPdfTests
                                 r.spnto.EditValue = 4
                                 r.btnok.PerformClick()
                             End Sub)
-                    ' Split at page 4 into "part.pdf" of the same folder, as the vault picker names it.
+                    ' Split at page 1, then at page 4 into "part.pdf" of the same folder, as the vault picker names it.
                     ans.Add(Function(f) TypeOf f Is frmPdfExtract,
                             Sub(f)
                                 Dim x As frmPdfExtract = DirectCast(f, frmPdfExtract)
                                 x.rdgSplt.SelectedIndex = 1
-                                x.spnSplit.EditValue = 4
+                                x.spnSplit.EditValue = splitAt.Dequeue()
                                 x.txtFileName.Text = "part"
                                 x.btnsave.Text = "Accounts Payable\Pdf " & folderId
                                 x.strfldrnm = GetPath(folderId, "N").Split(">"c)(0)
@@ -353,6 +357,39 @@ Public Class AppPdfTests
                 Assert.Equal(5, CInt(AppDocumentsTests.Scalar("select PAGECOUNT from CONTAINER where FILEID = @p0", fileId)))
                 Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
                 Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
+
+                Dim split As Action(Of Integer, String) =
+                    Sub(page, part)
+                        FocusFileRow(folderId, fileId)
+                        Using ans As New Answerer()
+                            ans.Add(Function(f) TypeOf f Is frmPdfExtract,
+                                    Sub(f)
+                                        Dim x As frmPdfExtract = DirectCast(f, frmPdfExtract)
+                                        x.rdgSplt.SelectedIndex = 1
+                                        x.spnSplit.EditValue = page
+                                        x.txtFileName.Text = part
+                                        x.btnsave.Text = "Accounts Payable\Pdf " & folderId
+                                        x.strfldrnm = GetPath(folderId, "N").Split(">"c)(0)
+                                        x.btnOk.PerformClick()
+                                    End Sub)
+                            ans.Add(Function(f) TypeOf f Is frmAddFileFolder,
+                                    Sub(f) DirectCast(f, frmAddFileFolder).cmdImport.PerformClick())
+                            AnswerCheckInAsNewVersion(ans)
+                            ans.Add(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+                            Invoke(objMain, "popmnuSplitPdf_ItemClick", Nothing, Nothing)
+                            Assert.Empty(ans.Errors)
+                        End Using
+                        Assert.Equal("0", CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
+                    End Sub
+                ' "Split" at page 4: pages 4-5 become a new file of the folder, pages 1-3 stay.
+                split(4, "part")
+                Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(store))
+                Dim partId As String = CStr(AppDocumentsTests.Scalar("select FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
+                Assert.Equal(New List(Of Integer) From {401, 402}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
+                ' "Split" at page 1 would leave the file without pages: it is refused, and the file is
+                ' not left checked out.
+                split(1, "whole")
+                Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(store))
             End Sub)
     End Sub
 
