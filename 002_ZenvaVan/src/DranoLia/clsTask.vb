@@ -287,6 +287,7 @@ Public Class clsTask
             WriteLog(ex.ToString)
             If Show_Error Then MessageBox.Show(ex.ToString)
         Finally
+            If trim IsNot Nothing Then trim.Dispose()
             If nfnt IsNot Nothing Then nfnt.Dispose()
             If fnt IsNot Nothing AndAlso fnt IsNot e.Appearance.Font Then fnt.Dispose()
         End Try
@@ -798,6 +799,7 @@ Public Class clsTask
                         objDelete = New clsTaskManipulation()
                         objDelete.DeleteTask(False)
                     End If
+                    frm.Dispose()
                 Else
                     delRecurFrm = New frmDeleteRecurrenceTask
                     delRecurFrm.ShowDialog()

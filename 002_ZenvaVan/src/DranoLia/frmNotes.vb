@@ -34,11 +34,22 @@ Public Class frmNotes
         Dim blnFailed As Boolean
         Try
 
-            ' Nothing happens when the combined length passes 4950, the MaxLength of both boxes.
-            ' For example, 4900 existing plus 60 new gives 4960, so the click does nothing except
-            ' the Finally block. The stamp and blank line are not counted here, so the cut below
-            ' can still apply.
-            If txtAddNotes.Text.Length + txtNotes.Text.Length > 4950 Then Exit Sub
+            ' 4950 is the MaxLength of both boxes. The length counted includes the stamp and blank
+            ' line added below. Over the limit, nothing is saved, a message is shown and Save stays
+            ' on.
+            Dim intNewLength As Integer = txtNotes.Text.Length
+            If Me.btnOk.Text = "&Add" OrElse txtAddNotes.Text <> "" Then
+                If txtNotes.Text.Trim.Length = 0 Then
+                    intNewLength = strDetail.Length + txtAddNotes.Text.Length
+                Else
+                    intNewLength += (vbNewLine & vbNewLine).Length + strDetail.Length + txtAddNotes.Text.Length
+                End If
+            End If
+            If intNewLength > 4950 Then
+                XtraMessageBox.Show("The notes cannot be longer than 4950 characters.", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                blnFailed = True
+                Exit Sub
+            End If
             If Me.btnOk.Text = "&Add" Then
                 If txtNotes.Text.Trim.Length = 0 Then
                     Me.txtNotes.Text = strDetail + txtAddNotes.Text
@@ -56,7 +67,8 @@ Public Class frmNotes
                 Else
                     If Me.txtAddNotes.Text <> "" Then txtNotes.Text = txtNotes.Text + vbNewLine & vbNewLine & strDetail & Me.txtAddNotes.Text
                 End If
-                ' Cutting keeps the start, so the end of the newest entry is dropped.
+                ' The check above already counts the stamp and blank line, so this cut is not
+                ' normally reached.
                 If Me.txtNotes.Text.Length > 4950 Then
                     Me.txtNotes.Text = Me.txtNotes.Text.Substring(0, 4950)
                 End If
@@ -67,10 +79,10 @@ Public Class frmNotes
             blnFailed = True
             Me.txtNotes.Text = strOldNotes
             WriteLog(ex.ToString)
-            If Show_Error Then MessageBox.Show(ex.ToString)
+            If Show_Error Then MessageBox.Show(ex.ToString) Else MessageBox.Show("The notes could not be saved.")
         Finally
             ' Setting txtNotes.Text above fires TextChanged, which turns Save back on, so it is
-            ' turned off here last unless an error occurred. This also runs on the early exit.
+            ' turned off here last unless an error occurred or the notes were too long.
             Me.btnOk.Enabled = blnFailed
         End Try
     End Sub

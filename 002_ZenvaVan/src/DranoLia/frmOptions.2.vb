@@ -48,7 +48,9 @@ Partial Public Class frmOptions
 
             ' Turning startup off stores an empty string rather than deleting the value, so the
             ' empty string here means "off".
-            cbxStartDocsvault.Checked = IIf(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).GetValue("DVPro") = "", False, True)
+            Using runKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True)
+                cbxStartDocsvault.Checked = IIf(runKey.GetValue("DVPro") = "", False, True)
+            End Using
             chkIndex_Disable.Checked = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DonotPromptIdx")
             chkPdfOpen.Checked = useDVPDFView
             chkEvenRows.Checked = alternateRow
@@ -279,10 +281,14 @@ Partial Public Class frmOptions
             If cbxStartDocsvault.Checked Then
                 ' The Run value holds the quoted executable path followed by the quoted argument
                 ' "S", for example "<StartupPath>\DVPro.exe" "S".
-                Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).SetValue("DVPro", Chr(34) & Application.StartupPath.ToString & "\DVPro.exe" & Chr(34) & " " & Chr(34) & "S" & Chr(34))
+                Using runKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True)
+                    runKey.SetValue("DVPro", Chr(34) & Application.StartupPath.ToString & "\DVPro.exe" & Chr(34) & " " & Chr(34) & "S" & Chr(34))
+                End Using
                 editXml("Startdocs", "True", False)
             Else
-                Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True).SetValue("DVPro", "")
+                Using runKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\currentversion\run", True)
+                    runKey.SetValue("DVPro", "")
+                End Using
                 editXml("Startdocs", "False", False)
             End If
             'set the office addins to either on or off state based on the selection
@@ -370,9 +376,7 @@ Partial Public Class frmOptions
             SkinSettings(strSkinID, objMain.DefaultLookAndFeel_Skins)
         Catch ex As Exception
             WriteLog(ex.ToString)
-            If Show_Error Then
-                MessageBox.Show(ex.ToString)
-            End If
+            Throw
         End Try
     End Sub
 #End Region

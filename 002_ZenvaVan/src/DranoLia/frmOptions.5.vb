@@ -249,6 +249,7 @@ Partial Public Class frmOptions
                     copyDirectory(obj, newDir + "\" + Path.GetFileName(obj))
                 End If
             Next
+            Return True
         Catch ex As Exception
             WriteLog(ex.ToString)
             ' blnAccess is cleared only when the exception text reports a path access denial.
