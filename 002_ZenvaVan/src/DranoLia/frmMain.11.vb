@@ -97,7 +97,7 @@ Partial Public Class frmMain
                     XtraMessageBox.Show(Me, Message("A58") + dragNode.GetDisplayText(0) + Message("A59"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     blnDragOrCopy = False
                     Exit Sub
-                ElseIf InStr(Node.Node.Item(1), dragNode.Item(1), CompareMethod.Text) Then
+                ElseIf IsSameOrInside(CStr(Node.Node.Item(1)), CStr(dragNode.Item(1))) Then
                     XtraMessageBox.Show(Me, Message("A58") + dragNode.GetDisplayText(0) + Message("A60"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     blnDragOrCopy = False
                     Exit Sub
@@ -182,7 +182,7 @@ Partial Public Class frmMain
                     ' Rows with a DBNull Path skip the self-containment check.
                     If gvActiveView.GetRowCellValue(arrCurRowHandlers(intIndex), gvActiveView.Columns("Path")) IsNot DBNull.Value Then
                         Dim strPath As String = gvActiveView.GetRowCellValue(arrCurRowHandlers(intIndex), gvActiveView.Columns("Path"))
-                        If InStr(Node.Node.Item(1), strPath, CompareMethod.Text) Then
+                        If IsSameOrInside(CStr(Node.Node.Item(1)), strPath) Then
                             If Node.Node.RootNode.Tag = "DV" Then
                                 XtraMessageBox.Show(Message("A58") & gvActiveView.GetRowCellValue(arrCurRowHandlers(intIndex), gvActiveView.Columns("Name")) & Message("A59"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                             Else
@@ -302,6 +302,17 @@ Partial Public Class frmMain
         End Try
 
     End Sub
+
+    ' True when strTarget is strSource or lies inside it (case-insensitive; "\" or "/" after
+    ' strSource), so "C:\Docs2" is not taken as inside "C:\Docs".
+    Private Function IsSameOrInside(ByVal strTarget As String, ByVal strSource As String) As Boolean
+        If String.IsNullOrEmpty(strSource) OrElse strTarget Is Nothing Then
+            Return InStr(strTarget, strSource, CompareMethod.Text) <> 0
+        End If
+        If String.Compare(strTarget, strSource, True) = 0 Then Return True
+        Dim strPrefix As String = strSource.TrimEnd("\"c, "/"c)
+        Return strTarget.StartsWith(strPrefix & "\", StringComparison.OrdinalIgnoreCase) OrElse strTarget.StartsWith(strPrefix & "/", StringComparison.OrdinalIgnoreCase)
+    End Function
 
     ''' <summary>
     ''' Collapsing an ancestor of the focused node can move focus. The tab page is refilled only

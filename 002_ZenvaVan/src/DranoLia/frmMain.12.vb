@@ -92,8 +92,10 @@ Partial Public Class frmMain
             If folDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 objExport = New frmExport
                 objExport.ShowDialog()
+                objExport.Dispose()
                 objExport = Nothing
             End If
+            folDlg.Dispose()
             folDlg = Nothing
 
         Catch ex As Exception

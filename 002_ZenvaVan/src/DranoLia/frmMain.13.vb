@@ -197,8 +197,10 @@ Partial Public Class frmMain
                 objExport = New frmExport
 
                 objExport.ShowDialog()
+                objExport.Dispose()
                 objExport = Nothing
             End If
+            folDlg.Dispose()
             folDlg = Nothing
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -384,6 +386,7 @@ Partial Public Class frmMain
 
 
             frmOpVault = New Openvault.frmOpenvault(strUserId, "SCAN", "", False, "*.msg", "DV", False)
+            Try
             If frmOpVault.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 ' LastID is the folder chosen in the dialog, and the first entry of arrNamePath is
@@ -412,7 +415,9 @@ Partial Public Class frmMain
 
             End If
 
-            frmOpVault.Dispose()
+            Finally
+                frmOpVault.Dispose()
+            End Try
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then

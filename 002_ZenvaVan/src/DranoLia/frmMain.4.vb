@@ -146,7 +146,9 @@ Partial Public Class frmMain
 
             ' If the key does not exist, OpenSubKey returns Nothing. The call then throws and the
             ' rest of LoadMain is skipped.
-            Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
+            Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                regKey.SetValue("DVHandle", Me.Handle)
+            End Using
 
             ' Tray icon image index 0 is used here. Indexes 1 and 2 are used in connect modes 2
             ' and 3, and index 3 is used for tasks.
@@ -180,7 +182,9 @@ Partial Public Class frmMain
             BarstaticOcr.Caption = "OCR trial pgs remaining: " & iOcrPg.ToString
             BarstaticOcr.Hint = "OCR trial pgs remaining: " & iOcrPg.ToString
             ' The Office add-ins show the client through this handle.
-            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
+            Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                regKey.SetValue("DVHandle", Me.Handle)
+            End Using
 
         Catch ex As Exception
             WriteLog(ex.ToString)

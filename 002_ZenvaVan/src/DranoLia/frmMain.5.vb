@@ -47,10 +47,9 @@ Partial Public Class frmMain
                     Case "Task"
                         lnkItem.Item.Visibility = BarItemVisibility.Always
                         If Not blnCurrentTask Then
-                            ' This needs the focused task node text to be at least 7 characters
-                            ' long. A shorter text throws, the exception is logged, and the
-                            ' remaining toolbar items keep their previous state.
-                            If trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
+                            ' A focused task node text shorter than 7 characters, or no focused
+                            ' node, is treated as not an "In" folder.
+                            If trvTask.FocusedNode IsNot Nothing AndAlso trvTask.FocusedNode.Item(0).ToString.Length >= 7 AndAlso trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
                                 If Not (lnkItem.Item.Name = "tbtnMarkDone" Or lnkItem.Item.Name = "tbtnReports" Or lnkItem.Item.Name = "tbtnEditTask") Then
                                     lnkItem.Item.Enabled = False
                                 Else
@@ -77,7 +76,7 @@ Partial Public Class frmMain
                                 ' Not applies to the name test only. With an empty grid, every
                                 ' task button except New Task is disabled, and New Task is also
                                 ' disabled when the node text has "In" at position 5.
-                                If Not lnkItem.Item.Name = "tbtnNewTask" Or trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In" Then
+                                If Not lnkItem.Item.Name = "tbtnNewTask" Or (trvTask.FocusedNode IsNot Nothing AndAlso trvTask.FocusedNode.Item(0).ToString.Length >= 7 AndAlso trvTask.FocusedNode.Item(0).ToString.Substring(5, 2) = "In") Then
                                     lnkItem.Item.Enabled = False
                                 Else
                                     lnkItem.Item.Enabled = True
@@ -346,6 +345,12 @@ skip:
 
                     If selectTabPage("<Search>") Then
                         If tcMain.SelectedTabPage.Controls.Count > 0 Then
+                            ' The grid is taken again from the search tab just selected.
+                            If tcMain.SelectedTabPage.Controls(0).Tag Is Nothing Then
+                                ctlGrid = CType(tcMain.SelectedTabPage.Controls(0), Control)
+                            Else
+                                ctlGrid = CType(tcMain.SelectedTabPage.Controls(1), Control)
+                            End If
                             gvActiveView = CType(CType(ctlGrid, DevExpress.XtraGrid.GridControl).MainView, GridView)
                             ActiveTable = CType(CType(ctlGrid, DevExpress.XtraGrid.GridControl).DataSource, DataTable)
                             Exit Sub

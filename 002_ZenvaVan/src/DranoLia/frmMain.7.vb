@@ -439,6 +439,7 @@ Partial Public Class frmMain
                 newcabform1 = New frmNewCabinetFolder(False, "")
                 newcabform1.Text = "New Cabinet"
                 newcabform1.ShowDialog()
+                newcabform1.Dispose()
 
             ElseIf trvExplorer.FocusedNode.Tag.substring(0, 2) = "DR" Then
 
@@ -451,6 +452,7 @@ Partial Public Class frmMain
                 newcabform2.lblIcon.Visible = False
 
                 newcabform2.ShowDialog()
+                newcabform2.Dispose()
 
             ElseIf trvExplorer.FocusedNode.Tag.substring(0, 2) = "FD" Then
                 ' The folder named by the Tag must still exist. If it does not, message A44 is
@@ -466,6 +468,7 @@ Partial Public Class frmMain
                 newfolform.lblIcon.Visible = False
 
                 newfolform.ShowDialog()
+                newfolform.Dispose()
 
             End If
 

@@ -367,7 +367,7 @@ Partial Public Class frmMain
                         FillTabPage()
 
                         ' Tabs under the "LC" root never show the profile panel.
-                        If trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
+                        If trvExplorer.FocusedNode IsNot Nothing AndAlso trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
                             Me.pnlProfile.Dock = DockStyle.None
                             Me.pnlProfile.Visible = False
                             Me.SpcRight.Visible = False
@@ -398,7 +398,7 @@ Partial Public Class frmMain
                 If Not blnClickOnGrid Then
                     Call MenuOnKeyUp(trvExplorer.FocusedNode, "E")
                 Else
-                    If trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
+                    If trvExplorer.FocusedNode IsNot Nothing AndAlso trvExplorer.FocusedNode.RootNode.Tag = "LC" Then
                         Call ClickOnLocalGrid()
                     Else
                         Call GridSelectionMenu(False, "E", "N", False)

@@ -339,12 +339,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tmrReminder_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrReminder.Tick
-        ' The Explorer "Hidden" setting is read again from the registry on every tick.
-        ShowHiddenFolder = CShort(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced").GetValue("Hidden"))
         timeLastTimerReminderTick = FormatDateTime(Now(), DateFormat.ShortTime)
         Dim i As Integer
         Dim dtd As New DataTable
         Try
+            ' The Explorer "Hidden" setting is read again from the registry on every tick.
+            Using keyAdvanced As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced")
+                ShowHiddenFolder = CShort(keyAdvanced.GetValue("Hidden"))
+            End Using
             ' The loop reads a copy of dtPersonalTask, so it works on a snapshot of the rows taken
             ' at this tick.
             dtd = dtPersonalTask.Copy
