@@ -144,6 +144,7 @@ Partial Public Class clsFile
                 Else
                     If chkfolder Then
                         frmCheckout.blnOpenFile = False
+                        frmCheckout.blnSubFld = getXml("SubFolderFileCheckout")
                     Else
                         frmCheckout.blnOpenFile = getXml("checkoutfileopen")
 

@@ -230,6 +230,7 @@ Partial Public Class clsFile
                 Else
                     If blnDependFl_link = True Then
                         frmobj.blnOpenFile = False
+                        frmobj.blnSubFld = CBool(getXml("SubFolderFileCheckout"))
                     Else
                         frmobj.blnOpenFile = CBool(getXml("checkoutfileopen"))
                         If frmobj.blnOpenFile = True Then
