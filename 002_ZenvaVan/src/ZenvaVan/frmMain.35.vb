@@ -123,7 +123,7 @@ Partial Public Class frmMain
 
 
                     strpathLabel = GetPath(strID, "N")
-                    If strpathLabel.Split(">") Is "False" Then Exit Sub
+                    If strpathLabel.Split(">")(0) = "False" Then Exit Sub
                     strarr = strpathLabel.Split(">")
 
                     If FileFolderRight(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "SEID"), _

@@ -144,6 +144,7 @@ Partial Public Class frmgdpict_scanner
             dsSecurityRight.Merge(dtSec)
 
             trvBatLocation.BeginUnboundLoad()
+            Try
             For I As Integer = 0 To (dsFL.Tables("FolderST").rows.count - 1)
                 If lstSEID.Contains(dsFL.Tables(0).Rows(I).Item("SEID")) = False Then
                     rSec = dtSec.Select("securityid='" & dsFL.Tables(0).Rows(I).Item("SEID") & "'")
@@ -163,7 +164,9 @@ Partial Public Class frmgdpict_scanner
                 tnode.Item("OWNERID") = dsFL.Tables(0).Rows(I).Item("OWNERID")
                 tnode.Item("ICONID") = dsFL.Tables(0).Rows(I).Item("ICONID")
             Next
-            trvBatLocation.EndUnboundLoad()
+            Finally
+                trvBatLocation.EndUnboundLoad()
+            End Try
 
         Catch ex As Exception
             WriteLog(ex.ToString())
