@@ -589,6 +589,17 @@ Public Class AppDocumentsTests
             Assert.True(clsFile.UndoCheckOut())
             Assert.Equal("0", CheckOutState(two))
             Assert.Equal("second file, longer", IO.File.ReadAllText(StoredFile(two)))
+
+            ' The cabinet's folder checked out from the tree, the dialog skipped and "include
+            ' subfolders" stored: the file in its folder Sub is checked out with the others.
+            editXml("SubFolderFileCheckout", "True", False)
+            objMain.trvExplorer.SetFocusedNode(TreeNode(cab(1)))
+            blnClickOnGrid = False
+            Answering(Sub() clsFile.CheckOut())
+            Assert.Equal("1" & strUserId, CheckOutState(one))
+            Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
+            Assert.Equal("1" & strUserId, CheckOutState(FileId(subId, "three.txt")))
+            OpenFolder(cab(1), one)
         Finally
             If cab IsNot Nothing Then RemoveCabinet(cab(0))
             Exec("delete from TASKDOCUMENTS where TASKID in (select TASKID from TASK where TASKTITLE = @p0)", requestTitle)
