@@ -132,14 +132,14 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
                             Dim strExtension As String
                             Select Case strReply
                                 Case "ZENVAVAN_TO_EXCEL"
-                                    If splitStrings(2) > "11" Then
+                                    If Val(splitStrings(2)) > 11 Then
                                         strExtension = "*.xlsx, *.xls"
                                     Else
                                         strExtension = "*.xls"
                                     End If
 
                                 Case "ZENVAVAN_TO_WORD"
-                                    If splitStrings(2) > "11" Then
+                                    If Val(splitStrings(2)) > 11 Then
                                         strExtension = "*.docx, *.doc"
                                     Else
                                         strExtension = "*.doc"
@@ -147,7 +147,7 @@ Public Class clsIPC : Inherits NativeWindow : Implements IDisposable
 
                                 Case "ZENVAVAN_TO_POWERPOINT"
 
-                                    If splitStrings(2) > "11" Then
+                                    If Val(splitStrings(2)) > 11 Then
                                         strExtension = "*.pptx, *.ppt"
                                     Else
                                         strExtension = "*.ppt"

@@ -74,7 +74,7 @@ Public Class frmBurnToCD
                 End If
                 ' While the worker thread runs, the form stays open and only the shared cancel
                 ' flag is set. StartCdburning reads that flag after Export returns False.
-                If thread.ThreadState = Threading.ThreadState.Running Then
+                If thread.IsAlive Then
                     blnBurningCancel = True
                     e.Cancel = True
                     Exit Sub
@@ -392,7 +392,7 @@ Public Class frmBurnToCD
                 Exit Sub
             End If
             Dim i, coeff As Short
-            Dim iThisSpeed As Short
+            Dim iThisSpeed As Integer
             Dim iDiscS As Short = MCDBurner.DiscIs()
             ' Set a coeff
             ' 1 for musics and 8 for datas

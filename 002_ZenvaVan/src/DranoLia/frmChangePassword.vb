@@ -70,6 +70,8 @@ Public Class frmChangePassword
             WriteLog(ex.ToString)
             If Show_Error = True Then
                 MsgBox(ex.ToString)
+            Else
+                DevExpress.XtraEditors.XtraMessageBox.Show("The password could not be changed.", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End Try
     End Sub

@@ -53,7 +53,7 @@ Public Class frmCheckOut
                 Me.tbxCheckoutPath.Text = checkPath
             Else
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("A160"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Question)
-                Dim MyFolder As New FolderBrowserDialog
+                Using MyFolder As New FolderBrowserDialog
                 If MyFolder.ShowDialog = Windows.Forms.DialogResult.OK Then
                     If MyFolder.SelectedPath Is Nothing Then Exit Sub
                     Me.tbxCheckoutPath.Text = MyFolder.SelectedPath
@@ -65,12 +65,13 @@ Public Class frmCheckOut
                     Me.Close()
                     Exit Sub
                 End If
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Not TypeOf ex Is UnauthorizedAccessException Then
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("A160"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Question)
-                Dim MyFolder As New FolderBrowserDialog
+                Using MyFolder As New FolderBrowserDialog
                 If MyFolder.ShowDialog = Windows.Forms.DialogResult.OK Then
                     If MyFolder.SelectedPath Is Nothing Then Exit Sub
                     Me.tbxCheckoutPath.Text = MyFolder.SelectedPath
@@ -80,6 +81,7 @@ Public Class frmCheckOut
                     Me.Close()
                     Exit Sub
                 End If
+                End Using
             End If
         End Try
     End Sub

@@ -118,7 +118,9 @@ Public Class frmLogin
             Me.Text = strDVTitle & " - Login"
             If blnDontShow Then
                 Me.Visible = False
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("DVHandle", Me.Handle)
+                Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                    key.SetValue("DVHandle", Me.Handle)
+                End Using
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
