@@ -94,6 +94,11 @@ Public Class AppSearchLinkTests
             frm.txtFlgName.Text = flagName
             frm.cmbIcon.SelectedIndex = 0
             Assert.Single(AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(frm, "cmdSave_Click")))
+            ' The same name with a leading space (stored trimmed): refused too.
+            AppDocumentsTests.Handler(frm, "cmdAddNew_Click")
+            frm.txtFlgName.Text = " " & flagName
+            frm.cmbIcon.SelectedIndex = 0
+            Assert.Single(AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(frm, "cmdSave_Click")))
             frm.Dispose()
             Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from FLAGMASTER where FLGNAME = @p0", flagName)))
             Dim flagId As String = CStr(AppDocumentsTests.Scalar("select FLAGID from FLAGMASTER where FLGNAME = @p0", flagName))
@@ -225,6 +230,15 @@ Public Class AppSearchLinkTests
             blnClickOnGrid = False
             AppDocumentsTests.Answering(Sub() objMain.popupSaveSearchDelete.PerformClick(), DialogResult.Yes)
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from SAVESEARCH where SSNO = @p0", ssno)))
+            ' Search from the folder once more while these results stand: Refresh (View menu) on
+            ' the folder brings up the results' tab, and its own grid is the active one (checked at
+            ' the end, once the search below has set the window back).
+            OpenFolder(cab(0), cab(1))
+            objMain.popSearchTree.PerformClick()
+            objMain.mnuRefresh.Enabled = True
+            objMain.mnuRefresh.PerformClick()
+            Dim refreshedTab As String = CStr(objMain.tcMain.SelectedTabPage.Tag)
+            Dim refreshedGrid As Boolean = objMain.tcMain.SelectedTabPage.Controls(0) Is objMain.gvActiveView.GridControl
             ' A later word starting with a star is a wildcard: "*<token>.txt" finds the file ending so.
             OpenFolder(cab(0), cab(1))
             objMain.popSearchTree.PerformClick()
@@ -234,6 +248,8 @@ Public Class AppSearchLinkTests
             frm.txtSearchText.Text = "nomatch *" & token & ".txt"
             Assert.Empty(AppDocumentsTests.Answering(Sub() frm.cmdSearch_Click(Nothing, EventArgs.Empty)))
             Assert.Equal(New List(Of String) From {f2}, GridIds())
+            Assert.Equal("<Search>", refreshedTab)
+            Assert.True(refreshedGrid, "Refresh showed the results' tab with another tab's grid active")
         Finally
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If TypeOf f Is frmSearch Then f.Dispose()
@@ -432,6 +448,18 @@ Public Class AppSearchLinkTests
             Assert.True(saved.IndexOf(first) >= 0 AndAlso saved.IndexOf(first) < saved.IndexOf(second), saved)
             Assert.EndsWith(second, saved)
             Assert.EndsWith(second, objMain.txtNotes.Text)
+            Assert.Equal("", CStr(AppDocumentsTests.Scalar("select NOTES from CONTAINER where FILEID = @p0", f2)))
+            ' A note that would take the notes past 4950 characters (stamp and blank line counted) is
+            ' refused with a message, and Save stays on so the text can be shortened.
+            FocusRow(f2)
+            Dim nf As New frmNotes
+            nf.Show()
+            nf.txtNotes.Text = New String("n"c, 3990)
+            nf.txtAddNotes.Text = New String("a"c, 1000)
+            Dim shown As List(Of String) = AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(nf, "btnOk_Click"))
+            Assert.Contains("4950", Assert.Single(shown))
+            Assert.True(nf.btnOk.Enabled)
+            nf.Dispose()
             Assert.Equal("", CStr(AppDocumentsTests.Scalar("select NOTES from CONTAINER where FILEID = @p0", f2)))
         Finally
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
