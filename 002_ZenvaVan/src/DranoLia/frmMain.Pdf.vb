@@ -54,9 +54,10 @@ Partial Public Class frmMain
                 fReorder.Dispose()
             Else
                 Dim fExtract As New frmPdfExtract(AxVSPDFEditmain.pageCount)
-                If fExtract.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso fExtract.rdgSplt.SelectedIndex = 1 AndAlso CInt(fExtract.spnSplit.EditValue) = 1 Then
-                    ' Splitting from page 1 would move every page, so at least one page must remain.
-                    XtraMessageBox.Show(Me, Message("A214"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                If fExtract.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso fExtract.rdgSplt.SelectedIndex = 1 AndAlso CInt(fExtract.spnSplit.EditValue) <= 1 Then
+                    ' Page 0 is no page (A200, as in the editor); splitting from page 1 would move every
+                    ' page, so at least one page must remain.
+                    XtraMessageBox.Show(Me, Message(IIf(CInt(fExtract.spnSplit.EditValue) <= 0, "A200", "A214")), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ElseIf fExtract.DialogResult = Windows.Forms.DialogResult.OK Then
                     ' The part goes into a folder of the temp path named as the target and is imported there.
                     If Not Directory.Exists(IO.Path.GetTempPath & fExtract.btnsave.Text.Trim) Then Directory.CreateDirectory(IO.Path.GetTempPath & fExtract.btnsave.Text.Trim)
@@ -107,26 +108,27 @@ Partial Public Class frmMain
                 strChkOutId = Nothing
                 If clsFile.CheckIn(True, blnKeep, nrowfile) Then FillTabPage()
             Else
-                AxVSPDFEditmain.New()
                 strChkOutId = Nothing
-                clsFile.UndoCheckOut()
+                UndoPdfCheckOut(strfileid)
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
-            ' A failure after the checkout (extract, save ...) undoes it, on the file's row again
-            ' (the import refills the grid).
-            If strChkOutId IsNot Nothing Then
-                AxVSPDFEditmain.New()
-                blnClickOnGrid = True
-                gvActiveView.ClearSelection()
-                gvActiveView.FocusedRowHandle = gvActiveView.LocateByValue(0, gvActiveView.Columns("ID"), strChkOutId)
-                gvActiveView.SelectRow(gvActiveView.FocusedRowHandle)
-                clsFile.UndoCheckOut()
-            End If
+            ' A failure after the checkout (extract, save ...) undoes it.
+            If strChkOutId IsNot Nothing Then UndoPdfCheckOut(strChkOutId)
         Finally
             AxVSPDFEditmain.New()
         End Try
+    End Sub
+
+    ' Undoes the checkout on the file's row again (an import refills the grid).
+    Private Sub UndoPdfCheckOut(ByVal strFileId As String)
+        AxVSPDFEditmain.New()
+        blnClickOnGrid = True
+        gvActiveView.ClearSelection()
+        gvActiveView.FocusedRowHandle = gvActiveView.LocateByValue(0, gvActiveView.Columns("ID"), strFileId)
+        gvActiveView.SelectRow(gvActiveView.FocusedRowHandle)
+        clsFile.UndoCheckOut()
     End Sub
 
 End Class
