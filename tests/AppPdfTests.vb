@@ -358,14 +358,15 @@ Public Class AppPdfTests
                 Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")
                 Assert.Equal(New List(Of Integer) From {301, 302, 303, 401, 402}, Widths(store))
 
-                Dim split As Action(Of Integer, String) =
-                    Sub(page, part)
+                Dim split As Action(Of Integer, Integer, String) =
+                    Sub(mode, page, part)
                         FocusFileRow(folderId, fileId)
                         Using ans As New Answerer()
                             ans.Add(Function(f) TypeOf f Is frmPdfExtract,
                                     Sub(f)
                                         Dim x As frmPdfExtract = DirectCast(f, frmPdfExtract)
-                                        x.rdgSplt.SelectedIndex = 1
+                                        x.rdgSplt.SelectedIndex = mode
+                                        x.rgppgrng.SelectedIndex = 0
                                         x.spnSplit.EditValue = page
                                         x.txtFileName.Text = part
                                         x.btnsave.Text = "Accounts Payable\Pdf " & folderId
@@ -382,14 +383,19 @@ Public Class AppPdfTests
                         Assert.Equal("0", CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
                     End Sub
                 ' "Split" at page 4: pages 4-5 become a new file of the folder, pages 1-3 stay.
-                split(4, "part")
+                split(1, 4, "part")
                 Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(store))
                 Dim partId As String = CStr(AppDocumentsTests.Scalar("select FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'part.pdf'", folderId))
                 Assert.Equal(New List(Of Integer) From {401, 402}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
                 ' "Split" at page 1 would leave the file without pages: it is refused, and the file is
                 ' not left checked out.
-                split(1, "whole")
+                split(1, 1, "whole")
                 Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(store))
+                ' "Extract" of page 1: a new file of the folder, the file unchanged and not left checked out.
+                split(0, 0, "first")
+                Assert.Equal(New List(Of Integer) From {301, 302, 303}, Widths(store))
+                partId = CStr(AppDocumentsTests.Scalar("select FILEID from CONTAINER where FOLDERID = @p0 and FILENAME = 'first.pdf'", folderId))
+                Assert.Equal(New List(Of Integer) From {301}, Widths((strDocsPath & "\" & GetPath(partId, "N").Split(">"c)(0) & ".pdf").Replace("\", "/")))
             End Sub)
     End Sub
 
