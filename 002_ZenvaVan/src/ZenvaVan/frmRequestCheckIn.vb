@@ -112,7 +112,11 @@ Public Class frmRequestCheckIn
             Values.Add(txtTaskTitle.Text)
             ' ShortDate uses the current culture, so the stored text follows the user's regional
             ' settings.
-            Values.Add(FormatDateTime(CType(dtpDueDate.EditValue, Date), DateFormat.ShortDate))
+            If dtpDueDate.EditValue Is Nothing OrElse IsDBNull(dtpDueDate.EditValue) Then
+                Values.Add(System.DBNull.Value)
+            Else
+                Values.Add(FormatDateTime(CType(dtpDueDate.EditValue, Date), DateFormat.ShortDate))
+            End If
             Values.Add(IIf(rbtnPriority.SelectedIndex = 0, "H", "N"))
             Values.Add(System.DBNull.Value)
             Values.Add(System.DBNull.Value)
