@@ -36,25 +36,34 @@ Public Class frmSQLconnect
                 XtraMessageBox.Show(Message("A117"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
-            DVinstall = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("sqlinstanceName")
+            Using keyRead As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False)
+                DVinstall = keyRead.GetValue("sqlinstanceName")
+            End Using
             DVInstName = DVinstall.Split("\")
             ' Only the typed host replaces the first part, so the stored instance survives.
             ' Example: stored OLDHOST\INST and typed NEWHOST\X give NEWHOST\INST. At most two
             ' parts are written back, and a stored value with no backslash becomes NEWHOST.
             DVInstName(0) = txtSQLServer.Text.Trim.Split("\")(0)
-            Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("sqlinstanceName", String.Join("\", DVInstName, 0, Math.Min(DVInstName.Length, 2)))
+            Using keyWrite As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                keyWrite.SetValue("sqlinstanceName", String.Join("\", DVInstName, 0, Math.Min(DVInstName.Length, 2)))
+            End Using
 
             ' The flag is written both ways, so unchecking clears an earlier True.
-            If chkRemSQL.CheckState = CheckState.Checked Then
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("remUsrSQLsrv", True)
-            Else
-                Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("remUsrSQLsrv", False)
-            End If
+            Using keyUser As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+                If chkRemSQL.CheckState = CheckState.Checked Then
+                    keyUser.SetValue("remUsrSQLsrv", True)
+                Else
+                    keyUser.SetValue("remUsrSQLsrv", False)
+                End If
+            End Using
             ' Reached only after both writes succeed; any exception above leaves the dialog open.
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
+            WriteLog(ex.ToString)
             If show_error Then
                 MsgBox(ex.ToString)
+            Else
+                XtraMessageBox.Show(ex.Message, strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End Try
     End Sub
