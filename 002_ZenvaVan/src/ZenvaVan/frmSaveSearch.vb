@@ -10,6 +10,7 @@ Public Class frmSaveSearch
     Private blnrefine As Boolean
     Dim strMaxNo As String
     Dim dsSearchSet As New DataSet
+    Private blnSaveFailed As Boolean
 
     ''' <summary>
     ''' blnrefine picks the rename-only path in SaveSearch; blnedit picks update over insert and
@@ -34,6 +35,7 @@ Public Class frmSaveSearch
                 ' add mode or when it throws, so the save still goes ahead in those cases.
                 If DuplicateSaveSearch(tbxSavesearch.Text) = False Then
                     SaveSearch(tbxSavesearch.Text)
+                    If blnSaveFailed Then Exit Sub
                     objMain.FillSaveSearchTree()
                     ' Set before Close so the caller can tell that OK finished the dialog.
                     blnEnterPress = True
@@ -54,6 +56,7 @@ Public Class frmSaveSearch
         End Try
     End Sub
     Public Sub SaveSearch(ByVal strSSName As String)
+        blnSaveFailed = False
         Try
             ' In refine mode only an edit is written, and only the name and security change. A
             ' refine with blnedit False writes nothing.
@@ -61,7 +64,8 @@ Public Class frmSaveSearch
 
                 Dim dtrSearchRow As DataRow
                 ' Finds the row by primary key, using the selected tab page's name. If no row
-                ' matches, the first field read throws and the catch below only logs it.
+                ' matches, the first field read throws and the catch below logs it and marks the
+                ' save as failed.
                 dtrSearchRow = dsSaveSearch.Tables("SAVESEARCH").Rows.Find(objMain.tcmain.SelectedTabPage.Name())
                 Dim alField As New ArrayList
                 Dim alData As New ArrayList
@@ -247,6 +251,7 @@ Public Class frmSaveSearch
             End If
 
         Catch ex As Exception
+            blnSaveFailed = True
             WriteLog(ex.ToString)
             If show_error Then
                 MsgBox(ex.ToString)
