@@ -205,7 +205,7 @@ Inherits DevExpress.XtraEditors.XtraForm
             cmbPrefix.Visible = True
             cmbSuffix.Visible = True
             txtFlNmText.Visible = True
-            lblError.Visible = True
+            lblError.Visible = False
             txtFlNmPreview.ForeColor = System.Drawing.Color.Black
             cmbDateFormat.Visible = True
             spnAutoIncr.Visible = True
@@ -435,9 +435,10 @@ Inherits DevExpress.XtraEditors.XtraForm
             arr = strflsep.Split(",")
             Dim drw As DataRow
             For Each str As String In arr
-                ' Find needs a primary key on dtADR. An id with no row leaves drw Nothing, the
-                ' next line throws, and the catch ends the call before popADR is updated.
+                ' Find needs a primary key on dtADR. An id with no row leaves drw Nothing and
+                ' is skipped.
                 drw = dtADR.Rows.Find(str.Trim)
+                If drw Is Nothing Then Continue For
                 drw("ADRbln") = True
                 If Not (stradr = "") Then
                     ' Names are joined with ", " for display and tooltip, e.g. two rows give "A,
