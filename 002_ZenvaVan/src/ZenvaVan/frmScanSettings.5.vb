@@ -278,7 +278,7 @@ Partial Public Class frmScanSettings
                     chkduplex.Checked = False
                 End If
 
-                If dr.Item("Def_File_Name") <> "-1" Then
+                If dr.Item("Def_File_Name") <> "-1" AndAlso dr.Item("Def_File_Name") <> "0" Then
                     ChkAutoFile.Checked = True
                     ' Def_File_Name holds four "<"-separated fields: prefix index, free text,
                     ' suffix index, date-format index. "-1" in a field means none. For example,
@@ -302,6 +302,10 @@ Partial Public Class frmScanSettings
                         cmbDateFormat.SelectedIndex = -1
                     End If
                     strDefFileNm = dr.Item("Def_File_Name")
+                ElseIf dr.Item("Def_File_Name") = "0" Then
+                    ChkAutoFile.Checked = True
+                    strDefFileNm = ""
+                    txtFlNmPreview.Text = "Document-1, Document-2, Document-3 ..."
                 Else
                     ChkAutoFile.Checked = False
                     strDefFileNm = ""
@@ -437,6 +441,8 @@ Partial Public Class frmScanSettings
                     ' when the profile is unlocked.
                     If MainModule.strUserId = strownerScan_Setting Or MainModule.blnIsAdmin Then
                         btnDelete.Enabled = True
+                    Else
+                        btnDelete.Enabled = False
                     End If
 
                 Else
@@ -454,9 +460,8 @@ Partial Public Class frmScanSettings
     End Sub
 
     ''' <summary>
-    ''' Loads a profile row into the form like the lookup handler, with two differences:
-    ''' Def_File_Name "0" is handled, and the threshold, brightness and contrast check boxes are
-    ''' left untouched.
+    ''' Loads a profile row into the form like the lookup handler, with one difference: the
+    ''' threshold, brightness and contrast check boxes are left untouched.
     ''' </summary>
     Private Sub setProfileSettings(ByVal drw As DataRow)
         Try
@@ -644,6 +649,8 @@ Partial Public Class frmScanSettings
                 btnEdit.Enabled = True
                 If MainModule.strUserId = strownerScan_Setting Or MainModule.blnIsAdmin Then
                     btnDelete.Enabled = True
+                Else
+                    btnDelete.Enabled = False
                 End If
 
             Else
