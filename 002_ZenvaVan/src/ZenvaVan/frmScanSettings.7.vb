@@ -454,7 +454,6 @@ Partial Public Class frmScanSettings
                 Dim drow As DataRow = dtscanSetting.Rows.Find(lkpscansettings.EditValue)
                 Dim loc As Integer = dtscanSetting.Rows.IndexOf(drow)
 
-                loc = loc + 1
                 If loc > dtscanSetting.Rows.Count - 2 Then
                     loc = 0
                 End If
