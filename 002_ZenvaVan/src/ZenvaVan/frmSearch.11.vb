@@ -39,14 +39,14 @@ Partial Public Class frmSearch
                     ' keep them.
                     strSearchQuery = strSearchQuery.ToString + " OR " + "((TEXT:" + Replace(strSearchText.ToString, "*", "").ToString.Replace(" AND ", " AND TEXT:") + "))"
                 Else
-                    strSearchQuery = "(TEXT:" + Replace(strSearchText.ToString, "*", "").Replace(" AND ", " AND TEXT:") + "))"
+                    strSearchQuery = "(TEXT:" + Replace(strSearchText.ToString, "*", "").Replace(" AND ", " AND TEXT:") + ")"
                 End If
             End If
             If cbkversionnote.Checked = True And strSearchText.ToString <> "" Then
                 If strSearchQuery.ToString <> "" Then
                     strSearchQuery = strSearchQuery.ToString + " OR " + "((VERSIONNOTE:" + strSearchText.ToString.Replace(" AND ", " AND VERSIONNOTE:") + "))"
                 Else
-                    strSearchQuery = "(VERSIONNOTE:" + strSearchText.ToString.Replace(" AND ", " AND VERSIONNOTE:") + "))"
+                    strSearchQuery = "(VERSIONNOTE:" + strSearchText.ToString.Replace(" AND ", " AND VERSIONNOTE:") + ")"
                 End If
             End If
 
@@ -54,7 +54,7 @@ Partial Public Class frmSearch
                 If strSearchQuery.ToString <> "" Then
                     strSearchQuery = strSearchQuery.ToString + " OR " + "((NOTES:" + strSearchText.ToString.Replace(" AND ", " AND NOTES:") + "))"
                 Else
-                    strSearchQuery = "(NOTES:" + strSearchText.ToString.Replace(" AND ", " AND NOTES:") + "))"
+                    strSearchQuery = "(NOTES:" + strSearchText.ToString.Replace(" AND ", " AND NOTES:") + ")"
                 End If
             End If
 
