@@ -18,6 +18,12 @@ Partial Public Class frmSearch
             blnthumbnail = False
             ' Mirrors the trimmed query into txtSearchText before any search step runs.
             txtSearchText.Text = txtFreeTextSearch.Text.Trim
+            ' This check runs before the search tab is prepared. A rejected query exits
+            ' with the dialog still open for editing.
+            If Checkstring(txtFreeTextSearch.Text.Trim, "!&|^:'{}[]()-+") Then
+                XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                Exit Sub
+            End If
             ' A tab tagged "<Search>" is reused by clearing its controls. Any other tab gets a
             ' fresh search tab, so earlier results in other tabs stay intact.
             If objMain.tcmain.SelectedTabPage.Tag = "<Search>" Then
@@ -32,12 +38,6 @@ Partial Public Class frmSearch
                 objMain.tcmain.SelectedTabPage.Tag = "<Search>"
                 objMain.tcmain.SelectedTabPage.Controls.Clear()
                 objMain.setTabPageImage()
-            End If
-            ' This check runs after the search tab is already prepared. A rejected query exits
-            ' with the dialog still open for editing.
-            If Checkstring(txtFreeTextSearch.Text.Trim, "!&|^:'{}[]()-+") Then
-                XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
-                Exit Sub
             End If
             objMain.Select()
             objMain.Activate()
@@ -267,7 +267,9 @@ Partial Public Class frmSearch
                 End If
 
             Else
+                objSaveSearch.Dispose()
                 Me.Close()
+                Exit Sub
             End If
             objSaveSearch.SaveSearch(objSaveSearch.tbxSavesearch.Text.Trim)
             objSaveSearch.Dispose()
@@ -279,6 +281,7 @@ Partial Public Class frmSearch
                 objSaveSearch.Dispose()
                 Exit Sub
             End If
+            objSaveSearch.Dispose()
         End If
         Catch ex As Exception
             WriteLog(ex.ToString)
