@@ -182,6 +182,11 @@ Partial Class frmSearch
             objMain.Enabled = True
             blnthumbnail = False
             blnLinqProfile = False
+            If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()~-+") = True Then
+                XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, _
+                      MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
             If objMain.tcmain.SelectedTabPage.Tag = "<Search>" Then
                 objMain.tcmain.SelectedTabPage.Controls.Clear()
             ElseIf objMain.tcmain.SelectedTabPage.Tag <> "<Search>" Then
@@ -194,8 +199,8 @@ Partial Class frmSearch
                 objMain.setTabPageImage()
             End If
             ' Text containing any of these query-syntax characters is rejected before the form is
-            ' hidden, so the user can still edit it. The Search tab has already been prepared
-            ' above, so a rejected query still leaves that tab selected and emptied.
+            ' hidden, so the user can still edit it. The same check also runs before the Search
+            ' tab is prepared, so a rejected query leaves the existing tab contents in place.
             If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()~-+") = True Then
                 XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, _
                       MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -274,7 +279,7 @@ Partial Class frmSearch
                             If Not word = "" Then
                                 ' Each non-empty word triggers a check of the whole text, not of
                                 ' the word itself.
-                                If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[()-+") = True Then
+                                If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()-+") = True Then
                                     XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, _
                                                    MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     Exit Sub
