@@ -219,7 +219,7 @@ Partial Public Class frmSearch
                 '3 flagname into spName arraylist
                 spName.Add("STRFLAG")
                 If cbkflag.Checked = True Then
-                    If Not strFlagName Is Nothing OrElse strFlagName <> "" Then
+                    If Not strFlagName Is Nothing AndAlso strFlagName <> "" Then
                         spValue.Add(strFlagName)
                         blnformat.Add(1)
                         datatypeformat.Add(SqlDbType.NVarChar)
@@ -358,6 +358,8 @@ Partial Public Class frmSearch
                         spValue.Add(1)
                     ElseIf CType(Me.cmdDateMode.Text, String) = "Created Date" Then
                         spValue.Add(2)
+                    Else
+                        spValue.Add(0)
                     End If
                     If rdoDate.SelectedIndex = 0 Then
                         ' The range covers whole days. For example, 5 to 7 March is sent as 5
@@ -376,6 +378,9 @@ Partial Public Class frmSearch
                         strTo = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, 23, 59, 59)
                         spValue.Add(strFrom)
                         spValue.Add(strTo)
+                    Else
+                        spValue.Add(System.DBNull.Value)
+                        spValue.Add(System.DBNull.Value)
                     End If
 
                 End If
