@@ -43,7 +43,11 @@ Partial Public Class frmSearch
                 End Try
             ElseIf strDataType = "Date" Then
                 Try
-                    If cmbCriteria.SelectedIndex = 1 Then ''Equals
+                    If cmbCriteria.SelectedIndex = 0 Then ''Equals
+                        query = From obj In dstemp.Tables(0) _
+                                Where obj.Item("Created Date").ToString <> "" AndAlso CDate(obj.Item("Created Date")).Date = dtpSearch1.Value.Date _
+                                Select obj
+                    ElseIf cmbCriteria.SelectedIndex = 1 Then ''Equals
                         query = From obj In dstemp.Tables(0) _
                                 Where obj.Item("Created Date").ToString < dtpSearch1.Value _
                                 Select obj
@@ -58,6 +62,10 @@ Partial Public Class frmSearch
                         MsgBox(ex.ToString)
                     End If
                 End Try
+            End If
+
+            If query Is Nothing Then
+                Return
             End If
 
             dtNewData = dstemp.Tables(0).Clone()
@@ -214,6 +222,8 @@ Partial Public Class frmSearch
             WriteLog(ex.ToString)
             If (show_error = True) Then
                 MsgBox(ex.ToString)
+            Else
+                MsgBox("The search could not be completed. The results shown may be incomplete.")
             End If
         End Try
 
