@@ -55,7 +55,7 @@ Partial Public Class frmSearch
                 ElseIf strdatatype = "Numeric" Then
                     strConcat = "(PROPERTYVALUE " & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
                 ElseIf strdatatype = "Date" Then
-                    strConcat = "(cast(PROPERTYVALUE as DATETIME) " & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
+                    strConcat = "(cast(PROPERTYVALUE as DATETIME) " & strcriteria & "'" & Replace(lkpPropval.EditValue.ToString, "'", "''") & "')"
                 End If
             End If
             ''Profile selected, property selected,property value blank
@@ -72,7 +72,7 @@ Partial Public Class frmSearch
                     ElseIf strdatatype = "Numeric" Then
                         strConcat = "(PROFILEID='" & lkupProfile.EditValue & "' AND cast (PROPERTYVALUE as NUMERIC)" & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
                     ElseIf strdatatype = "Date" Then
-                        strConcat = "(PROFILEID='" & lkupProfile.EditValue & "' AND cast (PROPERTYVALUE as Datetime)'" & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
+                        strConcat = "(PROFILEID='" & lkupProfile.EditValue & "' AND cast (PROPERTYVALUE as Datetime)" & strcriteria & "'" & Replace(lkpPropval.EditValue.ToString, "'", "''") & "')"
                     End If
                 Else
                     strConcat = " (PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE IS NULL) "
@@ -89,10 +89,10 @@ Partial Public Class frmSearch
                     ElseIf strdatatype = "Numeric" Then
                         strConcat = "(PROPERTYID='" & lkupProperty.EditValue & "' AND cast (PROPERTYVALUE as NUMERIC)" & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
                     ElseIf strdatatype = "Date" Then
-                        strConcat = "(PROPERTYID='" & lkupProperty.EditValue & "' AND cast (PROPERTYVALUE as DATETIME)" & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
+                        strConcat = "(PROPERTYID='" & lkupProperty.EditValue & "' AND cast (PROPERTYVALUE as DATETIME)" & strcriteria & "'" & Replace(lkpPropval.EditValue.ToString, "'", "''") & "')"
                     End If
                 Else
-                    strConcat = "(inner join PROFILEPROPERTIES pp on  fp.profileid=pp.profileiD where  pp.propertyid= '" & lkupProperty.EditValue & "' AND fp.propertyvalue is null)"
+                    strConcat = "inner join PROFILEPROPERTIES pp on  fp.profileid=pp.profileiD where  pp.propertyid= '" & lkupProperty.EditValue & "' AND fp.propertyvalue is null"
                 End If
             End If
 
@@ -103,7 +103,7 @@ Partial Public Class frmSearch
                 ElseIf strdatatype = "Numeric" Then
                     strConcat = "(PROPERTYID='" & lkupProperty.EditValue & "' AND PROFILEID='" & lkupProfile.EditValue & "' AND cast (PROPERTYVALUE as NUMERIC)" & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
                 ElseIf strdatatype = "Date" Then
-                    strConcat = "(PROPERTYID='" & lkupProperty.EditValue & "' AND PROFILEID='" & lkupProfile.EditValue & "' AND cast (PROPERTYVALUE as DATETIME) " & strcriteria & Replace(lkpPropval.EditValue.ToString, "'", "''") & ")"
+                    strConcat = "(PROPERTYID='" & lkupProperty.EditValue & "' AND PROFILEID='" & lkupProfile.EditValue & "' AND cast (PROPERTYVALUE as DATETIME) " & strcriteria & "'" & Replace(lkpPropval.EditValue.ToString, "'", "''") & "')"
                 End If
             End If
 
@@ -115,7 +115,7 @@ Partial Public Class frmSearch
                 dsFolder = objDB.cmdDataset(" Select distinct(FileID) as ID from FILEPROPERTIES")
 
             Else
-                If (strConcat.Contains("profileproperties")) Then
+                If (strConcat.ToUpper.Contains("PROFILEPROPERTIES")) Then
                     dsContainer = objDB.cmdDataset("select distinct(fp.FolderID) as ID from folderproperties fp " & strConcat)
                     dsFolder = objDB.cmdDataset("select distinct(fp.fileid) as ID from fileproperties fp " & strConcat)
                 Else
@@ -157,11 +157,11 @@ Partial Public Class frmSearch
 
                 Dim result As Object = From row In dsContainer.Tables(0) Where row.Item("ID") IsNot DBNull.Value Select ID = row.Item("ID")
 
-                For Each rowObject As DataRow In result
+                For Each rowObject As Object In result
 
                     Dim rowNew As DataRow = ds.Tables(0).NewRow()
 
-                    rowNew.Item("ID") = rowObject.Item("ID")
+                    rowNew.Item("ID") = rowObject
 
                     ds.Tables(0).Rows.Add(rowNew)
 
@@ -270,7 +270,7 @@ Partial Public Class frmSearch
                             If cbkflag.Checked = False Then
                                 Dim index As Integer = -1
                                 Dim dt As DataTable = objDB.cmdDataTable("select FLAGMASTER.FLAGIMAGEID,FLAGMASTER.FLGNAME from flagmaster ,flagassign  where flagmaster.flagid = flagassign.flagid and flagassign.FILEID = '" & ds.Tables(0).Rows(k).Item("FileId") & "'")
-                                index = IIf(dt.Rows(0).Item("FLAGIMAGE") Is DBNull.Value, -1, dt.Rows(0).Item("FLAGIMAGE"))
+                                If dt.Rows.Count > 0 AndAlso dt.Rows(0).Item("FLAGIMAGEID") IsNot DBNull.Value Then index = dt.Rows(0).Item("FLAGIMAGEID")
                                 dr.Item("FLAGICON") = index
                                 dt.Dispose()
 
@@ -291,6 +291,7 @@ Partial Public Class frmSearch
             End If
 
         Catch ex As Exception
+            strMsg = ex.Message
             MessageBox.Show(strMsg)
             WriteLog(ex.ToString)
             If show_error = True Then MsgBox(ex.ToString)
