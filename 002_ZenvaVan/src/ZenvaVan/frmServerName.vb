@@ -11,8 +11,9 @@ Public Class frmServerName
             ' spaces.
             strServerName = txtServerName.Text.Trim()
 
-            Dim rk As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
-            rk.SetValue("Server", strServerName)
+            Using rk As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+                rk.SetValue("Server", strServerName)
+            End Using
 
             ' Setting DialogResult closes the dialog, so it is set only after the registry write
             ' succeeds; on any exception the dialog stays open with the entry kept.
