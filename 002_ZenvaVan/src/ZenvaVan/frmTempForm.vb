@@ -37,7 +37,12 @@ Public Class frmTempForm
     Private Sub SimpleButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton2.Click
         ' The interval is in milliseconds, so the default "600" ticks every 0.6 seconds. Timer
         ' rejects values below 1.
-        Timer1.Interval = TextBox1.Text
+        Dim intInterval As Integer
+        If Not Integer.TryParse(TextBox1.Text.Trim, intInterval) OrElse intInterval < 1 Then
+            TextBox1.Focus()
+            MessageBox.Show("enter numeric value") : Exit Sub
+        End If
+        Timer1.Interval = intInterval
         Timer1.Start()
     End Sub
     ''' <summary>
