@@ -51,6 +51,7 @@ Public Class frmTemplateSelect
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
+            WriteLogServer(ex.ToString)
             If show_error = True Then MessageBox.Show(ex.ToString)
         End Try
     End Sub
