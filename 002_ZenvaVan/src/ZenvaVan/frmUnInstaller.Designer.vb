@@ -69,7 +69,7 @@ Partial Class frmUninstaller
         Me.rgUnistall.Properties.Appearance.BackColor = System.Drawing.Color.Transparent
         Me.rgUnistall.Properties.Appearance.Options.UseBackColor = True
         Me.rgUnistall.Properties.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.rgUnistall.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "Keep Docsvault settings. "), New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "Remove Docsvault settings. ")})
+        Me.rgUnistall.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "Keep Docsvault settings. "), New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "Remove Docsvault settings. ")})
         Me.rgUnistall.Size = New System.Drawing.Size(286, 122)
         Me.rgUnistall.TabIndex = 12
         '
