@@ -352,6 +352,7 @@ altMessage:
                 mySocket.SendMessage(mySocket.clientsocket, "REN5" & strpath & "\" & Me.FileID & ext & ">" & strpath & "\" & strAutoVer & ext & ">")
                 If mySocket.RecevieMessage = False Then
                     XtraMessageBox.Show(Message("A66"), strDVTitleClient, MessageBoxButtons.OK)
+                    Cursor = oldCursor
                     If blnBgnTran = True Then
                         objDB.RollbackTran()
                     End If
@@ -359,7 +360,10 @@ altMessage:
                 End If
                 mySocket.SendMessage(mySocket.clientsocket, "COP5" & strpath & "\" & verFileid & ext & ">" & strpath & "\" & Me.FileID & ext & ">")
                 If mySocket.RecevieMessage = False Then
+                    mySocket.SendMessage(mySocket.clientsocket, "REN5" & strpath & "\" & strAutoVer & ext & ">" & strpath & "\" & Me.FileID & ext & ">")
+                    mySocket.RecevieMessage()
                     XtraMessageBox.Show(Message("A66"), strDVTitleClient, MessageBoxButtons.OK)
+                    Cursor = oldCursor
                     If blnBgnTran = True Then
                         objDB.RollbackTran()
                     End If
@@ -678,8 +682,9 @@ altMessage:
                                     strNewFileID = FileCheckoutViewer.MovedFileID
                                     objMain.DocNoteWindow.Notes = FileCheckoutViewer.DocNotesWindow.Notes
                                 Catch ex As Exception
-                                    ' Viewer errors are swallowed here; the viewer is still
+                                    ' Viewer errors are logged here; the viewer is still
                                     ' disposed afterwards.
+                                    WriteLog(ex.ToString)
                                     OptimizeMemory()
                                 End Try
                                 FileCheckoutViewer.Dispose()
@@ -739,7 +744,7 @@ altMessage:
 #Region "Delete the selected version"
     ''' <summary>
     ''' With overwrite-and-delete right any selected versions may be deleted. With only
-    ''' create-version right, the first selected row's userid (column 9) must match the current
+    ''' create-version right, every selected row's userid (column 9) must match the current
     ''' user. With neither right, the message shown depends on whether any rows are selected.
     ''' </summary>
     Private Sub PopDelete_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles PopDelete.ItemClick
@@ -759,11 +764,13 @@ altMessage:
                 Else
                     selectedRows = gvVersion.GetSelectedRows
                     Dim obj As Object
-                    obj = gvVersion.GetRow(gvVersion.GetSelectedRows(0))
-                    If Not obj(9) = strUserId Then
-                        XtraMessageBox.Show(Message("A46"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        Exit Sub
-                    End If
+                    For Each selRow As Integer In selectedRows
+                        obj = gvVersion.GetRow(selRow)
+                        If Not obj(9) = strUserId Then
+                            XtraMessageBox.Show(Message("A46"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            Exit Sub
+                        End If
+                    Next
                 End If
             End If
             If XtraMessageBox.Show(Message("A106"), strDVTitleClient, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -803,7 +810,8 @@ altMessage:
 
         Catch ex As Exception
             WriteLog(ex.ToString)
-            If show_error = True Then ex.ToString()
+            If show_error = True Then MessageBox.Show(ex.ToString)
+            Fill_Version()
 
         End Try
     End Sub
