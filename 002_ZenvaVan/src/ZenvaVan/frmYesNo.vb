@@ -44,6 +44,7 @@ Public Class frmYesNo
                     Application.DoEvents()
 
                     Dim objDelFileFolder As New clsDeleteFileFolders
+                    Try
 
                     ' A ".lnk" name is a shortcut, so only its container row is removed. Other
                     ' items go through the full delete.
@@ -59,7 +60,9 @@ Public Class frmYesNo
 
                     'back to main form
                     objMain.Activate()
-                    wait.Close()
+                    Finally
+                        wait.Close()
+                    End Try
 
                     objDelFileFolder = Nothing
                 Case "Multiple"
