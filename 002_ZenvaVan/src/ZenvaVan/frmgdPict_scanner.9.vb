@@ -145,7 +145,7 @@ Partial Public Class frmgdpict_scanner
                 For Each row As DataRow In ColCmaster
                     Dim icnt As Integer = 0
                     Dim DocID As Integer = CInt(row("DocID"))
-                    Dim ColBChild As EnumerableRowCollection = From s_rows In ColSmaster Where s_rows("Parent_Doc_ID") = DocID Select s_rows Order By CType((s_rows("Parent_Doc_ID").ToString + "." + s_rows("DOC_id").ToString), String)
+                    Dim ColBChild As EnumerableRowCollection = From s_rows In ColSmaster Where s_rows("Parent_Doc_ID") = DocID Select s_rows Order By CInt(s_rows("DOC_id"))
 
                     Dim batchtable As Object = From row_profile In SimProfFile Where row_profile("PARENT_DOC_ID") = DocID Select row_profile
                     ' Every profile row of the document gets the same name; strflnm keeps the last
@@ -175,12 +175,11 @@ Partial Public Class frmgdpict_scanner
                             If Not (iDocImg = 0) Then
                                 Dim iPDFPage As Integer = oGdPictureImaging.PdfAddImageFromGdPictureImage(newPDFDoc, iDocImg)
                                 If iPDFPage = 0 Then
-                                    oGdPictureImaging.ReleaseGdPictureImage(iPDFPage)
+                                    oGdPictureImaging.ReleaseGdPictureImage(iDocImg)
                                     ' A zero page id stops adding pages for this document and
                                     ' jumps to page layout for what was added.
                                     GoTo labell
                                 End If
-                                oGdPictureImaging.ReleaseGdPictureImage(iPDFPage)
                             End If
                             oGdPictureImaging.ReleaseGdPictureImage(iDocImg)
 
@@ -686,6 +685,7 @@ labell:
                         editXml("ScanType", rdgScanner.SelectedIndex.ToString, False)
                         Me.Close()
                     End If
+                    objcheckin.Dispose()
                 End If
             End If
         Catch ex As Exception
