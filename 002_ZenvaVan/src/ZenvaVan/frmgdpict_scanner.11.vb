@@ -47,6 +47,7 @@ Partial Public Class frmgdpict_scanner
                 ' here rather than kept in memory.
                 If Main_image_id <> 0 Then
                     oGdPictureImaging.ReleaseGdPictureImage(Main_image_id)
+                    Main_image_id = 0
                 End If
                 SetBlns()
                 ttbarzoomth.Visibility = BarItemVisibility.Always
@@ -230,6 +231,7 @@ Partial Public Class frmgdpict_scanner
                             ' one GdPicture image is held at a time.
                             If Main_image_id <> 0 Then
                                 oGdPictureImaging.ReleaseGdPictureImage(Main_image_id)
+                                Main_image_id = 0
                             End If
                             If strCurrentfilename <> "" Then
                                 ' A failed load leaves Main_image_id at 0 and the viewer keeps its
