@@ -30,8 +30,8 @@ Partial Public Class frmgdpict_scanner
             Dim clstrval As New ArrayList
             Dim clstrft As New ArrayList
             If objNewScanSettings.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' A fresh row is filled for edits too. Columns 13, 15 and 16 are never assigned
-                ' here, so they keep the new row's column defaults.
+                ' A fresh row is filled for edits too. Columns 13, 15 and 16 are not set from the
+                ' dialog. A new preset keeps the column defaults and an edit copies the stored values.
                 rwsetting = dsScan_Setting.Tables(0).NewRow
                 ' The parameter names pair with the values in clstrft by position, and both follow
                 ' column order 0 to 22. A new column needs an entry at the same index in both
@@ -67,6 +67,12 @@ Partial Public Class frmgdpict_scanner
                 Else
                     rwsetting(0) = objNewScanSettings.lkpscansettings.EditValue
                     rwsetting(1) = objNewScanSettings.lkpscansettings.Text
+                    Dim rwold As DataRow = dsScan_Setting.Tables(0).Rows.Find(rwsetting(0))
+                    If Not rwold Is Nothing Then
+                        rwsetting(13) = rwold(13)
+                        rwsetting(15) = rwold(15)
+                        rwsetting(16) = rwold(16)
+                    End If
                 End If
                 rwsetting(2) = objNewScanSettings.cmbscanmode.SelectedItem
                 rwsetting(3) = objNewScanSettings.cmbquality.SelectedItem
@@ -227,8 +233,13 @@ Partial Public Class frmgdpict_scanner
                     ' Assigning the same value again would not count as a change. The detour
                     ' through -999 makes the next line a real change, so the lookup picks up the
                     ' replaced row.
-                    lkpBatScanSettings.EditValue = -999
-                    lkpBatScanSettings.EditValue = ScanSetting
+                    If sender Is hypAddEditScanSetting Then
+                        lkpBatScanSettings.EditValue = -999
+                        lkpBatScanSettings.EditValue = ScanSetting
+                    Else
+                        lkpSimScanSettings.EditValue = -999
+                        lkpSimScanSettings.EditValue = ScanSetting
+                    End If
                     Dim NewScanSetting As DataRow
                     NewScanSetting = dsScan_Setting.Tables(0).Rows.Find(ScanSetting)
                     If Not NewScanSetting Is Nothing Then
@@ -449,8 +460,10 @@ Partial Public Class frmgdpict_scanner
                             thmbNeil = GdViewer1.GetPageThumbnail(picwd, picht, 1, Color.Gray)
                             If thmbNeil <> 0 Then
                                 ' New Bitmap makes a copy, so the picture stays valid after the
-                                ' GdPicture thumbnail image is released on the next line.
-                                picimage = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(thmbNeil))
+                                ' GdPicture thumbnail image is released below.
+                                Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thmbNeil)
+                                picimage = New Bitmap(srcBmp)
+                                srcBmp.Dispose()
                                 oGdPictureImaging.ReleaseGdPictureImage(thmbNeil)
                                 dsscan.Tables("Child").Rows(i).Item(3) = picimage
                                 ' AcceptChanges keeps the new thumbnail from being left as a
