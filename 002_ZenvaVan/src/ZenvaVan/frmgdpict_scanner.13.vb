@@ -410,6 +410,7 @@ Partial Public Class frmgdpict_scanner
             ' selection. The Finally block clears it even when a lookup throws.
             blntrvfilling = True
             Dim dr As String
+            Dim lastnode As DevExpress.XtraTreeList.Nodes.TreeListNode = trvBatLocation.FocusedNode
             If Strnode.Contains("\") Then
                 Dim arr As String() = Strnode.Split("\")
 
@@ -425,8 +426,9 @@ Partial Public Class frmgdpict_scanner
                     If fnode Is Nothing Then
                         trvBatLocation.MoveNext()
                         If i = arr.Count - 1 Then
-                            If trvBatLocation.FocusedNode.Item("Path") <> dr Then
+                            If trvBatLocation.FocusedNode Is Nothing OrElse trvBatLocation.FocusedNode.Item("Path") <> dr Then
                                 Dim cnode As DevExpress.XtraTreeList.Nodes.TreeListNode = trvBatLocation.FindNodeByFieldValue("Path", dr)
+                                If cnode Is Nothing Then cnode = lastnode
                                 trvBatLocation.FocusedNode = cnode
                             End If
 
@@ -434,6 +436,7 @@ Partial Public Class frmgdpict_scanner
 
                     Else
                         trvBatLocation.FocusedNode = fnode
+                        lastnode = fnode
                     End If
 
 
