@@ -173,6 +173,7 @@ Partial Public Class frmgdpict_scanner
                         imageDataStream.Close()
                         imageDataStream.Dispose()
                         btmp.Dispose()
+                        oGdPictureImaging.ReleaseGdPictureImage(thumbhandle)
 
                         '--- filename update----
                         dr2("FileName") = filename
@@ -277,6 +278,7 @@ Partial Public Class frmgdpict_scanner
             imageDataStream.Close()
             imageDataStream.Dispose()
             btmp.Dispose()
+            oGdPictureImaging.ReleaseGdPictureImage(thumbhandle)
 
             '--- filename update----
             dr2(3) = strCurrentfilename
@@ -394,6 +396,7 @@ Partial Public Class frmgdpict_scanner
                         imageDataStream.Close()
                         imageDataStream.Dispose()
                         btmp.Dispose()
+                        oGdPictureImaging.ReleaseGdPictureImage(thumbhandle)
 
                         '--- filename update----
                         dr2("FileName") = filename
@@ -470,9 +473,9 @@ Partial Public Class frmgdpict_scanner
                 iundocntr = iundocntr + 1
                 ' Counts every remaining row in "Child"; the Select returns each row unchanged, so
                 ' this equals the row count.
-                ipagecnt = dsscan.Tables("Child").AsEnumerable().Select(Function(i)
+                ipagecnt = Math.Max(ipagecnt, dsscan.Tables("Child").AsEnumerable().Select(Function(i)
                                                                             Return i
-                                                                        End Function).Count
+                                                                        End Function).Count)
                 SerialiseDataset()
                 enable_Disable_Import(0)
                 SetBlns()
