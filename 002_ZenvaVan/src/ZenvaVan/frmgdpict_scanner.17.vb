@@ -336,6 +336,8 @@ Partial Public Class frmgdpict_scanner
                 g.FillEllipse(Brushes.White, 1, 1, size - 2, size - 2)
             End If
             GdViewer1.Cursor = CreateCursor(bm, False)
+            g.Dispose()
+            bm.Dispose()
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
@@ -420,7 +422,7 @@ Partial Public Class frmgdpict_scanner
     End Sub
     Private Sub rptbGamma_EditValueChanged(ByVal sender As Object, _
                               ByVal e As System.EventArgs) _
-                              Handles rptbGamma.EditValueChanging
+                              Handles rptbGamma.EditValueChanged
         Try
             If Main_image_id <> 0 Then
                 SetBlns()
@@ -456,6 +458,7 @@ Partial Public Class frmgdpict_scanner
                     ' no preview exists, the page is redisplayed unchanged.
                     Main_image_id = oGdPictureImaging.CreateClonedGdPictureImage(tmp_main_image_id)
                     oGdPictureImaging.ReleaseGdPictureImage(tmp_main_image_id)
+                    tmp_main_image_id = 0
                 End If
                 GdViewer1.DisplayFromGdPictureImage(Main_image_id)
                 ' Each committed adjustment adds one row to dtChanges. The row records the page
@@ -498,6 +501,7 @@ Partial Public Class frmgdpict_scanner
                     End If
                     Main_image_id = oGdPictureImaging.CreateClonedGdPictureImage(tmp_main_image_id)
                     oGdPictureImaging.ReleaseGdPictureImage(tmp_main_image_id)
+                    tmp_main_image_id = 0
                 End If
                 GdViewer1.DisplayFromGdPictureImage(Main_image_id)
                 Dim dr As DataRow = dtChanges.NewRow
@@ -531,6 +535,7 @@ Partial Public Class frmgdpict_scanner
                     End If
                     Main_image_id = oGdPictureImaging.CreateClonedGdPictureImage(tmp_main_image_id)
                     oGdPictureImaging.ReleaseGdPictureImage(tmp_main_image_id)
+                    tmp_main_image_id = 0
                 End If
                 GdViewer1.DisplayFromGdPictureImage(Main_image_id)
                 Dim dr As DataRow = dtChanges.NewRow
