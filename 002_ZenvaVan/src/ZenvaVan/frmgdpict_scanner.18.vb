@@ -36,6 +36,7 @@ Partial Public Class frmgdpict_scanner
                 End If
                 Main_image_id = oGdPictureImaging.CreateClonedGdPictureImage(tmp_main_image_id)
                 oGdPictureImaging.ReleaseGdPictureImage(tmp_main_image_id)
+                tmp_main_image_id = 0
             End If
             GdViewer1.DisplayFromGdPictureImage(Main_image_id)
             Dim drchange As DataRow
@@ -76,6 +77,7 @@ Partial Public Class frmgdpict_scanner
                 End If
                 Main_image_id = oGdPictureImaging.CreateClonedGdPictureImage(tmp_main_image_id)
                 oGdPictureImaging.ReleaseGdPictureImage(tmp_main_image_id)
+                tmp_main_image_id = 0
             End If
             GdViewer1.DisplayFromGdPictureImage(Main_image_id)
             Dim drchange As DataRow
@@ -107,6 +109,7 @@ Partial Public Class frmgdpict_scanner
                 End If
                 Main_image_id = oGdPictureImaging.CreateClonedGdPictureImage(tmp_main_image_id)
                 oGdPictureImaging.ReleaseGdPictureImage(tmp_main_image_id)
+                tmp_main_image_id = 0
             End If
             GdViewer1.DisplayFromGdPictureImage(Main_image_id)
             Dim drchange As DataRow
@@ -159,7 +162,7 @@ Partial Public Class frmgdpict_scanner
                 dtChanges.Rows.Add(drchange)
                 ' Counting the selected PageId values equals the Child row count, so 12 pages give
                 ' 12.
-                ipagecnt = dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count
+                ipagecnt = Math.Max(ipagecnt, dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count)
                 ' Cut changes the batch, so it is logged and saved. Copy leaves the batch as it is
                 ' and does neither.
                 SerialiseDataset()
@@ -193,7 +196,7 @@ Partial Public Class frmgdpict_scanner
             If dsscan.Tables("Master").Rows.Count > 0 Then
                 ' iDocucnt is passed so the viewer knows how many documents the batch holds.
                 dvScan.PerformPasteOperation(iDocucnt)
-                ipagecnt = dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count
+                ipagecnt = Math.Max(ipagecnt, dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count)
                 Dim drchange As DataRow
                 drchange = dtChanges.NewRow
 
@@ -236,7 +239,7 @@ Partial Public Class frmgdpict_scanner
                     blnscanProf = False
                     ' The page count is taken before DeleteSelectedPages, so it holds the count
                     ' from before the delete. Delete Till End counts after its delete.
-                    ipagecnt = dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count
+                    ipagecnt = Math.Max(ipagecnt, dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count)
                     dvScan.DeleteSelectedPages()
                     Dim drchange As DataRow
                     drchange = dtChanges.NewRow
@@ -274,7 +277,7 @@ Partial Public Class frmgdpict_scanner
                     tbtnUndo.Enabled = True
                     blnscanProf = False
                     dvScan.DeletePagesTillEnd()
-                    ipagecnt = dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count
+                    ipagecnt = Math.Max(ipagecnt, dsscan.Tables("Child").AsEnumerable.Select(Function(row) row.Item("PageId")).Count)
 
                     Dim drchange As DataRow
                     drchange = dtChanges.NewRow
