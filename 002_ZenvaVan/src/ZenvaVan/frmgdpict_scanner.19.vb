@@ -124,7 +124,7 @@ Partial Public Class frmgdpict_scanner
                                     ' "Etmpscan4". A dot before position 8 or non-digits there
                                     ' throw, and the Catch below logs it.
                                     ipos = CInt(IO.Path.GetFileName(strfilename).Substring(8, ipos1 - 8)) + 1
-                                    strfilename = String.Format("Etmpscan{0}", ipos)
+                                    strfilename = IO.Path.Combine(IO.Path.GetDirectoryName(strfilename), String.Format("Etmpscan{0}", ipos))
                                 End If
                                 Select Case cmbFileFormat.SelectedIndex
                                     Case 0
@@ -178,6 +178,7 @@ Partial Public Class frmgdpict_scanner
                                 ms.Close()
                                 ms.Dispose()
                                 bmbit1.Dispose()
+                                oGdPictureImaging.ReleaseGdPictureImage(ithumb)
                                 ' Commits the edited row so it is not left marked Modified.
                                 dsscan.Tables("Child").AcceptChanges()
                                 oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
@@ -186,8 +187,11 @@ Partial Public Class frmgdpict_scanner
                                 dr = arr.Item(arr.Count - 1)
                                 Dim dt As EnumerableRowCollection = dsscan.Tables("Child").AsEnumerable()
                                 ld = CInt(dr.Item("DocId"))
-                                ' xr is read afresh from the last selected row on every pass.
-                                xr = CDbl(dr.Item("OrderId"))
+                                ' xr is read from the last selected row on the first insert only;
+                                ' later inserts follow the previously inserted page.
+                                If W = 1 Then
+                                    xr = CDbl(dr.Item("OrderId"))
+                                End If
 
 
                                 ' A new page takes the next free PageId and its own folder named
@@ -195,8 +199,10 @@ Partial Public Class frmgdpict_scanner
                                 ' exists.
                                 tt = dvScan.GetMaxPageId() + 1
                                 ' Rows come back sorted by OrderId, so the first one holds the
-                                ' document's lowest OrderId; the loop stops there.
-                                For Each dww As DataRow In (From r In dt Where CInt(r.Item("DocId")) = ld Order By r.Item("OrderId") Select r)
+                                ' next OrderId after xr in the document; the loop stops there.
+                                ' With no later page, i stays xr + 1.
+                                i = xr + 1
+                                For Each dww As DataRow In (From r In dt Where CInt(r.Item("DocId")) = ld AndAlso CDbl(r.Item("OrderId")) > xr Order By r.Item("OrderId") Select r)
                                     i = CDbl(dww.Item("OrderId"))
                                     Exit For
                                 Next
@@ -250,9 +256,9 @@ Partial Public Class frmgdpict_scanner
                                 drold.Item("PageId") = tt
                                 drold.Item("DocId") = ld
                                 ' OrderId is a Double, so a page can be slotted between two others
-                                ' without renumbering. Here i is the lowest OrderId in the
-                                ' document and xr the last selected page's OrderId; with i = 1 and
-                                ' xr = 4 the new page gets 2.5.
+                                ' without renumbering. Here i is the next OrderId after xr in the
+                                ' document and xr the last selected or inserted page's OrderId;
+                                ' with xr = 4 and i = 5 the new page gets 4.5.
                                 drold.Item("OrderId") = (i + xr) / 2
                                 drold.Item("FileName") = strfilename
                                 ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
@@ -264,6 +270,7 @@ Partial Public Class frmgdpict_scanner
                                 ms.Close()
                                 ms.Dispose()
                                 bmbit1.Dispose()
+                                oGdPictureImaging.ReleaseGdPictureImage(ithumb)
                                 oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
                                 dsscan.Tables("Child").Rows.Add(drold)
                                 dvScan.ViewExpandAll()
@@ -288,8 +295,8 @@ Partial Public Class frmgdpict_scanner
                             dtChanges.Rows.Add(dr)
                             With dsscan.Tables("Child")
                                 ' Counts rows of the whole Child table, across all documents.
-                                ipagecnt = (From r In .AsEnumerable()
-                                                                           Select (r)).Count
+                                ipagecnt = Math.Max(ipagecnt, (From r In .AsEnumerable()
+                                                                           Select (r)).Count)
                             End With
                             SerialiseDataset()
                         End If
@@ -319,6 +326,7 @@ Partial Public Class frmgdpict_scanner
                             Else
                                 ichoice = 3
                             End If
+                            newform.Dispose()
 
                             If ichoice <> 3 Then
                                 blnresponse = True
@@ -501,7 +509,7 @@ Partial Public Class frmgdpict_scanner
                                 Dim ipos, ipos1 As Integer
                                 ipos1 = IO.Path.GetFileName(strfilename).IndexOf(".")
                                 ipos = CInt(IO.Path.GetFileName(strfilename).Substring(8, ipos1 - 8)) + 1
-                                strfilename = String.Format("Etmpscan{0}", ipos)
+                                strfilename = IO.Path.Combine(IO.Path.GetDirectoryName(strfilename), String.Format("Etmpscan{0}", ipos))
                             End If
                             Select Case cmbFileFormat.SelectedIndex
                                 Case 0
@@ -550,6 +558,7 @@ Partial Public Class frmgdpict_scanner
                             ms.Close()
                             ms.Dispose()
                             bmbit1.Dispose()
+                            oGdPictureImaging.ReleaseGdPictureImage(ithumb)
                             dsscan.Tables("Child").AcceptChanges()
                             oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
                             W = W + 1
@@ -566,6 +575,8 @@ Partial Public Class frmgdpict_scanner
                             dtChanges.Rows.Add(dr)
                             SerialiseDataset()
 
+                        Else
+                            oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
                         End If
                         If CInt(oGdPictureImaging.TwainGetState()) <= 5 Then
 
@@ -584,6 +595,7 @@ Partial Public Class frmgdpict_scanner
                             Else
                                 ichoice = 3
                             End If
+                            newform.Dispose()
 
                             If ichoice <> 3 Then
                                 blnresponse = True
