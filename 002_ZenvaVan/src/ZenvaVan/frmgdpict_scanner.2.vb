@@ -154,7 +154,7 @@ Partial Public Class frmgdpict_scanner
 
             handle = CreateIconIndirect(ptr)
 
-            DestroyIcon(ptr)
+            Marshal.FreeHGlobal(ptr)
             ' The bitmaps are deleted only after CreateIconIndirect has built the icon from them.
             DeleteObject(info.hbmMask)
             DeleteObject(info.hbmColor)
