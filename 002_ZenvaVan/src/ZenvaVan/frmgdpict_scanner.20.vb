@@ -122,9 +122,11 @@ Partial Public Class frmgdpict_scanner
                             ' "Etmpscan0" cannot collide between pages.
                             Dim iPageid As Integer = dvScan.GetMaxPageId + 1
 
-                            ' Starts from the highest OrderId in the document; only the first row
-                            ' of the descending query is used.
-                            For Each dr In (From r In dtSub Where r.Field(Of Integer)("DocId") = docid Order By r.Field(Of Double)("OrderId") Descending Select r)
+                            ' Starts from the next OrderId after the anchor in the document; only
+                            ' the first row of the ascending query is used. With no later page,
+                            ' the bound is set so the midpoint falls one past the anchor.
+                            pageafterneworder = orderid1 + 2
+                            For Each dr In (From r In dtSub Where r.Field(Of Integer)("DocId") = docid AndAlso r.Field(Of Double)("OrderId") > orderid1 Order By r.Field(Of Double)("OrderId") Ascending Select r)
                                 pageafterneworder = dr("OrderId")
                                 Exit For
                             Next
@@ -169,7 +171,7 @@ Partial Public Class frmgdpict_scanner
                             drpageAft("PageId") = iPageid
                             drpageAft("DocId") = docid
                             ' Midpoint between the anchor and the current upper bound. With an
-                            ' anchor of 2 and a highest order of 5, this page gets 3.5.
+                            ' anchor of 2 and a next order of 5, this page gets 3.5.
                             drpageAft("OrderId") = (orderid1 + pageafterneworder) / 2
                             drpageAft("FileName") = strfilename
                             ' Thumbnail of picwd by picht, stored as PNG bytes in the "img"
@@ -184,13 +186,13 @@ Partial Public Class frmgdpict_scanner
                             imgbt.Dispose()
                             oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
                             dsscan.Tables("Child").Rows.Add(drpageAft)
-                            ' The upper bound moves to the order just used, so the next page gets
-                            ' the midpoint again. Following the example above, the next page gets
-                            ' 2.75.
-                            pageafterneworder = (orderid1 + pageafterneworder) / 2
+                            ' The anchor moves to the page just added, so the next page goes
+                            ' right after it. Following the example above, the next page gets
+                            ' 4.25.
+                            lstMVPInfo(lstMVPInfo.Count - 1) = drpageAft
                             itag = itag + 1
                             dvScan.ViewExpandAll()
-                            oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
+                            oGdPictureImaging.ReleaseGdPictureImage(imgbtid)
                             ' One change row per page, all under the same PKID, with the dataset
                             ' file name the undo will refer to.
                             drRow = dtChanges.NewRow
@@ -213,8 +215,8 @@ Partial Public Class frmgdpict_scanner
                             Dim iPageid As Integer = dvScan.GetMaxPageId + 1
                             ' One past the current last page. Since the new row is added before
                             ' the next pass, each later page lands after the previous one. A
-                            ' document with no pages makes Max throw, and the outer Catch logs it.
-                            pageafterneworder = dtSub.Where(Function(r) (r.Field(Of Integer)("DocId")) = docid).Select(Function(r) r.Field(Of Double)("OrderId")).Max + 1
+                            ' document with no pages gets its first page at order 1.
+                            pageafterneworder = dtSub.Where(Function(r) (r.Field(Of Integer)("DocId")) = docid).Select(Function(r) r.Field(Of Double)("OrderId")).DefaultIfEmpty(0).Max + 1
                             strfilename = "Etmpscan0"
                             System.IO.Directory.CreateDirectory(strScanFolderName & iPageid)
                             strfilename = strScanFolderName & iPageid & "\" & strfilename
@@ -265,7 +267,7 @@ Partial Public Class frmgdpict_scanner
                             dsscan.Tables("Child").Rows.Add(drpage)
                             itag = itag + 1
                             dvScan.ViewExpandAll()
-                            oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
+                            oGdPictureImaging.ReleaseGdPictureImage(imgbtid)
                             itag = itag + 1
                             drRow = dtChanges.NewRow
                             drRow("PKID") = pkChangeid
@@ -303,6 +305,7 @@ Partial Public Class frmgdpict_scanner
                             Else
                                 ibtn = 3
                             End If
+                            objdialogscan.Dispose()
                             If ibtn <> 3 Then
                                 blnresponse = True
 
@@ -370,7 +373,7 @@ Partial Public Class frmgdpict_scanner
                     End If
                 Loop While blnresponse
                 ' This counts rows across every document in "Child", not only the one changed.
-                ipagecnt = dsscan.Tables("Child").AsEnumerable.Select(Function(r) r.Item("OrderId")).Count
+                ipagecnt = Math.Max(ipagecnt, dsscan.Tables("Child").AsEnumerable.Select(Function(r) r.Item("OrderId")).Count)
                 ' The dataset is written once, after all pages are in.
                 SerialiseDataset()
             End If
