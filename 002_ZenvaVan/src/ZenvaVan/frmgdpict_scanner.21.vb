@@ -504,6 +504,7 @@ Partial Public Class frmgdpict_scanner
                             iAction = 3
 
                         End If
+                        frmDigDlgScan.Dispose()
 
                         If iAction <> 3 Then
                             blnresponse = True
@@ -678,8 +679,9 @@ Partial Public Class frmgdpict_scanner
             If strpgarr.Count > 0 Then
                 dvScan.DeletePages(strpgarr)
 
-                ' The page count is rebuilt from the remaining Child rows after deletion.
-                ipagecnt = (From row In dsscan.Tables("Child") Select row).Count
+                ' The page count never drops below its current value after deletion, so folder
+                ' numbers still used by remaining pages are not handed out again.
+                ipagecnt = Math.Max(ipagecnt, (From row In dsscan.Tables("Child") Select row).Count)
                 If _pkCounterChanges <> pkChangeid Then
 
                     SerialiseDataset()
@@ -752,7 +754,7 @@ Partial Public Class frmgdpict_scanner
                                 strBatFlLoc = trvBatLocation.FocusedNode("Path")
                             End If
                             blnupdating = True
-                            profpropbat.setFiledetailsprofiledata(dr("DocId"), txtBatName.Text, strBatFlLoc, lkpBatSection.EditValue.ToString, txtBatDesc.EditValue.ToString, "", ProfileProperties.OCRProf.NotdoOCRImport)
+                            profpropbat.setFiledetailsprofiledata(dr("DocId"), txtBatName.Text, strBatFlLoc, Convert.ToString(lkpBatSection.EditValue), Convert.ToString(txtBatDesc.EditValue), "", ProfileProperties.OCRProf.NotdoOCRImport)
                             blnupdating = False
 
                         End If
