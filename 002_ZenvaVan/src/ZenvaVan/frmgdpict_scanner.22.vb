@@ -132,6 +132,7 @@ Partial Public Class frmgdpict_scanner
             ' only to the documents selected in the viewer.
             If btnApplyToAll.Text.Trim() = "Apply to All Files" Then
                 For Each lm As DataRow In dsscan.Tables("Master").Rows
+                    mdocid = Nothing
                     ' Each document keeps its own file name: the first FileDetails "Value" whose
                     ' "Val" equals the DocId is reused. Only folder, section and description are
                     ' overwritten.
@@ -144,6 +145,7 @@ Partial Public Class frmgdpict_scanner
                 Next
             Else
                 For Each lm As DataRow In dvScan.GetSelectedDocInfo
+                    mdocid = Nothing
                     Dim qrflnm = From lk In profpropbat.dsFl_Prof.Tables("FileDetails") Where lk.Field(Of String)("Val") = lm("DocId") Select lk.Field(Of String)("Value")
                     For Each st As String In qrflnm
                         mdocid = st
@@ -290,6 +292,8 @@ Partial Public Class frmgdpict_scanner
             If show_error = True Then
                 MessageBox.Show(ex.ToString())
             End If
+        Finally
+            If frmOpVault IsNot Nothing Then frmOpVault.Dispose()
         End Try
 
     End Sub
