@@ -258,7 +258,7 @@ Partial Public Class frmgdpict_scanner
                             iundocntr -= 1
                             trow.Item(4) = 1
                             iPKID = trow("PKID")
-                            If trow.Item("PKID") IsNot DBNull.Value Then
+                            If trow.Item(6) IsNot DBNull.Value Then
                                 iCurrtentPageID = trow.Item(6)
                             End If
                             strCurrentfilename = trow.Item(5).ToString
@@ -293,6 +293,7 @@ Partial Public Class frmgdpict_scanner
                                             ms.Close()
                                             ms.Dispose()
                                             bmp.Dispose()
+                                            oGdPictureImaging.ReleaseGdPictureImage(img_id)
                                         End If
                                     End If
                                 End If
@@ -300,7 +301,7 @@ Partial Public Class frmgdpict_scanner
                                 dvScan.SetPageFocus(ExtraFRow.Item("DocId"), ExtraFRow.Item("PageId"))
 
                             Else
-                                Dim strSelectedFile As String
+                                Dim strSelectedFile As String = Nothing
                                 ' The first change row has nothing older to return to, so the base
                                 ' snapshot is reloaded and undo is switched off.
                                 If rowcntr = 0 Then
@@ -364,6 +365,7 @@ Partial Public Class frmgdpict_scanner
                                             ms.Close()
                                             ms.Dispose()
                                             bmp.Dispose()
+                                            oGdPictureImaging.ReleaseGdPictureImage(img_id)
                                         End If
                                     End If
                                 End If
@@ -384,11 +386,11 @@ Partial Public Class frmgdpict_scanner
                             tbtnThumbnail.Checked = True
                             trow.Item(4) = 1
                             iPKID = trow("PKID")
-                            If trow.Item("PKID") IsNot DBNull.Value Then
+                            If trow.Item(6) IsNot DBNull.Value Then
                                 iCurrtentPageID = trow.Item(6)
                             End If
                             strCurrentfilename = trow.Item(5).ToString
-                            Dim strSelectedFile As String
+                            Dim strSelectedFile As String = Nothing
                             If rowcntr = 0 Then
                                 strSelectedFile = "Scannerxml_0.xml"
                                 tbtnUndo.Enabled = False
@@ -566,6 +568,7 @@ Partial Public Class frmgdpict_scanner
         Try
             If ilkpUnDo <> -1 Then
                 Call Undo_LKP()
+                ilkpUnDo = -1
             End If
 
         Catch ex As Exception
@@ -581,6 +584,7 @@ Partial Public Class frmgdpict_scanner
                 ilkpUnDo = gvUndo.GetRowCellValue(gvUndo.FocusedRowHandle, "PKID")
                 If ilkpUnDo <> -1 Then
                     Call Undo_LKP()
+                    ilkpUnDo = -1
                 End If
             End If
         Catch ex As Exception
