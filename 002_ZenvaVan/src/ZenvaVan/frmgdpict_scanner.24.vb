@@ -431,7 +431,7 @@ Partial Public Class frmgdpict_scanner
 
             SetBlns()
             ' Set after SetBlns, so its value here does not depend on what SetBlns does.
-            blnselectionerase = True
+            blnerase = True
 
             GdViewer1.Cursor = defaultcursor
             GdViewer1.MouseMode = GdPicture.ViewerMouseMode.MouseModeAreaSelection
