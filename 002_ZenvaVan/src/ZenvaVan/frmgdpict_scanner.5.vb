@@ -101,6 +101,7 @@ Partial Class frmgdpict_scanner
                                 Else
                                     iresponse = 3
                                 End If
+                                frm.Dispose()
                                 If iresponse <> 3 Then
                                     blnresponse = True
                                     ' A reverse pass sets ireverse to 1. Any other continuation
@@ -158,10 +159,12 @@ Partial Class frmgdpict_scanner
                                 blnresponse = True
                             End If
                         End If
+                        oGdPictureImaging.ReleaseGdPictureImage(m_imageid)
                     Else
-                        ' An image ID of 0 means acquisition failed. blnresponse is left as it
-                        ' was, so the loop may repeat after the message.
+                        ' An image ID of 0 means acquisition failed. The loop ends after the
+                        ' message.
                         XtraMessageBox.Show(Message("A35"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        blnresponse = False
                     End If
                 Loop While blnresponse = True
             End If
@@ -182,13 +185,12 @@ Partial Class frmgdpict_scanner
             Dim objSerializer As New System.Xml.Serialization.XmlSerializer(dsscan.GetType())
             objReader = New System.IO.StreamReader(strXmlPath)
             dsscan = CType(objSerializer.Deserialize(objReader), DataSet)
-            ' The reader is closed before the folder below is deleted, because an open file inside
-            ' it would block the delete.
+            ' The reader is closed before the folder below is deleted.
             objReader.Close()
             dscounter = 0
             dvScan.ViewExpandAll()
-            If System.IO.Directory.Exists(strScanFolderName) Then
-                System.IO.Directory.Delete(strScanFolderName, True)
+            If System.IO.Directory.Exists(strScanFolderName + "\Scanner_sample") Then
+                System.IO.Directory.Delete(strScanFolderName + "\Scanner_sample", True)
             End If
             System.IO.Directory.Move(strScanFolderName + "\Scanner_sample1", strScanFolderName + "\Scanner_sample")
         Catch ex As Exception
