@@ -191,8 +191,8 @@ Partial Public Class frmgdpict_scanner
                             End If
                             ' intCurrentPg counts pages saved into the current document. At 0 no
                             ' split is made, so the very first page cannot open a second document.
-                            If intCurrentPg <> 0 Then
-                                If blBlank Then
+                            If blBlank Then
+                                If intCurrentPg <> 0 Then
                                     If blncustomname = False Then
                                         strDocName = setdefaultFileName()
                                     Else
@@ -210,8 +210,9 @@ Partial Public Class frmgdpict_scanner
                                         s_fld_id = trvBatLocation.FocusedNode("Path")
                                     End If
                                     profpropbat.setFiledetailsprofiledata(iDocucnt.ToString, strDocName, s_fld_id, section, txtBatDesc.EditValue, "", ProfileProperties.OCRProf.NotdoOCRImport)
-                                    blFirstBlank = False : blSecondBlank = False : blBlank = False
+                                    intCurrentPg = 0
                                 End If
+                                blFirstBlank = False : blSecondBlank = False : blBlank = False
                             End If
                         ElseIf blBarcode Then
                             ' A new document starts on ipagecnt values 1, intPgCount+1,
@@ -351,7 +352,9 @@ Partial Public Class frmgdpict_scanner
                             var2.Item(3) = strScanFolderName & var
 
                             Dim iThumb As Integer = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                            Dim picBmp As New Bitmap(CType(oGdPictureImaging.GetBitmapFromGdPictureImage(iThumb), System.Drawing.Image))
+                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(iThumb)
+                            Dim picBmp As New Bitmap(srcBmp)
+                            srcBmp.Dispose()
                             Dim ms As New IO.MemoryStream
                             picBmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                             var2.Item(4) = ms.GetBuffer
@@ -364,7 +367,6 @@ Partial Public Class frmgdpict_scanner
                             oGdPictureImaging.ReleaseGdPictureImage(iThumb)
                             dvScan.ViewExpandAll()
                             MainModule.OptimizeMemory()
-                            oGdPictureImaging.ReleaseGdPictureImage(iThumb)
                         ElseIf chkSkpBlnkPg.Checked AndAlso oGdPictureImaging.IsBlank(m_imageid, spnBlnkPg.Value) Then
                             tbstBlbkPg.Visibility = BarItemVisibility.Always
                         End If
@@ -400,6 +402,7 @@ Partial Public Class frmgdpict_scanner
                         Else
                             choice = 3
                         End If
+                        objrdr.Dispose()
                         If choice <> 3 Then
                             blnresponse = True
                             If choice = 2 Then
@@ -540,7 +543,7 @@ Partial Public Class frmgdpict_scanner
             tbtnDeletetillend.Enabled = False
             tbtnDeleteDoc.Enabled = False
             tbtnDelblnkpg.Enabled = False
-            If rdgScanner.SelectedIndex = 0 Then ' if files are splitted Batch file format then only user can experience rest of the functions.
+            If rdgScanner.SelectedIndex = 1 Then ' if files are splitted Batch file format then only user can experience rest of the functions.
                 poptbtnSplit.Enabled = False
             End If
             tbtnDeleteBlnkPg.Enabled = False
