@@ -273,6 +273,7 @@ Partial Public Class frmgdpict_scanner
                             Else
                                 action = 3
                             End If
+                            frmdialogscn.Dispose()
 
                             If action <> 3 Then
                                 blnresponse = True
@@ -375,9 +376,10 @@ Partial Public Class frmgdpict_scanner
                     End If
                 Loop While blnresponse
 
-                ' The reverse state is cleared for the next call. ipagecnt is not reset here, so
-                ' later scans keep counting from it.
+                ' The reverse state is cleared for the next call. ipagecnt is not reset here and
+                ' takes in the reverse count, so later scans keep counting after every file used.
                 ireverse = 0
+                ipagecnt += iRvrsPgCnt
                 iRvrsPgCnt = 0
             Else
                 XtraMessageBox.Show(Message("A35"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -413,9 +415,11 @@ Partial Public Class frmgdpict_scanner
                 If Not m_imageThumb = 0 Then
 
                     ' The thumbnail is copied into a new Bitmap before its GdPicture image is
-                    ' released on the next line, so the returned bitmap does not depend on the
+                    ' released below, so the returned bitmap does not depend on the
                     ' released image.
-                    Dim img As Bitmap = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(m_imageThumb))
+                    Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(m_imageThumb)
+                    Dim img As Bitmap = New Bitmap(srcBmp)
+                    srcBmp.Dispose()
                     oGdPictureImaging.ReleaseGdPictureImage(m_imageThumb)
                     Return img
                 Else
