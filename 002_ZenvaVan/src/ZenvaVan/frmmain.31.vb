@@ -40,10 +40,10 @@ Partial Public Class frmMain
         Dim getvalue As Integer
         Dim Value1 As Integer
         Dim Value2 As Integer
+        ' Exit Sub here returns before Try, so Finally does not run and the flag set by the
+        ' switch in progress is left as it is.
+        If blnStartThumbnail = True Then Exit Sub
         Try
-            ' Exit Sub here still passes through Finally. blnClickOnGridTemp is still False at
-            ' that point, so no selection is restored.
-            If blnStartThumbnail = True Then Exit Sub
             ' Selected row handles are read before any view switch so the Finally block can
             ' reapply them to whichever view ends up active.
             temps = gvActiveView.GetSelectedRows
@@ -86,6 +86,7 @@ Partial Public Class frmMain
                     Else
                         'previous
                         blnthumbnail = False
+                        objMain.mnuPrint.Enabled = True
                         objMain.tbtnthumbnails.Glyph = objMain.imglstcardview.Images(3)
                         objMain.tbtnthumbnails.Caption = "Thumbnails"
                         objMain.tbtnthumbnails.Hint = "Thumbnail View"
@@ -109,6 +110,9 @@ Partial Public Class frmMain
                     objMain.tbtnthumbnails.Caption = "Thumbnails"
                     objMain.tbtnthumbnails.Hint = "Thumbnail View"
                     objMain.mnuThumbnails.Caption = "Thumbnails"
+                    Do While tcmain.SelectedTabPage.Controls(0).Controls.Count > 0
+                        tcmain.SelectedTabPage.Controls(0).Controls(0).Dispose()
+                    Loop
                     tcmain.SelectedTabPage.Controls(0).Controls.Clear()
                     tcmain.SelectedTabPage.Controls(0).Dispose()
                     ' Disposing a control removes it from its parent's collection, so Controls(0)
