@@ -58,10 +58,9 @@ Partial Public Class frmMain
                     ' Removals are committed before the new rows are built from the parent's rows.
                     ProfPropWF.dsFl_Prof.Tables("Properties").AcceptChanges()
                     ' The source rows belong to the parent directory, and single quotes are
-                    ' doubled for the filter. With no wildcard characters in the path, LIKE works
-                    ' as an equality test. Example: for C:\A\B the rows copied are those whose
-                    ' DOCID is C:\A.
-                    Dim rows() As DataRow = ProfPropWF.dsFl_Prof.Tables("Properties").Select("DOCID like '" & GetDirectoryName(Replace(aryFi(z).FullName, "'", "''")) & "'")
+                    ' doubled for the filter. The filter is an exact equality test. Example: for
+                    ' C:\A\B the rows copied are those whose DOCID is C:\A.
+                    Dim rows() As DataRow = ProfPropWF.dsFl_Prof.Tables("Properties").Select("DOCID = '" & GetDirectoryName(Replace(aryFi(z).FullName, "'", "''")) & "'")
                     For Each rowsele As DataRow In rows
 
                         Dim drnew As DataRow = ProfPropWF.dsFl_Prof.Tables("Properties").NewRow
@@ -131,7 +130,7 @@ Partial Public Class frmMain
                     End If
 
                     ProfPropWF.dsFl_Prof.Tables("Properties").AcceptChanges()
-                    Dim rows() As DataRow = ProfPropWF.dsFl_Prof.Tables("Properties").Select("DOCID like '" & GetDirectoryName(Replace(aryfile_fl(z).FullName, "'", "''")) & "'")
+                    Dim rows() As DataRow = ProfPropWF.dsFl_Prof.Tables("Properties").Select("DOCID = '" & GetDirectoryName(Replace(aryfile_fl(z).FullName, "'", "''")) & "'")
                     For Each rowsele As DataRow In rows
 
                         Dim drnew As DataRow = ProfPropWF.dsFl_Prof.Tables("Properties").NewRow
