@@ -14,6 +14,7 @@ Public Class frmpdfFind
     ''' reset to 1 whenever the search moves on to the next page.
     ''' </summary>
     Private Occurrence As Integer = 1
+    Private strLastFind As String
 
 #Region "Form Events"
 
@@ -66,6 +67,8 @@ Public Class frmpdfFind
             If blnFromViewer Then
                 ' This clears the previous highlight so only the current match stays marked.
                 frmobjPrev.GdViewer1.RemoveAllRegions()
+                If strLastFind <> mruFind.EditValue.Trim Then Occurrence = 1
+                strLastFind = mruFind.EditValue.Trim
                 Found = False
                 While Found = False
                     blnfoundstr = frmobjPrev.GdViewer1.PdfSearchText(mruFind.EditValue.trim, Occurrence, chkCase.Checked)
@@ -90,7 +93,13 @@ Public Class frmpdfFind
                         If blnfoundstr Then Exit While
                         Occurrence = 1
                         ' The search stops on the last page and never wraps back to page 1.
-                        If frmobjPrev.GdViewer1.CurrentPage = frmobjPrev.GdViewer1.PageCount Then Exit While
+                        If frmobjPrev.GdViewer1.CurrentPage = frmobjPrev.GdViewer1.PageCount Then
+                            If frmobjPrev.GdViewer1.LockViewer Then
+                                frmobjPrev.GdViewer1.LockViewer = False
+                                frmobjPrev.GdViewer1.DisplayPage(frmobjPrev.GdViewer1.CurrentPage)
+                            End If
+                            Exit While
+                        End If
                         frmobjPrev.GdViewer1.LockViewer = True
                         frmobjPrev.GdViewer1.DisplayPage(frmobjPrev.GdViewer1.CurrentPage + 1)
                         Continue While
