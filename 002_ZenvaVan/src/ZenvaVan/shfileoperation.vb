@@ -74,9 +74,8 @@ Public Class SHFileOperation
             ShFile.pTo = vbNullChar
             ' Sends files to the recycle bin rather than erasing them.
             ShFile.fFlags = FO_Func.FOF_ALLOWUNDO
-            SHFileOperation(ShFile)
-            ' True only means no exception occurred; the shell's return code is not read.
-            Return True
+            ' True only when the shell reports success.
+            Return SHFileOperation(ShFile) = 0
         Catch ex As Exception
             If show_error Then MsgBox(ex.ToString)
             Return False
