@@ -202,6 +202,7 @@ Partial Public Class frmImport
                     ' "\\". Below it, the list shows the "\\" entries that follow the focused name
                     ' in gridList.
                     If Me.trvDir.FocusedNode.GetDisplayText(0) <> "Microsoft Windows Network" Then
+                        Me.lvdrfl.SelectedItems.Clear()
                         micronet(gridList, False)
                         Me.trvDir.DeleteNode(dNode)
                         nidx = GetIconIDX("MN", "")
@@ -278,7 +279,7 @@ Partial Public Class frmImport
                 For i = 0 To Me.lvdrfl.SelectedItems.Count - 1
                     ' Both flags are cleared on first use, so any later selected item in the same
                     ' pass takes the plain Tag branch.
-                    If blnNewFolderCreated = True And blnEditLable = False And strNewFolderName = Me.lvdrfl.SelectedItems.Item(0).Tag.ToString Then
+                    If blnNewFolderCreated = True And blnEditLable = False And strNewFolderName = Me.lvdrfl.SelectedItems.Item(i).Tag.ToString Then
                         blnNewFolderCreated = False
                         strDir = strdrname + Me.lvdrfl.SelectedItems.Item(i).Tag.ToString
                     ElseIf blnEditLable = True Then
@@ -439,19 +440,22 @@ Partial Public Class frmImport
             OptimizeMemory()
         End Try
     End Sub
+    Private Declare Function DestroyIconHandle Lib "user32.dll" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub myDocument()
         Try
             Dim uFlags As Integer
             Dim fInfo As SHFILEINFO
             Dim pidlMyDocument As IntPtr      'Pidl for my document
-            ' The pidl stays IntPtr.Zero, and Marshal.FreeCoTaskMem ignores a zero pointer.
-            pidlMyDocument = IntPtr.Zero 'Setting pidl of Mydocument root
+            ' The pidl is released below with the COM task allocator.
+            SHGetSpecialFolderLocation(1, 5, pidlMyDocument) 'Getting pidl of Mydocument root
             'Getting the icon of '"My Documents" 
             uFlags = &H4709
             SHGetFileInfo(pidlMyDocument, 0, fInfo, Marshal.SizeOf(fInfo), uFlags)
             ' Each icon is appended to imgMainList, so its index depends on the order of these
             ' calls.
             imgMainList.Images.Add(System.Drawing.Icon.FromHandle(fInfo.hIcon))
+            DestroyIconHandle(fInfo.hIcon)
 
             Marshal.FreeCoTaskMem(pidlMyDocument)
         Catch ex As Exception
@@ -473,6 +477,7 @@ Partial Public Class frmImport
             uFlags = &H4709
             SHGetFileInfo(pidlMyComputer, 0, fInfo, Marshal.SizeOf(fInfo), uFlags)
             imgMainList.Images.Add(System.Drawing.Icon.FromHandle(fInfo.hIcon))
+            DestroyIconHandle(fInfo.hIcon)
             ' The pidl from SHGetSpecialFolderLocation is released with the COM task allocator.
             Marshal.FreeCoTaskMem(pidlMyComputer)
         Catch ex As Exception
@@ -556,7 +561,7 @@ Partial Public Class frmImport
             For Each folder As String In dirArr
                 Dim fd As New System.Windows.Forms.ListViewItem(folder.Substring(folder.LastIndexOf("\") + 1))
                 fd.Tag = folder
-                fd.SubItems.Add("") : fd.SubItems.Add("File Folder") : fd.SubItems.Add(IO.Directory.GetCreationTime(folder).ToString)
+                fd.SubItems.Add("") : fd.SubItems.Add("File Folder") : fd.SubItems.Add(IO.Directory.GetLastWriteTime(folder).ToString)
                 fd.ImageIndex = nidx
                 Me.lvdrfl.Items.Add(fd)
             Next
@@ -582,16 +587,16 @@ Partial Public Class frmImport
 
                     fd.SubItems.Add(psize.ToString & " KB")
 
-                    If file.LastIndexOf(".") <> -1 Then
+                    If strfile.LastIndexOf(".") <> -1 Then
                         ' The extension passed on keeps its leading dot, e.g. ".txt".
-                        strFileType = GetExtensionInfo(file.Substring(file.LastIndexOf(".")))
+                        strFileType = GetExtensionInfo(strfile.Substring(strfile.LastIndexOf(".")))
                         fd.SubItems.Add(strFileType)
                     Else
                         fd.SubItems.Add("File")
                     End If
 
 
-                    fd.SubItems.Add(finfo.CreationTime.ToString)
+                    fd.SubItems.Add(finfo.LastWriteTime.ToString)
                     FillIconItem(fd, finfo.FullName)
                     Me.lvdrfl.Items.Add(fd)
 
