@@ -250,7 +250,12 @@ Public Class clsEntireNetwork
                     'listing the folders that are shared under the server
                     If InStr(STRnodes, "\\", CompareMethod.Text) Then
 
+                        Netres.lpRemoteName = STRnodes
                         EnumerateServers(ResourceScope.RESOURCE_GLOBALNET, ResourceType.RESOURCETYPE_DISK, ResourceDisplayType.RESOURCEDISPLAYTYPE_SERVER, ResourceUsage.RESOURCEUSAGE_ALL, Netres)
+                        If blnGrid Then
+                            EntireNetwork = aList
+                            Exit Function
+                        End If
 
                         Dim strSharepath As String
                         For Each strSharepath In aList
