@@ -200,6 +200,11 @@ Public Class clsOpenDialog
             If Show_Error = True Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If frmImport IsNot Nothing Then
+                frmImport.Dispose()
+                frmImport = Nothing
+            End If
         End Try
     End Function
 
