@@ -16,11 +16,11 @@ Partial Public Class frmImport
             ' The icon combo and IconArrayMain get one entry per image, so position i in each
             ' lines up with image i in imgMainList. With 20 images, this call plus 19 loop passes
             ' give 20 entries. The empty string keys never match a real extension.
-            iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", imgMainList.Images.Count - 1, imgMainList.Images.Count - 1)})
+            iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", 0, 0)})
             IconArrayMain.Add("")
 
             For i = 0 To imgMainList.Images.Count - 2
-                iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", imgMainList.Images.Count - 1, imgMainList.Images.Count - 1)})
+                iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", i + 1, i + 1)})
                 IconArrayMain.Add("")
             Next
 
@@ -229,7 +229,7 @@ Partial Public Class frmImport
             ' extension.
             If strext.ToLower = ".exe" Or strext.ToLower = ".ico" Then
                 nidx = IconArrayMain.IndexOf(filename)
-            ElseIf strext = ".lnk" Then
+            ElseIf strext.ToLower = ".lnk" Then
                 nidx = IconArrayMain.IndexOf(filename)
             Else
                 nidx = IconArrayMain.IndexOf(strext)
