@@ -10,6 +10,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports System.Collections
 Imports System.Math
+Imports System.Text.RegularExpressions
 
 Partial Public Class frmImport
     Inherits DevExpress.XtraEditors.XtraForm
@@ -114,6 +115,7 @@ Partial Public Class frmImport
                     ' Only the node labelled "Microsoft Windows Network" passes True to micronet.
                     ' Every other MWN node passes False, and both use icon 16.
                     If Not trvDir.FocusedNode.GetDisplayText(0) = "Microsoft Windows Network" Then
+                        lvdrfl.SelectedItems.Clear()
                         micronet(gridList, False)
                         setimage(trvDir.FocusedNode.GetDisplayText(0), 16)
                         If trvDir.FocusedNode.HasChildren Then
@@ -262,9 +264,9 @@ Partial Public Class frmImport
             If StrFilterExt.Substring(StrFilterExt.LastIndexOf(".") + 1).ToLower = "*" Then
                 stext = "*"
             End If
-            ' This is a substring test on the filter text. With "*.bmp,*.jpg", the extension "jpg"
-            ' passes and "png" does not.
-            If InStr(StrFilterExt.ToLower, stext.ToLower) > 0 Then
+            ' The extension must appear whole after a "*." in the filter text. With "*.bmp,*.jpg",
+            ' the extension "jpg" passes and "png" or "jp" does not.
+            If stext = "*" OrElse Regex.IsMatch(StrFilterExt.ToLower, "\*\." & Regex.Escape(stext.ToLower) & "(?![a-z0-9_])") Then
                 FilterExtension = True
             Else
                 FilterExtension = False
@@ -470,7 +472,7 @@ Partial Public Class frmImport
                     If arrSelectedItems Is Nothing Then
                         arrSelectedItems = New ArrayList
                     End If
-                    arrSelectedItems.Add(lvdrfl.SelectedItems(0).Index)
+                    arrSelectedItems.Add(ItemNo)
                     Exit Sub
                 End If
             End If
@@ -488,8 +490,8 @@ Partial Public Class frmImport
                 If ItemNo > 0 Then
                     lvdrfl.Items(ItemNo).Selected = False
                     lvdrfl.Items(ItemNo).BackColor = Color.White
+                    Exit Sub
                 End If
-                Exit Sub
             End If
             If lvdrfl.SelectedItems.Count > 0 Then
                 btnOk.Enabled = True
