@@ -44,7 +44,7 @@ Partial Public Class frmImport
                     lvidir.Tag = strChilddirs
                     lvidir.SubItems.Add("")
                     lvidir.SubItems.Add("File Folder")
-                    lvidir.SubItems.Add(Directory.GetCreationTime(strChilddirs).ToString)
+                    lvidir.SubItems.Add(Directory.GetLastWriteTime(strChilddirs).ToString)
                     lvdrfl.Items.Add(lvidir)
                 End If
             Next
@@ -67,13 +67,13 @@ Partial Public Class frmImport
                             iSize = 1
                         End If
                         lvifles.SubItems.Add(iSize.ToString + " KB")
-                        If InStr(strFile, ".") > 0 Then
-                            strFileExt = GetExtensionInfo(strFile.Substring(strFile.LastIndexOf(".")))
+                        If InStr(strFilea, ".") > 0 Then
+                            strFileExt = GetExtensionInfo(strFilea.Substring(strFilea.LastIndexOf(".")))
                             lvifles.SubItems.Add(strFileExt)
                         Else
                             lvifles.SubItems.Add("File")
                         End If
-                        lvifles.SubItems.Add(info.CreationTime.ToString)
+                        lvifles.SubItems.Add(info.LastWriteTime.ToString)
                         FillIconItem(lvifles, info.FullName)
                         lvdrfl.Items.Add(lvifles)
                     End If
@@ -195,6 +195,7 @@ Partial Public Class frmImport
                 lvifles.SubItems.Add(strfiles)
                 lvdrfl.Items.Add(lvifles)
             Next
+            CreateColumnHeaders("EN")
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then
@@ -504,7 +505,7 @@ Partial Public Class frmImport
                                         Exit Sub
                                     End If
                                 Next
-                                nidx = GetIconIDX("DR", "")
+                                nidx = GetIconIDX("FD", "")
                                 setimage(strdfid, nidx)
                                 Childfolder(strnamepath)
                             Else
