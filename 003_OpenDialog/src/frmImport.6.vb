@@ -222,10 +222,10 @@ Partial Public Class frmImport
                 Directory.CreateDirectory(strdrname & strnew)
                 If lvdrfl.Items.Item(0).Selected = False Then
                     lvdrfl.Items.Item(0).Selected = True
-                    lvdrfl.SelectedItems(0).Tag = strdrname & strnew
+                    lvdrfl.Items(e.Item).Tag = strdrname & strnew
                     lvdrfl.Items.Item(0).Selected = False
                 Else
-                    lvdrfl.SelectedItems(0).Tag = strdrname & strnew
+                    lvdrfl.Items(e.Item).Tag = strdrname & strnew
                 End If
                 lvdrfl.LabelEdit = False
                 blnDelPress = True
@@ -261,7 +261,7 @@ Partial Public Class frmImport
             End If
             strdrname = strdrname.Substring(0, strdrname.LastIndexOf("\") + 1)
             Directory.CreateDirectory(strdrname & StrLabel)
-            lvdrfl.SelectedItems(0).Tag = strdrname & StrLabel
+            lvdrfl.Items(e.Item).Tag = strdrname & StrLabel
             lvdrfl.LabelEdit = False
             blnDelPress = True
         Catch ex As Exception
@@ -501,12 +501,12 @@ Partial Public Class frmImport
                 string_y = item_y.SubItems(m_ColumnNumber).Text
             End If
 
-            If InStr(string_x, "KB") > 0 Then
+            If m_ColumnNumber = 1 AndAlso InStr(string_x, "KB") > 0 Then
                 ' Drops the last three characters, the " KB" suffix. For example, "512 KB" becomes
                 ' "512".
                 string_x = item_x.SubItems(m_ColumnNumber).Text.Substring(0, item_x.SubItems(m_ColumnNumber).Text.Length - 3)
             End If
-            If InStr(string_y, "KB") > 0 Then
+            If m_ColumnNumber = 1 AndAlso InStr(string_y, "KB") > 0 Then
                 string_y = item_y.SubItems(m_ColumnNumber).Text.Substring(0, item_y.SubItems(m_ColumnNumber).Text.Length - 3)
             End If
 
