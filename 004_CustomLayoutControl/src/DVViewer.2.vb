@@ -447,6 +447,7 @@ Partial Public Class DVViewer
             Dim view As LayoutView
             For i = 0 To Me.GridView1.RowCount - 1
                 view = TryCast(Me.GridView1.GetDetailView(i, 0), LayoutView)
+                If view Is Nothing Then Continue For
                 dtClone.Rows.Clear()
 
                 selRows = view.GetSelectedRows
@@ -568,27 +569,30 @@ Partial Public Class DVViewer
             If view Is Nothing Then Exit Sub
             ' A selected document title is highlighted unless NoActionDocument is set. In that
             ' case only rows listed in SelectedMasterRows are highlighted.
+            If brDocTitle IsNot Nothing Then brDocTitle.Dispose()
+            Dim fntTitle As New Font(e.Appearance.Font, FontStyle.Bold)
             If Mview.IsRowSelected(e.RowHandle) Then
                 If NoActionDocument = True Then
                     If SelectedMasterRows.Contains(e.RowHandle) Then
                         brDocTitle = New Drawing2D.LinearGradientBrush(e.Bounds, Color.Orange, Color.NavajoWhite, Drawing2D.LinearGradientMode.Vertical)
                         e.Graphics.FillRectangle(brDocTitle, e.Bounds)
-                        e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", New Font(e.Appearance.Font, FontStyle.Bold), Brushes.Black, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
+                        e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", fntTitle, Brushes.Black, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
                     Else
                         brDocTitle = New Drawing2D.LinearGradientBrush(e.Bounds, titleColor_unselected, titleColor2_unselected, Drawing2D.LinearGradientMode.Vertical)
                         e.Graphics.FillRectangle(brDocTitle, e.Bounds)
-                        e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", New Font(e.Appearance.Font, FontStyle.Bold), titleFont_Unselected, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
+                        e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", fntTitle, titleFont_Unselected, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
                     End If
                 Else
                     brDocTitle = New Drawing2D.LinearGradientBrush(e.Bounds, Color.Orange, Color.NavajoWhite, Drawing2D.LinearGradientMode.Vertical)
                     e.Graphics.FillRectangle(brDocTitle, e.Bounds)
-                    e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", New Font(e.Appearance.Font, FontStyle.Bold), Brushes.Black, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
+                    e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", fntTitle, Brushes.Black, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
                 End If
             Else
                 brDocTitle = New Drawing2D.LinearGradientBrush(e.Bounds, titleColor_unselected, titleColor2_unselected, Drawing2D.LinearGradientMode.Vertical)
                 e.Graphics.FillRectangle(brDocTitle, e.Bounds)
-                e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", New Font(e.Appearance.Font, FontStyle.Bold), titleFont_Unselected, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
+                e.Graphics.DrawString(" " & e.DisplayText & "          [Page Count: " & view.RowCount & "]", fntTitle, titleFont_Unselected, New Rectangle(e.Bounds.X, e.Bounds.Y + 3, e.Bounds.Width, e.Bounds.Height))
             End If
+            fntTitle.Dispose()
             ' Stops the grid from drawing its default cell over the custom title.
             e.Handled = True
         End If
