@@ -155,7 +155,7 @@ Partial Public Class DVViewer
                     If canDrag Then
                         For i As Integer = 0 To GridView1.RowCount - 1
                             Dim layoutView As LayoutView = TryCast(GridView1.GetDetailView(i, 0), LayoutView)
-                            layoutView.ClearSelection()
+                            If layoutView IsNot Nothing Then layoutView.ClearSelection()
                             gridView.UnselectRow(i)
                         Next
 
@@ -167,7 +167,7 @@ Partial Public Class DVViewer
                     Else
                         For i As Integer = 0 To GridView1.RowCount - 1
                             Dim layoutView As LayoutView = TryCast(GridView1.GetDetailView(i, 0), LayoutView)
-                            layoutView.ClearSelection()
+                            If layoutView IsNot Nothing Then layoutView.ClearSelection()
                             gridView.UnselectRow(i)
                         Next
 
@@ -183,7 +183,7 @@ Partial Public Class DVViewer
                         For i As Integer = 0 To GridView1.RowCount - 1
                             If GridView1.IsRowSelected(i) Then
                                 Dim layoutView As LayoutView = TryCast(GridView1.GetDetailView(i, 0), LayoutView)
-                                If layoutView.SelectedRowsCount > 0 Then
+                                If layoutView IsNot Nothing AndAlso layoutView.SelectedRowsCount > 0 Then
                                     gridView.SelectRow(clickedView.SourceRowHandle)
                                     gridView.FocusedRowHandle = clickedView.SourceRowHandle
                                     Me.GetPicture()
@@ -202,7 +202,7 @@ Partial Public Class DVViewer
                         For i As Integer = 0 To GridView1.RowCount - 1
                             If GridView1.IsRowSelected(i) Then
                                 Dim layoutView As LayoutView = TryCast(GridView1.GetDetailView(i, 0), LayoutView)
-                                If layoutView.SelectedRowsCount > 0 Then
+                                If layoutView IsNot Nothing AndAlso layoutView.SelectedRowsCount > 0 Then
                                 Else
                                     If gridView.IsRowSelected(clickedView.SourceRowHandle) Then
                                         gridView.UnselectRow(clickedView.SourceRowHandle)
@@ -222,7 +222,7 @@ Partial Public Class DVViewer
                         For i As Integer = 0 To GridView1.RowCount - 1
                             If GridView1.IsRowSelected(i) Then
                                 Dim layoutView As LayoutView = TryCast(GridView1.GetDetailView(i, 0), LayoutView)
-                                If layoutView.SelectedRowsCount > 0 Then
+                                If layoutView IsNot Nothing AndAlso layoutView.SelectedRowsCount > 0 Then
                                     gridView.SelectRow(clickedView.SourceRowHandle)
                                     gridView.FocusedRowHandle = clickedView.SourceRowHandle
                                     Me.GetPicture()
