@@ -36,6 +36,7 @@ Partial Public Class DVViewer
 
         penSelectDash = New Pen(Color.Black, 1)
         penSelectDash.DashStyle = Drawing2D.DashStyle.Dash
+        penSelectDash.Dispose()
         offset = 4
 
         If e.Column.FieldName = Me.ImageFieldName Then
@@ -317,9 +318,9 @@ Partial Public Class DVViewer
             If GridView1 Is Nothing Then Exit Sub
             For rowHndl = 0 To GridView1.RowCount - 1
                 view = TryCast(GridView1.GetDetailView(rowHndl, 0), LayoutView)
-                ' Stops at the first row without a detail view, so rows after it keep their
-                ' current scroll setting.
-                If view Is Nothing Then Exit Sub
+                ' Rows without a detail view are skipped, and the rows after them are still
+                ' updated.
+                If view Is Nothing Then Continue For
                 If val = True Then
                     view.OptionsBehavior.ScrollVisibility = Base.ScrollVisibility.Auto
                 Else
