@@ -385,6 +385,7 @@ Partial Public Class DVViewer
                 If lv Is Nothing Then Continue For
 
                 Dim deletedRows As Integer() = lv.GetSelectedRows()
+                Array.Sort(deletedRows)
                 Dim pic As System.Drawing.Bitmap
                 For j As Integer = lv.SelectedRowsCount - 1 To 0 Step -1
                     ' The bitmap is read before DeleteRow, because afterwards this handle no
@@ -477,9 +478,8 @@ Partial Public Class DVViewer
                         ' would throw.
                         ds.Tables(Me.ChildTableName).AcceptChanges()
                         blnDeleted = True
-                        ' Exit For ends the scan after the first matching page row, so this loop
-                        ' removes at most one page row per document id.
-                        Exit For
+                        ' The scan runs on backwards, so every page row of the document id is
+                        ' removed.
                     End If
                 Next
                 For j As Integer = ds.Tables(MasterTableName).Rows.Count - 1 To 0 Step -1
