@@ -165,6 +165,7 @@ Partial Public Class DVViewer
 
                     If GridView1.IsRowSelected(index) Then ' check if the master record row is selected
                         currentLayoutView = TryCast(GridView1.GetDetailView(index, 0), DevExpress.XtraGrid.Views.Layout.LayoutView)
+                        If currentLayoutView Is Nothing Then Continue For
                         CurrentSelectedRows = currentLayoutView.GetSelectedRows()
                         For tmpIndex As Integer = 0 To currentLayoutView.SelectedRowsCount - 1
                             currentRow = currentLayoutView.GetDataRow(CurrentSelectedRows(tmpIndex))
@@ -261,10 +262,10 @@ Partial Public Class DVViewer
                             ' id.
                             maxDocId = selected_rows(0)
                             pageOrder = Convert.ToDouble(layout_view_source.GetRowCellValue(maxDocId, PageOrderFieldName))
-                            ' Pages go in front of the single selected page. At row handle 0 or 1
+                            ' Pages go in front of the single selected page. At row handle 0
                             ' the lower bound is one below the selected page's order; otherwise it
                             ' is the order of the page before it.
-                            If maxDocId - 1 = 0 Then
+                            If maxDocId = 0 Then
                                 startPaste = pageOrder - 1
                             Else
                                 If maxDocId = 0 Then
@@ -337,7 +338,7 @@ Partial Public Class DVViewer
                         strnewName = ScanDocFolderName & "\" & dr(ChildTablePKName) & "\" & "EtmpScan0.tif"
                         dr("FileName") = strnewName
                         If CopyFile(strPath, strnewName, True) = False Then
-
+                            Continue For
                         End If
                     End If
                     dr(PageOrderFieldName) = startPaste
@@ -355,7 +356,7 @@ Partial Public Class DVViewer
                 ViewExpandAll()
             ElseIf dtCopyPaste.TableName = "DCut" Or dtCopyPaste.TableName = "DCopy" Then
                 If GetSelectionOn = DVViewer.SelectionOn.Document Then
-                    Dim frmMergeAsking As New frmPasteSelection
+                    Using frmMergeAsking As New frmPasteSelection
                     If frmMergeAsking.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Select Case frmMergeAsking.blnMerge
                             ' Merge appends the pages of every clipboard document to the focused
@@ -383,9 +384,9 @@ Partial Public Class DVViewer
                                 End If
                             Case "Before"
                                 ' Before places the new documents between the previous and the
-                                ' focused document. On the first or last row the lower bound is
+                                ' focused document. On the first row the lower bound is
                                 ' one below the focused order.
-                                If GridView1.FocusedRowHandle = 0 Or GridView1.FocusedRowHandle + 1 = GridView1.RowCount Then
+                                If GridView1.FocusedRowHandle = 0 Then
                                     pageOrder = Convert.ToDouble(GridView1.GetRowCellValue(GridView1.FocusedRowHandle, DocOrderFieldName))
                                     startPaste = pageOrder - 1
                                 Else
@@ -401,6 +402,7 @@ Partial Public Class DVViewer
                         tmpDt = ds.Tables(ChildTableName).Clone
                         tmpDt.DefaultView.Sort = PageOrderFieldName
                         SetScrollVisibility(False)
+                        Dim docPaste As Double = startPaste
                         For p As Integer = 0 To dtCopyPaste.Rows.Count - 1
 
                             Dim tmpPaskey As Integer
@@ -417,7 +419,8 @@ Partial Public Class DVViewer
                                 Dim dr1 As DataRow
                                 dr1 = ds.Tables(MasterTableName).NewRow
                                 dr1(MasterTablePKName) = maxDocId
-                                dr1(DocOrderFieldName) = startPaste + blankPages
+                                docPaste = docPaste + blankPages
+                                dr1(DocOrderFieldName) = docPaste
 
                                 dr1(DocFieldName) = "document" & dr1(MasterTablePKName).ToString
                                 ds.Tables(MasterTableName).Rows.Add(dr1)
@@ -478,7 +481,7 @@ Partial Public Class DVViewer
                                     dr("FileName") = strnewName
 
                                     If CopyFile(strPath, strnewName, True) = False Then
-
+                                        Continue For
                                     End If
                                 End If
                                 dr(PageOrderFieldName) = startPaste
@@ -505,6 +508,7 @@ Partial Public Class DVViewer
                         RaiseEvent PasteOperationPerformed(newDocID)
                         ViewExpandAll()
                     End If
+                    End Using
 
                 End If
             End If
