@@ -78,7 +78,7 @@ Partial Public Class DVViewer
             Dim pnt As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(tmp))
             Marshal.StructureToPtr(tmp, pnt, True)
             Dim ptrcursor As IntPtr = CreateIconIndirect(pnt)
-            DestroyIcon(pnt)
+            Marshal.FreeHGlobal(pnt)
             ' These handles are deleted once the cursor exists, so nothing here keeps them alive
             ' after this method returns.
             DeleteObject(tmp.hbmMask)
@@ -327,11 +327,11 @@ Partial Public Class DVViewer
                 highOrder = Convert.ToDouble(GridView1.GetRowCellValue(GridView1.FocusedRowHandle, DocOrderFieldName))
                 lowOrder = highOrder - 1
             Else
-                ' On the last row the same rule applies, so the blank document goes before the
-                ' last document, not after it.
+                ' On the last row the previous row gives the lower bound, so the blank document
+                ' goes before the last document, not after it.
                 If GridView1.FocusedRowHandle + 1 = GridView1.RowCount Then
                     highOrder = Convert.ToDouble(GridView1.GetRowCellValue(GridView1.FocusedRowHandle, DocOrderFieldName))
-                    lowOrder = highOrder - 1
+                    lowOrder = Convert.ToDouble(GridView1.GetRowCellValue(GridView1.FocusedRowHandle - 1, DocOrderFieldName))
                 Else
                     lowOrder = Convert.ToDouble(GridView1.GetRowCellValue(GridView1.FocusedRowHandle - 1, DocOrderFieldName))
                     highOrder = Convert.ToDouble(GridView1.GetRowCellValue(GridView1.FocusedRowHandle, DocOrderFieldName))
