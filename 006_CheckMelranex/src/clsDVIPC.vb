@@ -109,14 +109,18 @@ Public Class clsDVIPC
             ' Byte count excludes the terminating null, e.g. "_PDF?" is 5 chars × 2 = 10 bytes on
             ' a Unicode system.
             cpd.cbData = messagePDF.Length * System.Runtime.InteropServices.Marshal.SystemDefaultCharSize
-            ' May want to use PostMessage instead.
-            If Not System.IntPtr.Zero.Equals(hWnd_) Then
-                ' SendMessage blocks until the receiver has handled WM_COPYDATA, which keeps
-                ' lpData valid during use. Me.Handle is zero unless CreateWindowParam ran first.
-                SendMessage(hWnd_, WM_COPYDATA, Me.Handle, cpd)
-                ' Cleared only when a target window was found; otherwise the text stays pending.
-                messagePDF = ""
-            End If
+            Try
+                ' May want to use PostMessage instead.
+                If Not System.IntPtr.Zero.Equals(hWnd_) Then
+                    ' SendMessage blocks until the receiver has handled WM_COPYDATA, which keeps
+                    ' lpData valid during use. Me.Handle is zero unless CreateWindowParam ran first.
+                    SendMessage(hWnd_, WM_COPYDATA, Me.Handle, cpd)
+                    ' Cleared only when a target window was found; otherwise the text stays pending.
+                    messagePDF = ""
+                End If
+            Finally
+                System.Runtime.InteropServices.Marshal.FreeHGlobal(cpd.lpData)
+            End Try
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error = True Then
