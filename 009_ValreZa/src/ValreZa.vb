@@ -145,7 +145,7 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
     Protected Overrides Sub OnStop()
         Try
 
-            timerIndex.Change(0, -1)
+            timerIndex.Change(Threading.Timeout.Infinite, Threading.Timeout.Infinite)
             timerIndex.Dispose()
 
 
@@ -537,9 +537,9 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
                                 CreateIndexing(arrDP(0).ToString & strExt, False)
                                 Call objDB.cmdExecuteNonQuery("Update container set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
                             Else
-                                ' TIFF rows are skipped here and keep INDEXFLG='N'. The OCR pass
-                                ' indexes them and sets INDEXFLG='Y'.
-                                If strExt.EndsWith(".tif", StringComparison.OrdinalIgnoreCase) OrElse strExt.EndsWith(".tiff", StringComparison.OrdinalIgnoreCase) Then
+                                ' TIFF rows flagged for OCR are skipped here while OCR is allowed and
+                                ' keep INDEXFLG='N'. The OCR pass indexes them and sets INDEXFLG='Y'.
+                                If (strExt.EndsWith(".tif", StringComparison.OrdinalIgnoreCase) OrElse strExt.EndsWith(".tiff", StringComparison.OrdinalIgnoreCase)) AndAlso dsData.Tables(0).Rows(j).Item("OCR_FLAG").ToString = "1" AndAlso (OCR_Register = True OrElse OCR_PageCount < 100) Then
                                 Else
                                     CreateIndexing(arrDP(0).ToString & strExt, True)
                                     Call objDB.cmdExecuteNonQuery("Update container set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
@@ -587,6 +587,8 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
                             ' version id V becomes "A\B\V".
                             arrFV(0) = arrFV(0).ToString.Substring(0, arrFV(0).LastIndexOf("\")) & "\" & dsData.Tables(0).Rows(j).Item("FILEID")
                             CreateIndexing(arrFV(0).ToString & strExt, True)
+                            Call objDB.cmdExecuteNonQuery("Update fileversion set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
+                        Else
                             Call objDB.cmdExecuteNonQuery("Update fileversion set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
                         End If
                     End If
@@ -810,7 +812,7 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
     ''' </summary>
     Public Function GetPath(ByVal filefolderid As String) As String
         Dim objReader As FbDataReader
-        Dim strPath As String
+        Dim strPath As String = "False>False"
         Try
             arrParam = New ArrayList
             arrValue = New ArrayList
@@ -1040,6 +1042,11 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
                 Return True
             Catch ex As Exception
                 WriteLog(ex.ToString())
+                Try
+                    writer.Close()
+                Catch exx As Exception
+
+                End Try
                 Return False
             End Try
 
