@@ -89,15 +89,18 @@ Public Class PostUnistaller
             Thread.Sleep(10000)
 
             Try
-                ' Stop throws if the service is missing or not running; the catch then returns
+                ' Status throws if the service is missing; the catch then returns
                 ' False and setup never runs.
-                Dim dvSQLDeinstall As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("MSSQL$ZENVAVAN")
-                dvSQLDeinstall.Refresh()
-                ' Try and stop the SQL Service.
-                dvSQLDeinstall.Stop()
-                ' WaitForStatus has no timeout, so this thread waits until the service reports
-                ' Stopped.
-                dvSQLDeinstall.WaitForStatus(System.ServiceProcess.ServiceControllerStatus.Stopped)
+                Using dvSQLDeinstall As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("MSSQL$ZENVAVAN")
+                    dvSQLDeinstall.Refresh()
+                    ' Try and stop the SQL Service.
+                    If dvSQLDeinstall.Status <> System.ServiceProcess.ServiceControllerStatus.Stopped Then
+                        dvSQLDeinstall.Stop()
+                        ' WaitForStatus has no timeout, so this thread waits until the service reports
+                        ' Stopped.
+                        dvSQLDeinstall.WaitForStatus(System.ServiceProcess.ServiceControllerStatus.Stopped)
+                    End If
+                End Using
 
                 Dim dvSQLParameter As String
                 If is64Bit() = True Then
