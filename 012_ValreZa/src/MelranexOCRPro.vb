@@ -124,7 +124,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
 
     Protected Overrides Sub OnStop()
         Try
-            timerIndex.Change(0, Timeout.Infinite)
+            timerIndex.Change(Timeout.Infinite, Timeout.Infinite)
             timerIndex.Dispose()
         Catch ex As Exception
 
@@ -168,17 +168,18 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
             Try
                 ' Run modes: 1 runs on every tick, 2 runs only between OCRStart and OCREnd today,
                 ' 3 runs only while CPU load is below OCRCPU.
-                If (Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRRunMode") = 1) Then
+                Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                If (regKey.GetValue("OCRRunMode") = 1) Then
                     objDB.OpenConnection()
                     If objDB.blnConOpen Then
                         StartInexing()
                     End If
                     Return
-                ElseIf (Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRRunMode") = 2) Then
+                ElseIf (regKey.GetValue("OCRRunMode") = 2) Then
                     Dim strstart As String
                     Dim strend As String
-                    strstart = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRStart"))
-                    strend = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCREnd"))
+                    strstart = CStr(regKey.GetValue("OCRStart"))
+                    strend = CStr(regKey.GetValue("OCREnd"))
                     ' Both bounds fall on today's date. A window that crosses midnight, such as
                     ' "22:00" to "06:00", therefore never matches.
                     If (Now >= NewDate(strstart) And Now <= NewDate(strend)) Then
@@ -188,15 +189,16 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                         End If
                     End If
                     Return
-                ElseIf Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRRunMode") = 3 Then
+                ElseIf regKey.GetValue("OCRRunMode") = 3 Then
                     ' CPULoad blocks this callback for about 6 seconds, four sleeps of 1500 ms.
-                    If CPULoad() < Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRCPU") Then
+                    If CPULoad() < regKey.GetValue("OCRCPU") Then
                         objDB.OpenConnection()
                         If objDB.blnConOpen Then
                             StartInexing()
                         End If
                     End If
                 End If
+                End Using
             Catch ex As Exception
                 WriteLogServer(ex.ToString())
             Finally
@@ -219,7 +221,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
 
             While LoadCount <= 2
                 ProcUsageCurrentValue = GetCurrentUsageValue()
-                ProcUsageavrg = (ProcUsageCurrentValue - ProcUsagePrevValue) / StartInterval
+                ProcUsageavrg = (ProcUsageCurrentValue + ProcUsagePrevValue) / 2
                 System.Threading.Thread.Sleep(StartInterval)
                 ProcUsagePrevValue = ProcUsageCurrentValue
                 LoadCount += 1
@@ -236,7 +238,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
     Function GetCurrentUsageValue() As Long
 
         Try
-            pc.NextValue()
+            Return CLng(pc.NextValue())
         Catch ex As Exception
             WriteLogServer(ex.ToString())
         End Try
@@ -355,7 +357,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                         WriteLogServer(ex.ToString())
                         ' A locked temp file may still be held open as an EZTwain multipage
                         ' output. Ending it releases the file for a second delete.
-                        If ex.Message = "The process cannot access the file '" & vtemp & "' because it is being used by another process." Then
+                        If TypeOf ex Is IOException Then
                             EZTwain.EndMultipageFile()
                             System.IO.File.Delete(vtemp)
                         End If
@@ -446,6 +448,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                         ' succeeds.
                         If valOCR = OCR.Import Or valOCR = OCR.ReOCR Then
                             newVersionName = Addversion4("0", fleId, flePath, "")
+                            If newVersionName Is Nothing OrElse newVersionName.Trim() = "" Then Return OCR.Failure
                             System.IO.File.Move(path, String.Format("{0}\{1}.PDF", System.IO.Path.GetDirectoryName(path), newVersionName))
                             System.Threading.Thread.Sleep(10)
                             System.IO.File.Copy(vtemp, path, True)
@@ -478,9 +481,8 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
 
         Catch ex As Exception
             WriteLogServer(ex.ToString())
-            ' False converts to 0, which is OCR.NotdoOCRScan, in this Int16 result. A non-PDF
-            ' strExt also ends with the default 0.
-            Return False
+            ' A non-PDF strExt ends with the default 0.
+            Return OCR.Failure
         Finally
             ' Trims the working set after every document, whatever the outcome.
             OptimizeMemory()
@@ -526,8 +528,9 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
         Dim vPdfDoc As Integer
         Dim vImgCount As Integer
         Dim vGdPictureImage As Integer
+        Dim imaging As GdPictureImaging = Nothing
         Try
-            Dim imaging As GdPictureImaging = New GdPictureImaging()
+            imaging = New GdPictureImaging()
             imaging.SetLicenseNumber("GDPICTURE_LICENSE_KEY")
             vPdfDoc = imaging.PdfReaderLoadFromFile(path)
             If (vPdfDoc > 0) Then
@@ -546,12 +549,16 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                             imaging.ReleaseGdPictureImage(vGdPictureImage)
                         End If
                     Next
-                    imaging.PdfReaderCloseDocument(vPdfDoc)
                 End If
             End If
             Return dpi
         Catch ex As Exception
             WriteLogServer(ex.ToString())
+        Finally
+            If imaging IsNot Nothing Then
+                If vPdfDoc > 0 Then imaging.PdfReaderCloseDocument(vPdfDoc)
+                imaging.Dispose()
+            End If
         End Try
     End Function
 
@@ -565,6 +572,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
             Dim currentpage As Integer
             Dim ImagingX As GdPictureImaging = New GdPictureImaging()
             Dim status As GdPictureStatus = GdPictureStatus.OK
+            Dim vpdfid As Integer = 0
             Try
                 Dim source As String = Path
                 Dim dest As String = Mid$(source, 1, Len(source) - 3) + "tif"
@@ -572,7 +580,7 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                 ImagingX.SetLicenseNumber("GDPICTURE_LICENSE_KEY")
                 viewer.PDFShowDialogForPassword = False
                 viewer.SilentMode = True
-                Dim vpdfid As Integer = ImagingX.PdfReaderLoadFromFile(source)
+                vpdfid = ImagingX.PdfReaderLoadFromFile(source)
                 ' No password dialog is shown, so a protected PDF fails here and returns False.
                 If (viewer.DisplayFromPDFHandle(vpdfid) = GdPictureStatus.OK) Then
                     For PageNo As Integer = 1 To viewer.PageCount
@@ -612,7 +620,9 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                                 ' The first page's image creates the TIFF and is the handle every
                                 ' later page is appended to. It is released only after the file is
                                 ' closed.
-                                If (PageNo = 1) Then
+                                If (currentImage = 0) Then
+                                    status = GdPictureStatus.GenericError
+                                ElseIf (PageNo = 1) Then
                                     currentpage = currentImage
                                     status = ImagingX.TiffSaveAsMultiPageFile(currentpage, dest, TiffCompression.TiffCompressionAUTO)
                                 Else
@@ -620,18 +630,31 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
                                     status = ImagingX.TiffAddToMultiPageFile(currentpage, currentImage)
                                     ImagingX.ReleaseGdPictureImage(currentImage)
                                 End If
+                            Else
+                                status = GdPictureStatus.GenericError
                             End If
                         End If
                     Next
                     ImagingX.TiffCloseMultiPageFile(currentpage)
                     ImagingX.ReleaseGdPictureImage(currentpage)
+                    currentpage = 0
                     viewer.CloseDocument()
-                    Return True
+                    Return status = GdPictureStatus.OK
                 Else
                     Return False
                 End If
             Catch ex As Exception
                 WriteLogServer(ex.ToString())
+            Finally
+                If currentpage <> 0 Then
+                    ImagingX.TiffCloseMultiPageFile(currentpage)
+                    ImagingX.ReleaseGdPictureImage(currentpage)
+                End If
+                If vpdfid <> 0 Then
+                    viewer.CloseDocument()
+                    ImagingX.PdfReaderCloseDocument(vpdfid)
+                End If
+                ImagingX.Dispose()
             End Try
         End Using
     End Function
@@ -921,9 +944,11 @@ Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As
 
                         ' When OCRPDFImports is off, only the Import pass is skipped. The Scan and
                         ' ReOCR passes still run.
-                        If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRPDFImports") = False Then
+                        Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                        If regKey.GetValue("OCRPDFImports") = False Then
                             If j = 0 Then Exit Try
                         End If
+                        End Using
 
                         dsDataSet.Clear()
                         If j = 0 Then

@@ -55,6 +55,7 @@ namespace GdPicture
         readonly Dictionary<int, (string path, List<Image> pages)> multipage = new Dictionary<int, (string, List<Image>)>();
 
         public void SetLicenseNumber(string key) { }
+        public void Dispose() { }
 
         public int CreateGdPictureImageFromFile(string path)
         {
