@@ -36,6 +36,8 @@ Partial Public Class frmAdvSetting
         Dim driveType As String
         Dim locpath, Path As String
         Dim dbCurrentRecoveryModel As Integer
+        Dim con1 As SqlConnection = Nothing
+        Dim objDVProServerMethod As ServerConnection = Nothing
 
         SetThreadSkin()
         If Not blnSQLhandleByUS Then
@@ -105,8 +107,8 @@ Partial Public Class frmAdvSetting
             srb = locpath & "\" & fullFoldername & "\" & databaseFolderName & "\" & Format(Now, "dd-MMM-yyyy HH.mm") & ".bak"
 
             ' Connect Timeout=0 makes the connection wait without limit.
-            Dim con1 As New SqlConnection("Data Source=" & sqlInstanceName & ";Initial Catalog=" & dbName & ";Integrated Security=True;Connect Timeout=0")
-            Dim objDVProServerMethod As New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(con1.ConnectionString))
+            con1 = New SqlConnection("Data Source=" & sqlInstanceName & ";Initial Catalog=" & dbName & ";Integrated Security=True;Connect Timeout=0")
+            objDVProServerMethod = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(con1.ConnectionString))
             srv = New Server(objDVProServerMethod)
 
             Dim db As Database
@@ -129,6 +131,7 @@ Partial Public Class frmAdvSetting
             ' registry and shows BR46. A True result shows BR41, the same message as the general
             ' failure path, and the registry is left unchanged.
             If copyDirectory(strDocsLocation & "\" & documentFolderName, backup_docline) Then
+                If Directory.Exists(locpath) Then Directory.Delete(locpath, True)
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("BR41"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Invoke(showpicture, "backup", False) 'remove the progress bar
                 Exit Sub
@@ -151,17 +154,17 @@ Partial Public Class frmAdvSetting
                 ' as a restorable backup, because it matches the mainFolderName prefix.
                 If Directory.Exists(locpath) Then
                     My.Computer.FileSystem.DeleteDirectory(locpath, FileIO.DeleteDirectoryOption.DeleteAllContents) 'CSETUP-1176
-                    Directory.Delete(locpath, True)
+                    If Directory.Exists(locpath) Then Directory.Delete(locpath, True)
                 End If
 
             Catch IOEx As Exception
-                WriteLogServer(ex.ToString)
-                If show_error Then MessageBox.Show(ex.ToString)
+                WriteLogServer(IOEx.ToString)
+                If show_error Then MessageBox.Show(IOEx.ToString)
             End Try
 
-            ' This matches the English text of the framework's path-too-long message. Under
-            ' another UI language the check falls through to BR41.
-            If ex.Message.StartsWith("The specified path, file name, or both are too long.") Then
+            ' This is matched by exception type, so it does not depend on the framework's
+            ' language.
+            If TypeOf ex Is PathTooLongException Then
                 DevExpress.XtraEditors.XtraMessageBox.Show(Message("BR39"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 WriteLogServer(ex.ToString + locpath & "\" & fullFoldername & "\" & documentFolderName)
@@ -172,6 +175,10 @@ Partial Public Class frmAdvSetting
             If show_error Then MessageBox.Show(ex.ToString)
 
             Invoke(showpicture, "backup", False) 'remove the progress bar
+        Finally
+            If bdi IsNot Nothing Then bk.Devices.Remove(bdi)
+            If con1 IsNot Nothing Then con1.Dispose()
+            If objDVProServerMethod IsNot Nothing Then objDVProServerMethod.Disconnect()
         End Try
     End Sub
 
@@ -440,7 +447,7 @@ Partial Public Class frmAdvSetting
             If fld.SelectedPath.Length <> 0 Then
                 txtRestoreLocation.Text = fld.SelectedPath
             Else
-                txtDocsLocation.Text = ""
+                txtRestoreLocation.Text = ""
                 Exit Sub
             End If
 
