@@ -569,6 +569,7 @@ Module Module_AdvSetting
                 attachStringColl.Add(strfilename2)
             Else
                 XtraMessageBox.Show(Message("GN20"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                connForAtach.Close()
                 Return False
 
             End If
@@ -599,10 +600,12 @@ Module Module_AdvSetting
                 connForAtach.Dispose()
             Else
                 srv.AttachDatabase(dbName, attachStringColl, AttachOptions.RebuildLog)
+                connForAtach.Close()
             End If
 
             Return True
         Catch ex As Exception
+            connForAtach.Close()
 
             XtraMessageBox.Show(Message("GN21"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
             WriteLogServer(ex.ToString)
@@ -684,7 +687,7 @@ Module Module_AdvSetting
                 Try
 
                     Dim filename As String
-                    filename = "" & Application.StartupPath & "\InstallUtil.exe " & Application.StartupPath & "\dvProServer.exe /name=DranoLiaileServer /desc=""Provides Melranex file services. Melranex Professional will not work if this service is not running."" /account=user /user=" & DSusernameSQL + " /password=" + DSPwdSQL + " /LogFile="""" "
+                    filename = """" & Application.StartupPath & "\InstallUtil.exe"" """ & Application.StartupPath & "\dvProServer.exe"" /name=DranoLiaileServer /desc=""Provides Melranex file services. Melranex Professional will not work if this service is not running."" /account=user /user=" & DSusernameSQL + " /password=" + DSPwdSQL + " /LogFile="""" "
 
                     Dim retVal As Integer
                     retVal = Shell(filename, vbHide, True)
@@ -695,7 +698,7 @@ Module Module_AdvSetting
                 Try
 
                     Dim filename As String
-                    filename = "" & Application.StartupPath & "\InstallUtil.exe " & Application.StartupPath & "\bin\dvOCRPro.exe /name=MelranexOCRPro /desc=""Recognizes text content in scanned and imported files. Stopping or disabling this service will stop the OCR process in the background and will affect full text search results."" /account=user /user=" & DSusernameSQL + " /password=" + DSPwdSQL + " /LogFile="""" "
+                    filename = """" & Application.StartupPath & "\InstallUtil.exe"" """ & Application.StartupPath & "\bin\dvOCRPro.exe"" /name=MelranexOCRPro /desc=""Recognizes text content in scanned and imported files. Stopping or disabling this service will stop the OCR process in the background and will affect full text search results."" /account=user /user=" & DSusernameSQL + " /password=" + DSPwdSQL + " /LogFile="""" "
                     Dim retVal As Integer
                     retVal = Shell(filename, vbHide, True)
 
@@ -796,6 +799,7 @@ Module Module_AdvSetting
                     End If
                 Catch ex As Exception
                     exec = ex
+                    If sock IsNot Nothing Then sock.Close()
                 End Try
                 If exec Is Nothing Then
 
@@ -834,6 +838,7 @@ Module Module_AdvSetting
                     End If
                 Catch ex As Exception
                     exec = ex
+                    If sock IsNot Nothing Then sock.Close()
                 End Try
                 If exec Is Nothing Then
                     strException = objDB.sqlException.Message
@@ -1139,7 +1144,7 @@ Module Module_AdvSetting
                 clearConnection()
             End If
             If Not blnMainModule Then
-                If blnSQLhandleByUS Then
+                If blnSQLhandleByUS AndAlso objDB IsNot Nothing Then
                     objDB.Dispose()
 
                 End If
@@ -1790,6 +1795,7 @@ Module Module_AdvSetting
         Try
             If (newImage Is Nothing) Then
                 newImage = New Icon(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(objSerMan.GetType(), "AppIcon.ico"))
+                frm.Icon = newImage
             Else
                 frm.Icon = newImage
             End If
@@ -1953,7 +1959,7 @@ Module Module_AdvSetting
 
         Catch ex As Exception
 
-            iscontain = file.Substring(file.LastIndexOf("\") + 1)
+            If file IsNot Nothing Then iscontain = file.Substring(file.LastIndexOf("\") + 1)
             Try
 
 
@@ -2376,7 +2382,7 @@ Module Module_AdvSetting
                 If (ThumbnailID) Then
                     Dim oImage As New System.Drawing.Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(ThumbnailID))
                     oImage.Save(ThumbImage, System.Drawing.Imaging.ImageFormat.Png)
-                    ReDim myByte(CInt(ThumbImage.Length))
+                    ReDim myByte(CInt(ThumbImage.Length) - 1)
                     ThumbImage.Position = 0
                     ThumbImage.Read(myByte, 0, Convert.ToInt32(ThumbImage.Length))
                     ThumbImage.Close()
