@@ -293,9 +293,9 @@ Partial Public Class frmAdvSetting
                 If show_error Then
                     MessageBox.Show(ex.ToString)
                 End If
-                ' This is matched by message text, so it depends on the framework's English
-                ' wording of the path-too-long error.
-                If ex.Message.StartsWith("The specified path, file name, or both are too long.") Then
+                ' This is matched by exception type, so it does not depend on the framework's
+                ' language.
+                If TypeOf ex Is PathTooLongException Then
                     XtraMessageBox.Show(Module_AdvSetting.Message("BR42"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
                     XtraMessageBox.Show(Module_AdvSetting.Message("BR44"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -309,13 +309,14 @@ Partial Public Class frmAdvSetting
     ''' Restores the first file found in the backup's database folder. An empty folder throws.
     ''' </summary>
     Private Sub restorefulldb(ByVal path As String)
+        Dim sConnection As ServerConnection = Nothing
         Try
             source_Db = path & "\" & fullFoldername & "\" & databaseFolderName
             Dim di As New IO.DirectoryInfo(source_Db)
             Dim aryFi As IO.FileInfo() = di.GetFiles
             srvconnection()
             Dim sConnect As New SqlConnection("Data Source=" & sqlInstanceName & ";Integrated Security=True")
-            Dim sConnection As New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(sConnect.ConnectionString))
+            sConnection = New ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(sConnect.ConnectionString))
             Dim sserver As New Server(sConnection)
             rs = New Restore
             rs.NoRecovery = False
@@ -343,6 +344,10 @@ Partial Public Class frmAdvSetting
             End If
             ' Rethrown so restorefulldocs skips deletesafepoint and returns False.
             Throw ex
+        Finally
+            If sConnection IsNot Nothing Then
+                sConnection.Disconnect()
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -360,9 +365,10 @@ Partial Public Class frmAdvSetting
             Dim dirinfo() As DirectoryInfo
             Dim dileft As New DirectoryInfo(path)
             dirinfo = dileft.GetDirectories
-            ' Folders are applied in the order GetDirectories returns them. The full backup
-            ' and earlier increments must come before the selected one, because only the
-            ' selected one is restored with recovery.
+            Array.Sort(dirinfo, New Comparison(Of DirectoryInfo)(AddressOf compareRestoreFolders))
+            ' Folders are applied with the full backup first and increments in date order.
+            ' The full backup and earlier increments must come before the selected one,
+            ' because only the selected one is restored with recovery.
             For i As Int16 = 0 To dirinfo.Length - 1 Step 1
                 If dirinfo(i).Name = "Full" Then
                     source_docs = path & "\" & fullFoldername & "\" & documentFolderName
@@ -411,6 +417,15 @@ Partial Public Class frmAdvSetting
             End If
             Return False
         End Try
+    End Function
+    Private Function compareRestoreFolders(ByVal a As DirectoryInfo, ByVal b As DirectoryInfo) As Integer
+        If a.Name = b.Name Then Return 0
+        If a.Name = "Full" Then Return -1
+        If b.Name = "Full" Then Return 1
+        Dim provider As IFormatProvider = New CultureInfo("en-GB", True)
+        Dim adate As DateTime = DateTime.ParseExact(a.Name.Substring("Increment backup".Length + 1), "dd-MMM-yyyy HH.mm", provider)
+        Dim bdate As DateTime = DateTime.ParseExact(b.Name.Substring("Increment backup".Length + 1), "dd-MMM-yyyy HH.mm", provider)
+        Return DateTime.Compare(adate, bdate)
     End Function
     ''' <summary>
     ''' Recursively copies an increment's document folder into
@@ -500,6 +515,8 @@ Partial Public Class frmAdvSetting
             End If
             Throw ex
 
+        Finally
+            sConnection.Disconnect()
         End Try
     End Sub
 
