@@ -150,6 +150,7 @@ Partial Public Class frmAdvSetting
                         If System.IO.Directory.Exists(strDocsLocation) Then
                             'Delete Dvpro Data folder
                             If Not DeleteFolder(strDocsLocation) Then
+                                Start_Service(Service.SQL_Server, True)
                                 Return False
                             End If
                         End If
@@ -255,6 +256,7 @@ Partial Public Class frmAdvSetting
                 Else
                     srv.AttachDatabase(dbName, files, AttachOptions.RebuildLog)
                 End If
+                dvconnct.Dispose()
 
 
             End If
@@ -266,6 +268,7 @@ Partial Public Class frmAdvSetting
             If show_error Then
                 MessageBox.Show(ex.ToString)
             End If
+            Throw
         End Try
 
     End Sub
@@ -384,6 +387,7 @@ Partial Public Class frmAdvSetting
             connWait.Dispose()
 
         Catch ex As Exception
+            If connWait IsNot Nothing Then connWait.Dispose()
             WriteLogServer(ex.ToString)
             If show_error Then
                 MessageBox.Show(ex.ToString)
