@@ -684,7 +684,7 @@ Partial Class frmAdvSetting
         '
         Me.popLogOutIn.Caption = "Logout"
         Me.popLogOutIn.Id = 13
-        Me.popLogOutIn.ImageIndex = 45
+        Me.popLogOutIn.ImageIndex = 44
         Me.popLogOutIn.Name = "popLogOutIn"
         '
         'popHelp
