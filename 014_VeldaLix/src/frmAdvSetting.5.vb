@@ -117,7 +117,7 @@ Partial Public Class frmAdvSetting
                         Case "FAILURE"
                             lblFailedOCR.Text = dr("CNT")
                         Case "DONOTOCRSCAN"
-                            lblNotmarkedOCR.Text = dr("CNT")
+                            lblNotmarkedOCR.Text = CInt(lblNotmarkedOCR.Text) + (dr("CNT"))
                         Case "DONOTOCRIMPORT"
                             lblNotmarkedOCR.Text = CInt(lblNotmarkedOCR.Text) + (dr("CNT"))
                     End Select
@@ -185,7 +185,9 @@ Partial Public Class frmAdvSetting
         If rgOCRProcess.SelectedIndex <> 2 Then
             rgOCRProcess.SelectedIndex = 2
         End If
-        Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OCRCPU", spCPU.EditValue)
+        Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+            key.SetValue("OCRCPU", spCPU.EditValue)
+        End Using
     End Sub
     Public Sub Refresh_Service()
         ' New controllers are created on each call, and Refresh reloads their current status.
@@ -407,6 +409,7 @@ Partial Public Class frmAdvSetting
             objDB = New clsSQLDBOperation(connectionString)
 
         Catch ex As Exception
+            DefaultCursorSB()
             WriteLogServer(ex.ToString)
             If show_error Then
                 MessageBox.Show(ex.ToString)
