@@ -133,7 +133,7 @@ Partial Public Class frmAdvSetting
                         Exit Sub
                     End If
                 Case 1 'For OCR Service
-                    If DevExpress.XtraEditors.XtraMessageBox.Show(Message("SR12"), strDVTitleServer, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
+                    If DevExpress.XtraEditors.XtraMessageBox.Show(Message("SR1"), strDVTitleServer, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                         WaitCursor()
                         Stop_Service(Service.OCRService, False)
                         Start_Service(Service.OCRService, True)
@@ -243,13 +243,15 @@ Partial Public Class frmAdvSetting
                 Case "OTHER"
                     ' OpenSubKey returns Nothing when the DVPro key is absent, so this line throws
                     ' and the Catch below logs it; CheckService is then skipped for this tab.
-                    If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DonotPromptIdx") = True Then
-                        chkDocIndex.Checked = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DonotPromptIdx")
-                        btnIndex.Enabled = False
-                    Else
-                        blnFormLoad = False
-                        btnIndex.Enabled = True
-                    End If
+                    Using keyDVPro As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+                        If keyDVPro.GetValue("DonotPromptIdx") = True Then
+                            chkDocIndex.Checked = keyDVPro.GetValue("DonotPromptIdx")
+                            btnIndex.Enabled = False
+                        Else
+                            blnFormLoad = False
+                            btnIndex.Enabled = True
+                        End If
+                    End Using
                     CheckService()
                 Case "WF"
                     GetServerWFdata()
