@@ -106,6 +106,7 @@ Partial Public Class frmAdvSetting
 #Region "Archive Tab"
 
     Private Sub ExporEntireRepository()
+        Dim m_WaitForm As DevExpress.Utils.WaitDialogForm = Nothing
         Try
             Dim dcFolder(1) As DataColumn
             Dim dcFile(1) As DataColumn
@@ -126,7 +127,8 @@ Partial Public Class frmAdvSetting
                     End If
                     WaitCursor()
                     DocFolderPath = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DocsLocation")
-                    Dim m_WaitForm As New DevExpress.Utils.WaitDialogForm("", "Export Repository in progress..." & vbCrLf & "Please wait...", New System.Drawing.Size(250, 75), Me)
+                    m_WaitForm = New DevExpress.Utils.WaitDialogForm("", "Export Repository in progress..." & vbCrLf & "Please wait...", New System.Drawing.Size(250, 75), Me)
+                    blnExport = False
                     Application.DoEvents()
                     dtFolder = New DataTable
                     dtContainer = New DataTable
@@ -210,6 +212,8 @@ Partial Public Class frmAdvSetting
                 End If
             End If
         Catch ex As Exception
+            If m_WaitForm IsNot Nothing Then m_WaitForm.Dispose()
+            DefaultCursorSB()
             WriteLogServer(ex.ToString())
             If show_error Then
                 MessageBox.Show(ex.ToString)
@@ -299,6 +303,10 @@ Partial Public Class frmAdvSetting
             strExportLocation = strExportLocation.Substring(0, strExportLocation.LastIndexOf("\"))
             strPathLong = strPathLong.Substring(0, strPathLong.LastIndexOf("\"))
         Catch ex As Exception
+            If Not drfound Is Nothing Then
+                strExportLocation = strExportLocation.Substring(0, strExportLocation.LastIndexOf("\"))
+                strPathLong = strPathLong.Substring(0, strPathLong.LastIndexOf("\"))
+            End If
             WriteLogServer(ex.ToString())
             blnExport = True
         End Try
@@ -372,10 +380,12 @@ Partial Public Class frmAdvSetting
         Try
             docsOCR.Refresh()
             ' Status is a cached snapshot, so Refresh is needed before each check. This blocks the
-            ' UI thread, polling every 100 ms, until the service reports Running.
+            ' UI thread, polling every 100 ms, until the service reports Running or returns to
+            ' Stopped.
             If docsOCR.Status = ServiceControllerStatus.Stopped Then
                 docsOCR.Start()
-                While docsOCR.Status <> ServiceControllerStatus.Running
+                docsOCR.Refresh()
+                While docsOCR.Status <> ServiceControllerStatus.Running AndAlso docsOCR.Status <> ServiceControllerStatus.Stopped
                     System.Threading.Thread.Sleep(100)
                     docsOCR.Refresh()
                 End While
