@@ -79,19 +79,21 @@ Partial Public Class frmAdvSetting
         Try
             Dim hSCManager As IntPtr = OpenSCManager(Nothing, Nothing, SC_MANAGER_CREATE_SERVICE)
             If hSCManager.ToInt32 <> 0 Then
-                Dim hService As IntPtr = CreateService(hSCManager, serviceDispName, serviceName, _
+                Dim hService As IntPtr = CreateService(hSCManager, serviceName, serviceDispName, _
                                                        SERVICE_ALL_ACCESS, _
                                                        SERVICE_WIN32_OWN_PROCESS, _
                                                        SERVICE_AUTO_START, _
                                                        SERVICE_ERROR_NORMAL, servicePath, _
-     Nothing, 0, Nothing, "CORP\devuser", "<PASSWORD>")
+     Nothing, 0, Nothing, Nothing, Nothing)
                 If hService.ToInt32 = 0 Then
                     CloseServiceHandle(hSCManager)
                     Return
                 Else
                     Dim success As Integer = StartService(hService, 0, Nothing)
                     If success = 0 Then 'Function failed
+                        XtraMessageBox.Show("The service was installed but could not be started.", strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
+                    CloseServiceHandle(hService)
                 End If
                 CloseServiceHandle(hSCManager)
             End If
@@ -112,6 +114,7 @@ Partial Public Class frmAdvSetting
             Dim sv As IntPtr = OpenService(sch, svcName, DELETE)
             If sv.ToInt32 <> 0 Then
                 Dim i As Integer = DeleteService(sv)
+                CloseServiceHandle(sv)
                 If (i <> 0) Then
                     CloseServiceHandle(sch)
                     Return True
@@ -120,6 +123,7 @@ Partial Public Class frmAdvSetting
                     Return False
                 End If
             Else
+                CloseServiceHandle(sch)
                 Return False
             End If
         Else
@@ -285,16 +289,20 @@ Partial Public Class frmAdvSetting
         Try
             Dim boolReturnValue As Boolean = False
             Dim domainName As String = ""
+            Dim ctxType As ContextType = ContextType.Domain
             If UserName.IndexOf("\") <> -1 Then
                 Dim arrCredential() As String = UserName.Split("\")
                 domainName = arrCredential(0)
                 UserName = arrCredential(1)
             End If
             ' Set domain name to machine if not specified
-            If domainName.Length = 0 Then domainName = System.Environment.MachineName()
+            If domainName.Length = 0 Then
+                domainName = System.Environment.MachineName()
+                ctxType = ContextType.Machine
+            End If
 
-            ' Tests credentials against specified domain
-            Using dirctxt As New PrincipalContext(ContextType.Domain, domainName)
+            ' Tests credentials against specified domain, or the local machine
+            Using dirctxt As New PrincipalContext(ctxType, domainName)
                 ' Any exception, such as an unreachable domain, is shown in a message box and the
                 ' method returns False, the same result as wrong credentials.
                 boolReturnValue = dirctxt.ValidateCredentials(UserName, Password)
