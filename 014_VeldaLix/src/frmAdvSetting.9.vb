@@ -215,6 +215,10 @@ Partial Public Class frmAdvSetting
             If show_error Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            If schTask IsNot Nothing Then
+                schTask.Dispose()
+            End If
         End Try
     End Sub
 
@@ -293,12 +297,13 @@ Partial Public Class frmAdvSetting
                     Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("schBackupLocation", txtBackupSchLoc.Text.Trim)
                 End If
             End If
-            selFolder.Dispose()
         Catch ex As Exception
             WriteLogServer(ex.ToString)
             If show_error Then
                 MessageBox.Show(ex.ToString)
             End If
+        Finally
+            selFolder.Dispose()
         End Try
     End Sub
 
