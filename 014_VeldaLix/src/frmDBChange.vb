@@ -85,8 +85,10 @@ Public Class frmDBChange
         Finally
             ' Finally also runs after the Return statements in the inner Catch, so the connection
             ' is closed on every path.
-            sqlConPath.Close()
-            sqlConPath.Dispose()
+            If sqlConPath IsNot Nothing Then
+                sqlConPath.Close()
+                sqlConPath.Dispose()
+            End If
         End Try
 
     End Sub
@@ -120,7 +122,7 @@ Public Class frmDBChange
             End If
             connectionString = "Data Source=" & txtInstanceName.Text & ";Initial Catalog=" & ledatabase.EditValue.ToString.Trim & " ;Integrated Security=True"
 
-            Dim sqlConPath As New SqlConnection(connectionString)
+            Using sqlConPath As New SqlConnection(connectionString)
 
             Try 'test if you can open the connection
                 sqlConPath.Open()
@@ -154,6 +156,7 @@ Public Class frmDBChange
                 cmd.Dispose()
             End If
             sqlConPath.Dispose()
+            End Using
             ' Returns the field, so the result is also kept on the form.
             Return blnDBExists
         Catch ex As Exception
@@ -190,7 +193,7 @@ Public Class frmDBChange
                 Exit Sub
             End If
 
-            If Not blnGotoDBempyfuncion Then
+            If Not blnGotoDBempyfuncion OrElse Not blnDBExists Then
                 If Not chkEmpty_DB() Then Exit Sub
             End If
 
@@ -209,9 +212,11 @@ Public Class frmDBChange
             ' CreateSubKey opens the key if it exists or creates it. Writing under HKLM needs
             ' administrative rights; if it fails, the Catch logs the error and the dialog stays
             ' open because DialogResult is never set.
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("InstallDBbyUs", blnInstallDBbyUs)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("SQLInstanceName", sqlInstanceName)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DBName", DBName)
+            Using dvKey As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+                dvKey.SetValue("InstallDBbyUs", blnInstallDBbyUs)
+                dvKey.SetValue("SQLInstanceName", sqlInstanceName)
+                dvKey.SetValue("DBName", DBName)
+            End Using
 
             ' Setting DialogResult closes the modal dialog with OK.
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -257,7 +262,7 @@ Public Class frmDBChange
                         Return
                     Else
                         txtpwd.Text = ""
-                        DevExpress.XtraEditors.XtraMessageBox.Show(Message("SE11"), GalbeRio.ModMain.strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        DevExpress.XtraEditors.XtraMessageBox.Show(Message("SE13"), GalbeRio.ModMain.strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return
                     End If
                 End Try
@@ -286,8 +291,10 @@ Public Class frmDBChange
                     MessageBox.Show(ex.ToString)
                 End If
             Finally
-                sqlConPath.Close()
-                sqlConPath.Dispose()
+                If sqlConPath IsNot Nothing Then
+                    sqlConPath.Close()
+                    sqlConPath.Dispose()
+                End If
             End Try
         Catch ex As Exception
             GalbeRio.ModMain.WriteLogServer(ex.ToString)
