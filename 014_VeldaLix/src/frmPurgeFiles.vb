@@ -21,7 +21,7 @@ Public Class frmPurgeFiles
             Dim DateP As String
 
             ' For example, 5 March 2021 14:07:09 becomes "03/05/2021 14:07:09" in the query text.
-            DateP = Format(dtEditFile.DateTime, "MM/dd/yyyy HH:mm:ss")
+            DateP = dtEditFile.DateTime.ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
 
             If DevExpress.XtraEditors.XtraMessageBox.Show(Module_AdvSetting.Message("GN4") & IIf(PurgeSetting = 0, "created", "modified").ToString & " before " & vbCrLf & dtEditFile.DateTime.ToString & ". " & Module_AdvSetting.Message("GN5") & vbCrLf & Module_AdvSetting.Message("GN6"), strDVTitleServer, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 Call Module_AdvSetting.WaitCursor()
@@ -45,10 +45,10 @@ Public Class frmPurgeFiles
                             ' the container row and file below are still deleted.
                             DeleteFileVersion(ds.Tables(0).Rows(i)("FILEID"), IO.Path.GetExtension(ds.Tables(0).Rows(i)("FILENAME")))
 
-                            objDB.cmdExecuteNonQuery("delete from container where fileid ='" & Replace(ds.Tables(0).Rows(i)("FILEID").ToString, "'", "''") & "'", Nothing, Nothing, Nothing, Nothing)
                             If IO.File.Exists(strDocsLocation & "\" & PurgePath(0) & IO.Path.GetExtension(PurgePath(1))) Then
                                 IO.File.Delete(strDocsLocation & "\" & PurgePath(0) & IO.Path.GetExtension(PurgePath(1)))
                             End If
+                            objDB.cmdExecuteNonQuery("delete from container where fileid ='" & Replace(ds.Tables(0).Rows(i)("FILEID").ToString, "'", "''") & "'", Nothing, Nothing, Nothing, Nothing)
                         End If
                     Catch ex As Exception
                         WriteLogServer(ex.ToString)
