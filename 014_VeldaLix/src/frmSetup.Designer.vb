@@ -203,7 +203,7 @@ Partial Class frmSetup
         Me.rg_docs_wc.Properties.Appearance.BackColor = System.Drawing.Color.Transparent
         Me.rg_docs_wc.Properties.Appearance.Options.UseBackColor = True
         Me.rg_docs_wc.Properties.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.rg_docs_wc.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "Yes"), New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "No, not now"), New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "Do not remind me again.")})
+        Me.rg_docs_wc.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "Yes"), New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "No, not now"), New DevExpress.XtraEditors.Controls.RadioGroupItem("Never", "Do not remind me again.")})
         Me.rg_docs_wc.Size = New System.Drawing.Size(151, 65)
         Me.rg_docs_wc.TabIndex = 22
         '
