@@ -182,7 +182,9 @@ Public Class frmSetup
         With form1gfx
             .CopyFromScreen(Me.Location.X, Me.Location.Y, 0, 0, New Size(CapturedForm.Width, CapturedForm.Height))
         End With
+        form1gfx.Dispose()
         CapturedFormImage.Save(Path.GetTempPath & "Melranex\DVConfigSummary.jpg", Imaging.ImageFormat.Jpeg)
+        myImage = CapturedFormImage
         Return myImage
     End Function
 
@@ -195,6 +197,7 @@ Public Class frmSetup
             Dim readin() As String
 
             Dim wcode As Integer
+            Dim blnDownloaded As Boolean = True
 
             If (Trim(System.Environment.GetEnvironmentVariable("ProgramW6432")).Length > 0) Then
                 wcode = 64
@@ -239,7 +242,7 @@ Public Class frmSetup
                             Request.Abort()
                             Request = Nothing
                             If strLink IsNot String.Empty Then
-                                DownloadWindowsSearch(strLink, Application.StartupPath & "\WindowsDesktopSearch.exe")
+                                blnDownloaded = DownloadWindowsSearch(strLink, Application.StartupPath & "\WindowsDesktopSearch.exe")
 
                                 Application.DoEvents()
                                 If File.Exists(Application.StartupPath & "\WindowsDesktopSearch.exe") = True Then
@@ -280,7 +283,7 @@ Public Class frmSetup
                             Request.Abort()
                             Request = Nothing
                             If strLink IsNot String.Empty Then
-                                DownloadWindowsSearch(strLink, Application.StartupPath & "\WindowsDesktopSearch.exe")
+                                blnDownloaded = DownloadWindowsSearch(strLink, Application.StartupPath & "\WindowsDesktopSearch.exe")
                                 Application.DoEvents()
                                 If File.Exists(Application.StartupPath & "\WindowsDesktopSearch.exe") = True Then
                                     File.Delete(Application.StartupPath & "\WindowsDesktopSearch.exe")
@@ -323,7 +326,7 @@ Public Class frmSetup
                             Request.Abort()
                             Request = Nothing
                             If strLink IsNot String.Empty Then
-                                DownloadWindowsSearch(strLink, Application.StartupPath & "\Windows6.0.msu")
+                                blnDownloaded = DownloadWindowsSearch(strLink, Application.StartupPath & "\Windows6.0.msu")
                                 Application.DoEvents()
                                 If File.Exists(Application.StartupPath & "\Windows6.0.msu") = True Then
                                     File.Delete(Application.StartupPath & "\Windows6.0.msu")
@@ -333,9 +336,11 @@ Public Class frmSetup
                                 Exit Function
                             End If
                     End Select
+                Case Else
+                    Return False
             End Select
 
-            Return True
+            Return blnDownloaded
         Catch ex As Exception
             WriteLogServer(ex.ToString)
             If show_error = True Then
@@ -372,7 +377,7 @@ Public Class frmSetup
             Size = Res.ContentLength
 
             File = New FileStream(whereToSave, FileMode.Create)
-
+            Try
 1:          ReDim Data(4095)
 
             ' read data from the HTTP stream
@@ -393,9 +398,11 @@ Public Class frmSetup
             End If
             Res.GetResponseStream.Close()
 
-            ' flush the newly downloaded file to disk
-
-            File.Close()
+            Finally
+                ' flush the newly downloaded file to disk
+                File.Close()
+                Res.Close()
+            End Try
 
             Application.DoEvents()
 
@@ -523,32 +530,34 @@ Public Class frmSetup
                 indexValue = 0
             End If
 
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("InstallDBbyUs", True)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("Adminpwd", Encrypt(Trim("admin"), _
+            Using regKey As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+                regKey.SetValue("InstallDBbyUs", True)
+                regKey.SetValue("Adminpwd", Encrypt(Trim("admin"), _
                                                    "<passphrase>", "<salt>", "MD5", _
                                                    9, "<init-vector>", 192))
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("SQLInstanceName", strInstName)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DBName", "DVPro")
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DBExists", blnDBExists)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DocsLocation", strDocsl)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DocsLocation_Local", True)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DSusername", "")
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DSpwd", Encrypt(Trim(""), _
+                regKey.SetValue("SQLInstanceName", strInstName)
+                regKey.SetValue("DBName", "DVPro")
+                regKey.SetValue("DBExists", blnDBExists)
+                regKey.SetValue("DocsLocation", strDocsl)
+                regKey.SetValue("DocsLocation_Local", True)
+                regKey.SetValue("DSusername", "")
+                regKey.SetValue("DSpwd", Encrypt(Trim(""), _
                                             "<passphrase>", "<salt>", "MD5", _
                                             9, "<init-vector>", 192))
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("SearchEngineStatus", wizardStep)
-            Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("SearchEngineUserInput", indexValue)
+                regKey.SetValue("SearchEngineStatus", wizardStep)
+                regKey.SetValue("SearchEngineUserInput", indexValue)
 
-            Try
-                Select Case indexValue
-                    Case 1
-                        Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DonotPromptIdx", False)
-                    Case 2
-                        Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro").SetValue("DonotPromptIdx", True)
-                End Select
-            Catch ex As Exception
+                Try
+                    Select Case indexValue
+                        Case 1
+                            regKey.SetValue("DonotPromptIdx", False)
+                        Case 2
+                            regKey.SetValue("DonotPromptIdx", True)
+                    End Select
+                Catch ex As Exception
 
-            End Try
+                End Try
+            End Using
 
 
             SetRegistryRights()
@@ -564,6 +573,7 @@ Public Class frmSetup
             End Try
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
+            Me.Enabled = True
             WriteLogServer(ex.ToString)
             If show_error = True Then
                 MessageBox.Show(ex.ToString)
