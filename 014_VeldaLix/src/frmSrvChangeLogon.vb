@@ -37,8 +37,9 @@ Public Class frmSrvChangeLogon
                 rgLocalAccount.SelectedIndex = 0
             Else
                 oldStatus = 1 'localAccount
-                oldLogon = WindowsIdentity.GetCurrent.Name.Replace("/", "\")
+                oldLogon = getServiceLogon(strSerName).Replace("/", "\")
                 rgLocalAccount.SelectedIndex = 1
+                txtLogonAs.Text = oldLogon
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString())
@@ -57,14 +58,14 @@ Public Class frmSrvChangeLogon
 
     Private Function chkValidation() As Boolean
         Try
-            ' Trimmed checks reject passwords of spaces only. The trimmed value is also what gets
-            ' sent at 540.
+            ' Trimmed checks reject passwords of spaces only. The password is compared and sent
+            ' as typed.
             If (txtPwd.Text.Trim = "" Or txtConPwd.Text.Trim = "") Then
                 XtraMessageBox.Show(Message("ER19"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Return False
             End If
 
-            If txtPwd.Text.Trim <> txtConPwd.Text.Trim Then
+            If txtPwd.Text <> txtConPwd.Text Then
                 XtraMessageBox.Show(Message("BR10"), strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Return False
             End If
@@ -103,7 +104,7 @@ Public Class frmSrvChangeLogon
                 blnChangeLogon = True
             ElseIf rgLocalAccount.SelectedIndex = 1 Then
                 ' Reaching here means the loaded type was also 1, so oldLogon has been set. Its
-                ' value is the current Windows user, the same value filled into txtLogonAs at 428.
+                ' value is the service's logon account, the same value filled into txtLogonAs at load.
                 ' Keeping that name with an empty password counts as no change.
                 If oldLogon.ToLower <> txtLogonAs.Text.Trim.ToLower Then
                     blnChangeLogon = True
@@ -119,7 +120,7 @@ Public Class frmSrvChangeLogon
                     If Not chkValidation() Then Exit Sub
                 End If
 
-                changeLogon(strSerName)
+                If Not changeLogon(strSerName) Then Exit Sub
             End If
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
@@ -138,7 +139,11 @@ Public Class frmSrvChangeLogon
             If strSerName = "MelranexOCRPro" Then
                 ' When the OCRService flag is False, nothing is stopped or changed. A missing key
                 ' throws and ends in the outer handler.
-                If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRService") = False Then
+                Dim ocrFlag As Object = Nothing
+                Using ocrKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+                    ocrFlag = ocrKey.GetValue("OCRService")
+                End Using
+                If ocrFlag = False Then
                     Return False
                 Else
                     docsOCRSB.Refresh()
@@ -191,6 +196,7 @@ Public Class frmSrvChangeLogon
             ' Win32_Service.Change. Entries left as Nothing leave that setting of the service as
             ' it is.
             Dim args(11) As Object
+            Dim logonFailed As Boolean = False
             If rgLocalAccount.SelectedIndex = 0 Then
                 Try
                     args(6) = "LocalSystem"
@@ -210,7 +216,7 @@ Public Class frmSrvChangeLogon
                     If show_error Then MessageBox.Show(ex.ToString())
                     XtraMessageBox.Show(Message("ER21") & " " & ex.Message, strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     WaitCursor()
-                    Return False
+                    logonFailed = True
                 End Try
             End If
 
@@ -225,14 +231,15 @@ Public Class frmSrvChangeLogon
                         services.InvokeMethod("Change", inParams, Nothing)
                     End If
                     args(6) = txtLogonAs.Text.Trim
-                    args(7) = txtPwd.Text.Trim
-                    services.InvokeMethod("Change", args)
+                    args(7) = txtPwd.Text
+                    Dim changeResult As Object = services.InvokeMethod("Change", args)
+                    If Convert.ToUInt32(changeResult) <> 0 Then Throw New ApplicationException("Win32_Service.Change returned " & changeResult.ToString())
                 Catch ex As Exception
                     WriteLogServer(ex.ToString())
                     If show_error Then MessageBox.Show(ex.ToString())
                     XtraMessageBox.Show(Message("ER20") & " " & ex.Message, strDVTitleServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     WaitCursor()
-                    Return False
+                    logonFailed = True
                 End Try
 
             End If
@@ -257,6 +264,7 @@ Public Class frmSrvChangeLogon
 
                     Try
                         Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(Application.StartupPath & "\dvPro.exe")
+                        If myProcess IsNot Nothing Then myProcess.Dispose()
                     Catch exTask As Exception
 
                     End Try
@@ -270,6 +278,7 @@ Public Class frmSrvChangeLogon
 
                     Try
                         Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(Application.StartupPath & "\dvPro.exe")
+                        If myProcess IsNot Nothing Then myProcess.Dispose()
                     Catch exTask As Exception
 
                     End Try
@@ -281,6 +290,7 @@ Public Class frmSrvChangeLogon
                 WaitCursor()
                 Return False
             End Try
+            Return Not logonFailed
         Catch ex As Exception
             WriteLogServer(ex.ToString())
             If show_error Then MessageBox.Show(ex.ToString())
