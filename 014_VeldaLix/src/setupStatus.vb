@@ -96,6 +96,7 @@ Public Class setupStatus
                     conn.Dispose()
                     sqlcmd.Dispose()
                 Catch ex As Exception
+                    If conn IsNot Nothing Then conn.Dispose()
                     WriteLogServer(ex.ToString())
                     If show_error Then MessageBox.Show(ex.ToString())
                 End Try
@@ -219,7 +220,7 @@ Public Class setupStatus
             End Try
             Dim DBZenvaVan As Microsoft.SqlServer.Management.Smo.Database
             DBZenvaVan = server.Databases.Item(DBName)
-            If Not DBZenvaVan Is DBNull.Value Then
+            If DBZenvaVan IsNot Nothing Then
                 server.KillAllProcesses(DBName)
             End If
 
@@ -262,6 +263,8 @@ Public Class setupStatus
             connection.Dispose()
 
         Catch ex As Exception
+            If command IsNot Nothing Then command.Dispose()
+            connection.Dispose()
             WriteLog(ex.ToString)
             If GalbeRio.ModMain.show_error Then MsgBox(ex.ToString)
         End Try
@@ -367,6 +370,9 @@ Public Class setupStatus
             WriteLogServer(ex.ToString())
             If show_error Then MessageBox.Show(ex.ToString())
             Return False
+        Finally
+            command.Dispose()
+            connection.Dispose()
         End Try
     End Function
     Function CreateDatabase_Table_functions(ByVal InstanceName As String, ByVal saPwd As String, ByVal DBName As String, ByVal strDocsLocation As String) As Boolean
@@ -431,7 +437,7 @@ Public Class setupStatus
             Dim objFSream As IO.FileStream
             Dim MyByte() As Byte
             objFSream = New IO.FileStream(Application.StartupPath & "\DefaultFiles\XML\ZenvaVan.xml", IO.FileMode.Open, IO.FileAccess.Read)
-            ReDim MyByte(objFSream.Length)
+            ReDim MyByte(objFSream.Length - 1)
             objFSream.Position = 0
             objFSream.Read(MyByte, 0, objFSream.Length)
             objFSream.Close()
@@ -451,7 +457,7 @@ Public Class setupStatus
 
             MyByte = Nothing
             objFSream = New IO.FileStream(Application.StartupPath & "\DefaultFiles\FOLDERICON\Folder01.gif", IO.FileMode.Open, IO.FileAccess.Read)
-            ReDim MyByte(objFSream.Length)
+            ReDim MyByte(objFSream.Length - 1)
             objFSream.Position = 0
             objFSream.Read(MyByte, 0, objFSream.Length)
             objFSream.Close()
@@ -467,7 +473,7 @@ Public Class setupStatus
 
             MyByte = Nothing
             objFSream = New IO.FileStream(Application.StartupPath & "\DefaultFiles\CABINETICON\Cabinet01.gif", IO.FileMode.Open, IO.FileAccess.Read)
-            ReDim MyByte(objFSream.Length)
+            ReDim MyByte(objFSream.Length - 1)
             objFSream.Position = 0
             objFSream.Read(MyByte, 0, objFSream.Length)
             objFSream.Close()
@@ -486,7 +492,7 @@ Public Class setupStatus
             Array.Sort(strFiles)
             For Each strFile As String In strFiles
                 objFSream = New IO.FileStream(strFile, IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim MyByte(objFSream.Length)
+                ReDim MyByte(objFSream.Length - 1)
                 objFSream.Position = 0
                 objFSream.Read(MyByte, 0, objFSream.Length)
                 objFSream.Close()
@@ -504,7 +510,7 @@ Public Class setupStatus
             strFiles = System.IO.Directory.GetFiles(Application.StartupPath & "\DefaultFiles\CABINETICON", "*.png")
             For Each strFile As String In strFiles
                 objFSream = New IO.FileStream(strFile, IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim MyByte(objFSream.Length)
+                ReDim MyByte(objFSream.Length - 1)
                 objFSream.Position = 0
                 objFSream.Read(MyByte, 0, objFSream.Length)
                 objFSream.Close()
@@ -521,7 +527,7 @@ Public Class setupStatus
 
 
             objFSream = New IO.FileStream(Application.StartupPath & "\DefaultFiles\Sample_Invoice.pdf", IO.FileMode.Open, IO.FileAccess.Read)
-            ReDim MyByte(objFSream.Length)
+            ReDim MyByte(objFSream.Length - 1)
             objFSream.Position = 0
             objFSream.Read(MyByte, 0, objFSream.Length)
             objFSream.Close()
@@ -555,6 +561,7 @@ Public Class setupStatus
         Catch ex As Exception
             WriteLogServer(ex.ToString())
             If show_error Then MessageBox.Show(ex.ToString())
+            Throw
         End Try
     End Sub
     Sub changePercentage(ByVal Val As Int16)
@@ -710,11 +717,12 @@ Public Class setupStatus
             showPercentage = New DisplayPer(AddressOf changePercentage)
             fileSize = responseWeb.ContentLength
             Dim fileWriter As New IO.FileStream(whereToSave, IO.FileMode.Create)
+            Try
             While True
                 Dim fileBuffer(4095) As Byte
                 Dim read As Long = responseWeb.GetResponseStream.Read(fileBuffer, 0, 4096)
                 readBytes = readBytes + read
-                Dim percentage As Long = readBytes * 100 / fileSize
+                Dim percentage As Long = If(fileSize > 0, readBytes * 100 / fileSize, 0)
                 Invoke(showPercentage, percentage)
                 If read = 0 Then
                     Invoke(showPercentage, 100)
@@ -722,8 +730,10 @@ Public Class setupStatus
                 End If
                 fileWriter.Write(fileBuffer, 0, read)
             End While
-            responseWeb.GetResponseStream.Close()
-            fileWriter.Close()
+            Finally
+                fileWriter.Close()
+                responseWeb.Close()
+            End Try
             requestWeb.Abort()
             requestWeb = Nothing
             Return True
@@ -774,11 +784,12 @@ Public Class setupStatus
                             requestWeb.Abort()
                             requestWeb = Nothing
                             If strUrl IsNot String.Empty Then
-                                DownloadWindowsSearch(strUrl, Application.StartupPath & "\WindowsDesktopSearch.exe")
+                                Dim blnDownloaded As Boolean = DownloadWindowsSearch(strUrl, Application.StartupPath & "\WindowsDesktopSearch.exe")
                                 Application.DoEvents()
                                 If System.IO.File.Exists(Application.StartupPath & "\WindowsDesktopSearch.exe") Then
                                     System.IO.File.Delete(Application.StartupPath & "\WindowsDesktopSearch.exe")
                                 End If
+                                If Not blnDownloaded Then Return False
                             Else
                                 Return False
                             End If
@@ -808,11 +819,12 @@ Public Class setupStatus
                             requestWeb.Abort()
                             requestWeb = Nothing
                             If strUrl IsNot String.Empty Then
-                                DownloadWindowsSearch(strUrl, Application.StartupPath & "\WindowsDesktopSearch.exe")
+                                Dim blnDownloaded As Boolean = DownloadWindowsSearch(strUrl, Application.StartupPath & "\WindowsDesktopSearch.exe")
                                 Application.DoEvents()
                                 If System.IO.File.Exists(Application.StartupPath & "\WindowsDesktopSearch.exe") Then
                                     System.IO.File.Delete(Application.StartupPath & "\WindowsDesktopSearch.exe")
                                 End If
+                                If Not blnDownloaded Then Return False
                             Else
                                 Return False
                             End If
@@ -841,14 +853,17 @@ Public Class setupStatus
                     requestWeb.Abort()
                     requestWeb = Nothing
                     If strUrl IsNot String.Empty Then
-                        DownloadWindowsSearch(strUrl, Application.StartupPath & "\Windows6.0.msu")
+                        Dim blnDownloaded As Boolean = DownloadWindowsSearch(strUrl, Application.StartupPath & "\Windows6.0.msu")
                         Application.DoEvents()
                         If System.IO.File.Exists(Application.StartupPath & "\Windows6.0.msu") Then
                             System.IO.File.Delete(Application.StartupPath & "\Windows6.0.msu")
                         End If
+                        If Not blnDownloaded Then Return False
                     Else
                         Return False
                     End If
+                Case Else
+                    Return False
             End Select
             Return True
         Catch ex As Exception
@@ -874,6 +889,7 @@ Public Class setupStatus
             End Try
             fileSize = responseWeb.ContentLength
             Dim FileWriter As New IO.FileStream(whereToSave, IO.FileMode.Create)
+            Try
             While True
                 Dim readBuffer(4095) As Byte
                 Dim read As Integer = responseWeb.GetResponseStream.Read(readBuffer, 0, 4096)
@@ -883,9 +899,10 @@ Public Class setupStatus
                 End If
                 FileWriter.Write(readBuffer, 0, read)
             End While
-
-            responseWeb.GetResponseStream.Close()
-            FileWriter.Close()
+            Finally
+                FileWriter.Close()
+                responseWeb.Close()
+            End Try
             requestWeb.Abort()
             requestWeb = Nothing
             Try
