@@ -54,6 +54,7 @@ Partial Public Class frmgdpict_scanner
                 dsSecurityRight.Merge(dtSec)
 
                 trvBatLocation.BeginUnboundLoad()
+                Try
                 ' lstSEID holds SEIDs that already passed the LIST check in this call, so rows
                 ' sharing a SEID are checked once. SEIDs that fail are not recorded and are
                 ' checked again.
@@ -95,7 +96,9 @@ Partial Public Class frmgdpict_scanner
                     tnode.Item("OWNERID") = dsFL.Tables(0).Rows(I).Item("OWNERID")
                     tnode.Item("ICONID") = dsFL.Tables(0).Rows(I).Item("ICONID")
                 Next
-                trvBatLocation.EndUnboundLoad()
+                Finally
+                    trvBatLocation.EndUnboundLoad()
+                End Try
             Else
                 XtraMessageBox.Show(MainModule.Message("A49"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Exclamation) 'AAKS-735
             End If
