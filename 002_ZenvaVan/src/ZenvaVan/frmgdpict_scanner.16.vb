@@ -446,7 +446,7 @@ Partial Public Class frmgdpict_scanner
                         iundocntr = iundocntr - 1
                         drchange.Item(4) = 1
                         intundoid = drchange.Item("PKID")
-                        If drchange.Item("PKID") IsNot DBNull.Value Then
+                        If drchange.Item(6) IsNot DBNull.Value Then
                             iCurrtentPageID = drchange.Item(6)
 
                         End If
@@ -480,6 +480,7 @@ Partial Public Class frmgdpict_scanner
                                         pageImgstream.Close()
                                         pageImgstream.Dispose()
                                         bmp.Dispose()
+                                        oGdPictureImaging.ReleaseGdPictureImage(pageimageid)
                                     End If
                                 End If
                             End If
@@ -542,6 +543,7 @@ Partial Public Class frmgdpict_scanner
                                         pageImgstream.Close()
                                         pageImgstream.Dispose()
                                         bmp.Dispose()
+                                        oGdPictureImaging.ReleaseGdPictureImage(pageimageid)
                                     End If
                                 End If
                             End If
@@ -562,7 +564,7 @@ Partial Public Class frmgdpict_scanner
                         tbtnThumbnail.Checked = True
                         drchange.Item(4) = 1
                         intundoid = drchange.Item("PKID")
-                        If drchange.Item("PKID") IsNot DBNull.Value Then
+                        If drchange.Item(6) IsNot DBNull.Value Then
                             iCurrtentPageID = drchange.Item(6)
                         End If
                         strCurrentfilename = drchange.Item(5).ToString
