@@ -147,7 +147,7 @@ Public Class frmRecyclebin
             gvRecyclebin.Columns("IDPATH").VisibleIndex = -1
             gvRecyclebin.Columns("PARENTID").VisibleIndex = -1
             gvRecyclebin.Columns("IconId").VisibleIndex = -1
-            gvRecyclebin.Columns("USERNAME").VisibleIndex = -1
+            gvRecyclebin.Columns("USERNAME").Visible = True
             gvRecyclebin.Columns("USERNAME").Caption = "Deleted By"
             gvRecyclebin.Columns("USERNAME").OptionsFilter.AllowFilter = True
             If Not blnIsAdmin Then
