@@ -13,9 +13,9 @@ Public Class frmServerName
 
             ' Set before the registry write, so it keeps the new name even if saving fails.
             strServerName = txtServerName.Text.Trim ' Retaining server name in variable
-            ' The key must already exist and be writable; otherwise the exception is logged and
+            ' The key is created when missing; if it is not writable the exception is logged and
             ' DialogResult stays unset, so the dialog remains open.
-            Using reg As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)                                 ' Open subkey
+            Using reg As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")                                 ' Open subkey
                 reg.SetValue("Server", strServerName)                                           ' save server name on registry
             End Using
 
