@@ -596,8 +596,9 @@ Public Class frmVersionViewer
                         Try
                             objfile.ShowDialog()
                         Catch ex As Exception
-                            ' A failure inside the preview is not logged. OptimizeMemory runs and
+                            ' A failure inside the preview is logged. OptimizeMemory runs and
                             ' the dialog is still disposed.
+                            WriteLog(ex.ToString())
                             OptimizeMemory()
                         End Try
                         objfile.Dispose()
@@ -679,6 +680,7 @@ Public Class frmVersionViewer
             If Show_Error Then
                 MessageBox.Show(ex.ToString())
             End If
+            Fill_Version()
         End Try
     End Sub
 
