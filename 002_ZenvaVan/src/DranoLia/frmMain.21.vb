@@ -28,13 +28,13 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tbtnThumbnail_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tbtnthumbnails.ItemClick, mnuThumbnails.ItemClick
         Dim dbspace As String
+        ' blnStartThumbnail blocks a second click from both handled buttons while a switch is
+        ' running. The check stands before Try, so a rejected click does not reach the Finally
+        ' block, which clears the flag on every other exit, including exceptions.
+        If blnStartThumbnail Then
+            Exit Sub
+        End If
         Try
-            ' blnStartThumbnail blocks a second click from both handled buttons while a switch is
-            ' running. The Finally block clears it on every exit, including the Exit Sub paths and
-            ' exceptions.
-            If blnStartThumbnail Then
-                Exit Sub
-            End If
             blnStartThumbnail = True
             Dim orderid, position, resultcode As Integer
             ' Search result tabs only switch views. Nothing is written to foldersetting for them.
@@ -59,9 +59,9 @@ Partial Public Class frmMain
                     objMain.tbtnthumbnails.Caption = "Thumbnails"
                     objMain.tbtnthumbnails.Hint = "Thumbnail View"
                     objMain.mnuThumbnails.Caption = "Thumbnails"
-                    tcMain.SelectedTabPage.Controls(0).Controls.Clear()
-                    ' Dispose takes the control off the tab page, so the following Controls(0) is
-                    ' the control that was beneath it, normally the grid.
+                    ' Dispose takes the control off the tab page and disposes its child controls,
+                    ' so the following Controls(0) is the control that was beneath it, normally
+                    ' the grid.
                     tcMain.SelectedTabPage.Controls(0).Dispose()
                     tcMain.SelectedTabPage.Controls(0).BringToFront()
                 End If
@@ -126,7 +126,6 @@ Partial Public Class frmMain
                 Else
                     MainModule.objDB.cmdExecuteNonQuery("update foldersetting set orderid= (orderid + 200) where folderid='" & Replace(dbspace, "'", "''") & "'and USERID='" & Replace(MainModule.strUserId, "'", "''") & "' and propertyid='TH0000'", Nothing, Nothing)
                 End If
-                tcMain.SelectedTabPage.Controls(0).Controls.Clear()
                 tcMain.SelectedTabPage.Controls(0).Dispose()
                 tcMain.SelectedTabPage.Controls(0).BringToFront()
                 objMain.mnuPrint.Enabled = True
