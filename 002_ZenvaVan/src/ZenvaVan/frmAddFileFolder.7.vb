@@ -154,9 +154,9 @@ Partial Public Class frmAddFileFolder
             Dim dr As DataRow
             ' The LIKE pattern ends in % so the focused path and every row whose path starts with
             ' it are picked; the loop keeps only the path itself and rows beneath it, which takes
-            ' the node's children with it. Quotes are doubled so a path holding
-            ' an apostrophe cannot break the filter string.
-            drs = Me.dsTree.Tables("source").Select("Path like '" & Replace(trvAdd.FocusedNode.Item("Path").ToString() & "%", "'", "''") & "'")
+            ' the node's children with it. Quotes are doubled and [ ] * % in the path are
+            ' bracketed so a path holding them cannot break the filter string.
+            drs = Me.dsTree.Tables("source").Select("Path like '" & Replace(System.Text.RegularExpressions.Regex.Replace(trvAdd.FocusedNode.Item("Path").ToString(), "[\[\]*%]", "[$0]") & "%", "'", "''") & "'")
             If drs.Count > 0 Then
 
                 For Each dr In drs
