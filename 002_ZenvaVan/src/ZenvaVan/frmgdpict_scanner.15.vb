@@ -166,7 +166,9 @@ Partial Public Class frmgdpict_scanner
                         ' stored as PNG bytes in "img", so the thumbnail strip shows the new
                         ' orientation.
                         Dim thumbhandle As Integer = oGdPictureImaging.CreateThumbnailHQ(iImagehandle, picwd, picht, System.Drawing.Color.Transparent)
-                        Dim btmp As New System.Drawing.Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle))
+                        Dim srcBmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
+                        Dim btmp As New System.Drawing.Bitmap(srcBmp)
+                        srcBmp.Dispose()
                         Dim imageDataStream As New System.IO.MemoryStream()
                         btmp.Save(imageDataStream, System.Drawing.Imaging.ImageFormat.Png)
                         dr2("img") = imageDataStream.GetBuffer()
@@ -271,7 +273,9 @@ Partial Public Class frmgdpict_scanner
 
             Dim dr2 As DataRow = dsscan.Tables(1).Rows.Find(iCurrtentPageID)
             Dim thumbhandle As Integer = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, System.Drawing.Color.Transparent)
-            Dim btmp As New System.Drawing.Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle))
+            Dim srcBmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
+            Dim btmp As New System.Drawing.Bitmap(srcBmp)
+            srcBmp.Dispose()
             Dim imageDataStream As New System.IO.MemoryStream()
             btmp.Save(imageDataStream, System.Drawing.Imaging.ImageFormat.Png)
             dr2("img") = imageDataStream.GetBuffer()
@@ -389,7 +393,9 @@ Partial Public Class frmgdpict_scanner
                         End If
 
                         Dim thumbhandle As Integer = oGdPictureImaging.CreateThumbnailHQ(iImagehandle, picwd, picht, System.Drawing.Color.Transparent)
-                        Dim btmp As New System.Drawing.Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle))
+                        Dim srcBmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
+                        Dim btmp As New System.Drawing.Bitmap(srcBmp)
+                        srcBmp.Dispose()
                         Dim imageDataStream As New System.IO.MemoryStream()
                         btmp.Save(imageDataStream, System.Drawing.Imaging.ImageFormat.Png)
                         dr2("img") = imageDataStream.GetBuffer()
@@ -430,6 +436,7 @@ Partial Public Class frmgdpict_scanner
                 ' is loaded.
                 If Main_image_id <> 0 Then
                     oGdPictureImaging.ReleaseGdPictureImage(Main_image_id)
+                    Main_image_id = 0
                 End If
 
                 Dim drChanges As DataRow = dtChanges.NewRow

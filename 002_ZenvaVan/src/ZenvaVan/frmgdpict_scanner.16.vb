@@ -224,6 +224,7 @@ Partial Public Class frmgdpict_scanner
             iundocntr = 0
             If Main_image_id <> 0 Then
                 oGdPictureImaging.ReleaseGdPictureImage(Main_image_id)
+                Main_image_id = 0
                 GdViewer1.Clear()
             End If
             ' The colour and tone sliders go back to 0 so they match the reloaded images.
@@ -473,7 +474,9 @@ Partial Public Class frmgdpict_scanner
                                     ' thumbnail stays.
                                     Dim pageimageid As Integer = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, Color.Transparent)
                                     If pageimageid <> 0 Then
-                                        Dim bmp As New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid))
+                                        Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid)
+                                        Dim bmp As New Bitmap(srcBmp)
+                                        srcBmp.Dispose()
                                         Dim pageImgstream As New IO.MemoryStream
                                         bmp.Save(pageImgstream, ImageFormat.Png)
                                         drscan.Item("img") = pageImgstream.GetBuffer()
@@ -536,7 +539,9 @@ Partial Public Class frmgdpict_scanner
                                     GdViewer1.DisplayFromGdPictureImage(Main_image_id)
                                     Dim pageimageid As Integer = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, Color.Transparent)
                                     If pageimageid <> 0 Then
-                                        Dim bmp As New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid))
+                                        Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid)
+                                        Dim bmp As New Bitmap(srcBmp)
+                                        srcBmp.Dispose()
                                         Dim pageImgstream As New IO.MemoryStream
                                         bmp.Save(pageImgstream, ImageFormat.Png)
                                         drscan1.Item("img") = pageImgstream.GetBuffer()

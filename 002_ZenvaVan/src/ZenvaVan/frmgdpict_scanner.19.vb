@@ -169,7 +169,9 @@ Partial Public Class frmgdpict_scanner
 
                                 ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
 
-                                bmbit1 = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb))
+                                Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
+                                bmbit1 = New Bitmap(srcBmp)
+                                srcBmp.Dispose()
                                 ms = New IO.MemoryStream
                                 bmbit1.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                                 ' GetBuffer hands over the stream's whole internal array, which
@@ -262,7 +264,9 @@ Partial Public Class frmgdpict_scanner
                                 drold.Item("OrderId") = (i + xr) / 2
                                 drold.Item("FileName") = strfilename
                                 ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                                bmbit1 = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb))
+                                Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
+                                bmbit1 = New Bitmap(srcBmp)
+                                srcBmp.Dispose()
                                 Dim ms As New IO.MemoryStream
                                 bmbit1.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                                 drold.Item("img") = ms.GetBuffer
@@ -551,7 +555,9 @@ Partial Public Class frmgdpict_scanner
                             Dim ithumb As Integer
                             ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
                             Dim bmbit1 As Bitmap
-                            bmbit1 = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb))
+                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
+                            bmbit1 = New Bitmap(srcBmp)
+                            srcBmp.Dispose()
                             Dim ms As New IO.MemoryStream
                             bmbit1.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                             drold.Item("img") = ms.GetBuffer

@@ -177,7 +177,9 @@ Partial Public Class frmgdpict_scanner
                             ' Thumbnail of picwd by picht, stored as PNG bytes in the "img"
                             ' column.
                             imgbtid = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                            imgbt = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid))
+                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid)
+                            imgbt = New Bitmap(srcBmp)
+                            srcBmp.Dispose()
                             mststr = New System.IO.MemoryStream
                             imgbt.Save(mststr, System.Drawing.Imaging.ImageFormat.Png)
                             drpageAft("img") = mststr.GetBuffer
@@ -256,7 +258,9 @@ Partial Public Class frmgdpict_scanner
                             drpage("OrderId") = pageafterneworder
                             drpage("FileName") = strfilename
                             imgbtid = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                            imgbt = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid))
+                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid)
+                            imgbt = New Bitmap(srcBmp)
+                            srcBmp.Dispose()
                             mststr = New System.IO.MemoryStream
                             imgbt.Save(mststr, System.Drawing.Imaging.ImageFormat.Png)
                             drpage("img") = mststr.GetBuffer

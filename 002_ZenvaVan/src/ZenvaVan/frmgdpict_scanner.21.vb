@@ -251,17 +251,17 @@ Partial Public Class frmgdpict_scanner
 
                                 '-- for simplex
                                 If oGdPictureImaging.IsBlank(m_imageid, dblBlnkPg) Then
-                                    ' In simplex the blank page itself triggers the split.
-                                    ' blnfoundblnkpg stays True until a document is created, and
-                                    ' the blank page is then saved as the first page of the new
-                                    ' document unless blank-page skipping removes it.
+                                    ' In simplex the blank page itself triggers the split, if the
+                                    ' current document has pages (blnfoundblnkpg is cleared below
+                                    ' either way); the blank page is then saved as the first page of
+                                    ' the new document unless blank-page skipping removes it.
                                     blnfoundblnkpg = True
                                 End If
 
                             End If
                             '-- to set the folder for the blankpage
-                            If idocmerge <> 0 Then
-                                If blnfoundblnkpg Then
+                            If blnfoundblnkpg Then
+                                If idocmerge <> 0 Then
                                     If blncustomname = False Then
                                         strDocName = setdefaultFileName()
                                     Else
@@ -282,10 +282,11 @@ Partial Public Class frmgdpict_scanner
 
                                     profpropbat.setFiledetailsprofiledata(iDocucnt.ToString, strDocName, strpath, section, txtBatDesc.EditValue, "", ProfileProperties.OCRProf.NotdoOCRImport)
 
-                                    blndupEvenpage = False
-                                    blndupoddpage = False
-                                    blnfoundblnkpg = False
+                                    idocmerge = 0
                                 End If
+                                blndupEvenpage = False
+                                blndupoddpage = False
+                                blnfoundblnkpg = False
                             End If
 
                         ElseIf blnautosep Then
