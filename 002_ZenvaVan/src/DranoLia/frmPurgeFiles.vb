@@ -52,8 +52,8 @@ Public Class frmPurgeFiles
                         FileDetail = GetPath(CStr(ds.Tables(0).Rows(iCounter)("FILEID")), "N").Split(">"c)
                         If FileDetail(0) <> "False" Then
                             Call DeleteFileVersion(CStr(ds.Tables(0).Rows(iCounter)("FILEID")), Path.GetExtension(CStr(ds.Tables(0).Rows(iCounter)("FILENAME"))))
-                            objDB.cmdExecuteNonQuery(CStr("delete from container where fileid ='" & ds.Tables(0).Rows(iCounter)("FILEID") & "'"), Nothing, Nothing)
                             If File.Exists(strDocsLocation & "Docs\" & FileDetail(0) & Path.GetExtension(FileDetail(1))) Then File.Delete(strDocsLocation & "Docs\" & FileDetail(0) & Path.GetExtension(FileDetail(1)))
+                            objDB.cmdExecuteNonQuery(CStr("delete from container where fileid ='" & ds.Tables(0).Rows(iCounter)("FILEID") & "'"), Nothing, Nothing)
                         End If
                     Catch ex As Exception
                         WriteLog(ex.ToString)
