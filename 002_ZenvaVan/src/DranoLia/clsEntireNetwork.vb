@@ -234,7 +234,9 @@ Public Class clsEntireNetwork
 
                 Case Else
                     If InStr(STRnodes, "\\", CompareMethod.Text) Then
+                        netRes.lpRemoteName = STRnodes
                         EnumerateServers(ResourceScope.RESOURCE_GLOBALNET, ResourceType.RESOURCETYPE_DISK, ResourceDisplayType.RESOURCEDISPLAYTYPE_SERVER, ResourceUsage.RESOURCEUSAGE_ALL, netRes)
+                        If blnGrid Then Return aList
                         For Each o In aList
                         Next
                     Else
