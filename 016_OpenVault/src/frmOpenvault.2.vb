@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Security.Cryptography
 Imports DevExpress.XtraEditors
 Imports GalbeRio
+Imports System.Text.RegularExpressions
 
 Partial Public Class frmOpenvault
     Inherits DevExpress.XtraEditors.XtraForm
@@ -403,10 +404,10 @@ Partial Public Class frmOpenvault
             If StrFilterExt.Substring(StrFilterExt.LastIndexOf(".") + 1).ToLower = "*" Then
                 strExtension = "*"
             End If
-            ' A case-insensitive containment test. For example, filter "*.Pdf" and file "a.PDF"
-            ' give ".pdf" inside "*.pdf", so True. A name with no extension yields "", which InStr
-            ' finds at position 1, so such names pass every filter.
-            If InStr(StrFilterExt.ToLower, strExtension.ToLower) > 0 Then
+            ' A case-insensitive test for the whole extension after a "*". For example, filter
+            ' "*.Pdf" and file "a.PDF" give True, "a.pd" gives False. A name with no extension
+            ' yields "", which matches any "*", so such names pass every filter.
+            If strExtension = "*" OrElse Regex.IsMatch(StrFilterExt.ToLower, "\*" & Regex.Escape(strExtension.ToLower) & "(?![a-z0-9_])") Then
                 Return True
             Else
                 Return False

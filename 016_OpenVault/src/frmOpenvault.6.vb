@@ -515,10 +515,10 @@ Partial Public Class frmOpenvault
             End If
             ' Sizes end in " KB"; the last three characters are dropped, so "120 KB" becomes
             ' "120".
-            If InStr(string_x, "KB") > 0 Then
+            If m_ColumnNumber = 2 AndAlso InStr(string_x, "KB") > 0 Then
                 string_x = item_x.SubItems(m_ColumnNumber).Text.Substring(0, item_x.SubItems(m_ColumnNumber).Text.Length - 3)
             End If
-            If InStr(string_y, "KB") > 0 Then
+            If m_ColumnNumber = 2 AndAlso InStr(string_y, "KB") > 0 Then
                 string_y = item_y.SubItems(m_ColumnNumber).Text.Substring(0, item_y.SubItems(m_ColumnNumber).Text.Length - 3)
             End If
             If m_SortOrder = SortOrder.Ascending Then
