@@ -112,4 +112,21 @@ Public Class OpenDialogTests
         Assert.Equal("unchanged", dlg.strNewDefaultLoc)
     End Sub
 
+    <Fact>
+    Public Sub FileTypeFilterListsWholeExtensionsOnly()
+        Dim dir As String = MakeFolder()
+        File.WriteAllText(Path.Combine(dir, "letter.doc"), "doc")
+        File.WriteAllText(Path.Combine(dir, "main.c"), "int main;")
+        Dim listed As New List(Of String)
+        RunDialog(New clsOpenDialog(dir), Sub(frm)
+                                              ' Office Documents: "*.doc,...": "c" is only a fragment of "doc".
+                                              CallByName(Find(Of Control)(frm, "lkupFileType"), "EditValue", CallType.Let, "*.doc,*.xls,*.ppt,*.rtf,*.docx,*.xlsx,*.pptx")
+                                              For Each it As ListViewItem In Find(Of ListView)(frm, "lvdrfl").Items
+                                                  listed.Add(CStr(it.Tag))
+                                              Next
+                                          End Sub)
+        Assert.Contains(Path.Combine(dir, "letter.doc"), listed)
+        Assert.DoesNotContain(Path.Combine(dir, "main.c"), listed)
+    End Sub
+
 End Class
