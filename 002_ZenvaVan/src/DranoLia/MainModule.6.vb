@@ -266,9 +266,8 @@ CreatePicture:
                     img = bitmap.GetThumbnailImage(WT, HT, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), IntPtr.Zero)
                     img.Save(thumbnailStream, Imaging.ImageFormat.Png)
                     img.Dispose()
-                    ' ReDim takes an upper bound, so the array is one byte longer than the stream
-                    ' and the last byte stays zero.
-                    ReDim [sbyte](thumbnailStream.Length)
+                    ' ReDim takes an upper bound, so Length - 1 gives exactly the stream's bytes.
+                    ReDim [sbyte](thumbnailStream.Length - 1)
                     thumbnailStream.Position = 0
                     thumbnailStream.Read([sbyte], 0, thumbnailStream.Length)
                     thumbnailStream.Close()
@@ -321,7 +320,7 @@ CreatePicture:
                 img2.Save(thumbnailStream, Imaging.ImageFormat.Png)
 
                 Dim [sbyte]() As Byte
-                ReDim [sbyte](thumbnailStream.Length)
+                ReDim [sbyte](thumbnailStream.Length - 1)
                 thumbnailStream.Position = 0
                 thumbnailStream.Read([sbyte], 0, thumbnailStream.Length)
                 thumbnailStream.Close()
