@@ -399,7 +399,7 @@ Module main_module
             If Not exception_flag Then
                 ' A path-too-long error is logged as BR39 and any other error as BR41, once per
                 ' run.
-                If ex.Message.StartsWith("The specified path, file name, or both are too long.") Then
+                If TypeOf ex Is PathTooLongException Then
                     WriteLogServer(Message("BR39"))
                     exception_flag = True
                 Else

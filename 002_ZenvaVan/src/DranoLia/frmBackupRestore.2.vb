@@ -157,7 +157,7 @@ Partial Public Class frmBackupRestore
             Invoke(wl)
         Catch ex As System.Exception
             WriteLog(ex.ToString())
-            If Err.Description.StartsWith("The specified path, file name, or both are too long.") Then
+            If TypeOf ex Is IO.PathTooLongException Then
                 XtraMessageBox.Show(Message("A72") & " File Path is :" & strPath(1), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Invoke(wl)
             End If
