@@ -618,6 +618,8 @@ Public Class frmDocsChange
                 MessageBox.Show(ex.ToString)
             End If
             Throw ex
+        Finally
+            sqlServerconn.Dispose()
         End Try
 
     End Sub
