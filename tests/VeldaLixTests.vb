@@ -99,6 +99,16 @@ Public Class VeldaLixTests
         End Using
     End Sub
 
+    ' Database settings, Change (frmDBChange), Check Connection...: an instance name with a ";"
+    ' makes no connection string; that is logged, and no error leaves the link's handler.
+    <Fact>
+    Public Sub TheDatabaseCheckTakesAnInstanceNameThatMakesNoConnectionString()
+        Using frm As New frmDBChange()
+            frm.txtInstanceName.Text = "host;x"
+            Assert.Null(Record.Exception(Sub() frm.hlSAValidate.ShowBrowser()))
+        End Using
+    End Sub
+
     ' Licence: with no activation the trial of this machine counts as over, and keys that break
     ' the key rules are refused.
     <Fact>
@@ -118,6 +128,20 @@ Public Class VeldaLixTests
             Dim t As DataTable = frm.TableService()
             Assert.Equal(New String() {"Melranex File Server", "OCR Service"}, t.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray())
             Assert.All(t.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("Stopped", CStr(r("Status"))))
+        End Using
+    End Sub
+
+    ' Services tab, Restart on the OCR service row asks the restart question (SR1), not the
+    ' stop-all one; answered otherwise than Yes, nothing is restarted.
+    <Fact>
+    Public Sub RestartingTheOcrServiceAsksTheRestartQuestion()
+        Module_AdvSetting.main(New String() {"-"})
+        Module_AdvSetting.blnSQLhandleByUS = False
+        Using frm As New frmAdvSetting()
+            frm.gcServices.DataSource = frm.TableService()
+            frm.gvServices.FocusedRowHandle = 1
+            GetType(frmAdvSetting).GetMethod("btnRestart_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+            Assert.Equal(New String() {Module_AdvSetting.Message("SR1")}, shown.ToArray())
         End Using
     End Sub
 
