@@ -82,7 +82,7 @@ Partial Public Class frmSearch
                     End Select
                 End If
             End If
-            If cbkversionnote.Checked = True Then
+            If cbkversionnote.Checked = True And strCond <> "" Then
                 If strSearchText = "" Then
                     Select Case rdoOption.SelectedIndex
                         Case 0
@@ -286,7 +286,7 @@ Partial Public Class frmSearch
                             If strCompare <> "=" Then
                                 profilesearch = "(fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE " & strCompare & "'" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "')"
                             Else
-                                profilesearch = "(fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE like '%" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "')"
+                                profilesearch = "(fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE like '%" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "%')"
                             End If
                         ElseIf strDataType = "Numeric" Then
                             blnLinqProfile = True
@@ -294,7 +294,7 @@ Partial Public Class frmSearch
                         ElseIf strDataType = "Date" Then
                             If strCompare <> "=" Then
                                 blnLinqProfile = True
-                                profilesearch = "(fp.PROFILEID='" & lkupProfile.EditValue & "' isdate(fp.propertyvalue)=1)"
+                                profilesearch = "(fp.PROFILEID='" & lkupProfile.EditValue & "' AND isdate(fp.propertyvalue)=1)"
                             Else
                                 profilesearch = "(fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE" & strCompare & "'" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "')"
 
@@ -334,7 +334,7 @@ Partial Public Class frmSearch
                             If strCompare <> "=" Then
                                 profilesearch = "(PROPERTYID='" & lkupProperty.EditValue & "' AND fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE" & strCompare & "'" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "')"
                             Else
-                                profilesearch = "(PROPERTYID='" & lkupProperty.EditValue & "' AND fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE like '%" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "')"
+                                profilesearch = "(PROPERTYID='" & lkupProperty.EditValue & "' AND fp.PROFILEID='" & lkupProfile.EditValue & "' AND PROPERTYVALUE like '%" & Replace(lkpPropval.EditValue.ToString(), "'", "''") & "%')"
                             End If
 
 
@@ -413,13 +413,13 @@ Partial Public Class frmSearch
                     If strSearchText = "" Then
                         strSearchText = profilesearch
                     Else
-                        strSearchText = strSearchText.ToString() & " OR " & profilesearch
+                        strSearchText = strSearchText.ToString() & If(blnFreeSearch, " OR " & profilesearch, " AND (" & profilesearch & ")")
                     End If
 
                     If strSearchFolderQuery = "" Then
                         strSearchFolderQuery = profilesearch
                     Else
-                        strSearchFolderQuery = strSearchFolderQuery.ToString() & " OR " & profilesearch
+                        strSearchFolderQuery = strSearchFolderQuery.ToString() & If(blnFreeSearch, " OR " & profilesearch, " AND (" & profilesearch & ")")
                     End If
                 End If
             End If
