@@ -520,6 +520,13 @@ Partial Public Class frmSearch
     Public Sub cmdSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
         Try
             objMain.Enabled = True
+            ' The text is checked for reserved characters before the tab is prepared, so a
+            ' rejected search leaves the tab as it was, and this dialog stays visible so the text
+            ' can be corrected.
+            If Checkstring(txtSearchText.Text.Trim(), "!&|^:'{}[]()~-+") = True Then
+                XtraMessageBox.Show(objMain, Message("A140") & "' + - && || ! () {} [] ^ ~ ? : ", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
             ' An existing search tab is reused by clearing it; otherwise a new one is added and
             ' tagged.
             If objMain.tcMain.SelectedTabPage.Tag = "<Search>" Then
@@ -532,13 +539,6 @@ Partial Public Class frmSearch
                 objMain.tcMain.SelectedTabPage.Tag = "<Search>"
                 objMain.tcMain.SelectedTabPage.Controls.Clear()
                 objMain.setTabPageImage()
-            End If
-            ' The text is checked for reserved characters only after the tab is prepared and the
-            ' main form is re-enabled. A rejected search therefore still leaves an empty Search
-            ' tab, and this dialog stays visible so the text can be corrected.
-            If Checkstring(txtSearchText.Text.Trim(), "!&|^:'{}[]()~-+") = True Then
-                XtraMessageBox.Show(objMain, Message("A140") & "' + - && || ! () {} [] ^ ~ ? : ", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Exit Sub
             End If
             Call objMain.Select()
             Call objMain.Activate()

@@ -28,7 +28,7 @@ Partial Public Class frmSearch
                             If arrSearchText(i).ToString.Trim <> "" Then
                                 ' The content search receives txtSearchText.Text as typed, so text
                                 ' with any of these characters is rejected before any query runs.
-                                If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[()-+") = True Then
+                                If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()-+") = True Then
                                     XtraMessageBox.Show(objMain, Message("A140") & "' + - && || ! () {} [] ^ ~ ? : ", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     ' Leaving here still runs the Finally block, so menus are
                                     ' re-enabled after the message.

@@ -90,7 +90,7 @@ Partial Public Class frmSearch
             End If
 
             ' Version notes also only change the file query.
-            If cbkversionnote.Checked = True Then
+            If cbkversionnote.Checked = True And strCond <> "" Then
                 If strSearchText = "" Then
                     Select Case rdoOption.SelectedIndex
                         Case 0
