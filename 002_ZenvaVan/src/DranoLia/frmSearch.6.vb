@@ -136,7 +136,7 @@ Partial Public Class frmSearch
         Catch ex As Exception
             If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
             WriteLog(ex.ToString)
-            If Show_Error Then MsgBox(ex.ToString)
+            If Show_Error Then MsgBox(ex.ToString) Else MsgBox("The search could not be completed. The results shown may be incomplete.")
         End Try
     End Sub
 #End Region
