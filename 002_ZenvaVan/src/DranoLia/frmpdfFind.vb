@@ -10,6 +10,7 @@ Public Class frmpdfFind
     Dim frmobjViewer As frmPDFViewer
     ' 1-based index of the next match to ask the viewer for on its current page.
     Private Occurrence As Integer = 1
+    Private strLastFind As String
     Dim blnFromViewer As Boolean = False
     Dim blnstrFirst As Boolean
     Private Sub frmFind_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -111,6 +112,8 @@ Public Class frmpdfFind
         Dim x As Integer, y As Integer, X1 As Integer, Y1 As Integer
         Dim viewer As GdPicture.GdViewer = frmobjViewer.GdViewer1
         viewer.RemoveAllRegions()
+        If strLastFind <> mruFind.EditValue.Trim Then Occurrence = 1
+        strLastFind = mruFind.EditValue.Trim
         Do
             If viewer.PdfSearchText(mruFind.EditValue.trim, Occurrence, chkCase.Checked) Then
                 viewer.GetRectCoordinatesOnDocument(X1, Y1, x, y)
@@ -127,6 +130,7 @@ Public Class frmpdfFind
             Occurrence = 1
             If viewer.CurrentPage >= viewer.PageCount Then
                 viewer.LockViewer = False
+                viewer.DisplayPage(viewer.CurrentPage)
                 Return False
             End If
             viewer.LockViewer = True
