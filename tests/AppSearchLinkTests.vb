@@ -197,6 +197,10 @@ Public Class AppSearchLinkTests
             Assert.Contains(f1, found)
             Assert.Contains(f2, found)
             Assert.DoesNotContain(f3, found)
+            ' Refused text leaves these results in their tab.
+            frm.txtSearchText.Text = token & " (x"
+            Assert.Single(AppDocumentsTests.Answering(Sub() frm.cmdSearch_Click(Nothing, EventArgs.Empty)))
+            Assert.NotEmpty(objMain.tcMain.SelectedTabPage.Controls)
 
             ' Save: an empty name is refused, then the name is saved once, then refused again.
             Dim save As New frmSaveSearch
