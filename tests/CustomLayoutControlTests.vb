@@ -77,4 +77,22 @@ Public Class CustomLayoutControlTests
         End Using
     End Sub
 
+    ' Deleting a document takes all of its pages with it; the other document's page stays.
+    <Fact>
+    Public Sub DeleteDocumentRemovesEveryPageOfIt()
+        Dim ds As DataSet = Pages()
+        ds.Tables("Master").Rows.Add(2, "Receipt", 2)
+        ds.Tables("Child").Rows.Add(21, 2, 1, New Bitmap(40, 52), "r1.tif")
+        Dim dv As DVViewer = Viewer()
+        Using frm As New Form
+            frm.Controls.Add(dv)
+            frm.Show()
+            dv.Databind(ds, True)
+            Application.DoEvents()
+
+            dv.DeleteDocument(1)
+            Assert.Equal(New Integer() {21}, ds.Tables("Child").Rows.Cast(Of DataRow).Select(Function(r) CInt(r("PageId"))).ToArray())
+        End Using
+    End Sub
+
 End Class
