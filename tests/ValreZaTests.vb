@@ -26,10 +26,12 @@ Public Class ValreZaTests
     Public Sub ServiceIndexesATextFileOfTheStore()
         Dim word As String = "zebracrossing" & DateTime.Now.Ticks
         Using con As FbConnection = Connect()
-            Scalar(con, "delete from CONTAINER where FILEID = 'FL90000001'")
+            Scalar(con, "delete from CONTAINER where FILEID in ('FL90000001', 'FL90000002')")
             Scalar(con, "delete from FOLDERSTRUCTURE where FOLDERID = 'FD90000001'")
             Scalar(con, "insert into FOLDERSTRUCTURE (FOLDERID, FOLDERHEADER, FOLDERNAME, OWNERID, FOLDERDELETEFLAG, INDEXFLG) values ('FD90000001', 'DR0001', @p0, 'UR0001', 'N', 'N')", "Index try")
             Scalar(con, "insert into CONTAINER (FILEID, FOLDERID, FILENAME, OWNERID, FILEDELETEFLAG, INDEXFLG) values ('FL90000001', 'FD90000001', 'note.txt', 'UR0001', 'N', 'N')")
+            ' An imported TIFF (OCR_FLAG 0, no OCR asked) is indexed as well; it must not stay 'N'.
+            Scalar(con, "insert into CONTAINER (FILEID, FOLDERID, FILENAME, OWNERID, FILEDELETEFLAG, INDEXFLG) values ('FL90000002', 'FD90000001', 'scan.tif', 'UR0001', 'N', 'N')")
             Dim idPath As String = CStr(Scalar(con, "select FPATH from GETPATH('FL90000001', 'Y')")).Split(">"c)(0)
             Dim file As String = Path.Combine(DocsLocation & "Docs", idPath.Replace("\", "/") & ".txt")
             Directory.CreateDirectory(Path.GetDirectoryName(file))
@@ -47,14 +49,14 @@ Public Class ValreZaTests
             Do While DateTime.Now < until AndAlso flag <> "Y"
                 Threading.Thread.Sleep(1000)
                 Using con As FbConnection = Connect()
-                    flag = CStr(Scalar(con, "select INDEXFLG from CONTAINER where FILEID = 'FL90000001'"))
+                    flag = CStr(Scalar(con, "select min(INDEXFLG) from CONTAINER where FILEID in ('FL90000001', 'FL90000002')"))
                 End Using
             Loop
         Finally
             If Not service.HasExited Then service.Kill()
             service.WaitForExit()
             Using con As FbConnection = Connect()
-                Scalar(con, "delete from CONTAINER where FILEID = 'FL90000001'")
+                Scalar(con, "delete from CONTAINER where FILEID in ('FL90000001', 'FL90000002')")
                 Scalar(con, "delete from FOLDERSTRUCTURE where FOLDERID = 'FD90000001'")
             End Using
         End Try
