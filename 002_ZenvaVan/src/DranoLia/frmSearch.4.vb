@@ -421,16 +421,16 @@ Partial Public Class frmSearch
         Try
             If cbkDate.Checked = True Then 'For Date
                 If rdoDate.SelectedIndex = 0 Then
-                    strWhrCond = "(" & strDateCond.ToString & " Between '" & Format(CType(dtpFrom.EditValue, Date), "MM/dd/yyyy 00:00:00") & "' AND '" & Format(CType(dtpThrough.EditValue, Date), "MM/dd/yyyy 23:59:59") & "')"
+                    strWhrCond = "(" & strDateCond.ToString & " Between '" & CType(dtpFrom.EditValue, Date).ToString("MM/dd/yyyy 00:00:00", Globalization.CultureInfo.InvariantCulture) & "' AND '" & CType(dtpThrough.EditValue, Date).ToString("MM/dd/yyyy 23:59:59", Globalization.CultureInfo.InvariantCulture) & "')"
                 End If
                 If rdoDays.SelectedIndex = 0 Then
                     ' rdoDays index 0 replaces any range set from rdoDate. For example 7 days
                     ' covers midnight seven days ago through 23:59:59 today.
-                    strWhrCond = "(" & strDateCond.ToString & " Between '" & Format(DateAdd(DateInterval.Day, -(Convert.ToDouble(spnDays.Value)), DateTime.Now), "MM/dd/yyyy 00:00:00") & "' and '" & Format(DateTime.Now, "MM/dd/yyyy 23:59:59") & "')"
+                    strWhrCond = "(" & strDateCond.ToString & " Between '" & DateAdd(DateInterval.Day, -(Convert.ToDouble(spnDays.Value)), DateTime.Now).ToString("MM/dd/yyyy 00:00:00", Globalization.CultureInfo.InvariantCulture) & "' and '" & DateTime.Now.ToString("MM/dd/yyyy 23:59:59", Globalization.CultureInfo.InvariantCulture) & "')"
                 Else
                     ' A day count of 0 adds no date condition.
                     If spnDays.Value > 0 Then
-                        strWhrCond = "(" & strDateCond.ToString & " Between '" & Format(DateAdd(DateInterval.Day, -(Convert.ToDouble(spnDays.Value)), DateTime.Now), "MM/dd/yyyy 00:00:00") & "' and '" & Format(DateTime.Now, "MM/dd/yyyy 23:59:59") & "')"
+                        strWhrCond = "(" & strDateCond.ToString & " Between '" & DateAdd(DateInterval.Day, -(Convert.ToDouble(spnDays.Value)), DateTime.Now).ToString("MM/dd/yyyy 00:00:00", Globalization.CultureInfo.InvariantCulture) & "' and '" & DateTime.Now.ToString("MM/dd/yyyy 23:59:59", Globalization.CultureInfo.InvariantCulture) & "')"
                     End If
                 End If
             End If
