@@ -335,7 +335,7 @@ Partial Public Class frmAdvSetting
     End Sub
 #End Region
 
-    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
+    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
 
             WaitCursor()

@@ -46,7 +46,7 @@ Partial Public Class frmAdvSetting
 
 #Region "Start/Stop/Restart Services"
 
-    Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
+    Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' The check compares the displayed status text, so the grid must keep the exact word
             ' "Stopped".
@@ -121,7 +121,7 @@ Partial Public Class frmAdvSetting
     ''' <summary>
     ''' A restart is a stop followed by a start of the same service, after a confirmation.
     ''' </summary>
-    Private Sub btnRestart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestart.Click
+    Private Sub btnRestart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Select Case gvServices.FocusedRowHandle
                 Case 0 ' For File Service
