@@ -34,44 +34,18 @@ Public Class frmNotes
         Dim blnFailed As Boolean
         Try
 
-            ' 4950 is the MaxLength of both boxes. The length counted includes the stamp and blank
-            ' line added below. Over the limit, nothing is saved, a message is shown and Save stays
-            ' on.
-            Dim intNewLength As Integer = txtNotes.Text.Length
-            If Me.btnOk.Text = "&Add" OrElse txtAddNotes.Text <> "" Then
-                If txtNotes.Text.Trim.Length = 0 Then
-                    intNewLength = strDetail.Length + txtAddNotes.Text.Length
-                Else
-                    intNewLength += (vbNewLine & vbNewLine).Length + strDetail.Length + txtAddNotes.Text.Length
-                End If
-            End If
-            If intNewLength > 4950 Then
+            ' 4950 is the MaxLength of both boxes. The new text is built once, stamp and blank line
+            ' included; over the limit, nothing is saved, a message is shown and Save stays on.
+            Dim blnAppend As Boolean = Me.btnOk.Text = "&Add" OrElse txtAddNotes.Text <> ""
+            Dim strNewNotes As String = txtNotes.Text
+            If blnAppend Then strNewNotes = If(txtNotes.Text.Trim.Length = 0, strDetail & txtAddNotes.Text, txtNotes.Text & vbNewLine & vbNewLine & strDetail & txtAddNotes.Text)
+            If strNewNotes.Length > 4950 Then
                 XtraMessageBox.Show("The notes cannot be longer than 4950 characters.", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 blnFailed = True
                 Exit Sub
             End If
-            If Me.btnOk.Text = "&Add" Then
-                If txtNotes.Text.Trim.Length = 0 Then
-                    Me.txtNotes.Text = strDetail + txtAddNotes.Text
-                Else
-                    txtNotes.Text = txtNotes.Text + vbNewLine & vbNewLine & strDetail & Me.txtAddNotes.Text
-                End If
-                If Me.txtNotes.Text.Length > 4950 Then
-                    Me.txtNotes.Text = Me.txtNotes.Text.Substring(0, 4950)
-                End If
-                SaveNotes(txtNotes.Text)
-                Me.txtAddNotes.Text = ""
-            ElseIf Me.btnOk.Text = "&Save" Then
-                If txtNotes.Text.Trim.Length = 0 Then
-                    If Me.txtAddNotes.Text <> "" Then Me.txtNotes.Text = strDetail + txtAddNotes.Text
-                Else
-                    If Me.txtAddNotes.Text <> "" Then txtNotes.Text = txtNotes.Text + vbNewLine & vbNewLine & strDetail & Me.txtAddNotes.Text
-                End If
-                ' The check above already counts the stamp and blank line, so this cut is not
-                ' normally reached.
-                If Me.txtNotes.Text.Length > 4950 Then
-                    Me.txtNotes.Text = Me.txtNotes.Text.Substring(0, 4950)
-                End If
+            If Me.btnOk.Text = "&Add" OrElse Me.btnOk.Text = "&Save" Then
+                If blnAppend Then txtNotes.Text = strNewNotes
                 SaveNotes(txtNotes.Text)
                 Me.txtAddNotes.Text = ""
             End If
