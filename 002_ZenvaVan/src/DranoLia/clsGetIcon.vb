@@ -209,10 +209,6 @@ Public Class clsGetIcon
         End If
         Try
 
-            Dim bitDepth As Integer
-            Dim strNameSpace As String = Assembly.GetExecutingAssembly().GetName().Name.ToString()
-
-            bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             CustomizeImage = DrawOverlay(ExistingIcon, strIconName)
             ' The shortcut marker uses the same 0,0,16,16 area, so it is drawn over the checkout
             ' marker.
@@ -230,9 +226,6 @@ Public Class clsGetIcon
         strIconName = "link.ico"
         Try
 
-            Dim bitDepth As Integer
-            Dim strNameSpace As String = Assembly.GetExecutingAssembly().GetName().Name.ToString()
-            bitDepth = System.Drawing.Image.GetPixelFormatSize(System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             GetLinkImage = DrawOverlay(ExistingIcon, strIconName)
         Catch ex As Exception
             If Show_Error Then MsgBox(ex.ToString)
