@@ -266,10 +266,7 @@ CreatePicture:
                     img = bitmap.GetThumbnailImage(WT, HT, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), IntPtr.Zero)
                     img.Save(thumbnailStream, Imaging.ImageFormat.Png)
                     img.Dispose()
-                    ' ReDim takes an upper bound, so Length - 1 gives exactly the stream's bytes.
-                    ReDim [sbyte](thumbnailStream.Length - 1)
-                    thumbnailStream.Position = 0
-                    thumbnailStream.Read([sbyte], 0, thumbnailStream.Length)
+                    [sbyte] = thumbnailStream.ToArray()
                     thumbnailStream.Close()
                     bitmap.Dispose()
                     objMain.AxVSPDFEditmain.[New]()
@@ -319,10 +316,7 @@ CreatePicture:
                 img2 = Img.GetThumbnailImage(WT, HT, New System.Drawing.Image.GetThumbnailImageAbort(AddressOf Thumbnailabort), IntPtr.Zero)
                 img2.Save(thumbnailStream, Imaging.ImageFormat.Png)
 
-                Dim [sbyte]() As Byte
-                ReDim [sbyte](thumbnailStream.Length - 1)
-                thumbnailStream.Position = 0
-                thumbnailStream.Read([sbyte], 0, thumbnailStream.Length)
+                Dim [sbyte]() As Byte = thumbnailStream.ToArray()
                 thumbnailStream.Close()
                 Img.Dispose()
                 Return [sbyte]
