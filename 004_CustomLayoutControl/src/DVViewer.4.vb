@@ -25,7 +25,6 @@ Partial Public Class DVViewer
     ''' </summary>
     Private Sub LayoutView1_CustomDrawCardFieldValue(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles LayoutView1.CustomDrawCardFieldValue
         Dim viewInfo As DevExpress.XtraGrid.Views.Layout.ViewInfo.LayoutViewInfo
-        Dim penSelectDash As Pen
         Dim offset As Short
         Dim selectedRows() As Integer
 
@@ -34,9 +33,6 @@ Partial Public Class DVViewer
 
         viewInfo = TryCast(view.GetViewInfo(), LayoutViewInfo)
 
-        penSelectDash = New Pen(Color.Black, 1)
-        penSelectDash.DashStyle = Drawing2D.DashStyle.Dash
-        penSelectDash.Dispose()
         offset = 4
 
         If e.Column.FieldName = Me.ImageFieldName Then

@@ -268,11 +268,7 @@ Partial Public Class DVViewer
                             If maxDocId = 0 Then
                                 startPaste = pageOrder - 1
                             Else
-                                If maxDocId = 0 Then
-                                    startPaste = pageOrder - 1
-                                Else
-                                    startPaste = layout_view_source.GetRowCellValue(maxDocId - 1, PageOrderFieldName)
-                                End If
+                                startPaste = layout_view_source.GetRowCellValue(maxDocId - 1, PageOrderFieldName)
                             End If
                         End If
                     End If
