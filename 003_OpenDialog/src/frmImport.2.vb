@@ -20,8 +20,7 @@ Partial Public Class frmImport
             IconArrayMain.Add("")
 
             For i = 0 To imgMainList.Images.Count - 2
-                iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", i + 1, i + 1)})
-                IconArrayMain.Add("")
+                fillIconCollection(i)
             Next
 
             NavigationBar_Images()
