@@ -587,10 +587,8 @@ Private Shared Function SetProcessWorkingSetSize(procHandle As IntPtr, min As In
                             ' version id V becomes "A\B\V".
                             arrFV(0) = arrFV(0).ToString.Substring(0, arrFV(0).LastIndexOf("\")) & "\" & dsData.Tables(0).Rows(j).Item("FILEID")
                             CreateIndexing(arrFV(0).ToString & strExt, True)
-                            Call objDB.cmdExecuteNonQuery("Update fileversion set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
-                        Else
-                            Call objDB.cmdExecuteNonQuery("Update fileversion set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
                         End If
+                        Call objDB.cmdExecuteNonQuery("Update fileversion set INDEXFLG='Y' where fileid ='" & dsData.Tables(0).Rows(j).Item("FileID").ToString.Replace("'", "''") & "'", Nothing, Nothing)
                     End If
                 Next
             Catch ex As Exception
