@@ -435,7 +435,6 @@ Partial Public Class frmPDFCropPages
                 End If
 
             End If
-            If Me.DialogResult <> Windows.Forms.DialogResult.OK OrElse blnCrop = False Then Me.DialogResult = Windows.Forms.DialogResult.None
 
         Catch ex As Exception
             WriteLog(ex.ToString)
