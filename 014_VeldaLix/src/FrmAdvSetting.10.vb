@@ -154,7 +154,6 @@ Partial Public Class frmAdvSetting
                 ' as a restorable backup, because it matches the mainFolderName prefix.
                 If Directory.Exists(locpath) Then
                     My.Computer.FileSystem.DeleteDirectory(locpath, FileIO.DeleteDirectoryOption.DeleteAllContents) 'CSETUP-1176
-                    If Directory.Exists(locpath) Then Directory.Delete(locpath, True)
                 End If
 
             Catch IOEx As Exception

@@ -1795,10 +1795,8 @@ Module Module_AdvSetting
         Try
             If (newImage Is Nothing) Then
                 newImage = New Icon(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(objSerMan.GetType(), "AppIcon.ico"))
-                frm.Icon = newImage
-            Else
-                frm.Icon = newImage
             End If
+            frm.Icon = newImage
 
             OptimizeMemory()
 
@@ -2382,9 +2380,7 @@ Module Module_AdvSetting
                 If (ThumbnailID) Then
                     Dim oImage As New System.Drawing.Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(ThumbnailID))
                     oImage.Save(ThumbImage, System.Drawing.Imaging.ImageFormat.Png)
-                    ReDim myByte(CInt(ThumbImage.Length) - 1)
-                    ThumbImage.Position = 0
-                    ThumbImage.Read(myByte, 0, Convert.ToInt32(ThumbImage.Length))
+                    myByte = ThumbImage.ToArray()
                     ThumbImage.Close()
                     ThumbImage.Dispose()
                     oImage.Dispose()

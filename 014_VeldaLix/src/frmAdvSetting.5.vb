@@ -116,9 +116,7 @@ Partial Public Class frmAdvSetting
                             lblPendingOCR.Text = CInt(lblPendingOCR.Text) + (dr("CNT"))
                         Case "FAILURE"
                             lblFailedOCR.Text = dr("CNT")
-                        Case "DONOTOCRSCAN"
-                            lblNotmarkedOCR.Text = CInt(lblNotmarkedOCR.Text) + (dr("CNT"))
-                        Case "DONOTOCRIMPORT"
+                        Case "DONOTOCRSCAN", "DONOTOCRIMPORT"
                             lblNotmarkedOCR.Text = CInt(lblNotmarkedOCR.Text) + (dr("CNT"))
                     End Select
                 End If

@@ -155,7 +155,6 @@ Public Class frmDBChange
                 daSQLTable.Dispose()
                 cmd.Dispose()
             End If
-            sqlConPath.Dispose()
             End Using
             ' Returns the field, so the result is also kept on the form.
             Return blnDBExists

@@ -600,14 +600,9 @@ Public Class frmDocsChange
                 Try
                     cmd.ExecuteNonQuery()
                 Catch ex As Exception
-                    sqlServerconn.Close()
-                    sqlServerconn.Dispose()
                     MessageBox.Show(ex.Message)
                     Throw ex
                 End Try
-
-                sqlServerconn.Close()
-                sqlServerconn.Dispose()
             Else
                 smoServer.AttachDatabase(dbName, strfilelist, AttachOptions.RebuildLog)
             End If

@@ -352,15 +352,11 @@ Public Class setupStatus
                 Try
                     command.ExecuteNonQuery()
                 Catch ex As Exception
-                    connection.Close()
-                    connection.Dispose()
                     If ex.Message.StartsWith("Database '" & DBName & "' already exists. Choose a different database name.") Then
                         Return True
                     End If
                     Return False
                 End Try
-                connection.Close()
-                connection.Dispose()
             Else
                 smoserver.AttachDatabase(DBName, filecoll, CType(4, Microsoft.SqlServer.Management.Smo.AttachOptions))
             End If
