@@ -166,9 +166,7 @@ Partial Public Class frmgdpict_scanner
                         ' stored as PNG bytes in "img", so the thumbnail strip shows the new
                         ' orientation.
                         Dim thumbhandle As Integer = oGdPictureImaging.CreateThumbnailHQ(iImagehandle, picwd, picht, System.Drawing.Color.Transparent)
-                        Dim srcBmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
-                        Dim btmp As New System.Drawing.Bitmap(srcBmp)
-                        srcBmp.Dispose()
+                        Dim btmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
                         Dim imageDataStream As New System.IO.MemoryStream()
                         btmp.Save(imageDataStream, System.Drawing.Imaging.ImageFormat.Png)
                         dr2("img") = imageDataStream.GetBuffer()
@@ -273,9 +271,7 @@ Partial Public Class frmgdpict_scanner
 
             Dim dr2 As DataRow = dsscan.Tables(1).Rows.Find(iCurrtentPageID)
             Dim thumbhandle As Integer = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, System.Drawing.Color.Transparent)
-            Dim srcBmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
-            Dim btmp As New System.Drawing.Bitmap(srcBmp)
-            srcBmp.Dispose()
+            Dim btmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
             Dim imageDataStream As New System.IO.MemoryStream()
             btmp.Save(imageDataStream, System.Drawing.Imaging.ImageFormat.Png)
             dr2("img") = imageDataStream.GetBuffer()
@@ -393,9 +389,7 @@ Partial Public Class frmgdpict_scanner
                         End If
 
                         Dim thumbhandle As Integer = oGdPictureImaging.CreateThumbnailHQ(iImagehandle, picwd, picht, System.Drawing.Color.Transparent)
-                        Dim srcBmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
-                        Dim btmp As New System.Drawing.Bitmap(srcBmp)
-                        srcBmp.Dispose()
+                        Dim btmp As System.Drawing.Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(thumbhandle)
                         Dim imageDataStream As New System.IO.MemoryStream()
                         btmp.Save(imageDataStream, System.Drawing.Imaging.ImageFormat.Png)
                         dr2("img") = imageDataStream.GetBuffer()

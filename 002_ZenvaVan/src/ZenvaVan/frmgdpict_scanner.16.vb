@@ -474,9 +474,7 @@ Partial Public Class frmgdpict_scanner
                                     ' thumbnail stays.
                                     Dim pageimageid As Integer = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, Color.Transparent)
                                     If pageimageid <> 0 Then
-                                        Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid)
-                                        Dim bmp As New Bitmap(srcBmp)
-                                        srcBmp.Dispose()
+                                        Dim bmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid)
                                         Dim pageImgstream As New IO.MemoryStream
                                         bmp.Save(pageImgstream, ImageFormat.Png)
                                         drscan.Item("img") = pageImgstream.GetBuffer()
@@ -539,9 +537,7 @@ Partial Public Class frmgdpict_scanner
                                     GdViewer1.DisplayFromGdPictureImage(Main_image_id)
                                     Dim pageimageid As Integer = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, Color.Transparent)
                                     If pageimageid <> 0 Then
-                                        Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid)
-                                        Dim bmp As New Bitmap(srcBmp)
-                                        srcBmp.Dispose()
+                                        Dim bmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(pageimageid)
                                         Dim pageImgstream As New IO.MemoryStream
                                         bmp.Save(pageImgstream, ImageFormat.Png)
                                         drscan1.Item("img") = pageImgstream.GetBuffer()

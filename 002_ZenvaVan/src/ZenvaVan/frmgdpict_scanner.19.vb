@@ -169,9 +169,7 @@ Partial Public Class frmgdpict_scanner
 
                                 ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
 
-                                Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
-                                bmbit1 = New Bitmap(srcBmp)
-                                srcBmp.Dispose()
+                                bmbit1 = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
                                 ms = New IO.MemoryStream
                                 bmbit1.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                                 ' GetBuffer hands over the stream's whole internal array, which
@@ -264,9 +262,7 @@ Partial Public Class frmgdpict_scanner
                                 drold.Item("OrderId") = (i + xr) / 2
                                 drold.Item("FileName") = strfilename
                                 ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                                Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
-                                bmbit1 = New Bitmap(srcBmp)
-                                srcBmp.Dispose()
+                                bmbit1 = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
                                 Dim ms As New IO.MemoryStream
                                 bmbit1.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                                 drold.Item("img") = ms.GetBuffer
@@ -555,9 +551,7 @@ Partial Public Class frmgdpict_scanner
                             Dim ithumb As Integer
                             ithumb = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
                             Dim bmbit1 As Bitmap
-                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
-                            bmbit1 = New Bitmap(srcBmp)
-                            srcBmp.Dispose()
+                            bmbit1 = oGdPictureImaging.GetBitmapFromGdPictureImage(ithumb)
                             Dim ms As New IO.MemoryStream
                             bmbit1.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                             drold.Item("img") = ms.GetBuffer

@@ -177,9 +177,7 @@ Partial Public Class frmgdpict_scanner
                             ' Thumbnail of picwd by picht, stored as PNG bytes in the "img"
                             ' column.
                             imgbtid = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid)
-                            imgbt = New Bitmap(srcBmp)
-                            srcBmp.Dispose()
+                            imgbt = oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid)
                             mststr = New System.IO.MemoryStream
                             imgbt.Save(mststr, System.Drawing.Imaging.ImageFormat.Png)
                             drpageAft("img") = mststr.GetBuffer
@@ -258,9 +256,7 @@ Partial Public Class frmgdpict_scanner
                             drpage("OrderId") = pageafterneworder
                             drpage("FileName") = strfilename
                             imgbtid = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid)
-                            imgbt = New Bitmap(srcBmp)
-                            srcBmp.Dispose()
+                            imgbt = oGdPictureImaging.GetBitmapFromGdPictureImage(imgbtid)
                             mststr = New System.IO.MemoryStream
                             imgbt.Save(mststr, System.Drawing.Imaging.ImageFormat.Png)
                             drpage("img") = mststr.GetBuffer

@@ -286,9 +286,7 @@ Partial Public Class frmgdpict_scanner
                                         Dim img_id As Integer
                                         img_id = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, Color.Transparent)
                                         If img_id <> 0 Then
-                                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(img_id)
-                                            Dim bmp As New Bitmap(srcBmp)
-                                            srcBmp.Dispose()
+                                            Dim bmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(img_id)
                                             Dim ms As New System.IO.MemoryStream
                                             bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                                             ExtraFRow.Item("img") = ms.GetBuffer
@@ -360,9 +358,7 @@ Partial Public Class frmgdpict_scanner
                                         Dim img_id As Integer
                                         img_id = oGdPictureImaging.CreateThumbnailHQ(Main_image_id, picwd, picht, Color.Transparent)
                                         If img_id <> 0 Then
-                                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(img_id)
-                                            Dim bmp As New Bitmap(srcBmp)
-                                            srcBmp.Dispose()
+                                            Dim bmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(img_id)
                                             Dim ms As New System.IO.MemoryStream
                                             bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                                             ExtraFRow.Item("img") = ms.GetBuffer

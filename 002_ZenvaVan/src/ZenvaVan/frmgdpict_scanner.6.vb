@@ -352,9 +352,7 @@ Partial Public Class frmgdpict_scanner
                             var2.Item(3) = strScanFolderName & var
 
                             Dim iThumb As Integer = oGdPictureImaging.CreateThumbnailHQ(m_imageid, picwd, picht, Color.Transparent)
-                            Dim srcBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(iThumb)
-                            Dim picBmp As New Bitmap(srcBmp)
-                            srcBmp.Dispose()
+                            Dim picBmp As Bitmap = oGdPictureImaging.GetBitmapFromGdPictureImage(iThumb)
                             Dim ms As New IO.MemoryStream
                             picBmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                             var2.Item(4) = ms.GetBuffer
