@@ -266,16 +266,7 @@ Public Class frmAddProperties
                         Exit Sub
                     End If
                 Next intLoop
-                ' Columns are written by position: 0 is PID, 1 is PROPERTYID, 2 is PROPERTYVALUE.
-                ' The PID of -99999 is never saved, because saving sends only the column 2 text.
-                Dim drownewrow As DataRow = dsprop.Tables(0).NewRow
-                drownewrow(0) = -99999
-                drownewrow(1) = strPropID
-                drownewrow(2) = Trim(txtValue.Text)
-                dsprop.Tables(0).Rows.Add(drownewrow)
-                ' AcceptChanges leaves the new row Unchanged. Saving compares values against
-                ' arrold and never looks at row state.
-                dsprop.Tables(0).AcceptChanges()
+                AddValueRow()
 
                 If dsprop.Tables(0).Rows.Count > 0 Then
                     lbxValue.SelectedItem = txtValue.Text
@@ -318,6 +309,20 @@ Public Class frmAddProperties
                 Exit Sub
             End If
         End Try
+    End Sub
+
+    ' Adds txtValue's text to the table that lbxValue is bound to. Columns are written by
+    ' position: 0 is PID, 1 is PROPERTYID, 2 is PROPERTYVALUE. The PID of -99999 is never
+    ' saved, because saving sends only the column 2 text.
+    Private Sub AddValueRow()
+        Dim drownewrow As DataRow = dsprop.Tables(0).NewRow
+        drownewrow(0) = -99999
+        drownewrow(1) = strPropID
+        drownewrow(2) = Trim(txtValue.Text)
+        dsprop.Tables(0).Rows.Add(drownewrow)
+        ' AcceptChanges leaves the new row Unchanged. Saving compares values against
+        ' arrold and never looks at row state.
+        dsprop.Tables(0).AcceptChanges()
     End Sub
 
     ''' <summary>
@@ -859,12 +864,7 @@ Public Class frmAddProperties
                             Exit Sub
                         End If
                     Next intLoop
-                    Dim drownewrow As DataRow = dsprop.Tables(0).NewRow
-                    drownewrow(0) = -99999
-                    drownewrow(1) = strPropID
-                    drownewrow(2) = Trim(txtValue.Text)
-                    dsprop.Tables(0).Rows.Add(drownewrow)
-                    dsprop.Tables(0).AcceptChanges()
+                    AddValueRow()
                     txtValue.Text = ""
                 Else
                     lbxValue.Enabled = True

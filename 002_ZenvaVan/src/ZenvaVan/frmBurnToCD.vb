@@ -274,20 +274,8 @@ Public Class frmBurnToCD
                 ' Documents are first exported into the staging folder under TmpDir, which
                 ' cmdBurn_Click chose before starting this thread.
                 If Not clsFile.Export(arrPath, TmpDir + "\Docsvault\Burn\Docsvault", True) Then
-                    If blnBurningCancel Then
-                        Invoke(hp)
-
-                        strLabelMessage = "Burning cancelled."
-                        Invoke(wl)
-
-                        strButtonCaption = "&Close"
-                        Invoke(cbc)
-
-                        Exit Sub
-                    End If
-
+                    strLabelMessage = If(blnBurningCancel, "Burning cancelled.", "Preparing data failed.")
                     Invoke(hp)
-                    strLabelMessage = "Preparing data failed."
                     Invoke(wl)
                     strButtonCaption = "&Close"
                     Invoke(cbc)

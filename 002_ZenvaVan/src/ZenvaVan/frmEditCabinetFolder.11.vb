@@ -18,7 +18,6 @@ Partial Public Class frmEditCabinetFolder
             Dim dt As DataTable
             Dim iRowHandle As Integer
             Dim Iorder As Integer
-            Dim strSectionID As String
             Dim strSectionName As String
             Dim strSectionDesc As String
             Dim strTransType As String
@@ -44,7 +43,6 @@ Partial Public Class frmEditCabinetFolder
 
                 strSectionDesc = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(1))
 
-                strSectionID = IIf(IsDBNull(gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(2))) = True, Nothing, gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(2)))
                 Iorder = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(4))
                 strTransType = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(5))
 
@@ -52,7 +50,7 @@ Partial Public Class frmEditCabinetFolder
                 dr(0) = strSectionName
 
                 dr(1) = strSectionDesc
-                dr(2) = IIf(strSectionID Is Nothing, DBNull.Value, strSectionID)
+                dr(2) = gvSection.GetRowCellValue(iRowHandle - 1, gvSection.Columns(2))
                 dr(3) = ""
                 dr(4) = Iorder
                 ' The copied neighbour keeps its TransType, except that "X" becomes "E".
@@ -118,7 +116,6 @@ Partial Public Class frmEditCabinetFolder
             Dim dt As DataTable
             Dim iRowHandle As Integer
             Dim Iorder As Integer
-            Dim strSectionID As String
             Dim strSectionName As String
             Dim strSectionDesc As String
             Dim strTransType As String
@@ -136,7 +133,6 @@ Partial Public Class frmEditCabinetFolder
 
                 strSectionDesc = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(1))
 
-                strSectionID = IIf(IsDBNull(gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(2))) = True, Nothing, gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(2)))
                 Iorder = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(4))
                 strTransType = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(5))
 
@@ -144,7 +140,7 @@ Partial Public Class frmEditCabinetFolder
                 dr(0) = strSectionName
 
                 dr(1) = strSectionDesc
-                dr(2) = IIf(strSectionID Is Nothing, DBNull.Value, strSectionID)
+                dr(2) = gvSection.GetRowCellValue(iRowHandle, gvSection.Columns(2))
                 dr(3) = ""
                 dr(4) = Iorder
                 dr(5) = IIf(strTransType = "X", "E", strTransType)

@@ -442,11 +442,6 @@ Partial Public Class frmEditCabinetFolder
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ' The flag is set first so the size methods return at their next check.
         blnStopFileSizeThread = True
-        If Not sizeThread Is Nothing Then
-            If Not sizeThread.ThreadState = ThreadState.Stopped Then
-                ' The thread returns on its own at its next check of the flag.
-            End If
-        End If
         Me.Close()
     End Sub
 #End Region

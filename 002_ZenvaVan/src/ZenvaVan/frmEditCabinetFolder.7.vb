@@ -19,11 +19,6 @@ Partial Public Class frmEditCabinetFolder
             ' The file size thread is told to stop before saving, so it does not keep running while
             ' the dialog saves or closes.
             blnStopFileSizeThread = True
-            If IsNothing(sizeThread) = False Then
-                If sizeThread.ThreadState <> Threading.ThreadState.Stopped Then
-                    ' The thread returns on its own at its next check of the flag.
-                End If
-            End If
 
             'to avoid argument Path should not be empty like exception
             If CmdApply.Enabled = False Then

@@ -339,9 +339,6 @@ Partial Public Class frmMain
                 ' on, including on the early exits below.
                 trvSearch.Enabled = False
                 tbtnSearch.Enabled = False
-                If trvSearch.FocusedNode Is Nothing OrElse trvSearch.FocusedNode.Tag Is Nothing Then
-                    Exit Sub
-                End If
                 If trvSearch.FocusedNode Is Nothing OrElse trvSearch.FocusedNode.Tag = Nothing Then Exit Sub
                 ' The focused node's Tag holds the SSNO key of the saved search.
                 strSaveSearchNo = trvSearch.FocusedNode.Tag.ToString()

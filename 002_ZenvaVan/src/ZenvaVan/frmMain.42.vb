@@ -328,15 +328,10 @@ Partial Public Class frmMain
                     Dim split() As String = SourceFilePath.Split(">")
                     Dim SourcePath As String = System.IO.Path.GetDirectoryName(split(0))
 
-                    ' InStr returns 0 only when there is no dot. The name check and the extension
-                    ' segment apply only to names that contain a dot.
+                    ' InStr returns 0 only when there is no dot. The extension segment applies only
+                    ' to names that contain a dot; names that fail the name check were skipped at
+                    ' the top of the loop.
                     If InStr(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME"), ".") Then
-                        ' Names that fail this check are skipped before the temp copy and the
-                        ' NEWFILE record are made, so this Exit Sub is not reached for them.
-                        If Checkstring(dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME"), "\/:*?<>|") OrElse dsSub.Tables("FolderTemplate").Rows(TempCounter)("FILEFOLDERNAME").ToString.Trim.StartsWith(".") Then
-                            XtraMessageBox.Show(Message("A62") & ControlChars.CrLf & "\/:*?<>| ", strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                            Exit Sub
-                        End If
                         ' The message is "UPL5", the new id, the extension from the last dot, then
                         ' size and source path, each followed by ">". Example: "a.b.pdf" of 2048
                         ' bytes sends the id, then ".pdf>2048>", then the path and ">".

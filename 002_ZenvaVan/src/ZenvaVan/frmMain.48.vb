@@ -155,27 +155,18 @@ Partial Public Class frmMain
                 End If
 
 
-                If blnClickOnGrid = True Then
-                    Dim ro As Array = objMain.gvActiveView.GetSelectedRows()
-                    Dim row As Integer = 0
+                Dim ro As Array = objMain.gvActiveView.GetSelectedRows()
+                Dim row As Integer = 0
 
 
-                    For row = 0 To ro.Length - 1
-                        If IsDBNull(gvActiveView.GetRowCellValue(ro(row), "Path")) = False Then
-                            ' Each entry is "path" & "Š" & "ID". The loops below split on "Š" and
-                            ' read index 0 as the path and index 1 as the ID.
-                            arrLOCDOCIDPath.Add(gvActiveView.GetRowCellValue(ro(row), "Path").ToString & "Š" & gvActiveView.GetRowCellValue(ro(row), "ID").ToString())
-                        End If
+                For row = 0 To ro.Length - 1
+                    If IsDBNull(gvActiveView.GetRowCellValue(ro(row), "Path")) = False Then
+                        ' Each entry is "path" & "Š" & "ID". The loops below split on "Š" and
+                        ' read index 0 as the path and index 1 as the ID.
+                        arrLOCDOCIDPath.Add(gvActiveView.GetRowCellValue(ro(row), "Path").ToString & "Š" & gvActiveView.GetRowCellValue(ro(row), "ID").ToString())
+                    End If
 
-                    Next
-                Else
-                    Dim roSel As Array = gvActiveView.GetSelectedRows()
-                    For rowSel As Integer = 0 To roSel.Length - 1
-                        If IsDBNull(gvActiveView.GetRowCellValue(roSel(rowSel), "Path")) = False Then
-                            arrLOCDOCIDPath.Add(gvActiveView.GetRowCellValue(roSel(rowSel), "Path").ToString & "Š" & gvActiveView.GetRowCellValue(roSel(rowSel), "ID").ToString())
-                        End If
-                    Next
-                End If
+                Next
 
                 Dim aproid = (From result As DataRow In dsFl_Prof.Tables("FileDetails")
                               Select result("PROFILEID")).Distinct

@@ -540,8 +540,6 @@ Partial Public Class frmNewFolderTemplate
                             VEncrypt = 0
                         End If
 
-                    ElseIf dsFolderTemplate.Tables("FolderTemplate").Rows(rowCount)("ApplyParentAudit") = True Then
-                        VArrValues.Add(DBNull.Value)
                     Else
                         VArrValues.Add(DBNull.Value)
                     End If
@@ -751,9 +749,7 @@ Partial Public Class frmNewFolderTemplate
                                 ' ReadBytes takes an Integer count, so a file longer than Integer.MaxValue
                                 ' bytes fails the conversion from NumBytes and rolls back the save.
                                 CONTENTBLOB = BReader.ReadBytes(NumBytes)
-                                BReader.Close()
                             End Using
-                            FStream.Close()
                         End Using
 
                         VArrValues.Add(CONTENTBLOB)

@@ -191,10 +191,8 @@ Partial Public Class frmNewTask
                     ' joined with ">" in the same layout.
                     If fileName = "False>False" Then
                         fileName = dtable.Rows(k).Item("FILEID") & ">" & dtable.Rows(k).Item("FILENAME")
-                        AddDocs(fileName.Substring(fileName.LastIndexOf(">") + 1), fileName.Substring(0, fileName.IndexOf(">")), False)
-                    Else
-                        AddDocs(fileName.Substring(fileName.LastIndexOf(">") + 1), fileName.Substring(0, fileName.IndexOf(">")), False)
                     End If
+                    AddDocs(fileName.Substring(fileName.LastIndexOf(">") + 1), fileName.Substring(0, fileName.IndexOf(">")), False)
                 Next
 
                 'reminder and timing

@@ -87,11 +87,6 @@ Public Class frmNotes
                     txtNotes.Text = txtNotes.Text & vbCrLf & vbCrLf & strDetail & txtAddNotes.Text
                 End If
 
-                ' The check above already counts the stamp and separator, so this cut is not
-                ' normally reached.
-                If txtNotes.Text.Length > 4950 Then
-                    txtNotes.Text = txtNotes.Text.Substring(0, 4950)
-                End If
                 SaveNotes(txtNotes.Text)
                 txtAddNotes.Text = ""
             ElseIf btnOk.Text = "&Save" Then
@@ -106,9 +101,6 @@ Public Class frmNotes
                     End If
                 End If
 
-                If txtNotes.Text.Length > 4950 Then
-                    txtNotes.Text = txtNotes.Text.Substring(0, 4950)
-                End If
                 SaveNotes(txtNotes.Text)
                 txtAddNotes.Text = ""
             End If

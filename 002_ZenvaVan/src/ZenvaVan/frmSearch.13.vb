@@ -278,8 +278,6 @@ Partial Public Class frmSearch
             objSaveSearch = New frmSaveSearch(False, False)
             If objSaveSearch.ShowDialog() = DialogResult.OK Then
                 XtraMessageBox.Show(Message("A292"), strDVTitleClient, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
-                objSaveSearch.Dispose()
-                Exit Sub
             End If
             objSaveSearch.Dispose()
         End If

@@ -182,6 +182,9 @@ Partial Class frmSearch
             objMain.Enabled = True
             blnthumbnail = False
             blnLinqProfile = False
+            ' Text containing any of these query-syntax characters is rejected before the Search
+            ' tab is prepared and the form is hidden, so the user can still edit it and a rejected
+            ' query leaves the existing tab contents in place.
             If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()~-+") = True Then
                 XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, _
                       MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -198,14 +201,6 @@ Partial Class frmSearch
                 objMain.tcmain.SelectedTabPage.Controls.Clear()
                 objMain.setTabPageImage()
             End If
-            ' Text containing any of these query-syntax characters is rejected before the form is
-            ' hidden, so the user can still edit it. The same check also runs before the Search
-            ' tab is prepared, so a rejected query leaves the existing tab contents in place.
-            If Checkstring(txtSearchText.Text.Trim, "!&|^:'{}[]()~-+") = True Then
-                XtraMessageBox.Show(objMain, Message("A140") + "' + - & | ! () {} [] ^ ~ ? : ", strDVTitleClient, _
-                      MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Exit Sub
-            Else
                 objMain.Select()
                 objMain.Activate()
                 Me.Visible = False
@@ -245,7 +240,6 @@ Partial Class frmSearch
                 objMain.pnlsearchBottom.Visible = True
                 objMain.pnlSpiltSearchBottom.Visible = True
                 Me.Close()
-            End If
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then MsgBox(ex.ToString)

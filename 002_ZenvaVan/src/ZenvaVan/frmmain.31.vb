@@ -110,10 +110,6 @@ Partial Public Class frmMain
                     objMain.tbtnthumbnails.Caption = "Thumbnails"
                     objMain.tbtnthumbnails.Hint = "Thumbnail View"
                     objMain.mnuThumbnails.Caption = "Thumbnails"
-                    Do While tcmain.SelectedTabPage.Controls(0).Controls.Count > 0
-                        tcmain.SelectedTabPage.Controls(0).Controls(0).Dispose()
-                    Loop
-                    tcmain.SelectedTabPage.Controls(0).Controls.Clear()
                     tcmain.SelectedTabPage.Controls(0).Dispose()
                     ' Disposing a control removes it from its parent's collection, so Controls(0)
                     ' now refers to the control that was behind the disposed one.
