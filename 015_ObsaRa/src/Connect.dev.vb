@@ -32,7 +32,7 @@ Imports DevExpress.XtraEditors
     ''' <summary>
     ''' Show command passed to ShowWindow in check_DV_Before.
     ''' </summary>
-    Private Const SW_SHOWMAXIMIZED As Short = 1
+    Private Const SW_SHOWMAXIMIZED As Short = 3
 
     Declare Function MessageBox Lib "user32"  _
     Alias "MessageBoxA" _
@@ -405,7 +405,11 @@ Imports DevExpress.XtraEditors
 
             ' The resource name is the root namespace plus the file name, so renaming either
             ' one loses the icon. On failure Nothing is returned.
-            oImage = ConvertImage.Convert(New System.Drawing.Bitmap(Assembly.GetExecutingAssembly().GetManifestResourceStream("ObsaRa." & strLoadMe)))
+            Using stm As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream("ObsaRa." & strLoadMe)
+                Using bmp As New System.Drawing.Bitmap(stm)
+                    oImage = ConvertImage.Convert(bmp)
+                End Using
+            End Using
 
         Catch ex As Exception
             If show_error Then
@@ -534,6 +538,7 @@ Imports DevExpress.XtraEditors
         objDV = New clsDVIPC
         objDV.CreateWindowParam()
         Dim frm As Openvault.frmOpenvault
+        Dim thisculture As Globalization.CultureInfo
         Try
             Dim appname As String
             If Not IsConneted() Then
@@ -597,7 +602,6 @@ Imports DevExpress.XtraEditors
                         strFileName = frm.strFileName
                     End If
                 End If
-                Dim thisculture As Globalization.CultureInfo
                 thisculture = System.Threading.Thread.CurrentThread.CurrentCulture
                 ' The culture is forced to en-US for the check-out lookup and the save. The
                 ' previous culture is put back after the save.
@@ -646,7 +650,7 @@ Imports DevExpress.XtraEditors
                     ' Collapses the doubled backslash left by the folder join, e.g.
                     ' "C:\DV\Checkout\\Accounts\Book.xlsx" becomes
                     ' "C:\DV\Checkout\Accounts\Book.xlsx".
-                    applicationObject.ActiveWorkbook.SaveAs((strFolderPath & strFileName).Replace("\\", "\"))
+                    applicationObject.ActiveWorkbook.SaveAs(tempPath.Substring(0, 2) & tempPath.Substring(2).Replace("\\", "\"))
                     Try
                         applicationObject.DisplayAlerts = True
                     Catch ex As Exception
@@ -812,6 +816,9 @@ Imports DevExpress.XtraEditors
         Finally
             If frm IsNot Nothing Then
                 frm.Dispose()
+            End If
+            If thisculture IsNot Nothing Then
+                Threading.Thread.CurrentThread.CurrentCulture = thisculture
             End If
 
         End Try
@@ -1075,13 +1082,18 @@ Imports DevExpress.XtraEditors
             myMailSafe = New Redemption.SafeMailItem()
             myMailSafe.Item = applicationObject.activeInspector.currentItem
             ' The item is saved before its attachments are read. Any save failure ends the
-            ' handler, and a message appears only for a read-only window or the quoted MAPI
-            ' error.
+            ' handler. A read-only window or the quoted MAPI error shows a message; other
+            ' errors are logged.
             Try
                 myMailSafe.Item.save()
             Catch ex As Exception
                 If applicationObject.activeInspector.caption.ToString.EndsWith("Read-Only)") Or ex.Message = "Internal MAPI error: An invalid parameter was passed to a MAPI function. Contact your administrator." Then
                     MsgBox("You can not save attachments.", MsgBoxStyle.Information, "Docsvault")
+                Else
+                    WriteLog(ex.ToString())
+                    If show_error Then
+                        MsgBox(ex.ToString)
+                    End If
                 End If
                 Exit Sub
             End Try
@@ -1316,7 +1328,7 @@ Imports DevExpress.XtraEditors
                         strName = changeString(myMailSafe.Subject)
                     End If
 
-                    If (arlTempMail.Contains(strName)) Then
+                    If (arlTempMail.Contains(strName) OrElse arlTempMail.Contains(strName & ".msg")) Then
                         arlTempMail.Add(strName & chkDoubleClick)
                         strName = strName & chkDoubleClick
                         If Not strName.EndsWith(".msg") Then
@@ -1337,7 +1349,7 @@ Imports DevExpress.XtraEditors
                     If applicationObject.ActiveExplorer.Selection.Count > 1 Then
                         strName = changeString(myNoteSafe.Subject)
                     End If
-                    If (arlTempMail.Contains(strName)) Then
+                    If (arlTempMail.Contains(strName) OrElse arlTempMail.Contains(strName & ".msg")) Then
                         arlTempMail.Add(strName & chkDoubleClick)
                         strName = strName & chkDoubleClick
                         If Not strName.EndsWith(".msg") Then
@@ -1358,7 +1370,7 @@ Imports DevExpress.XtraEditors
                     If applicationObject.ActiveExplorer.Selection.Count > 1 Then
                         strName = changeString(myTaskSafe.Subject)
                     End If
-                    If (arlTempMail.Contains(strName)) Then
+                    If (arlTempMail.Contains(strName) OrElse arlTempMail.Contains(strName & ".msg")) Then
                         arlTempMail.Add(strName & chkDoubleClick)
                         strName = strName & chkDoubleClick
                         If Not strName.EndsWith(".msg") Then
@@ -1379,7 +1391,7 @@ Imports DevExpress.XtraEditors
                     If applicationObject.ActiveExplorer.Selection.Count > 1 Then
                         strName = changeString(myJournalSafe.Subject)
                     End If
-                    If (arlTempMail.Contains(strName)) Then
+                    If (arlTempMail.Contains(strName) OrElse arlTempMail.Contains(strName & ".msg")) Then
                         arlTempMail.Add(strName & chkDoubleClick)
                         strName = strName & chkDoubleClick
                         If Not strName.EndsWith(".msg") Then
@@ -1400,7 +1412,7 @@ Imports DevExpress.XtraEditors
                     If applicationObject.ActiveExplorer.Selection.Count > 1 Then
                         strName = changeString(myContactSafe.Subject)
                     End If
-                    If (arlTempMail.Contains(strName)) Then
+                    If (arlTempMail.Contains(strName) OrElse arlTempMail.Contains(strName & ".msg")) Then
                         arlTempMail.Add(strName & chkDoubleClick)
                         strName = strName & chkDoubleClick
                         If Not strName.EndsWith(".msg") Then
@@ -1421,7 +1433,7 @@ Imports DevExpress.XtraEditors
                     If applicationObject.ActiveExplorer.Selection.Count > 1 Then
                         strName = changeString(myCalendarSafe.Subject)
                     End If
-                    If (arlTempMail.Contains(strName)) Then
+                    If (arlTempMail.Contains(strName) OrElse arlTempMail.Contains(strName & ".msg")) Then
                         arlTempMail.Add(strName & chkDoubleClick)
                         strName = strName & chkDoubleClick
                         If Not strName.EndsWith(".msg") Then
@@ -1463,6 +1475,7 @@ Imports DevExpress.XtraEditors
     Private Sub btnSaveMailInspector_Click(ByVal Ctrl As MSO.CommandBarButton, ByRef CancelDefault As Boolean) Handles btnSaveMailInspector.Click
         Dim strName As String = "default"
         Dim strFileName As String = ""
+        Dim frm As Openvault.frmOpenvault
         Dim strPath As String
         Dim objDV As clsDVIPC
         objDV = New clsDVIPC
@@ -1479,7 +1492,6 @@ Imports DevExpress.XtraEditors
 
             strFileName = applicationObject.activeInspector.currentItem.subject
             strFileName = changeString(strFileName)
-            Dim frm As Openvault.frmOpenvault
             Dim myKey As Microsoft.Win32.RegistryKey
             myKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
             frm = New Openvault.frmOpenvault(myKey.GetValue("UserID").ToString(), "ADDINS_O", strFileName & ".msg", False, getExtensionString(applicationObject.activeInspector.currentItem), "DV", False)
@@ -1526,6 +1538,10 @@ Imports DevExpress.XtraEditors
             If show_error Then
                 MsgBox(ex.ToString)
             End If
+        Finally
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
         End Try
 
     End Sub
@@ -1547,7 +1563,7 @@ Imports DevExpress.XtraEditors
 
             inspectorCmdBars = objInspector.CommandBars
             tempBar = inspectorCmdBars.Item("Menu Bar").Controls.Item("File")
-            For i = 1 To tempBar.Controls.Count - 1 Step 1
+            For i = tempBar.Controls.Count To 1 Step -1
                 If tempBar.Controls.Item(i).Caption = "&ZenvaVan" Then
 
                     tempBar.Controls.Item(i).Delete()
