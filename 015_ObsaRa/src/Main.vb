@@ -101,7 +101,7 @@ Module Main
     End Function
 
     Function getMax() As Integer
-        ' Retries with no limit or delay while the query throws, closing the connection after each
+        ' Logs and rethrows if the query throws, closing the connection after each
         ' attempt.
         While True
             Try
@@ -111,7 +111,8 @@ Module Main
                 Return IIf(max = -1, 1, max + 1)
 
             Catch ex As Exception
-
+                WriteLog(ex.ToString())
+                Throw
             Finally
                 objDBOperation.closeConnection()
             End Try
