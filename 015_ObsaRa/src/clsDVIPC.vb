@@ -137,6 +137,7 @@ Private Shared Function SendMessage( _
                 ' pending.
                 messageADDIN = ""
             End If
+            Runtime.InteropServices.Marshal.FreeHGlobal(cds.lpData)
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error Then
@@ -148,9 +149,9 @@ Private Shared Function SendMessage( _
 
     Public Sub Dispose() Implements System.IDisposable.Dispose
 
-        ' ReleaseHandle detaches this object from the window without destroying it.
+        ' DestroyHandle destroys the window and detaches this object from it.
         If Me.Handle <> Nothing Then
-            Me.ReleaseHandle()
+            Me.DestroyHandle()
         End If
     End Sub
 
@@ -158,8 +159,8 @@ Private Shared Function SendMessage( _
 
     End Sub
     Public Sub CreateWindowParam()
-        ' Detaches any earlier window so that repeated calls attach only the new one.
-        ReleaseHandle()
+        ' Destroys any earlier window so that repeated calls keep only the new one.
+        DestroyHandle()
         Dim args1 As New CreateParams()
         ' The fixed caption lets the desktop program find this window with FindWindow.
         args1.Caption = DOCSVAULT_IDENTITY_ADDIN
