@@ -96,11 +96,11 @@ Public Class frmSelectAttachement
                         ' extension.
                         a = GridView1.GetRowCellValue(rowindex, "Attachment Name").ToString + GridView1.GetRowCellValue(rowindex, "FileExtension").ToString
                         ' x is shared by all rows and suffixes stack. With "a.pdf" and "a_1.pdf"
-                        ' taken and x = 1, another "a.pdf" becomes "a_1_2.pdf". Contains is
-                        ' case-sensitive, so "A.pdf" and "a.pdf" both stay unchanged.
+                        ' taken and x = 1, another "a.pdf" becomes "a_1_2.pdf". Names are compared
+                        ' ignoring case, so "A.pdf" after "a.pdf" is given a suffix.
                         Do While True
-                            If Not AttachementListOr.Contains(a) Then
-                                AttachementListOr.Add(a)
+                            If Not AttachementListOr.Contains(a.ToLowerInvariant()) Then
+                                AttachementListOr.Add(a.ToLowerInvariant())
                                 Exit Do
                             End If
                             a = System.IO.Path.GetFileNameWithoutExtension(a) & "_" & x & System.IO.Path.GetExtension(a)
