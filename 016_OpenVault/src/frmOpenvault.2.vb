@@ -357,7 +357,7 @@ Partial Public Class frmOpenvault
                         Dim bytes As Byte() = dstIcon.Tables(0).Rows(con)("icon")
                         Dim ms As MemoryStream = New MemoryStream(bytes)
                         imgMainList.Images.Add(System.Drawing.Image.FromStream(ms))
-                        iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", lastIndexDrawer + con, lastIndexDrawer + con)})
+                        iconCombo.Items.AddRange(New DevExpress.XtraEditors.Controls.ImageComboBoxItem() {New DevExpress.XtraEditors.Controls.ImageComboBoxItem("", imgMainList.Images.Count - 1, imgMainList.Images.Count - 1)})
                         IconArrayMain.Add("AUM" & dstIcon.Tables(0).Rows(con)("iconid"))
                     Catch ex As Exception
                         WriteLog(ex.ToString)
