@@ -54,7 +54,7 @@ Partial Public Class frmOpenvault
                             ' Tags starting with "FL" mark files. Only non-file items get the
                             ' add-shortcut menu, with Remove disabled because nothing in the side
                             ' bar is targeted.
-                            If CType(sender, ListView).SelectedItems(0).Tag.substring(0, 2) <> "FL" Then
+                            If Not CType(sender, ListView).SelectedItems(0).Tag.ToString.StartsWith("FL") Then
 
 
                                 btnAdd.Enabled = True
@@ -92,9 +92,9 @@ Partial Public Class frmOpenvault
                 btnOk.Enabled = False
                 btnCreateLink.Enabled = False
                 If lvdrfl.SelectedItems.Count = 1 Then
-                    If lvdrfl.Items(0).Selected = True Then
+                    If lvdrfl.SelectedItems(0).Selected = True Then
 
-                        lvdrfl.Items(0).Selected = False
+                        lvdrfl.SelectedItems(0).Selected = False
 
                     End If
                 Else
@@ -385,7 +385,7 @@ Partial Public Class frmOpenvault
                         ' Single quotes are doubled so the id cannot break out of the SQL literal.
                         ' Deleted folders are excluded by FOLDERDELETEFLAG='N'.
                         dtblShortcut = objDB.cmdDataTable("select foldername,iconid from folderstructure where folderid='" & strID(i).ToString.Replace("'", "''") & "' and FOLDERDELETEFLAG='N'")
-                        If dtblShortcut.Rows(0).Item("FolderName") <> "-1" Then
+                        If dtblShortcut.Rows.Count > 0 AndAlso dtblShortcut.Rows(0).Item("FolderName") <> "-1" Then
                             ' The icon index is found by the "AUM" prefix plus the stored icon id.
                             FillShortCut(dtblShortcut.Rows(0).Item("FolderName"), strID(i), IconArrayMain.IndexOf("AUM" & dtblShortcut.Rows(0).Item("Iconid")))
                         End If
