@@ -148,8 +148,8 @@ Partial Public Class frmOpenvault
     Private Sub lvdrfl_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvdrfl.MouseDown
         Try
             If lvdrfl.SelectedItems.Count = 0 Then Exit Sub
-            If lvdrfl.Items(0).Selected Then
-                If Convert.ToString(lvdrfl.Items(0).Tag).StartsWith("FD") OrElse Convert.ToString(lvdrfl.Items(0).Tag).StartsWith("DR") Then
+            If lvdrfl.SelectedItems(0).Selected Then
+                If Convert.ToString(lvdrfl.SelectedItems(0).Tag).StartsWith("FD") OrElse Convert.ToString(lvdrfl.SelectedItems(0).Tag).StartsWith("DR") Then
                     Me.btnCreateLink.Enabled = True
                 End If
             Else
@@ -309,7 +309,7 @@ Partial Public Class frmOpenvault
                 Else
                     RootNode.Item(1) = "\" & RootNode.Tag
                     RootNode.Item(2) = "Melranex\" & strFldName
-                    RootNode.Item(3) = strFName
+                    RootNode.Item(3) = arrPath(cnt)
                     RootNode.StateImageIndex = 0
                     RootNode.SelectImageIndex = 0
                     RootNode.Item(4) = strSSecid
