@@ -120,23 +120,29 @@ Partial Public Class frmOpenvault
         ' buttons once the controls exist.
         Me.blnServerSide = blnServerSide
 
-        ' Every read opens HKLM\Software\Melranex\DVPro. If that key is missing, OpenSubKey
+        ' Each branch opens HKLM\Software\Melranex\DVPro once. If that key is missing, OpenSubKey
         ' returns Nothing and the GetValue call throws, so the form is never built. A missing
         ' value comes back as Nothing, and CStr turns it into an empty string.
         If blnServerSide = False Then
             ' Passing False opens the key read-only.
-            strSQlServer = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("Server"))
-            strSQlInstanceName = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("SQLInstanceName"))
-            strSQlDataBase = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBName"))
+            Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False)
+                strSQlServer = CStr(regKey.GetValue("Server"))
+                strSQlInstanceName = CStr(regKey.GetValue("SQLInstanceName"))
+                strSQlDataBase = CStr(regKey.GetValue("DBName"))
+            End Using
         Else
             strSQlServer = Dns.GetHostName()
-            strSQlInstanceName = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("SQLInstanceName"))
-            strSQlDataBase = CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBName"))
+            Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+                strSQlInstanceName = CStr(regKey.GetValue("SQLInstanceName"))
+                strSQlDataBase = CStr(regKey.GetValue("DBName"))
+            End Using
         End If
         ' The repository is the client's Firebird database <DocsLocation>Tab\DVPro.FDB on this
         ' machine's server, as the client's ServerLogin opens it: SYSDBA with the stored database
         ' password (DBpwd).
-        strConnection = "Server=" & Dns.GetHostName() & ";Database=" & CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation")) & "Tab\DVPro.FDB;User=SYSDBA;Password=" & Decrypt(CStr(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd")), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
+        Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+            strConnection = "Server=" & Dns.GetHostName() & ";Database=" & CStr(regKey.GetValue("DocsLocation")) & "Tab\DVPro.FDB;User=SYSDBA;Password=" & Decrypt(CStr(regKey.GetValue("DBpwd")), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
+        End Using
 
         objDB = New DBOperation.clsDBOperation(strConnection)
 
