@@ -40,6 +40,8 @@ Module modOpenvault
     Public newImage As Icon
     Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As Int32) As Boolean
 
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" _
     (ByVal pszPath As String, _
     ByVal dwFileAttributes As Integer, _
@@ -111,7 +113,8 @@ Module modOpenvault
 
             End If
             Dim ico As Icon
-            ico = System.Drawing.Icon.FromHandle(shfi.hIcon)
+            ico = CType(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), Icon)
+            DestroyIcon(shfi.hIcon)
             Return ico
 
         Catch ex As Exception
@@ -125,7 +128,9 @@ Module modOpenvault
     ''' </summary>
     Public Function Message(ByVal tag As String) As String
         Try
-            xmldoc.Load(New System.IO.StreamReader(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(GetType(modOpenvault), "msgOpvault.xml")))
+            Using reader As New System.IO.StreamReader(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(GetType(modOpenvault), "msgOpvault.xml"))
+                xmldoc.Load(reader)
+            End Using
             Dim xmlNOdelist As XmlNodeList = xmldoc.GetElementsByTagName(tag)
             Message = xmlNOdelist.Item(0).InnerText
         Catch ex As Exception
@@ -217,6 +222,7 @@ Module modOpenvault
         Finally
             ' arrParam, arrValue and the command are shared globals, so two overlapping calls
             ' would overwrite each other's parameters.
+            If fbReader IsNot Nothing Then fbReader.Close()
             objDB.fbCmd.Dispose()
             arrParam = Nothing
             arrValue = Nothing
@@ -329,7 +335,8 @@ Module modOpenvault
             Pattern = Pattern.Replace("(", "((")
             Pattern = Pattern.Replace("{", "{{")
             Pattern = Pattern.Replace("}", "}}")
-            Pattern = Pattern.Replace("^", "^^")
+            Pattern = Pattern.Replace("^", "\^")
+            Pattern = Pattern.Replace("-", "\-")
             Pattern = Pattern.Replace("+", "")
             Pattern = Pattern.Replace("""", """""")
             Pattern = "([" & Pattern & "])"
@@ -556,8 +563,8 @@ Module modOpenvault
     ''' DVPro key does not exist, rkey1 is Nothing and the error is only logged.
     ''' </summary>
     Public Sub createRegistry()
-        Dim rkey As RegistryKey
-        Dim rkey1 As RegistryKey
+        Dim rkey As RegistryKey = Nothing
+        Dim rkey1 As RegistryKey = Nothing
         Try
             rkey = Registry.LocalMachine
             rkey1 = rkey.OpenSubKey("Software\Melranex\DVPro")
@@ -572,6 +579,9 @@ Module modOpenvault
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+        Finally
+            If rkey1 IsNot Nothing Then rkey1.Close()
+            If rkey IsNot Nothing AndAlso rkey IsNot Registry.LocalMachine Then rkey.Close()
         End Try
 
     End Sub
