@@ -43,6 +43,8 @@ Module modOpenvault
 
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
 
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Const SHGFI_ICON As Integer = &H100
     Private Const SHGFI_SMALLICON As Integer = &H1
     Private Const SHGFI_LARGEICON As Integer = &H0
@@ -70,7 +72,9 @@ Module modOpenvault
             End If
             ' If the shell call fails, hIcon stays zero and Icon.FromHandle throws. The error is
             ' logged and Nothing is returned.
-            Return Icon.FromHandle(shfi.hIcon)
+            Dim ico As Icon = CType(Icon.FromHandle(shfi.hIcon).Clone(), Icon)
+            DestroyIcon(shfi.hIcon)
+            Return ico
             'note -- you must call the "DestroyIcon" method on the hIcon member when you are done to prevent memory leaks.
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -83,7 +87,9 @@ Module modOpenvault
         Try
             ' The embedded message file is reloaded on every call. A missing tag makes Item(0)
             ' Nothing, which throws, is logged, and the function returns Nothing.
-            xmldoc.Load(New StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(GetType(modOpenvault), "msgOpvault.xml")))
+            Using reader As New StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(GetType(modOpenvault), "msgOpvault.xml"))
+                xmldoc.Load(reader)
+            End Using
             Dim xmlnodelist As XmlNodeList = xmldoc.GetElementsByTagName(tag)
 
             Return xmlnodelist.Item(0).InnerText
@@ -228,7 +234,8 @@ Module modOpenvault
                 Pattern = Pattern.Replace("(", "((")
                 Pattern = Pattern.Replace("{", "{{")
                 Pattern = Pattern.Replace("}", "}}")
-                Pattern = Pattern.Replace("^", "^^")
+                Pattern = Pattern.Replace("^", "\^")
+                Pattern = Pattern.Replace("-", "\-")
                 Pattern = Pattern.Replace("+", "")
                 Pattern = Pattern.Replace(ControlChars.Quote, ControlChars.Quote & ControlChars.Quote)
                 ' The remaining pattern characters form one character class, so the match succeeds
@@ -286,10 +293,10 @@ Module modOpenvault
                                                                             ("", CType(iconList.Images.Count - 1, Object), iconList.Images.Count - 1)})
 
                 'adding extension to global array
-                IconArrayMain.Add(ext)
+                IconArrayMain.Add(ext.ToLower)
                 ' The returned index is a position in IconArrayMain. It matches an image in
                 ' imgMain only while both lists get entries in the same order.
-                myIconIndex = IconArrayMain.IndexOf(ext)
+                myIconIndex = IconArrayMain.IndexOf(ext.ToLower)
 
             End If
             'icon array
@@ -407,9 +414,13 @@ Module modOpenvault
             ' The value is written only when missing, so an existing OpenVault entry is kept.
             ' Writing under LocalMachine needs write access to that key, and an error is otherwise
             ' logged.
-            If Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault") Is Nothing Then
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", "MelraNex")
-            End If
+            Using readKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro")
+                If readKey.GetValue("OpenVault") Is Nothing Then
+                    Using writeKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+                        writeKey.SetValue("OpenVault", "MelraNex")
+                    End Using
+                End If
+            End Using
 
         Catch ex As Exception
             WriteLog(ex.ToString)
