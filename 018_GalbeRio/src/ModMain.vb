@@ -148,11 +148,12 @@ Public Module ModMain
             End If
             Pattern = Pattern.Replace("]", "")
             Pattern = Pattern.Replace("\", "\\")
+            Pattern = Pattern.Replace("-", "\-")
             Pattern = Pattern.Replace(")", "))")
             Pattern = Pattern.Replace("(", "((")
             Pattern = Pattern.Replace("{", "{{")
             Pattern = Pattern.Replace("}", "}}")
-            Pattern = Pattern.Replace("^", "^^")
+            Pattern = Pattern.Replace("^", "\^")
             Pattern = Pattern.Replace("+", "")
             Pattern = Pattern.Replace("""", """""")
             ' The pattern becomes one character class, so any single listed character in the text
