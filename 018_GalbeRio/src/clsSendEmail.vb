@@ -24,7 +24,7 @@ Public Class clsSendEmail
         ' Failures are not thrown. The full exception goes to the server log and only its message
         ' is returned, so an empty string means the message was sent.
         Try
-            Dim objMessage As MailMessage = New MailMessage
+            Using objMessage As MailMessage = New MailMessage, objAttachments As AttachmentCollection = objMessage.Attachments
 
             'Set Sender's email address.
             If SenderName Is Nothing Or SenderName = "" Then
@@ -78,7 +78,7 @@ Public Class clsSendEmail
                     objMessage.Attachments.Add(New Attachment(arrAttachment.Item(av)))
                 Next
             End If
-            Dim objMailer As New SmtpClient
+            Using objMailer As New SmtpClient
             objMailer.Host = HostName
             objMailer.Credentials = New System.Net.NetworkCredential(strUserName, strPwd)
             ' A non-numeric port raises an error that is returned as the result.
@@ -87,8 +87,9 @@ Public Class clsSendEmail
             ' The body is always sent as HTML, whatever its content.
             objMessage.IsBodyHtml = True
             objMailer.Send(objMessage)
-            objMessage.Dispose()
+            End Using
             Return ""
+            End Using
         Catch ex As Exception
             WriteLogServer(ex.ToString)
             Return ex.Message
