@@ -237,6 +237,7 @@ Public Class clsDBOperation
 			End If
 			Throw ex
 		Finally
+			fbCmd.Dispose()
 		End Try
 	End Sub
 
@@ -365,14 +366,14 @@ Public Class clsDBOperation
 	''' </summary>
 	Sub BeginTran()
 		Try
-			' If this fails, the error is swallowed and blnTran keeps its previous value. When
-			' it was False, later commands run without a transaction.
+			' If this fails, the error is rethrown and blnTran keeps its previous value.
 			fbtran = fbcon.BeginTransaction()
 			tranValue = True
 		Catch ex As Exception
 			If show_error Then
 				MsgBox(ex.ToString)
 			End If
+			Throw ex
 		End Try
 	End Sub
 	''' <summary>
@@ -383,15 +384,17 @@ Public Class clsDBOperation
 			fbtran.Commit()
 			tranValue = False
 		Catch ex As Exception
-			' A failed commit is rolled back here and not rethrown, so the caller cannot tell
-			' commit from rollback.
+			' A failed commit is rolled back here and rethrown, so the caller learns that
+			' the commit failed.
 			fbtran.Rollback()
 			If show_error Then
 				MsgBox(ex.ToString)
 			End If
+			Throw ex
 		Finally
 			' The transaction is disposed in every case, so more transactional work needs a
 			' new BeginTran.
+			tranValue = False
 			fbtran.Dispose()
 		End Try
 	End Sub
@@ -406,7 +409,9 @@ Public Class clsDBOperation
 			If show_error Then
 				MsgBox(ex.ToString)
 			End If
+			Throw ex
 		Finally
+			tranValue = False
 			fbtran.Dispose()
 		End Try
 	End Sub
@@ -457,6 +462,7 @@ Public Class clsDBOperation
 	Sub MemoryRefresh()
 		Try
 			closeConnection()
+			tranValue = False
 			OpenConnection()
 		Catch ex As Exception
 			If show_error Then
@@ -473,7 +479,11 @@ Public Class clsDBOperation
 			' A pending transaction is committed, not rolled back. Callers that need a
 			' rollback must call RollbackTran before Dispose.
 			If tranValue Then
-				CommitTran()
+				Try
+					CommitTran()
+				Catch
+					' CommitTran has shown the error; the connection is still closed below.
+				End Try
 				tranValue = False
 			End If
 			closeConnection()
