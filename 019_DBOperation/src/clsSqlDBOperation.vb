@@ -58,13 +58,14 @@ Public Class clsSQLDBOperation
     Public Sub BeginTran()
         Try
             ' ReadCommitted on the shared connection. If BeginTransaction throws, tranValue stays
-            ' False and later commands run outside any transaction.
+            ' False and the exception is passed on to the caller.
             sqltran = sqlcon.BeginTransaction(IsolationLevel.ReadCommitted)
             tranValue = True
         Catch ex As Exception
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         End Try
     End Sub
 
@@ -80,6 +81,7 @@ Public Class clsSQLDBOperation
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         Finally
             ' The transaction object is disposed either way, so another BeginTran is needed before
             ' the next transactional batch.
@@ -95,7 +97,9 @@ Public Class clsSQLDBOperation
             If Show_Error = True Then
                 MsgBox(ex.ToString)
             End If
+            Throw
         Finally
+            tranValue = False
             sqltran.Dispose()
         End Try
     End Sub
@@ -103,6 +107,7 @@ Public Class clsSQLDBOperation
     Public Sub MemoryRefresh()
         ' Close rolls back any pending transaction on the connection before it is reopened.
         closeConnection()
+        tranValue = False
         OpenConnection()
     End Sub
 
@@ -114,7 +119,11 @@ Public Class clsSQLDBOperation
     Public Sub Dispose()
         Try
             If tranValue = True Then
-                CommitTran()
+                Try
+                    CommitTran()
+                Catch
+                    ' CommitTran has shown the error; the connection is still closed below.
+                End Try
                 tranValue = False
             End If
             closeConnection()
