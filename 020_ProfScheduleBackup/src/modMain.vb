@@ -63,11 +63,11 @@ Module modMain
 
             ' "\F" selects a full backup, and any other argument selects an incremental.
             If args(0) = "\F" Then
-                Get_DBVersion()
                 strBackupType = "Full"
                 ' Periods replace colons because colons are not allowed in folder names.
                 strBackupSet = "Set Created On " & Format(Now, "dd-MMM-yyyy HH.mm")
                 strBackupSubDirectory = strBackupLocation & "\" & strBackupFileName & "\" & strBackupSet & "\" & ("Full " & Format(Now, "dd-MMM-yyyy HH.mm")).Trim
+                Get_DBVersion()
                 dtBackupDate = Now
             Else
                 strBackupType = "Incremental"
@@ -128,6 +128,8 @@ Module modMain
                     strBackupType = "Full"
                     strBackupSet = "Set Created On " & Format(Now, "dd-MMM-yyyy HH.mm")
                     strBackupSubDirectory = strBackupLocation & "\" & strBackupFileName & "\" & strBackupSet & "\" & ("Full " & Format(Now, "dd-MMM-yyyy HH.mm")).Trim
+                    Get_DBVersion()
+                    dtBackupDate = Now
                 End If
             End If
 
@@ -364,7 +366,7 @@ Module modMain
         Catch ex As Exception
             WriteLog(ex.ToString)
             If blnShowError = True Then MessageBox.Show(ex.ToString)
-
+            Throw
         End Try
 
     End Function
@@ -547,9 +549,9 @@ Module modMain
     End Sub
 
     Public Sub Get_DBVersion()
+        Dim oConnection As FbConnection = Nothing
         Try
             Dim ConStr As String
-            Dim oConnection As FbConnection
             Dim fbcmd As FbCommand
             Dim strPass As String = Decrypt(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"), "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV16_PLACEHOLDER", 192)
             ConStr = "Server=" & Environment.MachineName & ";Database=" & strDBLocation & "\DVPro.FDB;User=SYSDBA;Password=" & strPass
@@ -568,6 +570,11 @@ Module modMain
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then MsgBox(ex.ToString)
+            If oConnection IsNot Nothing Then
+                oConnection.Close()
+                FbConnection.ClearPool(oConnection)
+            End If
+            Throw
         End Try
     End Sub
 
