@@ -66,7 +66,7 @@ Public Class clsReceiveIPC
 
             Select Case m.Msg
                 Case WM_DESTROY
-                    MessageBox.Show(CStr(CInt(m.LParam)))
+                    System.Diagnostics.Debug.WriteLine(CInt(m.LParam))
                 Case WM_COPYDATA 'Received data as a Windows message
                     st = "" 'Clear old string
 
@@ -254,7 +254,7 @@ Public Class clsReceiveIPC
     ' ================================================
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Me.Handle.Equals(IntPtr.Zero) Then
-            Me.ReleaseHandle()
+            Me.DestroyHandle()
         End If
 
     End Sub
