@@ -105,6 +105,7 @@ Imports System.Windows.Forms
 
         Catch exx As Exception
             MessageBox.Show("Ex1:" + exx.ToString(), "Installer error")
+            If Not TypeOf exx Is NotSupportedException Then Throw
 
         End Try
 
