@@ -99,7 +99,7 @@ Module mainMod
             Select Case ver
                 Case "4.0.1325"
                     '----------------sysidle
-                    Dim node As System.Xml.XmlNode = xmlUserSetting.SelectSingleNode("sysidle")
+                    Dim node As System.Xml.XmlNode = xmlUserSetting.SelectSingleNode("/*/sysidle")
                     ' New elements are appended under the document root with their default values.
                     If node Is Nothing Then
                         Dim root As System.Xml.XmlNode = xmlUserSetting.DocumentElement
@@ -109,7 +109,7 @@ Module mainMod
                     End If
 
                     '----------------idleinterval
-                    node = xmlUserSetting.SelectSingleNode("idleinterval")
+                    node = xmlUserSetting.SelectSingleNode("/*/idleinterval")
                     If node Is Nothing Then
                         Dim root As System.Xml.XmlNode = xmlUserSetting.DocumentElement
                         j = xmlUserSetting.CreateElement("idleinterval")
@@ -380,9 +380,11 @@ Module mainMod
                     strmReader.Close()
                 Catch ex As Exception
                     WriteLogServer("Error in reading Database script v" & arrBuiltVersion(j) & vbCr & vbLf & ex.ToString)
-                    ' A script that cannot be read is only logged and skipped. The transaction
-                    ' carries on with the next version.
-                    Continue For
+                    ' A script that cannot be read rolls back the transaction, and ShowUpdateLog
+                    ' then ends the process.
+                    srv.ConnectionContext.RollBackTransaction()
+                    WriteLogServer("Rollback Transaction")
+                    ShowUpdateLog()
                 End Try
 
                 WriteLogServer("Database script read successfully")
