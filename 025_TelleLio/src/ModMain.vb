@@ -21,6 +21,7 @@ Module ModMain
             strName = Replace(strName, ">", " ")
             strName = Replace(strName, "|", " ")
             strName = Replace(strName, """", " ")
+            If strName Is Nothing Then Return Nothing
             strName = Regex.Replace(strName, "\t", " ")
 
             If strName.Length > 100 Then
