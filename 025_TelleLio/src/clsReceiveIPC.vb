@@ -17,7 +17,7 @@ Public Class clsReceiveIPC
         Try
             Select Case m.Msg
                 Case WM_DESTROY
-                    MessageBox.Show(CInt(m.LParam))
+                    System.Diagnostics.Debug.WriteLine(CInt(m.LParam))
                 Case WM_COPYDATA
                     Dim MsgFromDV As String = ""
                     Dim cd As CopyData = DirectCast(m.GetLParam(GetType(CopyData)), CopyData)
@@ -58,7 +58,7 @@ Public Class clsReceiveIPC
     End Sub
     Public Sub Dispose() Implements System.IDisposable.Dispose
         If Not Handle.Equals(IntPtr.Zero) Then
-            ReleaseHandle()
+            DestroyHandle()
         End If
     End Sub
     Public Sub New()
