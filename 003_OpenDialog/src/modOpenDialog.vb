@@ -125,6 +125,8 @@ Module modOpenDialog
     ) As IntPtr
     End Function
 
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" _
     (ByVal pszPath As String, _
     ByVal dwFileAttributes As Integer, _
@@ -164,7 +166,8 @@ Module modOpenDialog
 
             End If
             Dim ico As Icon
-            ico = System.Drawing.Icon.FromHandle(shfi.hIcon)
+            ico = CType(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), Icon)
+            DestroyIcon(shfi.hIcon)
             Return ico
 
         Catch ex As Exception
@@ -320,7 +323,8 @@ Module modOpenDialog
             Pattern = Pattern.Replace("(", "((")
             Pattern = Pattern.Replace("{", "{{")
             Pattern = Pattern.Replace("}", "}}")
-            Pattern = Pattern.Replace("^", "^^")
+            Pattern = Pattern.Replace("^", "\^")
+            Pattern = Pattern.Replace("-", "\-")
             Pattern = Pattern.Replace("+", "")
             Pattern = Pattern.Replace("""", """""")
             Pattern = "([" & Pattern & "])"

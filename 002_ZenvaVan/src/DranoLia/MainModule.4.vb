@@ -267,6 +267,7 @@ Partial Module MainModule
             strtemp = strtemp.Replace("{", "{{")
             strtemp = strtemp.Replace("}", "}}")
             strtemp = strtemp.Replace("^", "\^")
+            strtemp = strtemp.Replace("-", "\-")
             strtemp = strtemp.Replace("+", "")
             strtemp = strtemp.Replace("""", """""")
             Pattern = "([" & strtemp & "])"
