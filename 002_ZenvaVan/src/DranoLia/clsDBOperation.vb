@@ -1,9 +1,9 @@
 Imports FirebirdSql.Data.FirebirdClient
 Namespace DranoLia
 ''' <summary>
-''' Wraps one Firebird connection per instance. Query methods and CommitTran log an error, show it
-''' when Show_Error is set, and rethrow it, while the other transaction methods and the connection
-''' methods log and show without rethrowing.
+''' Wraps one Firebird connection per instance. Query methods, BeginTran and CommitTran log an error,
+''' show it when Show_Error is set, and rethrow it, while RollbackTran and the connection methods log
+''' and show without rethrowing.
 ''' </summary>
 Public Class clsDBOperation
     Public fbCmd As FbCommand
@@ -335,12 +335,13 @@ Public Class clsDBOperation
     End Function
     Public Sub BeginTran()
         Try
-            ' If this fails, blnTran stays as it was and later commands run without a transaction.
+            ' If this fails, blnTran stays as it was and the error is rethrown to the caller.
             fbtran = fbcon.BeginTransaction()
             tranValue = True
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
+            Throw ex
         End Try
     End Sub
     Public Sub CommitTran()
@@ -368,6 +369,7 @@ Public Class clsDBOperation
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
         Finally
+            tranValue = False
             fbtran.Dispose()
         End Try
     End Sub
@@ -404,6 +406,7 @@ Public Class clsDBOperation
         Try
 
             closeConnection()
+            tranValue = False
             OpenConnection()
 
         Catch ex As Exception
