@@ -114,6 +114,7 @@ Partial Public Class clsDVIPC
                 SendMessage(hWnd_, WM_COPYDATA, Me.Handle, cpd)
                 messageADDIN = ""
             End If
+            System.Runtime.InteropServices.Marshal.FreeHGlobal(cpd.lpData)
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then
