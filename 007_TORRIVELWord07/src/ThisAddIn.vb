@@ -22,7 +22,7 @@ Public NotInheritable Class ThisAddIn
     ''' </summary>
     Public clsSendDVIPC As clsDVIPC = New clsDVIPC
     Public clsRecieveIpc As clsReceiveIPC = New clsReceiveIPC
-    Private Const SW_SHOWMAXIMIZED As Short = 1
+    Private Const SW_SHOWMAXIMIZED As Short = 3
     ''' <summary>
     ''' True only while the add-in is closing a document itself, so DocumentBeforeClose does not
     ''' start a check-in.

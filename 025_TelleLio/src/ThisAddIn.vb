@@ -16,7 +16,7 @@ Partial Public NotInheritable Class ThisAddIn
     Declare Function ShowWindow Lib "user32" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
     Public clsSendDVIPC As New DVProIPC.clsDVIPC
     Public clsRecieveIpc As New clsReceiveIPC
-    Const SW_SHOWMAXIMIZED As Short = 1
+    Const SW_SHOWMAXIMIZED As Short = 3
     Public Selection As Microsoft.Office.Interop.Outlook.Selection
     Dim WithEvents PopUpSaveMail As Office.CommandBarButton
     Dim WithEvents PopUpSaveAttachments As Office.CommandBarButton
