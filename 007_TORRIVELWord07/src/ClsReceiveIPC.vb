@@ -26,7 +26,7 @@ Public Class clsReceiveIPC
         Try
             Select Case m.Msg
                 Case WM_DESTROY
-                    MessageBox.Show(m.LParam)
+                    System.Diagnostics.Debug.WriteLine(CInt(m.LParam))
                     Exit Select
                 Case WM_COPYDATA
                     '//reading message
@@ -204,7 +204,7 @@ Public Class clsReceiveIPC
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Me.Handle.Equals(IntPtr.Zero) Then
-            Call Me.ReleaseHandle()
+            Call Me.DestroyHandle()
         End If
     End Sub
 
