@@ -26,7 +26,7 @@ Public Class AppIpcTests
 
     ' Runs action while a timer does the user's part in the forms it opens (by type name, once
     ' each) and answers other modal dialogs Yes; then ends the client the add-in started.
-    Private Shared Sub Acting(action As Action, steps As Dictionary(Of String, Action(Of Form)))
+    Friend Shared Sub Acting(action As Action, steps As Dictionary(Of String, Action(Of Form)))
         Using ans As New AppPdfTests.Answerer()
             For Each s As KeyValuePair(Of String, Action(Of Form)) In steps
                 Dim name As String = s.Key
@@ -54,7 +54,7 @@ Public Class AppIpcTests
     End Sub
 
     ' The repository picker: open each folder of the path (double-click), choose the last item, OK.
-    Private Shared Function Pick(ParamArray path() As String) As Action(Of Form)
+    Friend Shared Function Pick(ParamArray path() As String) As Action(Of Form)
         Return Sub(f)
                    Dim lv As ListView = DirectCast(f.Controls.Find("lvdrfl", True)(0), ListView)
                    For i As Integer = 0 To path.Length - 1
@@ -217,7 +217,7 @@ Public Class AppIpcTests
 
     ' A vault cabinet holding one imported file, the user logged in (LIn) and the check-out folder
     ' under dir; body gets the cabinet's name and id and the file's id; all is put back after.
-    Private Shared Sub WithVaultFile(name As String, body As Action(Of String, String, String, String))
+    Friend Shared Sub WithVaultFile(name As String, body As Action(Of String, String, String, String))
         T.Start()
         Dim cab() As String = Nothing
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
