@@ -159,6 +159,41 @@ Public Class OpenVaultTests
         End Try
     End Sub
 
+    ' The side bar's shortcuts (the user's settings, "shortcut": ids joined by "@") where one folder has
+    ' since been deleted: the shortcuts stored after it are still listed.
+    <Fact>
+    Public Sub ShortcutToADeletedFolderLeavesTheLaterShortcutsListed()
+        Dim db As clsDBOperation = OpenDb()
+        Dim cabinetFolder As String = CStr(db.cmdExecuteScalar("select folderid from drawer where drawername = 'Accounts Payable'"))
+        Dim n As Integer = New Random().Next(1000000, 9999998)
+        Dim gone As String = "FD9" & n.ToString(), kept As String = "FD9" & (n + 1).ToString()
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        Dim lastSettings As String = GalbeRio.XMLFlags.xmlUserSetting.OuterXml
+        For Each fid As String In {gone, kept}
+            db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
+                                      New ArrayList From {2, 2, 1, "UR0001", fid, cabinetFolder, "Receipts " & fid, "N", "made for the try"})
+        Next
+        db.cmdExecuteNonQuery("update folderstructure set FOLDERDELETEFLAG = 'Y' where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {gone})
+        Try
+            GalbeRio.XMLFlags.xmlUserSetting.LoadXml("<settings><shortcut>DV@" & gone & "@" & kept & "</shortcut></settings>")
+            Dim captions As New List(Of String)
+            ShowPicker(Sub(f)
+                           For Each it As DevExpress.XtraNavBar.NavBarItem In Find(Of DevExpress.XtraNavBar.NavBarControl)(f, "NavBarControl1").Items
+                               captions.Add(it.Caption)
+                           Next
+                       End Sub)
+            Assert.Equal({"Melranex", "Receipts " & kept}, captions)
+        Finally
+            If lastSettings <> "" Then GalbeRio.XMLFlags.xmlUserSetting.LoadXml(lastSettings) Else GalbeRio.XMLFlags.xmlUserSetting.RemoveAll()
+            For Each fid As String In {gone, kept}
+                db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+                db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            Next
+            db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
     ' OK at the root with nothing chosen is no choice: the picker stays open and hands back no path.
     <Fact>
     Public Sub OkAtTheRootWithoutAChoiceReturnsNothing()
