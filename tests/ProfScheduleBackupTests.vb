@@ -58,4 +58,43 @@ Public Class ProfScheduleBackupTests
             End If
         End Try
     End Sub
+
+    ' An incremental run that finds no finished set makes a full set: its description holds the
+    ' start date and the database version, so the next incremental joins that set. The program
+    ' runs as the scheduled task starts it, in a process of its own.
+    <Fact>
+    Public Sub IncrementalWithoutASetMakesAFullSetThatTheNextIncrementalJoins()
+        Dim dvKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
+        Dim oldLocation As Object = dvKey.GetValue("schBackupLocation")
+        Dim backupRoot As String = Path.Combine(Path.GetTempPath(), "ProfScheduleBackupIncTry")
+        Dim backup As New ProcessStartInfo("mono", """" & GetType(ProfScheduleBackup.modMain).Assembly.Location & """ \I") With {.UseShellExecute = False}
+        dvKey.SetValue("schBackupLocation", backupRoot)
+        dvKey.Flush()
+        Try
+            Process.Start(backup).WaitForExit(600000)
+            Dim setDir As String = Directory.GetDirectories(Path.Combine(backupRoot, CStr(dvKey.GetValue("schBackupFileName"))))(0)
+            Dim conf As String() = File.ReadAllLines(Path.Combine(setDir, "DVbackconf.dvf"))
+            Assert.StartsWith("Full ", conf(3))
+            Assert.Equal(Now.Year, Date.ParseExact(conf(1), "MM/dd/yyyy hh:mm tt", Globalization.CultureInfo.CurrentCulture).Year)
+            Using con As New FbConnection("Server=localhost;Database=" & CStr(dvKey.GetValue("DocsLocation")) & "Tab/DVPro.FDB;User=SYSDBA;Password=masterkey;Pooling=false")
+                con.Open()
+                Using cmd As New FbCommand("select dbversion from setting where SR_NO = 1", con)
+                    Assert.Equal(CStr(cmd.ExecuteScalar()), conf(2))
+                End Using
+            End Using
+
+            Process.Start(backup).WaitForExit(600000)
+            conf = File.ReadAllLines(Path.Combine(setDir, "DVbackconf.dvf"))
+            Assert.Equal(7, conf.Length)
+            Assert.StartsWith("Inc ", conf(5))
+        Finally
+            dvKey.SetValue("schBackupLocation", oldLocation)
+            If Directory.Exists(backupRoot) Then
+                For Each f As String In Directory.GetFiles(backupRoot, "*", SearchOption.AllDirectories)
+                    File.SetAttributes(f, FileAttributes.Normal)
+                Next
+                Directory.Delete(backupRoot, True)
+            End If
+        End Try
+    End Sub
 End Class
