@@ -161,6 +161,28 @@ Public Class SchemaTests
         End Try
     End Sub
 
+    ' A transaction that cannot start (here: the connection is closed) is reported, so the caller
+    ' does not run its statements one by one as if inside it.
+    <Fact>
+    Public Sub BeginTranOnAClosedConnectionIsReported()
+        Dim db As clsDBOperation = ClientDB()
+        db.closeConnection()
+        Assert.ThrowsAny(Of Exception)(Sub() db.BeginTran())
+    End Sub
+
+    ' A rollback that fails (the connection was closed under the transaction) is reported and ends
+    ' the transaction, so Dispose does not commit it and closes the connection.
+    <Fact>
+    Public Sub AFailedRollbackIsReportedAndEndsTheTransaction()
+        Dim db As clsDBOperation = ClientDB()
+        db.BeginTran()
+        db.closeConnection()
+        db.OpenConnection()
+        Assert.ThrowsAny(Of Exception)(Sub() db.RollbackTran())
+        db.Dispose()
+        Assert.Equal(ConnectionState.Closed, db.fbcon.State)
+    End Sub
+
     ' Message(tag) reads xmldoc.GetElementsByTagName(tag)(0).InnerText: every tag the built client
     ' code passes to Message needs an element with text in the embedded message.xml.
     <Fact>
