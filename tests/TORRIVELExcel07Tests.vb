@@ -28,6 +28,13 @@ Public Class TORRIVELExcel07Tests
         Assert.Equal("btnSave- btnCheckin+ btnUndochkout+ btnSaveasNew+ btnCheckout+ btnView+", String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-"))))
     End Sub
 
+    ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
+    ' box comes up.
+    <Fact>
+    Public Sub DestroyMessageShowsNoBox()
+        Assert.Empty(TelleLioTests.BoxesOnDestroy(New TORRIVELExcel07.clsReceiveIPC()))
+    End Sub
+
     ' Excel loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
     Friend Shared ReadOnly App As New Excel.Application()
     Private Shared addIn As TORRIVELExcel07.ThisAddIn

@@ -26,6 +26,13 @@ Public Class TORRIVELWord07Tests
         Assert.Equal("btnSave+ btnCheckin- btnUndochkout- btnSaveasNew+ btnCheckout+ btnView+", State(ribbon))
     End Sub
 
+    ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
+    ' box comes up.
+    <Fact>
+    Public Sub DestroyMessageShowsNoBox()
+        Assert.Empty(TelleLioTests.BoxesOnDestroy(New TORRIVELWord07.clsReceiveIPC()))
+    End Sub
+
     ' Word loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
     Friend Shared ReadOnly App As New Word.Application()
     Private Shared addIn As TORRIVELWord07.ThisAddIn

@@ -21,6 +21,26 @@ Public Class TelleLioTests
         Assert.Equal({"a.pdf", "b.txt"}, draft.Attachments.Cast(Of Outlook.Attachment)().Select(Function(a) a.FileName).ToArray())
     End Sub
 
+    ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
+    ' box comes up.
+    <Fact>
+    Public Sub DestroyMessageShowsNoBox()
+        Assert.Empty(BoxesOnDestroy(New TelleLio.clsReceiveIPC()))
+    End Sub
+
+    ' The modal boxes (their texts) that come up while the window handles WM_DESTROY; each is closed.
+    Friend Shared Function BoxesOnDestroy(ByVal receiver As NativeWindow) As List(Of String)
+        Dim shown As New List(Of String)
+        Using ans As New AppPdfTests.Answerer()
+            ans.Add(Function(f) f.Modal, Sub(f)
+                                             shown.Add(f.Text)
+                                             f.Close()
+                                         End Sub)
+            GetType(NativeWindow).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(receiver, New Object() {Message.Create(receiver.Handle, 2, IntPtr.Zero, IntPtr.Zero)})
+        End Using
+        Return shown
+    End Function
+
     ' Outlook loads an add-in once in a process (Globals.ThisAddIn is set once): the tests share it.
     Friend Shared ReadOnly App As New Outlook.Application()
     Private Shared addIn As TelleLio.ThisAddIn
