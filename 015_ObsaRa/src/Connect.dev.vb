@@ -604,7 +604,7 @@ Imports DevExpress.XtraEditors
                 End If
                 thisculture = System.Threading.Thread.CurrentThread.CurrentCulture
                 ' The culture is forced to en-US for the check-out lookup and the save. The
-                ' previous culture is put back after the save.
+                ' previous culture is put back in Finally, on every exit.
                 System.Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
                 ' The folder ID is the last 10 characters of the chosen ID path. That path
                 ' must be at least 10 characters long, or Substring throws and the Catch below
@@ -658,7 +658,6 @@ Imports DevExpress.XtraEditors
                     objDV.setAndSendMessage(strFolderPath & strFileName & "?" & frm.arrIDPath(0).ToString())
                 End If
 
-                Threading.Thread.CurrentThread.CurrentCulture = thisculture
             ElseIf (appname = "Microsoft Word") Then
                 'check DV before open
                 If Not check_DV_Before() Then Exit Sub

@@ -382,7 +382,6 @@ Public Class clsDBOperation
 	Sub CommitTran()
 		Try
 			fbtran.Commit()
-			tranValue = False
 		Catch ex As Exception
 			' A failed commit is rolled back here and rethrown, so the caller learns that
 			' the commit failed.
@@ -404,7 +403,6 @@ Public Class clsDBOperation
 	Sub RollbackTran()
 		Try
 			fbtran.Rollback()
-			tranValue = False
 		Catch ex As Exception
 			If show_error Then
 				MsgBox(ex.ToString)

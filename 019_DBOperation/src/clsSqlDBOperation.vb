@@ -92,7 +92,6 @@ Public Class clsSQLDBOperation
     Public Sub RollbackTran()
         Try
             sqltran.Rollback()
-            tranValue = False
         Catch ex As Exception
             If Show_Error = True Then
                 MsgBox(ex.ToString)

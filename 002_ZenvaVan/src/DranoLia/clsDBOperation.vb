@@ -364,7 +364,6 @@ Public Class clsDBOperation
     Public Sub RollbackTran()
         Try
             fbtran.Rollback()
-            tranValue = False
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
