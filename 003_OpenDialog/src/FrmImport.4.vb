@@ -448,7 +448,7 @@ Partial Public Class frmImport
             Dim fInfo As SHFILEINFO
             Dim pidlMyDocument As IntPtr      'Pidl for my document
             ' The pidl is released below with the COM task allocator.
-            SHGetSpecialFolderLocation(1, 5, pidlMyDocument) 'Getting pidl of Mydocument root
+            SHGetSpecialFolderLocation(1, CSIDL.PERSONAL, pidlMyDocument) 'Getting pidl of Mydocument root
             'Getting the icon of '"My Documents" 
             uFlags = &H4709
             SHGetFileInfo(pidlMyDocument, 0, fInfo, Marshal.SizeOf(fInfo), uFlags)
@@ -472,7 +472,7 @@ Partial Public Class frmImport
             Dim fInfo As SHFILEINFO
             Dim pidlMyComputer As IntPtr        'Pidl for my computer
             'Get the Pidl of MyComputer
-            hr = SHGetSpecialFolderLocation(1, 17, pidlMyComputer)
+            hr = SHGetSpecialFolderLocation(1, CSIDL.DRIVES, pidlMyComputer)
             'Getting the icon of MyComputer
             uFlags = &H4709
             SHGetFileInfo(pidlMyComputer, 0, fInfo, Marshal.SizeOf(fInfo), uFlags)
