@@ -38,7 +38,7 @@ Public Class frmNewADR
                             Dim i As Integer = oGdPictureImaging.PdfReaderRenderPageToGdPictureImage(iPdf, 300, True)
                             If i Then
                                 oGdPictureImaging.TiffSaveAsMultiPageFile(i, System.IO.Path.GetTempPath & "\Docsvault\ADR\ADRTIFF.tif", GdPicture.TiffCompression.TiffCompressionAUTO)
-                                PictureEdit1.Image = New Bitmap(DirectCast((oGdPictureImaging.GetBitmapFromGdPictureImage(i)), Image))
+                                PictureEdit1.Image = New Bitmap(oGdPictureImaging.GetBitmapFromGdPictureImage(i))
                             End If
                             oGdPictureImaging.TiffCloseMultiPageFile(i)
                             If i Then oGdPictureImaging.ReleaseGdPictureImage(i)
