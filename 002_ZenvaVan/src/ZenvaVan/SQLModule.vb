@@ -258,7 +258,7 @@ Module SQLModule
     Public Sub storeProcedureNonQuery(ByVal db As clsDBOperation, ByVal proName As String, ByVal parameter As ArrayList, ByVal paraValue As ArrayList, ByVal arrDirection As IList, ByVal arrOut As Object, ByVal arrType As Object, ByVal arrSize As Object)
         Dim arrP As New ArrayList, arrV As New ArrayList
         For i As Integer = 0 To parameter.Count - 1
-            If CInt(arrDirection(i)) = 1 Then arrP.Add(parameter(i)) : arrV.Add(paraValue(i))
+            If CInt(arrDirection(i)) = ParameterDirection.Input Then arrP.Add(parameter(i)) : arrV.Add(paraValue(i))
         Next
         Using rd As FbDataReader = db.storeProcedureReader(proName, arrP, arrV)
             If rd.Read() Then
