@@ -1,5 +1,5 @@
 Namespace DranoLia
-' Member of clsGrid its thumbnail code calls that stood nowhere in the program.
+' Member of clsGrid its thumbnail code calls.
 Partial Public Class clsGrid
 
     ''' <summary>

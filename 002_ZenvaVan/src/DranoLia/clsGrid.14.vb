@@ -3,7 +3,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraEditors.Repository
 
 Namespace DranoLia
-' The construction of clsGrid its members rest on, which stood nowhere in the program: the grid
+' The construction of clsGrid its members rest on: the grid
 ' (gdExplorer, gvExplorer) on the selected tab of the main window, its flag and picture editors,
 ' and the thumbnail panel (pnlThControl with the slider, page buttons and pnlWindow).
 Partial Public Class clsGrid

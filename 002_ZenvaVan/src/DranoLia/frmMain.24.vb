@@ -7,7 +7,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraTreeList.Nodes
 
 Namespace DranoLia
-' Members of frmMain that the program calls, moved here from the ZenvaVan copy of frmMain.
+' Members of frmMain that the program calls.
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

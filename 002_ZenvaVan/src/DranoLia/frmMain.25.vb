@@ -1,7 +1,7 @@
 Imports System.IO
 
 Namespace DranoLia
-' frmMain members its callers use that stood nowhere in the program.
+' frmMain members its callers use.
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

@@ -1,5 +1,5 @@
 Namespace DranoLia
-' The main menu File > Backup/Restore items, which had no handler: they open the backup and
+' The main menu File > Backup/Restore items: they open the backup and
 ' restore wizard as frmOptions' Backup and Restore buttons do.
 Partial Public Class frmMain
 

@@ -1,7 +1,7 @@
 Imports DevExpress.XtraEditors
 
 Namespace DranoLia
-' Members of frmScanner its scan code calls that stood nowhere in the program.
+' Members of frmScanner its scan code calls.
 Partial Public Class frmScanner
     Inherits DevExpress.XtraEditors.XtraForm
 
