@@ -45,7 +45,8 @@ Partial Public Class clsFile
         Try
 
             arrPPFolder = New ArrayList
-            ' Started here, since a row whose upload fails no longer reaches DeleteFileFromSource.
+            ' Started here too, since a first row whose upload fails never reaches DeleteFileFromSource,
+            ' which starts the list at row 0.
             arrDeleteFolderList = New ArrayList
             ' The bar is incremented once per row at NextFor, including skipped and failed rows.
             ' It falls short only when the loop exits early.

@@ -156,8 +156,8 @@ Public Class frmPdfReorder
 
             Dim scaledDC As IntPtr
             Dim ipt As IntPtr
-            ' The handle is kept whole (a 64-bit handle no longer fails a 32-bit conversion), so
-            ' the loop ends after its first bitmap.
+            ' The handle is kept whole, so no conversion can fail and the loop ends after its first
+            ' bitmap.
             While (1)
                 myBitmap = New System.Drawing.Bitmap(ScaledWidth, ScaledHeight)
                 gr = System.Drawing.Graphics.FromImage(myBitmap)
