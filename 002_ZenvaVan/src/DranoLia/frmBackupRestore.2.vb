@@ -92,7 +92,7 @@ Partial Public Class frmBackupRestore
             strLabelMessage = "Backing up data. This may take longer time depending on the size of documents repository."
             Invoke(wl)
 
-            If rbtnFullIncremental.SelectedIndex = 0 Then
+            If rbtnFullIncremental.SelectedIndex = IncrementalBackupType.FullBackup Then
                 strPath(0) = ""
                 strPath(1) = txtBackupLocation.Text & "\" & strBackupFileName
                 IO.Directory.CreateDirectory(txtBackupLocation.Text & "\" & strBackupFileName)
@@ -171,7 +171,7 @@ Partial Public Class frmBackupRestore
             End If
             ' A failed full backup removes the whole backup folder. A failed incremental run
             ' removes only the new run's folder and puts back the config copied before the run.
-            If rbtnFullIncremental.SelectedIndex = 0 Then
+            If rbtnFullIncremental.SelectedIndex = IncrementalBackupType.FullBackup Then
                 If IO.Directory.Exists(txtBackupLocation.Text & "\" & strBackupFileName) Then
                     DeleteFolder(txtBackupLocation.Text & "\" & strBackupFileName)
                 End If
@@ -211,7 +211,7 @@ Partial Public Class frmBackupRestore
             ' written first. Each later run appends two lines, a folder name and a size, which is
             ' the pair the readers expect.
             If Not IO.File.Exists(IO.Path.GetDirectoryName(strBackupSubDirectory) & "\" & "DVbackconf.dvf") Then
-                If rbtnBackupType.SelectedIndex = 0 Then 'instant
+                If rbtnBackupType.SelectedIndex = Backup_Type.localbackup Then 'instant
                     objWriter = File.CreateText(IO.Path.GetDirectoryName(strBackupSubDirectory) & "\" & "DVbackconf.dvf")
                     objWriter.WriteLine(strBackupFileName)
                     objWriter.WriteLine(Format(dtBackupDate, "MM/dd/yyyy hh:mm tt"))

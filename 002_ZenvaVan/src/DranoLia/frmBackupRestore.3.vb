@@ -356,7 +356,7 @@ Partial Public Class frmBackupRestore
                         End If
                     Case 4
                         ' Locations are stored only when rbtnBackupType is not at index 1.
-                        If rbtnBackupType.SelectedIndex <> 1 Then
+                        If rbtnBackupType.SelectedIndex <> Backup_Type.mediabackup Then
                             If blnBackup Then
                                 Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True).SetValue("BackupLocation", txtBackupLocation.Text)
                                 ' The restore location is the backup folder plus the file name,

@@ -33,7 +33,7 @@ Partial Public Class frmBackupRestore
                 Else
                     ' Only for media backups with a non-idle burner: the burn is aborted and the
                     ' form is kept open.
-                    If MCDBurner.CtlState <> 0 And rbtnBackupType.SelectedIndex = 1 Then
+                    If MCDBurner.CtlState <> 0 And rbtnBackupType.SelectedIndex = Backup_Type.mediabackup Then
                         XtraMessageBox.Show(Me, Message("BR12"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         If blnBackup = True Then
                             lblMessage.Text = "Aborting backup..."
@@ -178,7 +178,7 @@ Partial Public Class frmBackupRestore
                             txtBackupLocation.Text = BackupLocation
                         End If
                         Me.tcBackupRestore.SelectedTabPageIndex = 1
-                        If rbtnBackupType.SelectedIndex = 1 Then
+                        If rbtnBackupType.SelectedIndex = Backup_Type.mediabackup Then
                             cmdNext.Text = "&Start"
                             tmrMediaCheck.Enabled = True
                         End If
@@ -252,7 +252,7 @@ Partial Public Class frmBackupRestore
                     ' blnTimerStop makes any tick that is already queued return at once, so it
                     ' cannot re-enable Next after the backup starts.
                     blnTimerStop = True
-                    If rbtnBackupType.SelectedIndex = 0 Then
+                    If rbtnBackupType.SelectedIndex = Backup_Type.localbackup Then
                         If chkDriveSpace(True) = True Then
                             Try
                                 stop_indexing()
@@ -469,7 +469,7 @@ Partial Public Class frmBackupRestore
 
     Private Sub rbtnBackupType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnBackupType.SelectedIndexChanged
         Try
-            If rbtnBackupType.SelectedIndex = 0 Then
+            If rbtnBackupType.SelectedIndex = Backup_Type.localbackup Then
                 pnlLocalBackup.Visible = True
                 pnlMediaBackup.Visible = False
                 cmdNext.Text = "&Start"
@@ -492,7 +492,7 @@ Partial Public Class frmBackupRestore
     Private Sub rbtnFullIncremental_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnFullIncremental.SelectedIndexChanged
         Try
 
-            If rbtnFullIncremental.SelectedIndex = 0 Then
+            If rbtnFullIncremental.SelectedIndex = IncrementalBackupType.FullBackup Then
                 ' "/" and ":" are replaced so the generated name is a valid file name.
                 txtLocalBackupFileName.Text = ("Melranex Backup " & Replace(FormatDateTime(Today, DateFormat.ShortDate), "/", "-") & " " & Replace(Format(Now(), "hh:mm tt"), ":", ".")).Trim
                 lblLocalBackupName.Enabled = True
