@@ -68,10 +68,10 @@ Partial Public Class clsFile
                                     Next
                                     If arrDeleteFolderList.Count > 0 Then
                                         If arrDeleteFolderList(arrDeleteFolderList.Count - 1) <> "" Then
-                                            Dim strblah As String
-                                            Dim strblah2() As String
-                                            strblah = myRow("SFilepath")
-                                            strblah2 = strblah.Split("\")
+                                            Dim strSFilePath As String
+                                            Dim arrPathParts() As String
+                                            strSFilePath = myRow("SFilepath")
+                                            arrPathParts = strSFilePath.Split("\")
                                             Dim strFoldercode As String
                                             ' If the last segment of SFilePath starts with "FL" it
                                             ' names a file, so its folder is the segment before
@@ -80,10 +80,10 @@ Partial Public Class clsFile
                                             ' code is "FD01". A last segment shorter than two
                                             ' characters makes Substring throw, which goes to the
                                             ' outer handler and is rethrown.
-                                            If strblah2(strblah2.Length - 1).Substring(0, 2) = "FL" Then
-                                                strFoldercode = strblah2(strblah2.Length - 2)
-                                            ElseIf strblah2(strblah2.Length - 1).Substring(0, 2) = "FD" Then
-                                                strFoldercode = strblah2(strblah2.Length - 1)
+                                            If arrPathParts(arrPathParts.Length - 1).Substring(0, 2) = "FL" Then
+                                                strFoldercode = arrPathParts(arrPathParts.Length - 2)
+                                            ElseIf arrPathParts(arrPathParts.Length - 1).Substring(0, 2) = "FD" Then
+                                                strFoldercode = arrPathParts(arrPathParts.Length - 1)
                                             End If
                                             ' The folder stays while the container still lists a
                                             ' file in it or folderstructure lists a child under
@@ -129,15 +129,15 @@ Partial Public Class clsFile
                             Next
                             If arrDeleteFolderList.Count > 0 Then
                                 If arrDeleteFolderList(arrDeleteFolderList.Count - 1) <> "" Then
-                                    Dim strblah As String
-                                    Dim strblah2() As String
-                                    strblah = myRow("SFilepath")
-                                    strblah2 = strblah.Split("\")
+                                    Dim strSFilePath As String
+                                    Dim arrPathParts() As String
+                                    strSFilePath = myRow("SFilepath")
+                                    arrPathParts = strSFilePath.Split("\")
                                     Dim strFoldercode As String
-                                    If strblah2(strblah2.Length - 1).Substring(0, 2) = "FL" Then
-                                        strFoldercode = strblah2(strblah2.Length - 2)
-                                    ElseIf strblah2(strblah2.Length - 1).Substring(0, 2) = "FD" Then
-                                        strFoldercode = strblah2(strblah2.Length - 1)
+                                    If arrPathParts(arrPathParts.Length - 1).Substring(0, 2) = "FL" Then
+                                        strFoldercode = arrPathParts(arrPathParts.Length - 2)
+                                    ElseIf arrPathParts(arrPathParts.Length - 1).Substring(0, 2) = "FD" Then
+                                        strFoldercode = arrPathParts(arrPathParts.Length - 1)
                                     End If
                                     If objDB.cmdExecuteScalar("select count(fileid) from container where folderid='" + Replace(strFoldercode, "'", "''") + "'") > 0 OrElse objDB.cmdExecuteScalar("select count(folderid) from folderstructure where folderheader='" + Replace(strFoldercode, "'", "''") + "'") > 0 Then
                                         Exit Sub
@@ -213,7 +213,7 @@ Partial Public Class clsFile
     ''' </summary>
     Private Shared Sub DeleteFileFromSource(ByVal intIndex As Integer)
         Dim parentFolder As String
-        Dim strblah2() As String
+        Dim arrPathParts() As String
         Dim strFoldercode As String
         Try
             ' VB compares a Nothing string as "", so an empty id also skips the relinking.
@@ -235,11 +235,11 @@ Partial Public Class clsFile
             ' list.
             If dsFile.Tables("Container").Rows(intIndex)("ParentFolderPath") <> "\File" And dsFile.Tables("Container").Rows(intIndex)("ParentFolderPath") <> "" Then
                 parentFolder = dsFile.Tables("Container").Rows(intIndex)("SFilepath")
-                strblah2 = parentFolder.Split("\")
-                If strblah2(strblah2.Length - 1).Substring(0, 2) = "FL" Then
-                    strFoldercode = strblah2(strblah2.Length - 2)
-                ElseIf strblah2(strblah2.Length - 1).Substring(0, 2) = "FD" Then
-                    strFoldercode = strblah2(strblah2.Length - 1)
+                arrPathParts = parentFolder.Split("\")
+                If arrPathParts(arrPathParts.Length - 1).Substring(0, 2) = "FL" Then
+                    strFoldercode = arrPathParts(arrPathParts.Length - 2)
+                ElseIf arrPathParts(arrPathParts.Length - 1).Substring(0, 2) = "FD" Then
+                    strFoldercode = arrPathParts(arrPathParts.Length - 1)
                 End If
                 ' A folder is listed only if it exists in folderstructure, and only once.
                 If objDB.cmdExecuteScalar("select count(folderid) from folderstructure where folderid='" + Replace(strFoldercode, "'", "''") + "'") > 0 Then
