@@ -537,7 +537,7 @@ Partial Public Class frmMain
                 Dim strFileName As String = (documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1))
                 ' A shortcut item is replaced by the id of its target, so the path and check-out
                 ' tests below all apply to the target.
-                If CType(lbDocuments.SelectedItem, Object).ToString.EndsWith(".lnk") Then
+                If lbDocuments.SelectedItem.ToString.EndsWith(".lnk") Then
                     strFileName = objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
                 End If
 
@@ -653,7 +653,7 @@ Partial Public Class frmMain
             ' logs it.
             Dim strFileName As String = documents(lbDocuments.SelectedIndex).ToString.Substring(documents(lbDocuments.SelectedIndex).ToString.LastIndexOf("\") + 1)
 
-            If CType(lbDocuments.SelectedItem, Object).ToString.EndsWith(".lnk") Then
+            If lbDocuments.SelectedItem.ToString.EndsWith(".lnk") Then
                 strFileName = objDB.cmdExecuteScalar("select linkto from container where fileid='" & Replace(strFileName, "'", "''") & "'", False)
             End If
 
@@ -675,9 +675,9 @@ Partial Public Class frmMain
                         ' The icon's second argument is 1 if the user chose to keep the file
                         ' checked out and 0 otherwise.
                         If FrmTempCheckIn.chkCheckout.Checked Then
-                            CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 1, False)
+                            lbDocuments.SelectedItem.ImageIndex = GetIconIDX(IO.Path.GetExtension(lbDocuments.SelectedItem.ToString), 1, False)
                         Else
-                            CType(lbDocuments.SelectedItem, Object).ImageIndex = GetIconIDX(IO.Path.GetExtension(CType(lbDocuments.SelectedItem, Object).ToString), 0, False)
+                            lbDocuments.SelectedItem.ImageIndex = GetIconIDX(IO.Path.GetExtension(lbDocuments.SelectedItem.ToString), 0, False)
                         End If
                         ' After a versioned check-in, the path is read again and the entry for
                         ' its parent folder is refreshed.
