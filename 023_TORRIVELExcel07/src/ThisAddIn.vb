@@ -26,7 +26,7 @@ Public NotInheritable Class ThisAddIn
     Public Declare Function ShowWindow Lib "user32" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
     Public clsSendDVIPC As New DVProIPC.clsDVIPC
     Public clsRecieveIpc As New clsReceiveIPC
-    Private Const SW_SHOWMAXIMIZED As Short = 1
+    Private Const SW_SHOWNORMAL As Short = 1
 
     ''' <summary>
     ''' True while the add-in closes a workbook itself, so WorkbookBeforeClose skips its automatic
@@ -227,7 +227,7 @@ Public NotInheritable Class ThisAddIn
 
                     If Not Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         ' The window handle is read from the client's DVHandle registry value.
-                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), 1)
+                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), SW_SHOWNORMAL)
                         ' Sets the login value back to "False" before waiting, so a leftover "2"
                         ' cannot end the wait at once. This needs write access to HKLM; if the
                         ' write fails, the check returns False.

@@ -29,7 +29,7 @@ Partial Module MainModule
 
 
     Public Declare Function ShowWindow Lib "user32" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
-    Private Const SW_SHOWMAXIMIZED As Short = 1
+    Private Const SW_SHOWNORMAL As Short = 1
     Public Declare Auto Function SetLayeredWindowAttributes Lib "User32.Dll" (ByVal hWnd As Integer, ByVal crKey As Integer, ByVal Alpha As Byte, ByVal dwFlags As Integer) As Boolean
 
 
