@@ -358,7 +358,7 @@ Public Class setupStatus
                     Return False
                 End Try
             Else
-                smoserver.AttachDatabase(DBName, filecoll, CType(4, Microsoft.SqlServer.Management.Smo.AttachOptions))
+                smoserver.AttachDatabase(DBName, filecoll, Microsoft.SqlServer.Management.Smo.AttachOptions.RebuildLog)
             End If
 
             Return True
