@@ -197,7 +197,7 @@ namespace DevExpress.XtraGrid
         readonly GridControl owner;
         internal ViewRepositoryCollection(GridControl owner) { this.owner = owner; }
         public BaseView this[int index] { get { return (BaseView)List[index]; } }
-        public int Add(BaseView v) { int i = List.Add(v); return i; }
+        public int Add(BaseView v) { return List.Add(v); }
         public void AddRange(BaseView[] views) { foreach (var v in views) if (!Contains(v)) Add(v); }
         public bool Contains(BaseView v) { return List.Contains(v); }
         public void Remove(BaseView v) { if (List.Contains(v)) List.Remove(v); }

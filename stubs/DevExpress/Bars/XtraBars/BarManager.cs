@@ -143,7 +143,7 @@ namespace DevExpress.XtraBars
         public Bar this[int index] { get { return (Bar)List[index]; } }
         public Bar this[string barName] { get { foreach (Bar b in List) if (b.BarName == barName) return b; return null; } }
         public int Add(Bar bar) { return List.Contains(bar) ? List.IndexOf(bar) : List.Add(bar); }
-        public Bar Add(string barName) { var b = new Bar(manager, barName); return b; }
+        public Bar Add(string barName) { return new Bar(manager, barName); }
         public void AddRange(Bar[] bars) { foreach (var b in bars) Add(b); }
         public void Remove(Bar bar) { if (List.Contains(bar)) List.Remove(bar); }
         public int IndexOf(Bar bar) { return List.IndexOf(bar); }
