@@ -52,8 +52,7 @@ namespace Microsoft.Office.Interop.PowerPoint
             Presentation p = new Presentation(app, full, null) { ReadOnly = ReadOnly == MsoTriState.msoTrue };
             if (Untitled == MsoTriState.msoTrue)
             {
-                var copy = new Presentation(app, null, System.IO.Path.GetFileNameWithoutExtension(full)) { Content = p.Content };
-                p = copy;
+                p = new Presentation(app, null, System.IO.Path.GetFileNameWithoutExtension(full)) { Content = p.Content };
             }
             Items.Add(p);
             app.RaiseOpen(p);
