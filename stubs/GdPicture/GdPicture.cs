@@ -211,7 +211,7 @@ namespace GdPicture
             var codec = Array.Find(ImageCodecInfo.GetImageEncoders(), c => c.MimeType == "image/tiff");
             var ps = new EncoderParameters(1);
             ps.Param[0] = new EncoderParameter(Encoder.SaveFlag, (long)EncoderValue.MultiFrame);
-            var first = (Bitmap)m.pages[0];
+            var first = m.pages[0];
             first.Save(m.path, codec, ps);
             ps.Param[0] = new EncoderParameter(Encoder.SaveFlag, (long)EncoderValue.FrameDimensionPage);
             for (int k = 1; k < m.pages.Count; k++) first.SaveAdd(m.pages[k], ps);
