@@ -450,16 +450,16 @@ namespace DevExpress.XtraGrid.Views.Layout
 
     public class LayoutViewColumn : GridColumn
     {
-        LayoutViewField field;
+        LayoutViewField layoutViewField;
         public LayoutViewField LayoutViewField
         {
-            get { if (field == null) { field = new LayoutViewField { Column = this, Name = "layoutViewField_" + Name }; } return field; }
-            set { field = value; if (value != null) value.Column = this; }
+            get { if (layoutViewField == null) { layoutViewField = new LayoutViewField { Column = this, Name = "layoutViewField_" + Name }; } return layoutViewField; }
+            set { layoutViewField = value; if (value != null) value.Column = this; }
         }
         internal override void AssignFrom(GridColumn c)
         {
             base.AssignFrom(c);
-            if (c is LayoutViewColumn l) field = l.field;
+            if (c is LayoutViewColumn l) layoutViewField = l.layoutViewField;
         }
     }
 
