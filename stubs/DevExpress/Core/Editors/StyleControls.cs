@@ -321,7 +321,7 @@ namespace DevExpress.XtraEditors
                 }
             }
         }
-        public new ContentAlignment ImageAlignment { get { return ImageAlign; } set { ImageAlign = value; } }
+        public ContentAlignment ImageAlignment { get { return ImageAlign; } set { ImageAlign = value; } }
         public string ToolTip { get { return toolTip; } set { toolTip = value; (toolTipController ?? ToolTipController.DefaultController).SetToolTip(this, value); } }
         public string ToolTipTitle { get; set; }
         public ToolTipIconType ToolTipIconType { get; set; }
