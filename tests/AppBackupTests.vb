@@ -8,7 +8,7 @@ Imports DranoLia.MainModule
 Imports FirebirdSql.Data.FirebirdClient
 Imports FirebirdSql.Data.Services
 
-' 002 App, jobs C12 (backup and restore wizard, scheduled backup) and C13 (optimise). Each test works
+' 002 App: the backup and restore wizard, the scheduled backup and optimising. Each test works
 ' on a scratch copy of the install's DVPro.FDB in a data folder of its own (Docs, Idx Data, Tab), named
 ' through the program's own strDocsLocation and connectionString; the shared database is only read.
 ' Needs the install step, the Firebird server and a display (Xvfb).
@@ -110,7 +110,7 @@ Public Class AppBackupTests
         End If
     End Sub
 
-    ' C12: a full backup to a folder made by the wizard (File > Backup) restores, through the
+    ' A full backup to a folder made by the wizard (File > Backup) restores, through the
     ' wizard's Restore (File > Restore), into a working DVPro.FDB with the documents and index; at
     ' the usual umask 022 the Tab folder the restore makes anew is writable for the database server.
     <Fact>
@@ -250,7 +250,7 @@ Public Class AppBackupTests
         End Try
     End Sub
 
-    ' C12: a scheduled full backup is a task (the Task Scheduler stand-in) running dvpScheduleBackup.exe
+    ' A scheduled full backup is a task (the Task Scheduler stand-in) running dvpScheduleBackup.exe
     ' (020) with \F under the account given in frmUserInformation; without a location none is made.
     <Fact>
     Public Sub ScheduledFullBackupIsATaskRunningTheScheduleProgram()
@@ -294,7 +294,7 @@ Public Class AppBackupTests
         End Try
     End Sub
 
-    ' C13: optimising (Options > Optimize, or frmOptimize at start) backs the database up and
+    ' Optimising (Options > Optimize, or frmOptimize at start) backs the database up and
     ' restores it through Firebird's services: a new database file with the same data, no safe point
     ' left, only the program's new connection attached; the temp folder Melranex, made as the e-mail
     ' export makes it, is not writable for the database server; the umask is the usual 022.

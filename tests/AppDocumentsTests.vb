@@ -4,9 +4,10 @@ Imports DranoLia
 Imports DranoLia.MainModule
 Imports FirebirdSql.Data.FirebirdClient
 
-' 002 App: the document jobs C2, C3, C5, C6, C14, C15 through the client's own forms and classes,
-' on DVPro.FDB and the store (<DocsLocation>Docs). Needs the install step, Firebird, Xvfb,
-' MONO_IOMAP=all, and the schema's ADDAUDITTRAIL, RECYCLEBIN.NAMEPATH and GETPATH of a deleted item.
+' 002 App: cabinets and folders, import, check-out and check-in, versions and purge, the recycle
+' bin and the audit events through the client's own forms and classes, on DVPro.FDB and the store
+' (<DocsLocation>Docs). Needs the install step, Firebird, Xvfb, MONO_IOMAP=all, and the schema's
+' ADDAUDITTRAIL, RECYCLEBIN.NAMEPATH and GETPATH of a deleted item.
 ' Every test makes its own cabinet (unique name) and removes its rows and files at the end.
 <Collection("DVPro client")>
 Public Class AppDocumentsTests
@@ -238,7 +239,7 @@ Public Class AppDocumentsTests
         Return prefix & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
-    ' C2: a new cabinet and two folders in it (NEWDRAWER, NEWFOLDER, UGRIGHT), a duplicate and an
+    ' A new cabinet and two folders in it (NEWDRAWER, NEWFOLDER, UGRIGHT), a duplicate and an
     ' empty folder name refused, a folder renamed in its properties (frmEditCabinetFolder), one
     ' deleted to the recycle bin (clsDeleteFileFolders).
     <Fact>
@@ -408,7 +409,7 @@ Public Class AppDocumentsTests
         Return If(found.Length = 1, found(0), Nothing)
     End Function
 
-    ' C3: two files and a folder (with a file in it) imported into a new cabinet with profile
+    ' Two files and a folder (with a file in it) imported into a new cabinet with profile
     ' properties: CONTAINER rows (NEWFILE), the sub-folder, the copies in the store, FILEPROFILE;
     ' a required property left empty is refused; a shortcut alone leaves Import disabled.
     <Fact>
@@ -501,7 +502,7 @@ Public Class AppDocumentsTests
         Return CStr(Scalar("select CHECKOUTFLG || coalesce(CHECKOUTBY, '') from CONTAINER where FILEID = @p0", id))
     End Function
 
-    ' C5: two files checked out from the grid (clsFile.CheckOut, clsCheckInCheckout) to the
+    ' Two files checked out from the grid (clsFile.CheckOut, clsCheckInCheckout) to the
     ' check-out folder; one edited and checked in as a new version through frmCheckin_new, the
     ' other's check-out undone; checking out a file already out changes nothing.
     <Fact>
@@ -610,7 +611,7 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
-    ' Item 1: a task's document on the Tasks tab (the main window's list): its right-click menu
+    ' A task's document on the Tasks tab (the main window's list): its right-click menu
     ' checks the file out to the check-out folder (Check Out), then back in (Check In, no new
     ' version) with the edited copy in the store.
     <Fact>
@@ -661,7 +662,7 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
-    ' Item 3: Delete on a checked-out file asks about deleting a checked-out file, on a free file
+    ' Delete on a checked-out file asks about deleting a checked-out file, on a free file
     ' about deleting it (to the recycle bin, not "permanently"); answered No, both stay.
     <Fact>
     Public Sub DeletePromptsFitTheFile()
@@ -707,7 +708,7 @@ Public Class AppDocumentsTests
     End Sub
 
     ' A new version of file id as the user makes one: check out from the grid, edit the copy,
-    ' check in with "new version" and a note (C5's path).
+    ' check in with "new version" and a note (as CheckOutCheckInAndUndo does).
     Friend Shared Sub NewVersion(folderId As String, id As String, outDir As String, content As String, note As String)
         UseCheckoutFolder(outDir)
         OpenFolder(folderId, id)
@@ -738,7 +739,7 @@ Public Class AppDocumentsTests
         Throw New Xunit.Sdk.XunitException("no version " & version)
     End Sub
 
-    ' C6: a file with two earlier versions (check-ins) in frmVersionViewer: the history, a note
+    ' A file with two earlier versions (check-ins) in frmVersionViewer: the history, a note
     ' edited, version 1 copied and made current (with new notes), version 2 deleted; making a
     ' version current while the file is out is refused. Purge (frmPurgeFiles) then removes the
     ' files made before a date, with their versions and stored copies.
@@ -866,7 +867,7 @@ Public Class AppDocumentsTests
         Assert.Equal(ids.Length, b.gvRecyclebin.SelectedRowsCount)
     End Sub
 
-    ' C14: two files and a folder (with a file) deleted to the recycle bin by a user of their own
+    ' Two files and a folder (with a file) deleted to the recycle bin by a user of their own
     ' (the bin of a user who is not an administrator lists only what they deleted); in
     ' frmRecyclebin one file is restored, one deleted for good (row, store copy), then the bin is
     ' emptied; Delete with nothing selected does nothing.
@@ -931,7 +932,7 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
-    ' C14: a file in a sub-folder deleted for good loses the store copies of its versions too.
+    ' A file in a sub-folder deleted for good loses the store copies of its versions too.
     <Fact>
     Public Sub PermanentDeleteRemovesVersionCopies()
         Start()
@@ -960,7 +961,7 @@ Public Class AppDocumentsTests
         Return CInt(Scalar("select count(*) from AUDITEVENT where FILEID = @p0 and (EVENT = @p1 or @p1 = -1)", id, type))
     End Function
 
-    ' C15: events written by AddEvent (ADDAUDITEVENT) as the file's audit flags allow; the file's
+    ' Events written by AddEvent (ADDAUDITEVENT) as the file's audit flags allow; the file's
     ' events in frmAuditevents (mode 0), the query with a date range and an event filter (mode 1),
     ' a reversed range refused, the print preview; frmPurgeAudit removes events older than a date.
     <Fact>

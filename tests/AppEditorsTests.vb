@@ -15,7 +15,7 @@ Public Class AppEditorsTests
         Application.DoEvents()
     End Sub
 
-    ' Item 6: in the PDF editor, Delete Page with a page range typed (From 2, To 3) and OK by its
+    ' In the PDF editor, Delete Page with a page range typed (From 2, To 3) and OK by its
     ' mnemonic, the focus still in To: pages 2 and 3 of the four are deleted.
     <Fact>
     Public Sub DeletePagesTakesTheTypedRange()
@@ -57,7 +57,7 @@ Public Class AppEditorsTests
         End Try
     End Sub
 
-    ' Item 6: Options, Tasks: 45 typed for the days after which done tasks are filed, where the
+    ' Options, Tasks: 45 typed for the days after which done tasks are filed, where the
     ' editor allows up to 31, and OK: 31 is stored.
     <Fact>
     Public Sub TaskDaysTypedBeyondTheLimitStoreTheLimit()

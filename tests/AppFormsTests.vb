@@ -21,7 +21,7 @@ Public Class AppFormsTests
         Return 0
     End Function
 
-    ' C15: the audit query's "Purge Options" opens frmPurgeAudit as a modal dialog whose Purge and
+    ' The audit query's "Purge Options" opens frmPurgeAudit as a modal dialog whose Purge and
     ' Cancel buttons lie inside its client area.
     <Fact>
     Public Sub PurgeDialogShowsItsButtons()
@@ -40,7 +40,7 @@ Public Class AppFormsTests
         Assert.True(inside)
     End Sub
 
-    ' C16: the PDF editor's File > File Properties (frmPdfFlProp, made with the document's values as
+    ' The PDF editor's File > File Properties (frmPdfFlProp, made with the document's values as
     ' the editor makes it) draws the caption of every label.
     <Fact>
     Public Sub PdfFilePropertiesDrawsEveryLabel()

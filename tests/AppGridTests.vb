@@ -51,7 +51,7 @@ Public Class AppGridTests
         Application.DoEvents()
     End Sub
 
-    ' C2: Edit > Rename on a folder's grid row (details view) opens the Name cell's editor; the
+    ' Edit > Rename on a folder's grid row (details view) opens the Name cell's editor; the
     ' name typed there renames the folder. A file renamed there with its extension typed in other
     ' letters keeps one extension.
     <Fact>
@@ -83,7 +83,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' C2: Rename in the tree's menu on a folder node opens the node's editor; the name typed there
+    ' Rename in the tree's menu on a folder node opens the node's editor; the name typed there
     ' renames the folder (the main window's tree CellValueChanged).
     <Fact>
     Public Sub RenameInTree()
@@ -102,7 +102,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' C6: a file with a second version (checked in); in frmVersionViewer the notes menu opens
+    ' A file with a second version (checked in); in frmVersionViewer the notes menu opens
     ' version 1's note editor and the note typed there is stored.
     <Fact>
     Public Sub VersionNote()
@@ -130,7 +130,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' C3: in the import form a new value typed into a property's cell is shown there and stored
+    ' In the import form a new value typed into a property's cell is shown there and stored
     ' with the imported files.
     <Fact>
     Public Sub ImportPropertyValueTyped()
@@ -157,7 +157,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' C11: in Options a click on a node of the left tree shows its page, and so does an arrow key.
+    ' In Options a click on a node of the left tree shows its page, and so does an arrow key.
     <Fact>
     Public Sub OptionsTreeSwitchesPage()
         Start()
@@ -179,7 +179,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' Item 11: a personal task with two documents on the main window's Tasks tab: its title is
+    ' A personal task with two documents on the main window's Tasks tab: its title is
     ' drawn on the focused row (clsTask draws it itself), and a click on its documents cell lists
     ' both documents in the main window's list.
     <Fact>
@@ -223,7 +223,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' Item 7: File > Print of the grid (landscape, as it prints): the preview shows a landscape
+    ' File > Print of the grid (landscape, as it prints): the preview shows a landscape
     ' page, wider than high, on which the footer stands in the bottom margin.
     <Fact>
     Public Sub PrintPreviewShowsTheLandscapePage()
@@ -260,7 +260,7 @@ Public Class AppGridTests
         End Try
     End Sub
 
-    ' C4: File > Print of a folder's grid: the preview's Print, answered in the print dialog, prints
+    ' File > Print of a folder's grid: the preview's Print, answered in the print dialog, prints
     ' to the default printer (a CUPS PDF printer); the printed PDF holds the grid's file name and
     ' the page header and footer, as the preview shows them.
     <Fact>

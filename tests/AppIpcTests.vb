@@ -10,7 +10,7 @@ Imports Excel = Microsoft.Office.Interop.Excel
 Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
 Imports T = Tests.AppDocumentsTests
 
-' C22: an Office add-in's job from its button to the client and back. Windows hands WM_COPYDATA
+' An Office add-in's job from its button to the client and back. Windows hands WM_COPYDATA
 ' between the processes (user32 FindWindow/SendMessage, not to be had here): the add-in's button
 ' runs up to its send (the text 010 would send), the client's clsIPC gets that text as
 ' WM_COPYDATA hands it, and its reply (the text it would send) goes to the add-in's receiver.

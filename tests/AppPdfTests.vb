@@ -6,7 +6,7 @@ Imports FirebirdSql.Data.FirebirdClient
 Imports PdfSharp.Pdf
 Imports PdfSharp.Pdf.IO
 
-' 002 App, jobs C4 (preview), C16 (PDF editing) and C17 (scanning). Needs the install step, the
+' 002 App: the PDF preview, PDF editing and scanning. Needs the install step, the
 ' Firebird server and a display (Xvfb). The program's modal dialogs are answered by a timer.
 <Collection("DVPro client")>
 Public Class AppPdfTests
@@ -260,7 +260,7 @@ Public Class AppPdfTests
                 End Sub)
     End Sub
 
-    ' C16: the grid's "Edit PDF" opens the checked-out copy in frmPdfEditor; another PDF is merged
+    ' The grid's "Edit PDF" opens the checked-out copy in frmPdfEditor; another PDF is merged
     ' at the end, the current page deleted, a page moved, the last page split off into a new file of
     ' the folder, and "Check in" stores a new version (FILEVERSION row, CONTAINER page count, the
     ' store file) whose pages are the edited ones.
@@ -340,7 +340,7 @@ Public Class AppPdfTests
                 Assert.Equal("0", CStr(AppDocumentsTests.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", fileId)))
             End Sub)
     End Sub
-    ' C16 from the grid's menu: "Append PDF" puts the pages of another PDF after the last page of the
+    ' From the grid's menu: "Append PDF" puts the pages of another PDF after the last page of the
     ' focused file in the main window's PDF control and checks it in as a new version.
     <Fact>
     Public Sub AppendFromTheGridMenuMakesANewVersion()
@@ -399,7 +399,7 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
-    ' C16: Document > Add Blank Page (A5) after the current page 2 makes the new page A5 and current;
+    ' Document > Add Blank Page (A5) after the current page 2 makes the new page A5 and current;
     ' Append or Merge "after current page" puts the other PDF's pages after it; Save writes that order.
     <Fact>
     Public Sub BlankPageAndMergedPagesGoWhereChosen()
@@ -441,7 +441,7 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
-    ' C16 with passwords: a protected PDF opens with its password; a protected vault PDF is picked in
+    ' Passwords: a protected PDF opens with its password; a protected vault PDF is picked in
     ' Append or Merge, its password asked by the editor, its pages put before the first page; the saved
     ' file still needs the password it was opened with.
     <Fact>
@@ -504,7 +504,7 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
-    ' C16: in Append or Merge, a second vault pick whose PDF does not load leaves no file picked, so OK
+    ' In Append or Merge, a second vault pick whose PDF does not load leaves no file picked, so OK
     ' cannot hand on that file with the first pick's name and page count.
     <Fact>
     Public Sub MergePickThatDoesNotLoadLeavesNoFilePicked()
@@ -535,7 +535,7 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
-    ' C16: a PDF whose owner password is another than its user password, opened with the user password,
+    ' A PDF whose owner password is another than its user password, opened with the user password,
     ' takes a rotation and a page deletion, and Check In stores them as a new version that still needs
     ' the user password.
     <Fact>
@@ -577,7 +577,7 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
-    ' C16: Edit > Find goes down the pages to each place of the text and says so when there is no
+    ' Edit > Find goes down the pages to each place of the text and says so when there is no
     ' further one; Stamp > Static > Approved and a click on the page put the stamp into the saved file.
     <Fact>
     Public Sub FindGoesToTheTextAndAStampIsSaved()
@@ -641,7 +641,7 @@ Public Class AppPdfTests
             End Sub)
     End Sub
 
-    ' C17: "Scan documents" on a folder of the tree opens frmScanner for it; the stand-in device yields a page,
+    ' "Scan documents" on a folder of the tree opens frmScanner for it; the stand-in device yields a page,
     ' and Save files it as a new PDF in that folder (CONTAINER row with the OCR flag, store file).
     <Fact>
     Public Sub ScannedPageBecomesANewFileInTheChosenFolder()
@@ -672,7 +672,7 @@ Public Class AppPdfTests
             Dim fileId As String = Convert.ToString(AppDocumentsTests.Scalar("select first 1 FILEID from CONTAINER where FOLDERID = @p0 and FILENAME starting with @p1", folderId, name))
             Assert.NotEqual("", fileId)
             Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select OCR_FLAG from CONTAINER where FILEID = @p0", fileId)))
-            ' C7/C4: the scanned PDF gets its thumbnail (the page painted through its device context handle).
+            ' The scanned PDF gets its thumbnail (the page painted through its device context handle).
             Assert.False(IsDBNull(AppDocumentsTests.Scalar("select THUMBNAIL from CONTAINER where FILEID = @p0", fileId)))
             Dim store As String = (strDocsPath & "\" & GetPath(fileId, "N").Split(">"c)(0) & System.IO.Path.GetExtension(CStr(AppDocumentsTests.Scalar("select FILENAME from CONTAINER where FILEID = @p0", fileId)))).Replace("\", "/")
             Assert.True(System.IO.File.Exists(store), store)
@@ -681,7 +681,7 @@ Public Class AppPdfTests
         End Try
     End Sub
 
-    ' C4: the preview of a stored PDF (the store path the grid's open hands to frmPreviewPdf) opens
+    ' The preview of a stored PDF (the store path the grid's open hands to frmPreviewPdf) opens
     ' on its first page and counts the pages of the file.
     <Fact>
     Public Sub PreviewOpensOnTheStoredPdf()

@@ -4,7 +4,7 @@ Imports DranoLia.MainModule
 Imports PdfSharp.Pdf
 Imports PdfSharp.Pdf.IO
 
-' 002 App, job C17 (scanning) through the main window's toolbar Scan (tbtnScan_ItemClick) on a
+' 002 App: scanning through the main window's toolbar Scan (tbtnScan_ItemClick) on a
 ' cabinet of its own, the scanner's own handlers and the files it stores. The scanner is EZTwain's
 ' device stand-in (plain pages of the paper size set). Needs the install step, Firebird, Xvfb and
 ' MONO_IOMAP=all.

@@ -3,8 +3,8 @@ Imports DranoLia
 Imports DranoLia.MainModule
 Imports DevExpress.XtraTreeList.Nodes
 
-' 002 App: jobs C8 (flags), C9 (search), C18 (burn / archive), C19 (send to folder, e-mail) and
-' C20 (links, notes) through the client's own forms and classes, on DVPro.FDB and the store.
+' 002 App: flags, search, burn / archive, send to folder, e-mail, links and notes through the
+' client's own forms and classes, on DVPro.FDB and the store.
 ' Each test makes its own cabinet (unique name) and removes its rows and files at the end.
 <Collection("DVPro client")>
 Public Class AppSearchLinkTests
@@ -69,7 +69,7 @@ Public Class AppSearchLinkTests
         Assert.Equal(ids.Length, gv.GetSelectedRows.Length)
     End Sub
 
-    ' C8: a flag made in frmFlag (an empty name refused), assigned from the flag menu to two files,
+    ' A flag made in frmFlag (an empty name refused), assigned from the flag menu to two files,
     ' then cleared from one.
     <Fact>
     Public Sub FlagsAssignClearCustomise()
@@ -130,7 +130,7 @@ Public Class AppSearchLinkTests
         End Try
     End Sub
 
-    ' The search dialog the search job opened (frmSearch is shown modeless).
+    ' The search dialog a search command opened (frmSearch is shown modeless).
     Private Shared Function OpenSearchForm() As frmSearch
         For Each f As Form In Application.OpenForms
             If TypeOf f Is frmSearch AndAlso f.Visible Then Return DirectCast(f, frmSearch)
@@ -165,7 +165,7 @@ Public Class AppSearchLinkTests
         Return ids
     End Function
 
-    ' C9: a file-name search in one folder (popSearchTree -> frmSearch) finds the two files named
+    ' A file-name search in one folder (popSearchTree -> frmSearch) finds the two files named
     ' for it and not the third; reserved characters are refused (A140); the search is saved
     ' (frmSaveSearch: SAVESEARCH row; an empty name A109, a taken name A113), run again from the
     ' saved-search tree, and deleted (popupSaveSearchDelete).
@@ -264,7 +264,7 @@ Public Class AppSearchLinkTests
         End Try
     End Sub
 
-    ' C19: two files and a folder sent to a folder (frmExport -> clsFile.ExportTo) land there with
+    ' Two files and a folder sent to a folder (frmExport -> clsFile.ExportTo) land there with
     ' their names and content; with no folder chosen nothing is written; the two files e-mailed as
     ' attachments (MAPI stand-in) make one .eml holding both.
     <Fact>
@@ -312,7 +312,7 @@ Public Class AppSearchLinkTests
         Finally
             If IO.Directory.Exists(dest) Then IO.Directory.Delete(dest, True)
             If eml IsNot Nothing AndAlso IO.File.Exists(eml) Then IO.File.Delete(eml)
-            ' The attachments the e-mail job exported to its temp folder.
+            ' The attachments the e-mail command exported to its temp folder.
             For Each n As String In {"letter.txt", "invoice.txt"}
                 Dim p As String = IO.Path.Combine(IO.Path.GetTempPath(), "Melranex", "Email", n)
                 If IO.File.Exists(p) Then IO.File.Delete(p)
@@ -363,7 +363,7 @@ Public Class AppSearchLinkTests
         Assert.Equal(id, Convert.ToString(objMain.gvActiveView.GetFocusedRowCellValue("ID")).Trim())
     End Sub
 
-    ' C20: two files linked into another folder through the repository picker (CONTAINER.LINKTO,
+    ' Two files linked into another folder through the repository picker (CONTAINER.LINKTO,
     ' "Link to <name>.lnk"); a picker closed without a choice links nothing; frmLinkFiles lists
     ' the link.
     <Fact>
@@ -415,7 +415,7 @@ Public Class AppSearchLinkTests
         End Try
     End Sub
 
-    ' C20: notes of a file (right panel, double-click -> frmNotes): two notes added one after the
+    ' Notes of a file (right panel, double-click -> frmNotes): two notes added one after the
     ' other land in CONTAINER.NOTES in order, and the panel shows them; an empty note is not saved.
     <Fact>
     Public Sub NotesOfAFile()
@@ -499,7 +499,7 @@ Public Class AppSearchLinkTests
         If failure IsNot Nothing Then Throw New Exception("in the dialog", failure)
     End Sub
 
-    ' C18: two files chosen for burning (mnuBurnToCDDVD -> frmBurnToCD) and the archive to CD/DVD
+    ' Two files chosen for burning (mnuBurnToCDDVD -> frmBurnToCD) and the archive to CD/DVD
     ' (main menu Archive -> frmArchiveToCD): the burner stand-in finds no drive, so no device is
     ' offered and Burn stays off; nothing is written.
     <Fact>
@@ -550,7 +550,7 @@ Public Class AppSearchLinkTests
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub
-    ' C9: property criteria (frmSearch profile search -> frmAdvSearch): Author Is <value> keeps the
+    ' Property criteria (frmSearch profile search -> frmAdvSearch): Author Is <value> keeps the
     ' file whose Author matches out of two found by name; the saved search keeps the criterion
     ' (SSPROFILE) and runs again with it.
     <Fact>
@@ -622,7 +622,7 @@ Public Class AppSearchLinkTests
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub
-    ' C9: a search of the whole vault (Search toolbar, Look In "Melranex") saved and run again
+    ' A search of the whole vault (Search toolbar, Look In "Melranex") saved and run again
     ' from the saved-search tree finds its file again.
     <Fact>
     Public Sub SavedVaultSearchFindsItsFileAgain()
@@ -668,7 +668,7 @@ Public Class AppSearchLinkTests
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub
-    ' C18: main menu Archive > to other locations (ExporEntireRepository): the folder chosen in the
+    ' Main menu Archive > to other locations (ExporEntireRepository): the folder chosen in the
     ' folder dialog gets Docsvault\<cabinet>\<folder>\<file> copies of the store's files, and an
     ' older version beside its file as <name><version id after the file id><extension>.
     <Fact>

@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 Imports DranoLia
 Imports DranoLia.MainModule
 
-' 002 App: tasks and reminders (C10), options: groups and users (C11), the licence screens (C21),
+' 002 App: tasks and reminders, options: groups and users, the licence screens,
 ' through the client's own forms and classes on DVPro.FDB, behind the licence check.
 ' Every test names its rows uniquely and removes them at the end.
 <Collection("DVPro client")>
@@ -64,7 +64,7 @@ Public Class AppTasksOptionsTests
         Assert.Fail("task " & taskId & " is not in the task list")
     End Sub
 
-    ' C10: two personal tasks made with New Task (frmTask, Save; once with an empty title, which
+    ' Two personal tasks made with New Task (frmTask, Save; once with an empty title, which
     ' it refuses), then priority, mark done, edit and delete on the focused task of the list.
     <Fact>
     Public Sub TasksAreMadeChangedAndDeletedThroughTheTaskForm()
@@ -114,7 +114,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C10: a recurring task (frmDeleteRecurrenceTask, DELETETASK): "Delete this occurrence only"
+    ' A recurring task (frmDeleteRecurrenceTask, DELETETASK): "Delete this occurrence only"
     ' removes the focused occurrence and keeps the other one of its number; "entire task" removes both.
     <Fact>
     Public Sub RecurringTaskDeletesOneOccurrenceOrAll()
@@ -141,7 +141,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C10: the Document Tasks panel offers New Task also while the user has no task (an empty
+    ' The Document Tasks panel offers New Task also while the user has no task (an empty
     ' list raises no focused-row change).
     <Fact>
     Public Sub EmptyDocumentTaskListOffersNewTask()
@@ -162,7 +162,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C10: notes on a routed task (frmTaskNotes, Send): each note is stored (ADDTASKNOTE) and shown
+    ' Notes on a routed task (frmTaskNotes, Send): each note is stored (ADDTASKNOTE) and shown
     ' as a header row with its date above its text.
     <Fact>
     Public Sub TaskNotesAreStoredAndShownWithTheirDate()
@@ -186,7 +186,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' Item 4: the Document Tasks panel (gdTasks) shows its one title column, and draws each task's
+    ' The Document Tasks panel (gdTasks) shows its one title column, and draws each task's
     ' title itself (gvTasks_CustomDrawCell with the form's brush): the title cell holds text beside
     ' its icon.
     <Fact>
@@ -217,7 +217,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C10: a reminder as tmrReminder_Tick shows it (frmReminder): snoozing makes the snooze entry
+    ' A reminder as tmrReminder_Tick shows it (frmReminder): snoozing makes the snooze entry
     ' (RD id) once and then moves it (UPDATESNOOZEREMINDER); Mark Done sets the task done and
     ' removes its snooze entry.
     <Fact>
@@ -265,7 +265,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' Item 8: a reminder that pops up while a dialog of the main window is open (New Task) and is
+    ' A reminder that pops up while a dialog of the main window is open (New Task) and is
     ' answered with a snooze while that dialog is the active window: the snooze entry is made and
     ' the reminder closes.
     <Fact>
@@ -313,7 +313,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C10: a task another user routes to this one raises the new-task alert on the next tick of
+    ' A task another user routes to this one raises the new-task alert on the next tick of
     ' the task timer (CHECK_NEW_TASK_AND_NOTES): the TaskNotify tray icon shows and the counter
     ' counts it.
     <Fact>
@@ -334,7 +334,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C11: two groups made with frmGroup (UPDATEGROUP), after an empty and a taken name; the
+    ' Two groups made with frmGroup (UPDATEGROUP), after an empty and a taken name; the
     ' rights string holds one Y/N a file right; a group edited to another group's name is refused.
     <Fact>
     Public Sub GroupsAreMadeWithTheirRightsAndNamesStayUnique()
@@ -381,7 +381,7 @@ Public Class AppTasksOptionsTests
         Next
     End Sub
 
-    ' C11: two users made with frmUser (UPDATEUSER) in the Users group, after an empty name, a
+    ' Two users made with frmUser (UPDATEUSER) in the Users group, after an empty name, a
     ' password its confirmation does not match and a taken name; DELUSER removes them.
     <Fact>
     Public Sub UsersAreMadeInTheirGroupsAfterTheChecksAndDeleted()
@@ -426,7 +426,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C11: a user whose designation is null opens in frmUser for editing with the rest of its row.
+    ' A user whose designation is null opens in frmUser for editing with the rest of its row.
     <Fact>
     Public Sub UserWithNoDesignationOpensWithItsDetails()
         AppDocumentsTests.Start()
@@ -452,7 +452,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C10: a task's document checked out from the task form's menu (miCheckOut) while "do not show
+    ' A task's document checked out from the task form's menu (miCheckOut) while "do not show
     ' the check-out dialog" is set (ShowCheckoutForm True): it is checked out with the stored
     ' options, and no dialog opens.
     <Fact>
@@ -479,7 +479,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C11: Options from the Tools menu: "start with Windows" writes the Run value with the S
+    ' Options from the Tools menu: "start with Windows" writes the Run value with the S
     ' argument and clearing it empties the value.
     <Fact>
     Public Sub OptionsStartWithWindowsWritesTheRunValue()
@@ -507,7 +507,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C11: Options, General: the row colours and the PDF viewer choice are written to the settings
+    ' Options, General: the row colours and the PDF viewer choice are written to the settings
     ' the login reads them from.
     <Fact>
     Public Sub OptionsGeneralStoresRowColoursAndPdfViewer()
@@ -531,7 +531,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C11: Options, Profiles: a double-click on a profile row or a property row opens it for editing.
+    ' Options, Profiles: a double-click on a profile row or a property row opens it for editing.
     <Fact>
     Public Sub OptionsProfileAndPropertyOpenOnDoubleClick()
         AppDocumentsTests.Start()
@@ -556,7 +556,7 @@ Public Class AppTasksOptionsTests
         Assert.Equal({strDVTitle & " - Edit Profile", strDVTitle & " - Edit Properties"}, opened.ToArray())
     End Sub
 
-    ' C11: two text properties made with frmAddProperties (NEWPROPERTY) after an empty and a taken
+    ' Two text properties made with frmAddProperties (NEWPROPERTY) after an empty and a taken
     ' name, then a profile holding both (frmAddProfile: ADDPROFILE, PROFILEPROPERTIES) after an
     ' empty name and an empty property list.
     <Fact>
@@ -613,7 +613,7 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-    ' C11: the change-password form refuses an empty or wrong old password and leaves the stored
+    ' The change-password form refuses an empty or wrong old password and leaves the stored
     ' one as it was.
     <Fact>
     Public Sub ChangePasswordRefusesAWrongOldPassword()
@@ -634,7 +634,7 @@ Public Class AppTasksOptionsTests
         Assert.Equal(before, AppDocumentsTests.Scalar("select PASSWARD from USERMASTER where USERID = @p0", strUserId))
     End Sub
 
-    ' C6: Purge (Options, Others: frmPurgeFiles) asks for the date before anything is purged.
+    ' Purge (Options, Others: frmPurgeFiles) asks for the date before anything is purged.
     <Fact>
     Public Sub PurgeAsksForTheDateFirst()
         AppDocumentsTests.Start()
@@ -645,7 +645,7 @@ Public Class AppTasksOptionsTests
         Assert.Equal({"Please specify date."}, seen.ToArray())
     End Sub
 
-    ' C21: Activate Melranex OCR from the Help menu opens the OCR registration; a key of the wrong
+    ' Activate Melranex OCR from the Help menu opens the OCR registration; a key of the wrong
     ' form or failing the checks is refused before any request, and no OCR key is written.
     <Fact>
     Public Sub OcrActivationRefusesKeysThatFailTheChecks()
@@ -664,7 +664,7 @@ Public Class AppTasksOptionsTests
         Assert.Equal(before, Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OCRKEY"))
     End Sub
 
-    ' C21: About from the Help menu names the installed version and, behind the licence check,
+    ' About from the Help menu names the installed version and, behind the licence check,
     ' shows the copy and its OCR as unregistered.
     <Fact>
     Public Sub AboutShowsTheVersionAndAnUnregisteredCopy()
@@ -680,7 +680,7 @@ Public Class AppTasksOptionsTests
         Assert.Equal({"Unregistered", "Unregistered", "Unregistered"}, texts.Skip(1).ToArray())
     End Sub
 
-    ' C23: the Firebird password prompt (frmDBpwd) asks for the Firebird folder, refuses a folder
+    ' The Firebird password prompt (frmDBpwd) asks for the Firebird folder, refuses a folder
     ' without the server and stores no password.
     <Fact>
     Public Sub FirebirdPasswordPromptChecksTheFirebirdFolder()
@@ -700,7 +700,7 @@ Public Class AppTasksOptionsTests
         Assert.Equal(before, Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro").GetValue("DBpwd"))
     End Sub
 
-    ' C23: the password saved in frmDBpwd (Firebird folder with bin\fbserver.exe and a database that
+    ' The password saved in frmDBpwd (Firebird folder with bin\fbserver.exe and a database that
     ' opens) is the one the login of the next start decrypts: it logs in without the prompt.
     <Fact>
     Public Sub FirebirdPasswordSavedInThePromptLogsInAtTheNextStart()
@@ -744,7 +744,7 @@ Public Class AppTasksOptionsTests
     End Sub
 
 
-    ' C11: Options, Check In/Out: moving the checkout folder twice in one session moves only its
+    ' Options, Check In/Out: moving the checkout folder twice in one session moves only its
     ' ZenvaVan folder; the folder chosen first keeps its other files.
     <Fact>
     Public Sub CheckoutFolderMovedTwiceKeepsTheChosenFolder()

@@ -9,7 +9,7 @@ Imports FirebirdSql.Data.FirebirdClient
 <Collection("DVPro client")>
 Public Class AppTests
 
-    ' C1: the start behind the licence check, as Sub Main runs it after ProductRegistration
+    ' The start behind the licence check, as Sub Main runs it after ProductRegistration
     ' (messages, settings file, ServerLogin, IsCorrectDB, the main window): the vault root of the
     ' tree holds the cabinets of DVPro.FDB.
     <Fact>
@@ -79,7 +79,7 @@ Public Class AppTests
         End Try
     End Sub
 
-    ' C23: a setting changed before exit (mnuExit: UpdateUserSetting) is stored with the user and
+    ' A setting changed before exit (mnuExit: UpdateUserSetting) is stored with the user and
     ' read back by the login of the next start, which also tells the Office add-ins it is logged in.
     <Fact>
     Public Sub SettingsSavedAtExitAreReadAtTheNextLogin()
