@@ -974,14 +974,14 @@ Public Class AppDocumentsTests
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
             ' Import wrote "Created"; a view adds "Viewed".
-            Assert.Equal(1, Events(one, 0))
+            Assert.Equal(1, Events(one, AuditEvent.Add))
             AddEvent(one, AuditEvent.Viewed)
             AddEvent(one, AuditEvent.Viewed)
-            Assert.Equal(2, Events(one, 15))
+            Assert.Equal(2, Events(one, AuditEvent.Viewed))
             ' A file whose Viewed flag is off, and a folder id: nothing written.
             Exec("update AUDITTRAIL set AVIEWED = 0 where FILEID = @p0", two)
             AddEvent(two, AuditEvent.Viewed)
-            Assert.Equal(0, Events(two, 15))
+            Assert.Equal(0, Events(two, AuditEvent.Viewed))
             AddEvent(cab(1), AuditEvent.Viewed)
             Assert.Equal(0, Events(cab(1)))
 
@@ -1034,8 +1034,8 @@ Public Class AppDocumentsTests
             p.dtpPurgeDate.DateTime = New Date(1991, 1, 1)
             Assert.Equal(2, Answering(Sub() Handler(p, "cmdPurge_Click"), DialogResult.Yes).Count)
             p.Dispose()
-            Assert.Equal(1, Events(one, 15))
-            Assert.Equal(1, Events(one, 0))
+            Assert.Equal(1, Events(one, AuditEvent.Viewed))
+            Assert.Equal(1, Events(one, AuditEvent.Add))
         Finally
             If cab IsNot Nothing Then RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
