@@ -649,8 +649,8 @@ Public Class AppPdfTests
         Dim folderId As String = Nothing
         Try
             folderId = NewFolder()
-            Dim dummy As String = NewPdfInFolder(folderId, "seed.pdf", 300)
-            FocusFileRow(folderId, dummy)
+            Dim seedId As String = NewPdfInFolder(folderId, "seed.pdf", 300)
+            FocusFileRow(folderId, seedId)
             blnClickOnGrid = False
             Dim name As String = "scan" & folderId
             Using ans As New Answerer()

@@ -331,11 +331,11 @@ Public Class AppSearchLinkTests
                                        t.Stop()
                                        If folder IsNot Nothing Then
                                            Dim lv As ListView = DirectCast(f.Controls.Find("lvdrfl", True)(0), ListView)
-                                           For Each step1 As String In {cabinet, folder}
+                                           For Each itemName As String In {cabinet, folder}
                                                For Each it As ListViewItem In lv.Items
-                                                   it.Selected = (it.Text = step1)
+                                                   it.Selected = (it.Text = itemName)
                                                Next
-                                               If step1 = cabinet Then GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, New Object() {EventArgs.Empty})
+                                               If itemName = cabinet Then GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, New Object() {EventArgs.Empty})
                                            Next
                                            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Controls.Find("btnOk", True)(0), New Object() {EventArgs.Empty})
                                        End If
