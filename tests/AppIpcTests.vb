@@ -8,7 +8,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Office = Microsoft.Office.Core
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
-Imports T = Tests.AppDocumentsTests
+Imports Docs = Tests.AppDocumentsTests
 
 ' An Office add-in's job from its button to the client and back. Windows hands WM_COPYDATA
 ' between the processes (user32 FindWindow/SendMessage, not to be had here): the add-in's button
@@ -71,7 +71,7 @@ Public Class AppIpcTests
     ' The client's check-in dialog: a new version, OK.
     Private Shared Sub CheckInAsNewVersion(f As Form)
         DirectCast(f, frmCheckin_new).chkNewVersion.Checked = True
-        T.Handler(f, "btnOk_Click")
+        Docs.Handler(f, "btnOk_Click")
     End Sub
 
     Private Shared Function Click(ribbon As Microsoft.Office.Tools.Ribbon.OfficeRibbon, name As String) As Action
@@ -82,15 +82,15 @@ Public Class AppIpcTests
     ' out to the user, and Word saves it where the check-out folder keeps it.
     <Fact>
     Public Sub WordSaveIsImportedAndCheckedOut()
-        T.Start()
+        Docs.Start()
         Dim cab() As String = Nothing
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
         Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
         Dim lastVault As Object = hklm.GetValue("OpenVault"), loggedIn As Object = hklm.GetValue("LIn")
         Try
-            cab = T.NewCabinet(cabName)
-            T.NewFolder(cab(1), "Letters")
+            cab = Docs.NewCabinet(cabName)
+            Docs.NewFolder(cab(1), "Letters")
             IO.Directory.CreateDirectory(dir)
             editXml("CheckoutPath", dir & "\out\", False)
             hklm.SetValue("LIn", "True")
@@ -109,10 +109,10 @@ Public Class AppIpcTests
             Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
                        {"frmOpenvault", Pick(cabName, "Letters")},
                        {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
-            Dim letters As String = CStr(T.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
-            Dim id As String = T.FileId(letters, "Letter.docx")
-            Assert.Equal("1" & strUserId, CStr(T.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
-            Assert.Equal("Dear client", IO.File.ReadAllText(T.StoredFile(id)))
+            Dim letters As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            Dim id As String = Docs.FileId(letters, "Letter.docx")
+            Assert.Equal("1" & strUserId, CStr(Docs.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
+            Assert.Equal("Dear client", IO.File.ReadAllText(Docs.StoredFile(id)))
 
             Dim reply As String = Sent(ipc.clsSendAddinsIPC)
             Dim outFile As String = dir & "\out\" & cabName & "\Letters\Letter.docx"
@@ -126,7 +126,7 @@ Public Class AppIpcTests
             frmImport = Nothing
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
-            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
@@ -146,20 +146,20 @@ Public Class AppIpcTests
 
                 Dim ipc As New clsIPC()
                 Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {{"frmOpenvault", Pick(cabName, "Memo.docx")}})
-                Assert.Equal("1" & strUserId, CStr(T.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
+                Assert.Equal("1" & strUserId, CStr(Docs.Scalar("select CHECKOUTFLG || CHECKOUTBY from CONTAINER where FILEID = @p0", id)))
                 WindowMessages.SendCopyData(addIn.clsRecieveIpc, Sent(ipc.clsSendAddinsIPC))
                 Assert.Equal("content of Memo.docx", System.Text.Encoding.UTF8.GetString(app.ActiveDocument.Content))
 
                 app.ActiveDocument.Content = System.Text.Encoding.UTF8.GetBytes("second draft")
-                T.OpenFolder(cabId, id)
+                Docs.OpenFolder(cabId, id)
                 Acting(Click(ribbon, "btnCheckin"), New Dictionary(Of String, Action(Of Form)))
                 text = Sent(addIn.clsSendDVIPC)
                 Assert.Equal("ADCI?" & IO.Path.GetFullPath(dir & "\out\" & cabName & "\Memo.docx") & "?" & id & "?SV?ZENVAVAN_TO_WORD", text)
                 Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
                            {"frmCheckin_new", AddressOf CheckInAsNewVersion}})
-                Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
-                Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
-                Assert.Equal("second draft", IO.File.ReadAllText(T.StoredFile(id)))
+                Assert.Equal("0", CStr(Docs.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                Assert.Equal(2, CInt(Docs.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
+                Assert.Equal("second draft", IO.File.ReadAllText(Docs.StoredFile(id)))
                 Assert.StartsWith("DVCI|1|", Sent(ipc.clsSendAddinsIPC))
                 ipc.Dispose()
                                    End Sub)
@@ -169,16 +169,16 @@ Public Class AppIpcTests
     ' in the add-in's picker (the text the add-in sends) puts them into that vault folder.
     <Fact>
     Public Sub OutlookAttachmentsAreImportedByTheClient()
-        T.Start()
+        Docs.Start()
         Dim cab() As String = Nothing
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
         Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim hklm As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
         Dim lastVault As Object = hklm.GetValue("OpenVault")
         Try
-            cab = T.NewCabinet(cabName)
-            T.NewFolder(cab(1), "Mail")
-            Dim folder As String = CStr(T.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
+            cab = Docs.NewCabinet(cabName)
+            Docs.NewFolder(cab(1), "Mail")
+            Dim folder As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
             IO.Directory.CreateDirectory(dir)
             IO.File.WriteAllText(IO.Path.Combine(dir, "bill.txt"), "amount due")
             Dim app As New Outlook.Application()
@@ -197,7 +197,7 @@ Public Class AppIpcTests
                                             picker = DirectCast(f, OpenVault.frmOpenvault)
                                             Pick(cabName, "Mail")(f)
                                         End Sub},
-                       {"frmSelectAttachement", Sub(f) T.Handler(f, "cmdSelectOK_Click")}})
+                       {"frmSelectAttachement", Sub(f) Docs.Handler(f, "cmdSelectOK_Click")}})
             connect.OnDisconnection(Extensibility.ext_DisconnectMode.ext_dm_HostShutdown, custom)
             Dim outlookDir As String = IO.Path.GetTempPath() & "Melranex\outlook\"
             Assert.Equal({"bill.txt"}, IO.Directory.GetFiles(outlookDir).Select(Function(x) IO.Path.GetFileName(x)).ToArray())
@@ -206,11 +206,11 @@ Public Class AppIpcTests
             Acting(Sub() WindowMessages.SendCopyData(ipc, "?_?" & CStr(picker.arrIDPath(0))), New Dictionary(Of String, Action(Of Form)) From {
                        {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
             ipc.Dispose()
-            Assert.Equal("amount due", IO.File.ReadAllText(T.StoredFile(T.FileId(folder, "bill.txt"))))
+            Assert.Equal("amount due", IO.File.ReadAllText(Docs.StoredFile(Docs.FileId(folder, "bill.txt"))))
         Finally
             frmImport = Nothing
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
-            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
@@ -218,7 +218,7 @@ Public Class AppIpcTests
     ' A vault cabinet holding one imported file, the user logged in (LIn) and the check-out folder
     ' under dir; body gets the cabinet's name and id and the file's id; all is put back after.
     Friend Shared Sub WithVaultFile(name As String, body As Action(Of String, String, String, String))
-        T.Start()
+        Docs.Start()
         Dim cab() As String = Nothing
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "ipc" & Guid.NewGuid().ToString("N"))
         Dim cabName As String = "IPC " & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -226,19 +226,19 @@ Public Class AppIpcTests
         Dim lastVault As Object = hklm.GetValue("OpenVault"), loggedIn As Object = hklm.GetValue("LIn")
         Try
             ' An earlier test may leave a tab open on a folder since removed: its message is answered.
-            T.Answering(Sub() cab = T.NewCabinet(cabName))
+            Docs.Answering(Sub() cab = Docs.NewCabinet(cabName))
             IO.Directory.CreateDirectory(dir)
             IO.File.WriteAllText(IO.Path.Combine(dir, name), "content of " & name)
             frmImport = Nothing
-            T.ImportInto(T.TreePath(cab(1)), New ArrayList From {IO.Path.Combine(dir, name)})
+            Docs.ImportInto(Docs.TreePath(cab(1)), New ArrayList From {IO.Path.Combine(dir, name)})
             editXml("CheckoutPath", dir & "\out\", False)
             hklm.SetValue("LIn", "True")
-            body(cabName, cab(1), T.FileId(cab(1), name), dir)
+            body(cabName, cab(1), Docs.FileId(cab(1), name), dir)
         Finally
             frmImport = Nothing
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
-            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
             If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
         End Try
     End Sub
@@ -257,7 +257,7 @@ Public Class AppIpcTests
                                        Assert.Equal("DV", CStr(objMain.tcMain.SelectedTabPage.Tag))
                                        Acting(Sub() WindowMessages.SendCopyData(ipc, "ADCI?" & out & "?" & id & "?SN?ZENVAVAN_TO_WORD"), New Dictionary(Of String, Action(Of Form)))
                                        Assert.Equal("DVCI|1|" & out & "|SN", Sent(ipc.clsSendAddinsIPC))
-                                       Assert.Equal("edited in Word", IO.File.ReadAllText(T.StoredFile(id)))
+                                       Assert.Equal("edited in Word", IO.File.ReadAllText(Docs.StoredFile(id)))
                                        ipc.Dispose()
                                    End Sub)
     End Sub
@@ -279,7 +279,7 @@ Public Class AppIpcTests
                                        Dim text As String = Sent(addIn.clsSendDVIPC)
                                        Assert.Equal("ADUC?" & file & "?" & id & "?ZENVAVAN_TO_EXCEL", text)
                                        WindowMessages.SendCopyData(ipc, text)
-                                       Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                                       Assert.Equal("0", CStr(Docs.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
                                        Assert.Equal("DVUC|1|" & file, Sent(ipc.clsSendAddinsIPC))
                                        ipc.Dispose()
                                    End Sub)
@@ -347,7 +347,7 @@ Public Class AppIpcTests
                                                  {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
                                       Assert.Equal("DVSO|1", Sent(ipc.clsSendAddinsIPC))
                                       ipc.Dispose()
-                                      Assert.Equal("price", IO.File.ReadAllText(T.StoredFile(T.FileId(cabId, "quote.txt"))))
+                                      Assert.Equal("price", IO.File.ReadAllText(Docs.StoredFile(Docs.FileId(cabId, "quote.txt"))))
                                   End Sub)
     End Sub
 
@@ -375,7 +375,7 @@ Public Class AppIpcTests
                     Acting(Sub() WindowMessages.SendCopyData(ipc, Sent(addIns(k).clsSendDVIPC)), New Dictionary(Of String, Action(Of Form)) From {
                                {"frmOpenvault", Pick(cabName)},
                                {"frmAddFileFolder", Sub(f) DirectCast(f, frmAddFileFolder).cmdImport_Click(Nothing, EventArgs.Empty)}})
-                    Dim id As String = T.FileId(cabId, name)
+                    Dim id As String = Docs.FileId(cabId, name)
                     Dim reply As String = Sent(ipc.clsSendAddinsIPC)
                     Assert.StartsWith("DVSV|", reply)
                     WindowMessages.SendCopyData(addIns(k).clsRecieveIpc, reply)
@@ -386,19 +386,19 @@ Public Class AppIpcTests
                         Dim text As String = Sent(addIns(k).clsSendDVIPC)
                         Assert.StartsWith("ADUC?" & saved & "?" & id & "?", text)
                         WindowMessages.SendCopyData(ipc, text)
-                        Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                        Assert.Equal("0", CStr(Docs.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
                         Assert.Equal("DVUC|1|" & saved, Sent(ipc.clsSendAddinsIPC))
                     Else
                         Dim open As Object = If(k = 0, app.ActiveDocument, If(k = 1, app.ActiveWorkbook, app.ActivePresentation))
                         open.Content = System.Text.Encoding.UTF8.GetBytes("second " & name)
-                        T.OpenFolder(cabId, id)
+                        Docs.OpenFolder(cabId, id)
                         Acting(Click(ribbons(k), "btnCheckin"), New Dictionary(Of String, Action(Of Form)))
                         Dim text As String = Sent(addIns(k).clsSendDVIPC)
                         Assert.StartsWith("ADCI?" & saved & "?" & id & "?SV?", text)
                         Acting(Sub() WindowMessages.SendCopyData(ipc, text), New Dictionary(Of String, Action(Of Form)) From {
                                    {"frmCheckin_new", AddressOf CheckInAsNewVersion}})
-                        Assert.Equal("0" & "2", CStr(T.Scalar("select CHECKOUTFLG || VERSIONS from CONTAINER where FILEID = @p0", id)))
-                        Assert.Equal("second " & name, IO.File.ReadAllText(T.StoredFile(id)))
+                        Assert.Equal("0" & "2", CStr(Docs.Scalar("select CHECKOUTFLG || VERSIONS from CONTAINER where FILEID = @p0", id)))
+                        Assert.Equal("second " & name, IO.File.ReadAllText(Docs.StoredFile(id)))
                         Assert.StartsWith("DVCI|1|" & saved, Sent(ipc.clsSendAddinsIPC))
                     End If
                 Next
@@ -411,13 +411,13 @@ Public Class AppIpcTests
     ' user's rules off leaves another user's rule of the same name on.
     <Fact>
     Public Sub RuleSwitchedOffOnlyForItsUser()
-        T.Start()
+        Docs.Start()
         Dim ann As String = "ann" & Guid.NewGuid().ToString("N").Substring(0, 8), bob As String = "bob" & ann.Substring(3)
-        Dim id As Integer = CInt(T.Scalar("select coalesce(max(RULEID), 0) + 1 from RULEMASTER"))
+        Dim id As Integer = CInt(Docs.Scalar("select coalesce(max(RULEID), 0) + 1 from RULEMASTER"))
         Dim lastUser As String = olUserName
         Try
             For Each u As String In {ann, bob}
-                T.Exec("insert into RULEMASTER (RULEID, RULENAME, ANDOR, RULESTATUS, I_O, OLUSERNAME) values (@p0, 'Bills', '0', '1', 0, @p1)", If(u = ann, id, id + 1), u)
+                Docs.Exec("insert into RULEMASTER (RULEID, RULENAME, ANDOR, RULESTATUS, I_O, OLUSERNAME) values (@p0, 'Bills', '0', '1', 0, @p1)", If(u = ann, id, id + 1), u)
             Next
             Dim ipc As New clsIPC()
             Acting(Sub() WindowMessages.SendCopyData(ipc, "@#$%" & ann), New Dictionary(Of String, Action(Of Form)) From {
@@ -425,16 +425,16 @@ Public Class AppIpcTests
                                             Dim r As frmRuleFirst = DirectCast(f, frmRuleFirst)
                                             r.gvMain.FocusedRowHandle = 0
                                             r.gvMain.FocusedColumn = r.gvMain.Columns(1)
-                                            T.Handler(r, "cbxEnable_Click")
+                                            Docs.Handler(r, "cbxEnable_Click")
                                             r.Close()
                                         End Sub}})
             ipc.Dispose()
-            Dim status As Func(Of Integer, String) = Function(r) CStr(T.Scalar("select RULESTATUS from RULEMASTER where RULEID = @p0", r))
+            Dim status As Func(Of Integer, String) = Function(r) CStr(Docs.Scalar("select RULESTATUS from RULEMASTER where RULEID = @p0", r))
             Assert.Equal({"0", "1"}, {status(id), status(id + 1)})
         Finally
             olUserName = lastUser
-            T.Exec("delete from RULEMASTER where OLUSERNAME in (@p0, @p1)", ann, bob)
-            T.Exec("delete from OUTLOOKUSERMASTER where USERNAME in (@p0, @p1)", ann, bob)
+            Docs.Exec("delete from RULEMASTER where OLUSERNAME in (@p0, @p1)", ann, bob)
+            Docs.Exec("delete from OUTLOOKUSERMASTER where USERNAME in (@p0, @p1)", ann, bob)
         End Try
     End Sub
 
@@ -447,11 +447,11 @@ Public Class AppIpcTests
                                           WindowMessages.SendCopyData(ipc, "ADCO?Check out File Path?12?" & id & "??ZENVAVAN_TO_WORD")
                                           Dim out As String = Sent(ipc.clsSendAddinsIPC).Split("|"c)(2)
                                           IO.File.WriteAllText(out, "edited in Word")
-                                          T.OpenFolder(cabId, id)
+                                          Docs.OpenFolder(cabId, id)
                                           objMain.gvActiveView.FocusedRowHandle = DevExpress.XtraGrid.GridControl.InvalidRowHandle
                                           Acting(Sub() WindowMessages.SendCopyData(ipc, "ADCI?" & out & "?" & id & "?SV?ZENVAVAN_TO_WORD"), New Dictionary(Of String, Action(Of Form)) From {{"frmCheckin_new", AddressOf CheckInAsNewVersion}})
-                                          Assert.Equal("0", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
-                                          Assert.Equal(2, CInt(T.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
+                                          Assert.Equal("0", CStr(Docs.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                                          Assert.Equal(2, CInt(Docs.Scalar("select VERSIONS from CONTAINER where FILEID = @p0", id)))
                                           ipc.Dispose()
                                       End Sub)
     End Sub

@@ -2,7 +2,7 @@ Imports Xunit
 Imports Extensibility
 Imports Office = Microsoft.Office.Core
 Imports Outlook = Microsoft.Office.Interop.Outlook
-Imports T = Tests.AppDocumentsTests
+Imports Docs = Tests.AppDocumentsTests
 
 <Collection("DVPro client")>
 Public Class ObsaRaTests
@@ -69,7 +69,7 @@ Public Class ObsaRaTests
             frm.loadGrid(dt)
             frm.Show()
             Application.DoEvents()
-            T.Handler(frm, "cmdSelectOK_Click")
+            Docs.Handler(frm, "cmdSelectOK_Click")
             Dim names() As String = frm.getAttachementList().Cast(Of String)().Select(Function(x) x.Split(";"c)(1)).ToArray()
             Assert.Equal(2, names.Length)
             Assert.Equal(2, names.Select(Function(n) n.ToLowerInvariant()).Distinct().Count())
@@ -80,14 +80,14 @@ Public Class ObsaRaTests
     ' imports from (Temp\Melranex\outlook), the second under its own name.
     <Fact>
     Public Sub MailsOfTheSameSubjectAreSavedAsTwoFiles()
-        T.Start()
+        Docs.Start()
         Dim cab() As String = Nothing
         Dim cabName As String = "Mails " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
         Dim lastVault As Object = hklm.GetValue("OpenVault")
         Try
-            cab = T.NewCabinet(cabName)
-            T.NewFolder(cab(1), "Mail")
+            cab = Docs.NewCabinet(cabName)
+            Docs.NewFolder(cab(1), "Mail")
             Dim app As New Outlook.Application()
             app.Explorer = New Outlook.Explorer()
             Dim connect As New ObsaRa.Connect()
@@ -104,7 +104,7 @@ Public Class ObsaRaTests
             Assert.Single(saved.Where(Function(x) x.EndsWith("second")))
         Finally
             If lastVault IsNot Nothing Then hklm.SetValue("OpenVault", lastVault)
-            If cab IsNot Nothing Then T.RemoveCabinet(cab(0))
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
         End Try
     End Sub
 
@@ -116,7 +116,7 @@ Public Class ObsaRaTests
                                                    Dim ipc As New DranoLia.clsIPC()
                                                    OfficeStandIn.WindowMessages.SendCopyData(ipc, "ADCO?Check out File Path?12?" & id & "??ZENVAVAN_TO_EXCEL")
                                                    ipc.Dispose()
-                                                   Assert.Equal("1", CStr(T.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
+                                                   Assert.Equal("1", CStr(Docs.Scalar("select CHECKOUTFLG from CONTAINER where FILEID = @p0", id)))
                                                    Dim app As New Microsoft.Office.Interop.Excel.Application()
                                                    app.Workbooks.Open(IO.Path.Combine(dir, "Sums.xlsx"))
                                                    Dim connect As New ObsaRa.Connect()
