@@ -79,8 +79,8 @@ Public Class AppBackupTests
         Directory.CreateDirectory(root & "Docs/FD99999912")
         Directory.CreateDirectory(root & "Idx Data")
         Directory.CreateDirectory(root & "Tab")
-        File.WriteAllText(root & "Docs/FD99999912/FL99999912.txt", "C12 document")
-        File.WriteAllText(root & "Idx Data/C12.idx", "index")
+        File.WriteAllText(root & "Docs/FD99999912/FL99999912.txt", "Backup document")
+        File.WriteAllText(root & "Idx Data/Backup.idx", "index")
         Dim installed As String = "Server=localhost;Database=" & installedDocs & "Tab/DVPro.FDB;User=SYSDBA;Password=masterkey"
         Dim gbk As String = root & "seed.gbk"
         Dim bk As New FbBackup(installed)
@@ -119,8 +119,8 @@ Public Class AppBackupTests
         Dim dvKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
         Dim oldBackup As Object = dvKey.GetValue("BackupLocation"), oldRestore As Object = dvKey.GetValue("RestoreLocation")
         Dim oldMask As Integer = umask(&O22)
-        Dim root As String = Scratch("C12Data")
-        Dim target As String = Path.Combine(Path.GetTempPath(), "C12Backups" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Dim root As String = Scratch("BackupData")
+        Dim target As String = Path.Combine(Path.GetTempPath(), "BackupTarget" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(target)
         Try
             Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
@@ -143,7 +143,7 @@ Public Class AppBackupTests
             File.Delete(root & "Docs/FD99999912/FL99999912.txt")
             Using con As New FbConnection(connectionString)
                 con.Open()
-                Using cmd As New FbCommand("create table C12MARK (X integer)", con)
+                Using cmd As New FbCommand("create table AFTERBACKUP (X integer)", con)
                     cmd.ExecuteNonQuery()
                 End Using
             End Using
@@ -161,10 +161,10 @@ Public Class AppBackupTests
             Assert.Equal("Restore completed successfully.", rst.lblMessage.Text)
             rst.Dispose()
 
-            Assert.Equal("C12 document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
-            Assert.True(File.Exists(root & "Idx Data/C12.idx"))
+            Assert.Equal("Backup document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
+            Assert.True(File.Exists(root & "Idx Data/Backup.idx"))
             Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
-            Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from RDB$RELATIONS where RDB$RELATION_NAME = 'C12MARK'")))
+            Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from RDB$RELATIONS where RDB$RELATION_NAME = 'AFTERBACKUP'")))
         Finally
             umask(oldMask)
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()
@@ -180,10 +180,10 @@ Public Class AppBackupTests
     ' The wizard's checks before a backup starts: no location chosen, and a name holding a
     ' character a folder name cannot hold. Nothing is written and the wizard stays on its page.
     <Theory>
-    <InlineData("", "C12 name", "BR4")>
-    <InlineData("LOCATION", "C12:name", "BR11")>
+    <InlineData("", "Backup name", "BR4")>
+    <InlineData("LOCATION", "Backup:name", "BR11")>
     Public Sub BackupIsRefusedWithoutLocationOrWithABadName(ByVal location As String, ByVal name As String, ByVal msg As String)
-        Dim target As String = Path.Combine(Path.GetTempPath(), "C12Refused" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Dim target As String = Path.Combine(Path.GetTempPath(), "RefusedBackup" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(target)
         Dim frm As New frmBackupRestore(True)
         Try
@@ -216,8 +216,8 @@ Public Class AppBackupTests
     <Fact>
     Public Sub RestoreFromAFolderThatIsNotABackupFailsAndKeepsTheDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
-        Dim root As String = Scratch("C12Bad")
-        Dim notBackup As String = Path.Combine(Path.GetTempPath(), "C12NotBackup" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Dim root As String = Scratch("BadRestoreData")
+        Dim notBackup As String = Path.Combine(Path.GetTempPath(), "NotABackup" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(notBackup)
         File.WriteAllText(Path.Combine(notBackup, "DVbackconf.dvf"), "not a backup" & vbCrLf)
         Directory.CreateDirectory(Path.Combine(notBackup, "Full 01-Jan-2026 10.00/Docs/FD99999912"))
@@ -240,7 +240,7 @@ Public Class AppBackupTests
             Assert.Equal("Restore failed due to errors.", rst.lblMessage.Text)
             rst.Dispose()
             Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
-            Assert.Equal("C12 document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
+            Assert.Equal("Backup document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
         Finally
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()
             FbConnection.ClearAllPools()
@@ -254,7 +254,7 @@ Public Class AppBackupTests
     ' (020) with \F under the account given in frmUserInformation; without a location none is made.
     <Fact>
     Public Sub ScheduledFullBackupIsATaskRunningTheScheduleProgram()
-        Dim tasks As String = Path.Combine(Path.GetTempPath(), "C12Tasks" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Dim tasks As String = Path.Combine(Path.GetTempPath(), "BackupTasks" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Dim oldTasks As String = Environment.GetEnvironmentVariable("MELRANEX_TASKS")
         Environment.SetEnvironmentVariable("MELRANEX_TASKS", tasks)
         Dim dvKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", True)
@@ -305,7 +305,7 @@ Public Class AppBackupTests
         Directory.CreateDirectory(Path.GetTempPath() & "Melranex")
         Process.Start("chmod", "755 " & Path.GetTempPath() & "Melranex").WaitForExit()
         Dim oldMask As Integer = umask(&O22)
-        Dim root As String = Scratch("C13Data")
+        Dim root As String = Scratch("OptimiseData")
         Try
             Dim drawers As Object = AppDocumentsTests.Scalar("select count(*) from DRAWER")
             Dim before As Date = File.GetLastWriteTime(root & "Tab/DVPro.FDB")
@@ -329,7 +329,7 @@ Public Class AppBackupTests
     <Fact>
     Public Sub OptimiseThatCannotBackUpFailsAndKeepsTheDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
-        Dim root As String = Scratch("C13Bad")
+        Dim root As String = Scratch("BadOptimiseData")
         Try
             connectionString = connectionString.Replace("Password=masterkey", "Password=wrong")
             Assert.False(New clsOptimize(False).Optimize(False))

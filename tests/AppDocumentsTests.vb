@@ -247,7 +247,7 @@ Public Class AppDocumentsTests
         Start()
         Dim cab() As String = Nothing
         Try
-            Dim cabName As String = Unique("C2 cabinet")
+            Dim cabName As String = Unique("Folders cabinet")
             cab = NewCabinet(cabName)
             Assert.StartsWith("FD", cab(1))
             ' The same cabinet name again (any case): refused, no second cabinet.
@@ -338,7 +338,7 @@ Public Class AppDocumentsTests
         Start()
         Dim cab() As String = Nothing
         Try
-            cab = NewCabinet(Unique("T3 cabinet"))
+            cab = NewCabinet(Unique("Shown folder cabinet"))
             Dim name As String = Unique("Shown")
             NewFolder(cab(1), name)
             Dim id As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERNAME = @p0", name))
@@ -416,10 +416,10 @@ Public Class AppDocumentsTests
     Public Sub ImportFilesAndFolders()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c3" & Guid.NewGuid().ToString("N"))
-        Dim author As String = Unique("C3 author"), subject As String = Unique("C3 subject")
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "import" & Guid.NewGuid().ToString("N"))
+        Dim author As String = Unique("Import author"), subject As String = Unique("Import subject")
         Try
-            cab = NewCabinet(Unique("C3 cabinet"))
+            cab = NewCabinet(Unique("Import cabinet"))
             ' The profile's properties: a required one left empty is refused first (nothing is
             ' imported), then filled in.
             ImportInto(TreePath(cab(1)), SourceFiles(dir), Sub(af)
@@ -509,11 +509,11 @@ Public Class AppDocumentsTests
     Public Sub CheckOutCheckInAndUndo()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c5" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "checkout" & Guid.NewGuid().ToString("N"))
         Dim outDir As String = dir & "out"
         Dim requestTitle As String = Unique("Please check in")
         Try
-            cab = NewCabinet(Unique("C5 cabinet"))
+            cab = NewCabinet(Unique("Checkout cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
             UseCheckoutFolder(outDir)
@@ -618,10 +618,10 @@ Public Class AppDocumentsTests
     Public Sub TaskDocumentMenuChecksOutAndIn()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t1m" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "taskmenu" & Guid.NewGuid().ToString("N"))
         Dim outDir As String = dir & "out"
         Try
-            cab = NewCabinet(Unique("T1 cabinet"))
+            cab = NewCabinet(Unique("Task menu cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt")
             UseCheckoutFolder(outDir)
@@ -668,10 +668,10 @@ Public Class AppDocumentsTests
     Public Sub DeletePromptsFitTheFile()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t3d" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "deleteprompts" & Guid.NewGuid().ToString("N"))
         Dim outDir As String = dir & "out"
         Try
-            cab = NewCabinet(Unique("T3 cabinet"))
+            cab = NewCabinet(Unique("Delete prompts cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
             UseCheckoutFolder(outDir)
@@ -747,10 +747,10 @@ Public Class AppDocumentsTests
     Public Sub VersionsAndPurge()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c6" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "versions" & Guid.NewGuid().ToString("N"))
         Dim purged As New List(Of String)
         Try
-            cab = NewCabinet(Unique("C6 cabinet"))
+            cab = NewCabinet(Unique("Versions cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
             NewVersion(cab(1), one, dir & "out", "version two", "second")
@@ -875,11 +875,11 @@ Public Class AppDocumentsTests
     Public Sub RecycleBinRestoreDeleteEmpty()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c14" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "recycle" & Guid.NewGuid().ToString("N"))
         Dim admin As String = strUserId
         Dim binUser As String = "T" & New Random().Next(10000, 99999).ToString()
         Try
-            cab = NewCabinet(Unique("C14 cabinet"))
+            cab = NewCabinet(Unique("Recycle cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
             Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
@@ -937,9 +937,9 @@ Public Class AppDocumentsTests
     Public Sub PermanentDeleteRemovesVersionCopies()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c14v" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "deleteversions" & Guid.NewGuid().ToString("N"))
         Try
-            cab = NewCabinet(Unique("C14v cabinet"))
+            cab = NewCabinet(Unique("Delete versions cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim subId As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Sub'", cab(1)))
             Dim three As String = FileId(subId, "three.txt")
@@ -968,9 +968,9 @@ Public Class AppDocumentsTests
     Public Sub AuditEventsQueryPrintPurge()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c15" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "audit" & Guid.NewGuid().ToString("N"))
         Try
-            cab = NewCabinet(Unique("C15 cabinet"))
+            cab = NewCabinet(Unique("Audit cabinet"))
             ImportInto(TreePath(cab(1)), SourceFiles(dir))
             Dim one As String = FileId(cab(1), "one.txt"), two As String = FileId(cab(1), "two.txt")
             ' Import wrote "Created"; a view adds "Viewed".

@@ -58,9 +58,9 @@ Public Class AppGridTests
     Public Sub RenameInGrid()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c2g" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "renamegrid" & Guid.NewGuid().ToString("N"))
         Try
-            cab = Docs.NewCabinet("C2 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = Docs.NewCabinet("Rename grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
             Dim id As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
             Details(cab(1), id)
@@ -90,7 +90,7 @@ Public Class AppGridTests
         Start()
         Dim cab() As String = Nothing
         Try
-            cab = Docs.NewCabinet("C2 tree " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = Docs.NewCabinet("Rename tree " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Assert.Empty(Docs.NewFolder(cab(1), "Old name"))
             Dim id As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0", cab(1)))
             objMain.trvExplorer.SetFocusedNode(Docs.TreeNode(id))
@@ -108,9 +108,9 @@ Public Class AppGridTests
     Public Sub VersionNote()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c6g" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "versionnote" & Guid.NewGuid().ToString("N"))
         Try
-            cab = Docs.NewCabinet("C6 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = Docs.NewCabinet("Version note grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
             Dim one As String = Docs.FileId(cab(1), "one.txt")
             Docs.NewVersion(cab(1), one, dir & "out", "version two", "second")
@@ -136,11 +136,11 @@ Public Class AppGridTests
     Public Sub ImportPropertyValueTyped()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "c3g" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "importgrid" & Guid.NewGuid().ToString("N"))
         Dim author As String = "Author " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim shown As String = Nothing
         Try
-            cab = Docs.NewCabinet("C3 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = Docs.NewCabinet("Import grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir), Sub(af)
                                                                              af.gvProp.FocusedRowHandle = af.gvProp.LocateByValue("PROPERTYNAME", "Author")
                                                                              af.gvProp.FocusedColumn = af.gvProp.Columns("DEFAULTVALUE")
@@ -186,10 +186,10 @@ Public Class AppGridTests
     Public Sub TaskDocumentsListedFromTheTasksTab()
         Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t11g" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "tasksgrid" & Guid.NewGuid().ToString("N"))
         Dim title As String = "Task docs " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Try
-            cab = Docs.NewCabinet("T11 grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = Docs.NewCabinet("Tasks tab grid " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
             Dim t As New frmTask("Personal", Docs.FileId(cab(1), "one.txt") & "," & Docs.FileId(cab(1), "two.txt"))
             t.txtTaskTitle.Text = title

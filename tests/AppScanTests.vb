@@ -95,7 +95,7 @@ Public Class AppScanTests
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
         Try
-            cab = AppDocumentsTests.NewCabinet("C17 tiff " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = AppDocumentsTests.NewCabinet("Scan tiff " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Scan(cab(0), 2, Sub(sc)
                                 sc.txtflname.Text = "tiffscan"
                                 sc.cmbFileFormat.SelectedIndex = 1
@@ -124,7 +124,7 @@ Public Class AppScanTests
         Dim cab() As String = Nothing
         Dim oldPaper As String = getXml("scanpapersize")
         Try
-            cab = AppDocumentsTests.NewCabinet("C17 pdf " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = AppDocumentsTests.NewCabinet("Scan pdf " & Guid.NewGuid().ToString("N").Substring(0, 8))
             Scan(cab(0), 2, Sub(sc)
                                 sc.txtflname.Text = "a4scan"
                                 sc.cmbFileFormat.SelectedIndex = 2
@@ -146,7 +146,7 @@ Public Class AppScanTests
         AppDocumentsTests.Start()
         AppPdfTests.WithCheckoutFolder(Sub(checkoutDir)
                                        Dim cab() As String = Nothing
-                                       Dim cabName As String = "C17 append " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                                       Dim cabName As String = "Scan append " & Guid.NewGuid().ToString("N").Substring(0, 8)
                                        Dim listed As New List(Of String)
                                        Try
                                            cab = AppDocumentsTests.NewCabinet(cabName)
@@ -178,7 +178,7 @@ Public Class AppScanTests
         AppDocumentsTests.Start()
         AppPdfTests.WithCheckoutFolder(Sub(checkoutDir)
                                        Dim cab() As String = Nothing
-                                       Dim cabName As String = "C17 undo " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                                       Dim cabName As String = "Scan undo " & Guid.NewGuid().ToString("N").Substring(0, 8)
                                        Dim flags As New List(Of String)
                                        Try
                                            cab = AppDocumentsTests.NewCabinet(cabName)

@@ -75,9 +75,9 @@ Public Class AppSearchLinkTests
     Public Sub FlagsAssignClearCustomise()
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
-        Dim flagName As String = Unique("C8 flag")
+        Dim flagName As String = Unique("Custom flag")
         Try
-            cab = MakeFolder("C8")
+            cab = MakeFolder("Flags")
             Dim f1 As String = NewFile(cab(1), "one.txt", "one")
             Dim f2 As String = NewFile(cab(1), "two.txt", "two")
             OpenFolder(cab(0), cab(1))
@@ -174,9 +174,9 @@ Public Class AppSearchLinkTests
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
         Dim token As String = "zq" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Dim ssName As String = Unique("C9 search")
+        Dim ssName As String = Unique("Saved search")
         Try
-            cab = MakeFolder("C9")
+            cab = MakeFolder("Search")
             Dim f1 As String = NewFile(cab(1), token & " letter.txt", "one")
             Dim f2 As String = NewFile(cab(1), "invoice " & token & ".txt", "two")
             Dim f3 As String = NewFile(cab(1), "other.txt", "three")
@@ -271,10 +271,10 @@ Public Class AppSearchLinkTests
     Public Sub SendToFolderAndEmail()
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
-        Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), Unique("C19export").Replace(" ", "_"))
+        Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), Unique("SendTo").Replace(" ", "_"))
         Dim eml As String = Nothing
         Try
-            cab = MakeFolder("C19")
+            cab = MakeFolder("Send")
             Dim f1 As String = NewFile(cab(1), "letter.txt", "letter body")
             Dim f2 As String = NewFile(cab(1), "invoice.txt", "invoice body")
             OpenFolder(cab(0), cab(1))
@@ -372,10 +372,10 @@ Public Class AppSearchLinkTests
         Dim cab() As String = Nothing
         Dim regVault As Object = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
         Try
-            cab = MakeFolder("C20")
+            cab = MakeFolder("Link")
             Dim cabName As String = CStr(AppDocumentsTests.Scalar("select DRAWERNAME from DRAWER where DRAWERID = @p0", cab(0)))
             Dim rootId As String = CStr(AppDocumentsTests.Scalar("select FOLDERID from DRAWER where DRAWERID = @p0", cab(0)))
-            Dim target As String = Unique("C20 target")
+            Dim target As String = Unique("Link target")
             AppDocumentsTests.NewFolder(rootId, target)
             Dim targetId As String = CStr(AppDocumentsTests.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERNAME = @p0", target))
             Dim f1 As String = NewFile(cab(1), "contract.txt", "contract")
@@ -422,7 +422,7 @@ Public Class AppSearchLinkTests
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
         Try
-            cab = MakeFolder("C20n")
+            cab = MakeFolder("Notes")
             Dim f1 As String = NewFile(cab(1), "minutes.txt", "minutes")
             Dim f2 As String = NewFile(cab(1), "agenda.txt", "agenda")
             OpenFolder(cab(0), cab(1))
@@ -507,7 +507,7 @@ Public Class AppSearchLinkTests
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
         Try
-            cab = MakeFolder("C18")
+            cab = MakeFolder("Burn")
             Dim f1 As String = NewFile(cab(1), "scan1.txt", "scan one")
             Dim f2 As String = NewFile(cab(1), "scan2.txt", "scan two")
             OpenFolder(cab(0), cab(1))
@@ -542,7 +542,7 @@ Public Class AppSearchLinkTests
             SelectRows(subId)
             blnClickOnGrid = True
             blnShowProgresbar = False
-            Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), "c18" & Guid.NewGuid().ToString("N"))
+            Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), "burnexport" & Guid.NewGuid().ToString("N"))
             clsFile.Export(New String() {CStr(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.GetSelectedRows()(0), "Path"))}, dest, True)
             Assert.True(IO.Directory.Exists(IO.Path.Combine(dest, "Sub", "SubX")))
             IO.Directory.Delete(dest, True)
@@ -559,9 +559,9 @@ Public Class AppSearchLinkTests
         Dim cab() As String = Nothing
         Dim token As String = "zp" & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim author As String = Unique("Author")
-        Dim ssName As String = Unique("C9 property search")
+        Dim ssName As String = Unique("Property search")
         Try
-            cab = MakeFolder("C9p")
+            cab = MakeFolder("Property")
             Dim f1 As String = NewFile(cab(1), token & " memo.txt", "one")
             Dim f2 As String = NewFile(cab(1), token & " note.txt", "two")
             For Each f As String In {f1, f2}
@@ -629,9 +629,9 @@ Public Class AppSearchLinkTests
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
         Dim token As String = "zr" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Dim ssName As String = Unique("C9 vault search")
+        Dim ssName As String = Unique("Vault search")
         Try
-            cab = MakeFolder("C9v")
+            cab = MakeFolder("Vault")
             Dim f1 As String = NewFile(cab(1), token & " report.txt", "one")
             Dim f2 As String = NewFile(cab(1), "other.txt", "two")
             objMain.tbtnSearch.PerformClick()
@@ -675,10 +675,10 @@ Public Class AppSearchLinkTests
     Public Sub ArchiveToOtherLocation()
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
-        Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), Unique("C18archive").Replace(" ", "_"))
+        Dim dest As String = IO.Path.Combine(IO.Path.GetTempPath(), Unique("Archive").Replace(" ", "_"))
         Dim seen As New List(Of String)
         Try
-            cab = MakeFolder("C18a")
+            cab = MakeFolder("Archive")
             Dim f1 As String = NewFile(cab(1), "ledger.txt", "ledger")
             Dim f2 As String = NewFile(cab(1), "budget.txt", "budget")
             AppDocumentsTests.NewVersion(cab(1), f1, dest & "out", "ledger two", "second")

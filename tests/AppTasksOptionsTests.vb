@@ -459,9 +459,9 @@ Public Class AppTasksOptionsTests
     Public Sub TaskFormChecksOutWithTheStoredOptions()
         AppDocumentsTests.Start()
         Dim cab() As String = Nothing
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "t10c" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "taskcheckout" & Guid.NewGuid().ToString("N"))
         Try
-            cab = AppDocumentsTests.NewCabinet("T10 checkout " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            cab = AppDocumentsTests.NewCabinet("Task checkout " & Guid.NewGuid().ToString("N").Substring(0, 8))
             AppDocumentsTests.ImportInto(AppDocumentsTests.TreePath(cab(1)), AppDocumentsTests.SourceFiles(dir))
             Dim one As String = AppDocumentsTests.FileId(cab(1), "one.txt")
             AppDocumentsTests.UseCheckoutFolder(dir & "out")
