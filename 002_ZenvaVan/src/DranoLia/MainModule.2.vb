@@ -340,8 +340,8 @@ Partial Module MainModule
                 ' "", so in that case this copy reports that no other copy is running.
                 If Not Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DVHandle") = "" Then
                     ' The stored string is converted implicitly to the Integer handle; a
-                    ' non-numeric value throws and the function returns False. 1 is SW_SHOWNORMAL.
-                    ShowWindow(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DVHandle"), 1)
+                    ' non-numeric value throws and the function returns False.
+                    ShowWindow(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DVHandle"), SW_SHOWNORMAL)
                     ' 2 is LWA_ALPHA and 255 is full opacity, so the restored window is made fully
                     ' visible.
                     SetLayeredWindowAttributes(Registry.CurrentUser.OpenSubKey("Software\Melranex\DVPro", False).GetValue("DVHandle"), 0, 255, 2)
