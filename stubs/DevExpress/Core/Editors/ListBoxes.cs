@@ -106,7 +106,7 @@ namespace DevExpress.XtraEditors
         static IList RowsOf(object ds)
         {
             var src = ds as IListSource; if (src != null) ds = src.GetList();
-            var dset = ds as DataSet; if (dset != null) ds = dset.Tables.Count > 0 ? (object)dset.Tables[0].DefaultView : null;
+            var dset = ds as DataSet; if (dset != null) ds = dset.Tables.Count > 0 ? dset.Tables[0].DefaultView : null;
             return ds as IList ?? new object[0];
         }
         static object MemberOf(object row, string member)
@@ -153,7 +153,7 @@ namespace DevExpress.XtraEditors
         {
             var item = GetItem(index);
             if (item == null) return null;
-            if (dataSource != null) return string.IsNullOrEmpty(valueMember) ? (object)GetItemText(index) : MemberOf(item, valueMember);
+            if (dataSource != null) return string.IsNullOrEmpty(valueMember) ? GetItemText(index) : MemberOf(item, valueMember);
             var li = item as ListBoxItem; if (li != null) return li.Value;
             var ci = item as CheckedListBoxItem; if (ci != null) return ci.Value;
             return item;

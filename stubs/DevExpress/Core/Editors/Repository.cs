@@ -377,8 +377,8 @@ namespace DevExpress.XtraEditors.Repository
         {
             object ds = dataSource;
             var src = ds as IListSource; if (src != null) ds = src.GetList();
-            var dset = ds as DataSet; if (dset != null) ds = dset.Tables.Count > 0 ? (object)dset.Tables[0].DefaultView : null;
-            return ds as IList ?? (IList)new object[0];
+            var dset = ds as DataSet; if (dset != null) ds = dset.Tables.Count > 0 ? dset.Tables[0].DefaultView : null;
+            return ds as IList ?? new object[0];
         }
         static object GetMember(object row, string member)
         {
