@@ -99,7 +99,7 @@ namespace DevExpress.XtraGrid.Columns
                 if (sortOrder == value) return;
                 sortOrder = value;
                 if (value == ColumnSortOrder.None) sortIndex = -1;
-                else if (sortIndex < 0 && view != null) sortIndex = view.Columns.Cast<GridColumn>().Count(c => c != this && c.sortOrder != ColumnSortOrder.None);
+                else if (sortIndex < 0 && view != null) sortIndex = view.Columns.Count(c => c != this && c.sortOrder != ColumnSortOrder.None);
                 else if (sortIndex < 0) sortIndex = 0;
                 view?.OnSortChanged();
             }
@@ -267,7 +267,7 @@ namespace DevExpress.XtraGrid.Columns
     {
         readonly ColumnView view;
         internal GridColumnSortInfoCollection(ColumnView view) { this.view = view; }
-        List<GridColumnSortInfo> Items { get { return view.Columns.Cast<GridColumn>().Where(c => c.SortOrder != ColumnSortOrder.None).OrderBy(c => c.SortIndex).Select(c => new GridColumnSortInfo(c, c.SortOrder)).ToList(); } }
+        List<GridColumnSortInfo> Items { get { return view.Columns.Where(c => c.SortOrder != ColumnSortOrder.None).OrderBy(c => c.SortIndex).Select(c => new GridColumnSortInfo(c, c.SortOrder)).ToList(); } }
         public int Count { get { return Items.Count; } }
         public GridColumnSortInfo this[int index] { get { return Items[index]; } }
         public void Add(GridColumn column, ColumnSortOrder order) { column.sortIndex = Count; column.SortOrder = order; view.OnSortChanged(); }

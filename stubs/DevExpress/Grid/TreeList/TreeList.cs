@@ -191,7 +191,7 @@ namespace DevExpress.XtraTreeList
             }
             node.owner.RemoveNode(node);
         }
-        public void DeleteSelectedNodes() { foreach (var n in Selection.Cast<TreeListNode>().ToList()) DeleteNode(n); }
+        public void DeleteSelectedNodes() { foreach (var n in Selection.ToList()) DeleteNode(n); }
         public void ClearNodes()
         {
             var old = focused;
@@ -392,7 +392,7 @@ namespace DevExpress.XtraTreeList
         // ---- finding -------------------------------------------------------------------------------------------
         public IEnumerable<TreeListNode> AllNodes()
         {
-            var stack = new Stack<TreeListNode>(Nodes.Cast<TreeListNode>().Reverse());
+            var stack = new Stack<TreeListNode>(Nodes.Reverse());
             while (stack.Count > 0)
             {
                 var n = stack.Pop();
@@ -466,7 +466,7 @@ namespace DevExpress.XtraTreeList
         internal void RefreshTexts() { foreach (var n in AllNodes()) n.SyncText(); }
         internal int CompareNodes(TreeListNode a, TreeListNode b)
         {
-            TreeListColumn c = Columns.Cast<TreeListColumn>().FirstOrDefault(x => x.SortOrder != ColumnSortOrder.None);
+            TreeListColumn c = Columns.FirstOrDefault(x => x.SortOrder != ColumnSortOrder.None);
             if (c == null) return a.Index.CompareTo(b.Index);
             object v1 = a.GetValue(c), v2 = b.GetValue(c);
             var e = new CompareNodeValuesEventArgs(a, b, v1, v2, c, c.SortOrder);
@@ -476,7 +476,7 @@ namespace DevExpress.XtraTreeList
         }
         internal void SortChanged()
         {
-            bool sorted = Columns.Cast<TreeListColumn>().Any(x => x.SortOrder != ColumnSortOrder.None);
+            bool sorted = Columns.Any(x => x.SortOrder != ColumnSortOrder.None);
             tv.TreeViewNodeSorter = sorted ? new NodeSorter(this) : null;
             if (sorted) tv.Sort();
         }

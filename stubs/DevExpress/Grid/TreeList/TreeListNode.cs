@@ -120,7 +120,7 @@ namespace DevExpress.XtraTreeList.Nodes
                 else tn.Collapse();
             }
         }
-        public void ExpandAll() { Expanded = true; foreach (TreeListNode n in Nodes.Cast<TreeListNode>().ToList()) n.ExpandAll(); }
+        public void ExpandAll() { Expanded = true; foreach (TreeListNode n in Nodes.ToList()) n.ExpandAll(); }
         public void CollapseAll() { foreach (TreeListNode n in Nodes) n.CollapseAll(); Expanded = false; }
 
         public CheckState CheckState

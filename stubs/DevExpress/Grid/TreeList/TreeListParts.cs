@@ -63,7 +63,7 @@ namespace DevExpress.XtraTreeList.Columns
             {
                 if (value == Visible) return;
                 if (!value) VisibleIndex = -1;
-                else VisibleIndex = tree == null ? 0 : tree.Columns.Cast<TreeListColumn>().Where(c => c != this).Select(c => c.visibleIndex).DefaultIfEmpty(-1).Max() + 1;
+                else VisibleIndex = tree == null ? 0 : tree.Columns.Where(c => c != this).Select(c => c.visibleIndex).DefaultIfEmpty(-1).Max() + 1;
             }
         }
         public ColumnSortOrder SortOrder { get { return sortOrder; } set { sortOrder = value; tree?.SortChanged(); } }

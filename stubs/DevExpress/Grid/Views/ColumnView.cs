@@ -278,8 +278,8 @@ namespace DevExpress.XtraGrid.Views.Base
 
         void SortRows()
         {
-            var groupCols = Columns.Cast<GridColumn>().Where(c => c.GroupIndex >= 0).OrderBy(c => c.GroupIndex).ToList();
-            var sortCols = groupCols.Concat(Columns.Cast<GridColumn>().Where(c => c.SortOrder != ColumnSortOrder.None && c.GroupIndex < 0)
+            var groupCols = Columns.Where(c => c.GroupIndex >= 0).OrderBy(c => c.GroupIndex).ToList();
+            var sortCols = groupCols.Concat(Columns.Where(c => c.SortOrder != ColumnSortOrder.None && c.GroupIndex < 0)
                 .OrderBy(c => c.SortIndex < 0 ? int.MaxValue : c.SortIndex)).ToList();
             groups.Clear();
             if (sortCols.Count == 0) return;
@@ -328,7 +328,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public int GetChildRowHandle(int rowHandle, int childIndex) { var g = GroupOf(rowHandle); return g != null && childIndex >= 0 && childIndex < g.Count ? g[childIndex] : GridControl.InvalidRowHandle; }
         public bool IsGroupRow(int rowHandle) { return GroupOf(rowHandle) != null; }
         public int GetParentRowHandle(int rowHandle) { EnsureRows(); for (int i = 0; i < groups.Count; i++) if (groups[i].Contains(rowHandle)) return -(i + 1); return GridControl.InvalidRowHandle; }
-        public int GroupCount { get { return Columns.Cast<GridColumn>().Count(c => c.GroupIndex >= 0); } }
+        public int GroupCount { get { return Columns.Count(c => c.GroupIndex >= 0); } }
         public void ExpandAllGroups() { }
         public void CollapseAllGroups() { }
 
