@@ -32,7 +32,7 @@ namespace DevExpress.XtraEditors
             if (Properties.ReadOnly) return;
             var s = CheckState;
             CheckState = s == CheckState.Checked ? CheckState.Unchecked
-                : s == CheckState.Unchecked && Properties.AllowGrayed ? CheckState.Indeterminate : s == CheckState.Indeterminate ? CheckState.Checked : CheckState.Checked;
+                : s == CheckState.Unchecked && Properties.AllowGrayed ? CheckState.Indeterminate : CheckState.Checked;
         }
         public CheckState CheckState
         {
