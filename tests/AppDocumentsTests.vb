@@ -1042,6 +1042,28 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
+    ' clsFile.Rename of a file (grid row) to the name of another file in its folder is refused and
+    ' leaves the name as it was.
+    <Fact>
+    Public Sub RenameToAnotherFilesNameIsRefused()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "rn" & Guid.NewGuid().ToString("N"))
+        Try
+            cab = NewCabinet(Unique("Rename cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            Dim one As String = FileId(cab(1), "one.txt")
+            Dim row As DataRow = OpenFolder(cab(1), one)
+            row("Name") = "two.txt"
+            blnClickOnGrid = True
+            Assert.False(New clsFile().Rename())
+            Assert.Equal("one.txt", CStr(Scalar("select FILENAME from CONTAINER where FILEID = @p0", one)))
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     ' A profile property the file has no value for (its FILEPROFILE row missing, e.g. a property
     ' added to the profile after the import) shows blank in the profile pane, not the value of the
     ' property before it (ShowProfile).

@@ -351,7 +351,12 @@ Partial Public Class clsFile
                         Return False
                     End If
                 ElseIf strID.ToString.Substring(0, 2) = "FL" Then
-                    If DuplicateValue("FOLDERSTRUCTURE", "FOLDERNAME", strName.ToString, "FOLDERHEADER", CStr(objMain.trvExplorer.FocusedNode.ParentNode.Tag)) = False Then
+                    ' Files stand only in the grid: the ten characters before the last backslash
+                    ' of the row's Path are the ID of the file's folder, among whose files the
+                    ' name must be new.
+                    Dim strFolder As String = CStr(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "Path"))
+                    strFolder = strFolder.Substring(strFolder.LastIndexOf("\") - 10, 10)
+                    If DuplicateValue("CONTAINER", "FILENAME", strName.ToString, "FOLDERID", strFolder) = False Then
                         objDB.cmdExecuteNonQuery("Update container set Filename='" & Replace(strName, "'", "''") & "' where Fileid = '" & Replace(strID, "'", "''") & "'", Nothing, Nothing)
                         Return True
                     Else

@@ -450,8 +450,8 @@ Partial Public Class clsFile
 
             If IsFileFolderExist(myid) Then
                 ' Ids starting "FD" are folders and "FL" are files; any other prefix is refused.
-                ' The duplicate check is limited to rows whose FOLDERHEADER equals the parent
-                ' node's Tag, so equal names are allowed at other levels.
+                ' A folder's duplicate check is limited to rows whose FOLDERHEADER equals the
+                ' parent node's Tag, so equal names are allowed at other levels.
                 If (myid.ToString.Substring(0, 2)) = "FD" Then
                     ' Check if Folder not exist
                     If DuplicateValue("FOLDERSTRUCTURE", "FOLDERNAME", strVal.ToString, "FOLDERHEADER", objMain.trvExplorer.FocusedNode.ParentNode.Tag) = False Then
@@ -464,8 +464,12 @@ Partial Public Class clsFile
                         Return False
                     End If
                 ElseIf (myid.ToString.Substring(0, 2)) = "FL" Then
-                    ' Check if file not duplicate
-                    If DuplicateValue("FOLDERSTRUCTURE", "FOLDERNAME", strVal.ToString, "FOLDERHEADER", objMain.trvExplorer.FocusedNode.ParentNode.Tag) = False Then
+                    ' Check if file not duplicate among the files of its folder: files stand only
+                    ' in the grid, and the ten characters before the last backslash of the
+                    ' row's Path are the folder's id.
+                    Dim strFolder As String = objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "Path")
+                    strFolder = strFolder.Substring(strFolder.LastIndexOf("\") - 10, 10)
+                    If DuplicateValue("CONTAINER", "FILENAME", strVal.ToString, "FOLDERID", strFolder) = False Then
 
 
                         ' Rename the file name
