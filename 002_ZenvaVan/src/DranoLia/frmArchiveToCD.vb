@@ -310,7 +310,10 @@ Public Class frmArchiveToCD
                 End If
             End If
             ' Val reads the leading number of the label, for example 16 from "16x (2400 KB/s)".
-            MCDBurner.SetDeviceSpeed(Val(cmbSpeed.Text), Val(cmbSpeed.Text))
+            ' The drive takes KB/s in the steps of 176.46 that SetCDSpeed probed, eight steps to
+            ' each x of a DVD (DiscIs 4 and above), so 16x on a CD asks for 2823.
+            Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs >= 4, 8, 1) * 176.46)
+            MCDBurner.SetDeviceSpeed(intWriteSpeed, intWriteSpeed)
             MCDBurner.FinalizeDisc = cbxFinalizeDisk.Checked
             ' Assigned unconditionally, so ExportDocs always splits at the free space on the
             ' current disc, whether or not blnSplit was set above. With 359,847 free blocks this

@@ -453,7 +453,11 @@ Partial Public Class frmBackupRestore
             lngFreeBlocks = MCDBurner.FreeBlocksOnDisc * 2048
             strLabelMessage = "Adding files to compilation..."
             Me.Invoke(wl)
-            MCDBurner.SetDeviceSpeed(Val(cmbSpeed.Text), Val(cmbSpeed.Text))
+            ' Val reads the leading number of the label, for example 16 from "16x (2400 KB/s)".
+            ' The drive takes KB/s in the steps of 176.46 that the speed list probed, eight steps to
+            ' each x of a DVD (DiscIs 4 and above), so 16x on a CD asks for 2823.
+            Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs >= 4, 8, 1) * 176.46)
+            MCDBurner.SetDeviceSpeed(intWriteSpeed, intWriteSpeed)
             ' The first disc uses the plain name. The second appends "1", and later discs replace
             ' the previous number, so "Backup1" becomes "Backup2".
             If SplitsBurnOnDisk > 0 Then
