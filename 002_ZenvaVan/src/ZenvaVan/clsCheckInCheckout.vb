@@ -316,8 +316,8 @@ Namespace ZenvaVan
 #Region "CheckOpen"
         ''' <summary>
         ''' Opening with LockRead fails while another process holds the file, so True means the file
-        ''' was free. On failure the file is started through its shell association, Alt+F4 is sent
-        ''' to whichever window has focus, and the function falls through to return False.
+        ''' was free. On failure the file is started through its shell association, the started
+        ''' program's main window is asked to close, and the function falls through to return False.
         ''' </summary>
         Public Function CheckOpen(ByVal path As String) As Boolean
             Try
@@ -331,8 +331,8 @@ Namespace ZenvaVan
             Catch exp As Exception
                 WriteLog(exp.ToString)
                 If File.Exists(path) Then
-                    System.Diagnostics.Process.Start(path)
-                    SendKeys.SendWait("%{F4}")
+                    Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(path)
+                    If objProc IsNot Nothing Then objProc.CloseMainWindow()
                     Application.DoEvents()
                 End If
 
