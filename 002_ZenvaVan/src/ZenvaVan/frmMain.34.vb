@@ -210,15 +210,15 @@ Partial Public Class frmMain
 
                             pictbtmpanel.Image = ShowThumbnails(bytThumbnail)
 
-                            ' ActiveTable is indexed by the grid's selected row handle, so the
-                            ' cached values land on the right row only while handles match table
-                            ' positions.
-                            Dim DataRow As DataRow = ActiveTable.Rows(gvActiveView.GetSelectedRows(0))
+                            ' The grid gives the data row of the selected row handle, so the
+                            ' cached values land on that row however the grid is sorted or
+                            ' filtered.
+                            Dim DataRow As DataRow = gvActiveView.GetDataRow(gvActiveView.GetSelectedRows(0))
                             DataRow("Thumbnail") = bytThumbnail
                             If gvActiveView.GetRowCellValue(gvActiveView.GetSelectedRows(0), "Path").ToString.ToLower.EndsWith(".pdf") Then DataRow("PageCount") = iPageCount
                             ' AcceptChanges keeps the cached thumbnail and page count from showing
                             ' up as pending edits to the row.
-                            ActiveTable.Rows(gvActiveView.GetSelectedRows(0)).AcceptChanges()
+                            DataRow.AcceptChanges()
 
                         Else
 
