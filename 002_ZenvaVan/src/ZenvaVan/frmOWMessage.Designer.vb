@@ -147,7 +147,7 @@ Partial Class frmOWMessage
         Me.rgprofilerights.Properties.Appearance.Options.UseBackColor = True
         Me.rgprofilerights.Properties.Appearance.Options.UseFont = True
         Me.rgprofilerights.Properties.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.rgprofilerights.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem("Yes", "Yes."), New DevExpress.XtraEditors.Controls.RadioGroupItem("Yes All", "Yes to All."), New DevExpress.XtraEditors.Controls.RadioGroupItem("Yes", "No."), New DevExpress.XtraEditors.Controls.RadioGroupItem("Yes All", "No to All."), New DevExpress.XtraEditors.Controls.RadioGroupItem("No", "Skip."), New DevExpress.XtraEditors.Controls.RadioGroupItem("No All", "Skip All.")})
+        Me.rgprofilerights.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem("Yes", "Yes."), New DevExpress.XtraEditors.Controls.RadioGroupItem("Yes All", "Yes to All."), New DevExpress.XtraEditors.Controls.RadioGroupItem("No Profile", "No."), New DevExpress.XtraEditors.Controls.RadioGroupItem("No Profile All", "No to All."), New DevExpress.XtraEditors.Controls.RadioGroupItem("No", "Skip."), New DevExpress.XtraEditors.Controls.RadioGroupItem("No All", "Skip All.")})
         Me.rgprofilerights.Size = New System.Drawing.Size(469, 152)
         Me.rgprofilerights.TabIndex = 21
         '

@@ -135,15 +135,15 @@ Public Class frmOWMessage
         Try
             '  if create profile right is present
             If CreateProfile = True Then
-                ' Item values repeat here: "No." and "No to All." return "Yes" and "Yes All" just
-                ' like the Yes items, so only UserProfileDecision tells them apart ("2" adds the
-                ' profile, "3" drops the profile values). Skip items leave UserProfileDecision
-                ' unchanged.
+                ' "No." and "No to All." copy the file as "Yes" and "Yes All" do, so they return
+                ' those; only UserProfileDecision tells them apart ("2" adds the profile, "3" drops
+                ' the profile values). Skip items leave UserProfileDecision unchanged.
                 strRetMsg = rgprofilerights.EditValue.ToString
                 If rgprofilerights.SelectedIndex = 0 Or rgprofilerights.SelectedIndex = 1 Then
                     UserProfileDecision = "2"c
                 ElseIf rgprofilerights.SelectedIndex = 2 Or rgprofilerights.SelectedIndex = 3 Then
                     UserProfileDecision = "3"c
+                    strRetMsg = IIf(rgprofilerights.SelectedIndex = 2, "Yes", "Yes All")
                 End If
             Else ' if create profile right is not present
                 ' Skip items here also leave UserProfileDecision unchanged.
