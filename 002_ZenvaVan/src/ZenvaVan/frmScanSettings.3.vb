@@ -148,6 +148,9 @@ Partial Public Class frmScanSettings
                 drscansetting("Scan_Setting_ID") = lkpscansettings.EditValue
 
                 drscansetting("ScanSettingName") = lkpscansettings.Text
+                ' No control sets the border removal values: an edit keeps the stored ones.
+                drscansetting("Rmv_Blk_Brdr") = dtscanSetting.Rows.Find(lkpscansettings.EditValue)("Rmv_Blk_Brdr")
+                drscansetting("Rmv_Wht_Brdr") = dtscanSetting.Rows.Find(lkpscansettings.EditValue)("Rmv_Wht_Brdr")
             End If
             drscansetting("ScanMode") = cmbscanmode.SelectedItem
             drscansetting("Quality") = cmbquality.SelectedItem
