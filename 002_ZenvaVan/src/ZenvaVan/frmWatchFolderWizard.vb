@@ -64,7 +64,7 @@ Public Class frmWatchFolderWizard
 
     Dim strwfid As String
     Dim dsProperty As DataSet
-    Dim dsUser As DataSet
+    Dim dsUser As New DataSet
     Dim blnClickUser As Boolean
 
     Dim blneditpath As Boolean = False
@@ -208,6 +208,9 @@ Public Class frmWatchFolderWizard
                 Else
                     rbtnWFOption.SelectedIndex = 1
                 End If
+                ' The users and groups that the assigned ones are taken out of below.
+                objDB.cmdDataset("select userid, username from usermaster", dsUser, "User")
+                objDB.cmdDataset("select groupid, groupname from groupmaster", dsUser, "Groupmaster")
                 Dim tbUser As DataTable = New DataTable
                 If Not dsUser.Tables.Contains("AssUser") Then
                     tbUser.TableName = "AssUser"
