@@ -76,4 +76,37 @@ Public Class ServerServiceTests
         srv.StopService()
         Directory.Delete(storeDir, True)
     End Sub
+
+    ' Clients that connect at the same moment are each served on their own socket: each is greeted
+    ' with CON5.
+    <Fact>
+    Public Sub ClientsConnectingTogetherAreEachGreeted()
+        Dim dvKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True)
+        dvKey.DeleteValue("portno", False)
+        Dim srv As New FileServer
+        srv.StartService()
+        Dim sockThread As New Thread(AddressOf srv.initilizesocket)
+        sockThread.IsBackground = True
+        sockThread.Start()
+        Dim port As Object = Nothing
+        For i As Integer = 1 To 100
+            port = dvKey.GetValue("portno")
+            If port IsNot Nothing Then Exit For
+            Thread.Sleep(100)
+        Next
+        For round As Integer = 1 To 10
+            Dim clients(5) As Socket
+            For i As Integer = 0 To clients.Length - 1
+                clients(i) = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                clients(i).Connect("127.0.0.1", CInt(port))
+            Next
+            For Each client As Socket In clients
+                client.ReceiveTimeout = 5000
+                Assert.StartsWith("CON5", Receive(client, 513))
+                client.Send(Encoding.ASCII.GetBytes("QUI5 Quit"))
+                client.Close()
+            Next
+        Next
+        srv.StopService()
+    End Sub
 End Class

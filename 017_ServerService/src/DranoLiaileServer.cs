@@ -274,8 +274,8 @@ namespace Server_Service
                     }
                     //'Lets create a new Thread to handle this Connection
 
-                    Thread listenThread = new Thread(new ThreadStart(listensend));
-                    listenThread.Start();
+                    Thread listenThread = new Thread(new ParameterizedThreadStart(listensend));
+                    listenThread.Start(clientSocket);
                 }
             }
             catch (Exception)
@@ -292,9 +292,9 @@ namespace Server_Service
         /// Serves one client: greets it with CON5, then reads each command (a 4-character code and
         /// its parameters), hands it to ParseCommand and goes on while ParseCommand returns true.
         /// </summary>
-        public void listensend()
+        public void listensend(object acceptedSocket)
         {
-            Socket mySocket = clientSocket;
+            Socket mySocket = (Socket)acceptedSocket;
             try
             {
                 byte[] bytes = new byte[513];
@@ -987,6 +987,10 @@ namespace Server_Service
                         OleDbDataAdapter da = new OleDbDataAdapter(cmd.CommandText, conn);
                         DataSet ds = new DataSet();
                         da.Fill(ds);
+                        // The clause is the client's text: rows outside the documents folder are not answered.
+                        foreach (DataRow row in ds.Tables[0].Select())
+                            try { InDocsPath(row[0].ToString()); }
+                            catch (UnauthorizedAccessException) { ds.Tables[0].Rows.Remove(row); }
 
                         string[] strAry = new string[ds.Tables[0].Rows.Count + 1];
                         SendMessage(ref mySocket, "RET5 " + Conversions.ToString(ds.Tables[0].Rows.Count) + " ");
