@@ -23,6 +23,33 @@ Public Class GARRINIXTests
         Assert.Equal("btnSave+ btnCheckin- btnUndochkout- btnSaveasNew- btnCheckout+ btnView+", String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-"))))
     End Sub
 
+    ' Undo check-out of one presentation, then the user closes another checked-out presentation: the close
+    ' checks that one in (ADCI). The client's window is not found, so the add-in asks to start it
+    ' (answered Yes, the client started is ended); "LIn" is set as the client's login sets it.
+    <Fact>
+    Public Sub CloseAfterAnUndoChecksTheOtherPresentationIn()
+        Dim addIn As GARRINIX.ThisAddIn = Loaded()
+        Dim ribbon As New GARRINIX.RibbonCtrl()
+        ribbon.OnLoad()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "GARRINIXTests")
+        Dim undone As String = IO.Path.Combine(dir, "Draft.pptx"), kept As String = IO.Path.Combine(dir, "Minutes.pptx")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(undone, "draft") : IO.File.WriteAllText(kept, "minutes")
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & undone & "|DV000004|0||NEW")
+            AppIpcTests.Acting(Sub() addIn.UndoCheckoutFile(), New Dictionary(Of String, Action(Of Form)))
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & kept & "|DV000005|0||NEW")
+            AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
     ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
     ' box comes up.
     <Fact>

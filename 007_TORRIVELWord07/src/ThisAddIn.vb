@@ -336,6 +336,7 @@ Public NotInheritable Class ThisAddIn
             ' Set before Close so DocumentBeforeClose does not turn the undo into a check-in.
             blnCheckinClose = True
             Application.ActiveDocument.Close()
+            blnCheckinClose = False
             clsSendDVIPC.setAndSendMessage(("ADUC?" & strpathToCheckOut & "?" & strPara & "?" & "ZENVAVAN_TO_WORD"), "MELRANEX_IDENTITY_PROF")
             Return True
         Catch ex As Exception

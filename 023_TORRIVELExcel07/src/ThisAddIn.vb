@@ -375,6 +375,7 @@ Public NotInheritable Class ThisAddIn
             ' save is made, so edits are dropped.
             blnCheckinClose = True
             Application.ActiveWorkbook.Close()
+            blnCheckinClose = False
             clsSendDVIPC.setAndSendMessage("ADUC?" & strdoclpath & "?" & strdvid & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             UndoCheckoutFile = True
         Catch ex As Exception
