@@ -194,6 +194,43 @@ Public Class OpenVaultTests
         End Try
     End Sub
 
+    ' The client's Relation picker (frmMain: "RELATION") with two folders chosen: each name path is the
+    ' opened cabinet's path and that folder's own name, in the order of the ID paths.
+    <Fact>
+    Public Sub RelationPickerNamesEachChosenFolderUnderTheCabinet()
+        Dim db As clsDBOperation = OpenDb()
+        Dim cabinetFolder As String = CStr(db.cmdExecuteScalar("select folderid from drawer where drawername = 'Accounts Payable'"))
+        Dim n As Integer = New Random().Next(1000000, 9999998)
+        Dim fids() As String = {"FD9" & n.ToString(), "FD9" & (n + 1).ToString()}
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        For Each fid As String In fids
+            db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
+                                      New ArrayList From {2, 2, 1, "UR0001", fid, cabinetFolder, "Letters " & fid, "N", "made for the try"})
+        Next
+        Try
+            Dim frm = ShowPicker(Sub(f)
+                                     Dim lv As ListView = Find(Of ListView)(f, "lvdrfl")
+                                     Choose(lv, "Accounts Payable")
+                                     Raise(lv, "OnDoubleClick")
+                                     For Each it As ListViewItem In lv.Items
+                                         it.Selected = fids.Any(Function(fid) it.Text = "Letters " & fid)
+                                     Next
+                                     Raise(Find(Of Control)(f, "btnOk"), "OnClick")
+                                 End Sub, "RELATION")
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+            Assert.Equal(2, frm.arrIDPath.Count)
+            Assert.Equal(frm.arrIDPath.Cast(Of String)().Select(Function(p) "Melranex\Accounts Payable\Letters " & p.Substring(p.LastIndexOf("\") + 1)),
+                         frm.arrNamePath.Cast(Of String)())
+        Finally
+            For Each fid As String In fids
+                db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+                db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            Next
+            db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
     ' OK at the root with nothing chosen is no choice: the picker stays open and hands back no path.
     <Fact>
     Public Sub OkAtTheRootWithoutAChoiceReturnsNothing()

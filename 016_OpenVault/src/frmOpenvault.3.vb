@@ -170,10 +170,11 @@ Partial Public Class frmOpenvault
                     End If
                 Case "RELATION"
                     If lvdrfl.SelectedItems.Count > 0 Then
+                        Dim strFolderPath As String = strnamepath
                         For i As Int16 = 0 To lvdrfl.SelectedItems.Count - 1
                             arrIDPath.Add(strfolid & "\" & lvdrfl.SelectedItems(i).Tag)
-                            arrNamePath.Add(strnamepath & "\" & lvdrfl.SelectedItems(i).Text)
-                            strnamepath = strnamepath & "\" & lvdrfl.SelectedItems(i).Text
+                            arrNamePath.Add(strFolderPath & "\" & lvdrfl.SelectedItems(i).Text)
+                            strnamepath = strFolderPath & "\" & lvdrfl.SelectedItems(i).Text
                         Next
                     Else
                         If Len(txtPath.Text) <> 0 Then
