@@ -122,4 +122,26 @@ Public Class AppTests
         Assert.Equal(CLng(first.Substring(2)) + 1, CLng(second.Substring(2)))
         Assert.Matches("^UR\d{4}$", GetMaxNo("", "", "UR", 6))
     End Sub
+
+    ' The Firebird password prompt (frmDBpwd) checks the database of the Firebird folder with the
+    ' password typed, so a server whose SYSDBA password is not the default one lets its own in.
+    <Fact>
+    Public Sub FirebirdFolderIsCheckedWithThePasswordTyped()
+        Dim fbDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "fb" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        ' The server takes "<folder>\DVPro.fdb" as its file name.
+        Dim fbDb As String = "Server=" & Environment.MachineName & ";User=SYSDBA;Password=masterkey;Database=" & fbDir & "\DVPro.fdb"
+        Try
+            IO.Directory.CreateDirectory(fbDir)
+            IO.File.WriteAllText(IO.Path.Combine(fbDir, "DVPro.fdb"), "")
+            FbConnection.CreateDatabase(fbDb)
+            Assert.False(FirebirdOpen(fbDir, "not the password"))
+            Assert.True(FirebirdOpen(fbDir, "masterkey"))
+        Finally
+            Try
+                FbConnection.DropDatabase(fbDb)
+            Catch ex As Exception
+            End Try
+            IO.Directory.Delete(fbDir, True)
+        End Try
+    End Sub
 End Class

@@ -90,13 +90,14 @@ Namespace DranoLia
         Private Delegate Sub Display()
 
         ''' <summary>
-        ''' Returns True only when the database file exists and a connection to it both opens and
-        ''' closes. A missing file returns False, and so does any exception, which is also logged.
+        ''' Returns True only when the database file exists and a connection to it with SYSDBA and
+        ''' the given password both opens and closes. A missing file returns False, and so does any
+        ''' exception, which is also logged.
         ''' </summary>
-        Public Function FirebirdOpen(ByVal strFirePath As String) As Boolean
+        Public Function FirebirdOpen(ByVal strFirePath As String, ByVal strPwd As String) As Boolean
             Try
                 If IO.File.Exists(strFirePath & "\DVPro.fdb") Then
-                    Dim objtest As New FirebirdSql.Data.FirebirdClient.FbConnection("Server=" & System.Environment.MachineName() & ";Database=" & strFirePath & "\DVPro.fdb;User=SYSDBA;Password=masterkey")
+                    Dim objtest As New FirebirdSql.Data.FirebirdClient.FbConnection("Server=" & System.Environment.MachineName() & ";Database=" & strFirePath & "\DVPro.fdb;User=SYSDBA;" & PasswordPair(strPwd))
                     objtest.Open()
                     objtest.Close()
                     ' Clears the pool for this connection string, so the test connection is not

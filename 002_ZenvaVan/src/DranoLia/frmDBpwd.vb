@@ -55,7 +55,7 @@ Public Class frmDBpwd
                     Exit Sub
                 End If
             End If
-            If FirebirdOpen(txtFirePath.Text.Trim) = False Then
+            If FirebirdOpen(txtFirePath.Text.Trim, txtpwd.Text.Trim) = False Then
 
                 MessageBox.Show("Password is incorrect", strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Else
