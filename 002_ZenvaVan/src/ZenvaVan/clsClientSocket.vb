@@ -285,7 +285,7 @@ Public Class clsClientSocket
 
     Public Function DOMAINUSER_AUTHENTICATION(ByVal UNAME As String, ByVal UPWD As String) As Boolean 'FUNCTION TO DOMAIN USER AUTHENTICATION.
         Try
-            SendMessage(clientsocket, DOMAINUSERAUTHENTICATION + UNAME + ">" + UPWD)
+            SendMessage(clientsocket, DOMAINUSERAUTHENTICATION + UNAME + ">" + Encrypt(UPWD, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "MD5", 9, "IV_PLACEHOLDER16", 192))
             Return RecevieMessage()
         Catch ex As Exception
             Return False
