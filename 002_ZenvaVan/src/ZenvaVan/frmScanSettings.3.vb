@@ -149,8 +149,9 @@ Partial Public Class frmScanSettings
 
                 drscansetting("ScanSettingName") = lkpscansettings.Text
                 ' No control sets the border removal values: an edit keeps the stored ones.
-                drscansetting("Rmv_Blk_Brdr") = dtscanSetting.Rows.Find(lkpscansettings.EditValue)("Rmv_Blk_Brdr")
-                drscansetting("Rmv_Wht_Brdr") = dtscanSetting.Rows.Find(lkpscansettings.EditValue)("Rmv_Wht_Brdr")
+                Dim drStored As DataRow = dtscanSetting.Rows.Find(lkpscansettings.EditValue)
+                drscansetting("Rmv_Blk_Brdr") = drStored("Rmv_Blk_Brdr")
+                drscansetting("Rmv_Wht_Brdr") = drStored("Rmv_Wht_Brdr")
             End If
             drscansetting("ScanMode") = cmbscanmode.SelectedItem
             drscansetting("Quality") = cmbquality.SelectedItem
