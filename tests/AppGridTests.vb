@@ -102,6 +102,34 @@ Public Class AppGridTests
         End Try
     End Sub
 
+    ' clsGrid.deleteRow with no row selected removes the grid row of the id given: past the ".."
+    ' row, and as the first row when a filter hides the ".." row.
+    <Fact>
+    Public Sub DeleteRowTakesTheFirstRow()
+        Start()
+        Dim cab() As String = Nothing
+        Try
+            cab = Docs.NewCabinet("Delete row " & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Assert.Empty(Docs.NewFolder(cab(1), "One"))
+            Assert.Empty(Docs.NewFolder(cab(1), "Two"))
+            Dim one As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'One'", cab(1)))
+            Dim two As String = CStr(Docs.Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Two'", cab(1)))
+            Details(cab(1), one)
+            Dim grid As New clsGrid
+            objMain.gvActiveView.ClearSelection()
+            grid.deleteRow(one)
+            Assert.Equal(2, objMain.gvActiveView.RowCount)
+            objMain.gvActiveView.ActiveFilterString = "[Name] = 'Two'"
+            objMain.gvActiveView.ClearSelection()
+            Assert.Equal(two, Convert.ToString(objMain.gvActiveView.GetRowCellValue(0, "ID")))
+            grid.deleteRow(two)
+            Assert.Equal(0, objMain.gvActiveView.RowCount)
+        Finally
+            objMain.gvActiveView.ActiveFilterString = ""
+            If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
+        End Try
+    End Sub
+
     ' A file with a second version (checked in); in frmVersionViewer the notes menu opens
     ' version 1's note editor and the note typed there is stored.
     <Fact>

@@ -1408,8 +1408,8 @@ Public Class clsDeleteFileFolders
             If arrSelectedList.Length > 0 Then
                 Exit Sub
             ElseIf Not objMain.trvExplorer.FocusedNode.Tag Is Nothing Then
-                For i = 1 To objMain.gvActiveView.RowCount - 1
-                    If objMain.gvActiveView.GetRowCellValue(i, objMain.gvActiveView.Columns("ID")) = strFolderID Then
+                For i = 0 To objMain.gvActiveView.RowCount - 1
+                    If Convert.ToString(objMain.gvActiveView.GetRowCellValue(i, objMain.gvActiveView.Columns("ID"))) = strFolderID Then
                         objMain.gvActiveView.DeleteRow(i)
                         Exit For
                     End If

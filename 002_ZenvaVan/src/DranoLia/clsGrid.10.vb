@@ -225,9 +225,10 @@ Partial Public Class clsGrid
                 Next
             Else
                 If objMain.trvExplorer.FocusedNode.Tag IsNot Nothing Then
-                    ' Row 0 is skipped, and only the first row with a matching ID is deleted.
-                    For lngRowIndex As Long = 1 To objMain.gvActiveView.RowCount - 1
-                        If objMain.gvActiveView.GetRowCellValue(lngRowIndex, objMain.gvActiveView.Columns("ID")) = strFolderID Then
+                    ' Only the first row with a matching ID is deleted. The ".." row has no ID and
+                    ' never matches.
+                    For lngRowIndex As Long = 0 To objMain.gvActiveView.RowCount - 1
+                        If Convert.ToString(objMain.gvActiveView.GetRowCellValue(lngRowIndex, objMain.gvActiveView.Columns("ID"))) = strFolderID Then
                             objMain.gvActiveView.DeleteRow(lngRowIndex)
                             Exit For
                         End If

@@ -242,12 +242,13 @@ Partial Public Class clsGrid
                     End If
                 Next
             Else
-                ' Without a selection, the first row after handle 0 whose ID equals strFolderID is
-                ' deleted, and only when the focused tree node has a tag.
+                ' Without a selection, the first row whose ID equals strFolderID is deleted, and
+                ' only when the focused tree node has a tag. The ".." row has no ID and never
+                ' matches.
                 If objMain.trvExplorer.FocusedNode.Tag Is Nothing = False Then
                     Dim i1 As Long
-                    For i1 = 1 To objMain.gvActiveView.RowCount - 1
-                        If objMain.gvActiveView.GetRowCellValue(i1, objMain.gvActiveView.Columns("ID")) = strFolderID Then
+                    For i1 = 0 To objMain.gvActiveView.RowCount - 1
+                        If Convert.ToString(objMain.gvActiveView.GetRowCellValue(i1, objMain.gvActiveView.Columns("ID"))) = strFolderID Then
                             objMain.gvActiveView.DeleteRow(i1)
                             Exit For
                         End If
