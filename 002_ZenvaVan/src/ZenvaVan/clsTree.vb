@@ -426,15 +426,14 @@ JumpTree:
             strValues.Add(strId)
 
             Dim dt As DataTable = objDB.storeProcedureDataTable("DRFLCOUNT", strKeys, strValues, Nothing)
-            Dim iCount As Int16
+            Dim iCount As Integer
             If dt.Rows.Count > 0 Then
                 iCount = dt.Rows(0).Item(0)
             End If
             dt.Dispose()
 
-            ' True only when the count is exactly 1. A count above Int16 range throws on
-            ' assignment, and any exception returns False.
-            Return IIf((iCount = 1), True, False)
+            ' True when the count is 1 or more. Any exception returns False.
+            Return IIf((iCount > 0), True, False)
         Catch ex As Exception
             WriteLog(ex.ToString)
             If show_error = True Then MsgBox(ex.ToString)
