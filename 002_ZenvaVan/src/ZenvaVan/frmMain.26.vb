@@ -124,10 +124,9 @@ Partial Public Class frmMain
                 End Try
                 Dim mailItem1 As Microsoft.Office.Interop.Outlook.MailItem
                 mailItem1 = outlookApplication.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem)
-                ' Strattachfile is assigned only when a file was exported. The fallback attaches
-                ' every file in its folder, so recreating the folder at the start limits this to
-                ' the current run's exports.
-                Dim dirInfo As DirectoryInfo = New DirectoryInfo(System.IO.Path.GetDirectoryName(strAttachFile))
+                ' The fallback attaches every file in the export folder, so recreating the folder
+                ' at the start limits this to the current run's exports.
+                Dim dirInfo As DirectoryInfo = New DirectoryInfo(Path)
                 Dim filee As FileInfo()
                 filee = dirInfo.GetFiles()
                 For i = 0 To filee.Length - 1
