@@ -114,6 +114,8 @@ Partial Public Class frmMain
                 'copy
                 mySocket.SendMessage(mySocket.clientsocket, "COP5" & strNewPath & "\" & strNewId & strExtension & ">" & strNewPath & "\" & strFileID & strExtension & ">")
                 If Not mySocket.RecevieMessage() Then
+                    mySocket.SendMessage(mySocket.clientsocket, "REN5" & strNewPath & "\" & strVerName & strExtension & ">" & strNewPath & "\" & strFileID & strExtension & ">")
+                    mySocket.RecevieMessage()
                     XtraMessageBox.Show(Message("A66"), strDVTitleClient, MessageBoxButtons.OK)
                     If blnTran Then
                         objDB.RollbackTran()
