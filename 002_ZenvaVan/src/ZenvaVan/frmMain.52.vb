@@ -319,9 +319,8 @@ Partial Public Class frmMain
                         drNewRow("Created Date") = dtr.Rows(k)("Foldercreatedate")
                         drNewRow("Modified Date") = dtr.Rows(k)("FolderModifiedDate")
                         drNewRow("Accessed Date") = dtr.Rows(k)("FolderAccessedDate")
-                        ' A folder's path is taken from column 1 of the explorer's focused node,
-                        ' not from the relation grid. A file's path comes from the row's FPATH.
-                        drNewRow("Path") = trvExplorer.FocusedNode.Item(1)
+                        ' A folder's path, like a file's, comes from the relation row's FPATH.
+                        drNewRow("Path") = gvRelation.GetRowCellValue(gvRelation.FocusedRowHandle, "FPATH")
                         drNewRow("Check Out") = dtr.Rows(k)("CHECKOUTBY")
                         drNewRow("Tag") = "b"
                         drNewRow("SectionID") = dtr.Rows(k)("SectionID")
