@@ -250,6 +250,27 @@ Public Class AppBackupTests
         End Try
     End Sub
 
+    ' The restore's space check on a folder without a backup config (DVbackconf.dvf) cannot read
+    ' the backup's size: it answers 2, which stops the restore, not 0 ("it fits").
+    <Fact>
+    Public Sub RestoreCheckWithoutABackupConfigStopsTheRestore()
+        Dim empty As String = Path.Combine(Path.GetTempPath(), "NoBackupConf" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(empty)
+        Dim rst As New frmBackupRestore(False)
+        Try
+            rst.Show()
+            Application.DoEvents()
+            rst.txtRestorePath.Text = empty
+            rst.cmbBackupIncrements.Properties.Items.Clear()
+            rst.cmbBackupIncrements.Properties.Items.Add("Full 01-Jan-2026 10.00")
+            rst.cmbBackupIncrements.SelectedIndex = 0
+            Assert.Equal(2S, rst.restoreCheck(True))
+        Finally
+            rst.Dispose()
+            RemoveFolder(empty)
+        End Try
+    End Sub
+
     ' A scheduled full backup is a task (the Task Scheduler stand-in) running dvpScheduleBackup.exe
     ' (020) with \F under the account given in frmUserInformation; without a location none is made.
     <Fact>

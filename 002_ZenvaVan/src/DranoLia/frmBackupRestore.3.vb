@@ -119,6 +119,9 @@ Partial Public Class frmBackupRestore
             If Show_Error Then
                 System.Windows.Forms.MessageBox.Show(ex.ToString())
             End If
+            ' A config that cannot be read, or a size line that is not a number, gives no size to
+            ' check, so the restore is stopped as for a backup that does not fit.
+            Return 2
         End Try
     End Function
 
@@ -458,15 +461,16 @@ Partial Public Class frmBackupRestore
             ' each x of a DVD (DiscIs 4 and above), so 16x on a CD asks for 2823.
             Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs >= 4, 8, 1) * 176.46)
             MCDBurner.SetDeviceSpeed(intWriteSpeed, intWriteSpeed)
-            ' The first disc uses the plain name. The second appends "1", and later discs replace
+            ' The first disc uses the plain name. The second appends "1" to the name typed in the
+            ' wizard, so a retry on another disc does not append it twice, and later discs replace
             ' the previous number, so "Backup1" becomes "Backup2".
             If SplitsBurnOnDisk > 0 Then
                 If SplitsBurnOnDisk > 1 Then
                     strBackupFileName = strBackupFileName.Substring(0, strBackupFileName.Length - SplitsBurnOnDisk.ToString.Length) & SplitsBurnOnDisk
                     strBackupSubDirectory = strBackupSubDirectory.Substring(0, strBackupSubDirectory.Length - SplitsBurnOnDisk.ToString.Length) & SplitsBurnOnDisk
                 Else
-                    strBackupFileName = strBackupFileName & SplitsBurnOnDisk
-                    strBackupSubDirectory = strBackupSubDirectory & SplitsBurnOnDisk
+                    strBackupFileName = txtMediaBackupFileName.Text & SplitsBurnOnDisk
+                    strBackupSubDirectory = TmpDir & "\Melranex Temp Folder\" & strBackupFileName
                 End If
             End If
             lngDirSize = GetFolderSize(strBackupSubDirectory)
