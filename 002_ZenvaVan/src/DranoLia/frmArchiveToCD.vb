@@ -259,19 +259,20 @@ Public Class frmArchiveToCD
                 Else
                     intTmpCDSpeed = Val(strDVDWriteSpeed)
                 End If
-                ' Picks the first entry whose speed is not above the saved one. If an earlier
-                ' entry exists, the nearer of the two neighbours wins; if none matches, the last
-                ' entry is used.
+                ' The list rises with the speed, and Val reads the leading number of an entry, for
+                ' example 16 from "16x (2400 KB/s)". Picks the first entry whose speed is not below
+                ' the saved one. If an earlier entry exists, the nearer of the two neighbours wins
+                ' (the slower one on a tie); if none matches, the last (fastest) entry is used.
                 blnFlag = True
                 For I = 0 To cmbSpeed.Properties.Items.Count - 1
-                    If CStr(cmbSpeed.Properties.Items(I)).Replace("x", " ").Trim <= intTmpCDSpeed Then
+                    If Val(cmbSpeed.Properties.Items(I)) >= intTmpCDSpeed Then
                         If blnFlag = True Then
                             cmbSpeed.SelectedIndex = I
                         Else
-                            intBefore = CShort(CStr(cmbSpeed.Properties.Items(I - 1)).Replace("x", " ").Trim)
-                            intAfter = CShort(CStr(cmbSpeed.Properties.Items(I)).Replace("x", " ").Trim)
-                            intTmpCDSpeed = CShort(strCDWriteSpeed)
-                            If (intBefore - intTmpCDSpeed) > (intTmpCDSpeed - intAfter) Then
+                            intBefore = Val(cmbSpeed.Properties.Items(I - 1))
+                            intAfter = Val(cmbSpeed.Properties.Items(I))
+                            intTmpCDSpeed = Val(IIf(MCDBurner.DiscIs < 5, strCDWriteSpeed, strDVDWriteSpeed))
+                            If (intAfter - intTmpCDSpeed) < (intTmpCDSpeed - intBefore) Then
                                 cmbSpeed.SelectedIndex = I
                             Else
                                 cmbSpeed.SelectedIndex = I - 1
