@@ -186,6 +186,25 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+    ' Notes opened from an incoming task whose owner wrote a note (USERNOTEFLAG Y) mark that
+    ' note read.
+    <Fact>
+    Public Sub NotesOfAnIncomingTaskMarkItsNoteRead()
+        AppDocumentsTests.Start()
+        Dim taskId As String = GetMaxNo("", "", "TR", 10)
+        Try
+            InsertTask("Task Out", taskId, "Incoming " & taskId, Today, "N", DBNull.Value, DBNull.Value, DBNull.Value, "UR9999", strUserId, DBNull.Value, "C")
+            AppDocumentsTests.Exec("update TASK set USERNOTEFLAG = 'Y' where TASKID = @p0", taskId)
+            Dim f As New frmTask("Task In", False, taskId, "Owner", "C"c)
+            f.Show()
+            Driving(Of frmTaskNotes)(Sub() AppDocumentsTests.Handler(f, "cmdNotes_Click"), Sub(n) n.Close())
+            f.Dispose()
+            Assert.Equal("N", AppDocumentsTests.Scalar("select USERNOTEFLAG from TASK where TASKID = @p0", taskId))
+        Finally
+            AppDocumentsTests.Exec("delete from TASK where TASKID = @p0", taskId)
+        End Try
+    End Sub
+
     ' The Document Tasks panel (gdTasks) shows its one title column, and draws each task's
     ' title itself (gvTasks_CustomDrawCell with the form's brush): the title cell holds text beside
     ' its icon.
@@ -610,6 +629,39 @@ Public Class AppTasksOptionsTests
             For Each name As String In names
                 AppDocumentsTests.Exec("delete from PROPERTIES where PROPERTYNAME = @p0", name)
             Next
+        End Try
+    End Sub
+
+    ' A profile edit the database refuses (a name longer than PROFILE holds, after its properties
+    ' were taken off) says so and keeps the dialog open; saved again with a shorter name, the
+    ' profile gets its property back.
+    <Fact>
+    Public Sub ProfileEditThatFailsStaysOpenAndSavesOnTheNextTry()
+        AppDocumentsTests.Start()
+        Dim stamp As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim profId As String = "PF" & stamp.Substring(0, 4), propId As String = "PR" & stamp.Substring(4, 4)
+        Try
+            AppDocumentsTests.Exec("insert into PROPERTIES (PROPERTYID, PROPERTYNAME, PROPERTYDESC, DATATYPE) values (@p0, @p1, '', 'Text')", propId, "Prop " & stamp)
+            AppDocumentsTests.Exec("insert into PROFILE (PROFILEID, PROFILENAME, PROFILEDESC) values (@p0, @p1, '')", profId, "Profile " & stamp)
+            AppDocumentsTests.Exec("insert into PROFILEPROPERTIES (PROFILEID, PROPERTYID, REQUIREDFIELD, DEFAULTVALUE) values (@p0, @p1, '0', '')", profId, propId)
+            Dim p As New frmAddProfile(1, profId)
+            p.Show()
+            Dim seen As List(Of String) = Driving(Of Form)(
+                Sub()
+                    p.txtProfile.Text = New String("L"c, 150)
+                    AppDocumentsTests.Handler(p, "cmdSave_Click")
+                End Sub, Nothing)
+            Assert.NotEmpty(seen)
+            Assert.False(p.IsDisposed)
+            p.txtProfile.Text = "Profile " & stamp & " renamed"
+            AppDocumentsTests.Handler(p, "cmdSave_Click")
+            Assert.True(p.IsDisposed)
+            Assert.Equal("Profile " & stamp & " renamed", AppDocumentsTests.Scalar("select PROFILENAME from PROFILE where PROFILEID = @p0", profId))
+            Assert.Equal(1, CInt(AppDocumentsTests.Scalar("select count(*) from PROFILEPROPERTIES where PROFILEID = @p0 and PROPERTYID = @p1", profId, propId)))
+        Finally
+            AppDocumentsTests.Exec("delete from PROFILEPROPERTIES where PROFILEID = @p0", profId)
+            AppDocumentsTests.Exec("delete from PROFILE where PROFILEID = @p0", profId)
+            AppDocumentsTests.Exec("delete from PROPERTIES where PROPERTYID = @p0", propId)
         End Try
     End Sub
 

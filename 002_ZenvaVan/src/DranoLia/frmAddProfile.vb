@@ -49,7 +49,8 @@ Partial Public Class frmAddProfile
     Dim blnhandle As Boolean
 
     ''' <summary>
-    ''' arrOld holds the IDs assigned at load. The other three are filled only by an edit save.
+    ''' arrOld holds the IDs assigned at load, or those the documents were last given by an edit
+    ''' save. The other three are filled only by an edit save.
     ''' </summary>
     Dim arrOld As ArrayList
     Dim arrNew As ArrayList
@@ -566,6 +567,11 @@ Partial Public Class frmAddProfile
                     End If
                     WaitCursor()
                     Dim intRwLoop1 As Integer = 0
+                    ' Emptied first, so a save tried again after a failed one compares only the
+                    ' current grid with arrOld.
+                    arrNew.Clear()
+                    arrAdd.Clear()
+                    arrRmv.Clear()
                     For intRwLoop1 = 0 To gvAssgProp.RowCount - 1
                         arrNew.Add(gvAssgProp.GetRowCellValue(intRwLoop1, gvAssgProp.Columns("PropertyID")))
                     Next
@@ -622,6 +628,9 @@ Partial Public Class frmAddProfile
                         End If
 
                     End If
+                    ' The documents now follow the grid, so a save tried again after a later
+                    ' failure does not add or remove their properties a second time.
+                    arrOld = arrNew.Clone()
                     objDB.MemoryRefresh()
                     WaitDialogFormClose(False)
                     ' Profile properties are replaced wholesale: every row is deleted and the grid
@@ -685,13 +694,17 @@ Partial Public Class frmAddProfile
             If Show_Error Then
                 MsgBox(ex.ToString)
             End If
+            ' A failed save is reported and keeps the dialog open, so it can be corrected and
+            ' saved again.
+            DevExpress.XtraEditors.XtraMessageBox.Show(Me, ex.Message, strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
         Finally
             alQryValue = Nothing
             alQryFields = Nothing
         End Try
 
-        ' Reached after a successful save and after a logged exception. The Exit Sub paths above
-        ' skip it and leave the dialog open for correction.
+        ' Reached only after a successful save. The Exit Sub paths above skip it and leave the
+        ' dialog open for correction.
         Me.Close()
     End Sub
     ''' <summary>

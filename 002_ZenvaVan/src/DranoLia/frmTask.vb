@@ -305,13 +305,15 @@ Public Class frmTask
                             End Select
                         End If
                     ' For assigned tasks, the name passed to the constructor is kept as the task
-                    ' member. Task In tasks load no reminder; the other types load the reminder
-                    ' and the owner note flag.
+                    ' member. Task In tasks load no reminder but the user note flag; the other
+                    ' types load the reminder and the owner note flag.
                     Case Else
                         TaskMember.Add(strUserOROwnerName)
                         Select Case strTaskType
                             Case "Task In"
-
+                                If Not fbReader!usernoteflag Is DBNull.Value Then
+                                    chUserNoteFlag = CChar(fbReader!usernoteflag)
+                                End If
                             Case Else
                                 If fbReader!reminderdate Is DBNull.Value Then
                                     cbxReminder.Checked = False
@@ -466,6 +468,7 @@ Public Class frmTask
                     objDB.storeProcedureNonQuery("mark_read_task_note", param, value)
                     refreshDataSource()
                     NewTaskInNotes -= 1
+                    chUserNoteFlag = "N"c
                     objMain.trvTask.Refresh()
                 End If
                 If chNewTaskFlag = "Y" Then
