@@ -231,6 +231,36 @@ Public Class OpenVaultTests
         End Try
     End Sub
 
+    ' A folder whose name ends the opened cabinet's name ("Payable" in "Accounts Payable"): opening it
+    ' adds its name to the path as well, and OK hands back the path down to it.
+    <Fact>
+    Public Sub OpeningAFolderNamedLikeTheEndOfThePathAddsItsName()
+        Dim db As clsDBOperation = OpenDb()
+        Dim cabinetFolder As String = CStr(db.cmdExecuteScalar("select folderid from drawer where drawername = 'Accounts Payable'"))
+        Dim fid As String = "FD9" & New Random().Next(1000000, 9999999).ToString()
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
+                                  New ArrayList From {2, 2, 1, "UR0001", fid, cabinetFolder, "Payable", "N", "made for the try"})
+        Try
+            Dim frm = ShowPicker(Sub(f)
+                                     Dim lv As ListView = Find(Of ListView)(f, "lvdrfl")
+                                     Choose(lv, "Accounts Payable")
+                                     Raise(lv, "OnDoubleClick")
+                                     Choose(lv, "Payable")
+                                     Raise(lv, "OnDoubleClick")
+                                     lv.SelectedItems.Clear()
+                                     Raise(Find(Of Control)(f, "btnOk"), "OnClick")
+                                 End Sub)
+            Assert.Equal("\" & cabinetFolder & "\" & fid, CStr(frm.arrIDPath(0)))
+            Assert.Equal("Melranex\Accounts Payable\Payable", CStr(frm.arrNamePath(0)))
+        Finally
+            db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
     ' OK at the root with nothing chosen is no choice: the picker stays open and hands back no path.
     <Fact>
     Public Sub OkAtTheRootWithoutAChoiceReturnsNothing()

@@ -40,12 +40,11 @@ Partial Public Class frmOpenvault
 
                 Dim dst As DataSet
                 Dim dstFiles As DataSet
-                ' The path only grows when it does not already end with this id. Reloading the
-                ' same folder therefore does not repeat the segment.
+                ' Both paths only grow when the id path does not already end with this id, as a
+                ' folder's name may repeat the last name. Reloading the same folder therefore does
+                ' not repeat the segment.
                 If Not (Microsoft.VisualBasic.Right(strfolid, flid.Length) = flid) Then
                     strfolid = strfolid & "\" & flid
-                End If
-                If Not (Microsoft.VisualBasic.Right(strnamepath, flname.Length) = flname) Then
                     strnamepath = strnamepath & "\" & flname
                 End If
                 ' When blndra is True, the list is refilled without adding a tree node.
