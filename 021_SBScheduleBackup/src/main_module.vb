@@ -117,9 +117,9 @@ Module main_module
                 ' copyDirectory returns at once while this shared flag is set, so it must be
                 ' cleared before each copy.
                 blnCopyRepException = False
-                ' copyDirectory returns True on failure.
+                ' copyDirectory returns True on failure, which fails the run like any other error.
                 If copyDirectory(strDocsLocation, String.Concat(full_path, "\", fullFoldername, "\", documentFolderName)) Then
-                    WriteLogServer("Backup Failed")
+                    Throw New IOException("Backup Failed")
                 Else
                     WriteLogServer("Backup completed successfully.")
                 End If
@@ -153,7 +153,7 @@ Module main_module
                         backupdb1(full_path, "Full")
                         blnCopyRepException = False
                         If copyDirectory(strDocsLocation, String.Concat(full_path, "\", fullFoldername, "\", documentFolderName)) Then
-                            WriteLogServer("Backup Failed")
+                            Throw New IOException("Backup Failed")
                         Else
                             WriteLogServer("Backup completed successfully.")
                         End If
@@ -196,9 +196,9 @@ Module main_module
                     Dim strsc_checkflag As String
                     strsc_checkflag = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", False).GetValue("backupflag")
                     ' The folder deleted on failure depends on the backupflag value as it stands
-                    ' in the registry at this point.
+                    ' in the registry at this point: "manual" still means the full set this run
+                    ' began.
                     If strsc_checkflag = "manual" Then
-                        full_path = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("scheduleBackupLocation")
                         Directory.Delete(full_path, True)
                     Else
                         Directory.Delete(incremental_folderpath, True)
