@@ -50,6 +50,60 @@ Public Class GARRINIXTests
         End Try
     End Sub
 
+    ' The user closes a checked-out presentation and answers No to starting the client: it closes
+    ' without a check-in, and a later close of another checked-out presentation checks that one in.
+    <Fact>
+    Public Sub CloseAnsweredNoClosesAndALaterCloseChecksIn()
+        Dim addIn As GARRINIX.ThisAddIn = Loaded()
+        Dim ribbon As New GARRINIX.RibbonCtrl()
+        ribbon.OnLoad()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "GARRINIXTests")
+        Dim declined As String = IO.Path.Combine(dir, "Memo.pptx"), later As String = IO.Path.Combine(dir, "Agenda.pptx")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(declined, "memo") : IO.File.WriteAllText(later, "agenda")
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & declined & "|DV000006|0||NEW")
+            AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)) From {{"MessageBoxForm", Sub(f) f.DialogResult = DialogResult.No}})
+            Assert.Empty(App.Presentations.Cast(Of PowerPoint.Presentation)().Where(Function(d) d.FullName = declined))
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & later & "|DV000007|0||NEW")
+            AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
+    ' Two checked-out presentations are open and the user closes the active one, which is checked in:
+    ' the other, now active, stays checked out, so closing it checks it in too.
+    <Fact>
+    Public Sub ClosingOneLeavesTheOtherCheckedOut()
+        Dim addIn As GARRINIX.ThisAddIn = Loaded()
+        Dim ribbon As New GARRINIX.RibbonCtrl()
+        ribbon.OnLoad()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "GARRINIXTests")
+        Dim first As String = IO.Path.Combine(dir, "Report.pptx"), second As String = IO.Path.Combine(dir, "Letter.pptx")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(first, "report") : IO.File.WriteAllText(second, "letter")
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & first & "|DV000008|0||NEW")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & second & "|DV000009|0||NEW")
+            AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
+            Assert.Equal(first, App.ActivePresentation.FullName)
+            AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
     ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
     ' box comes up.
     <Fact>

@@ -414,21 +414,23 @@ Public NotInheritable Class ThisAddIn
     End Function
 #End Region
     Private Sub Application_DocumentBeforeClose(ByVal Doc As Microsoft.Office.Interop.Word.Document, ByRef Cancel As Boolean) Handles Application.DocumentBeforeClose
+        Dim en As String = Doc.FullName()
         Try
 
             ' A user closing a checked-out document starts a check-in instead. The original close
-            ' is cancelled because CheckInFile closes the document itself. The flag stops that
-            ' inner close from repeating the check-in.
+            ' is cancelled when CheckInFile closed the document itself; when the check-in is
+            ' declined or fails, the close goes ahead. The flag stops that inner close from
+            ' repeating the check-in, and is cleared after it, so later closes check in again.
             If Not ArrCheckOutDocument.Item(Doc.FullName) Is Nothing Then
                 If blnCheckinClose = False Then
                     blnCheckinClose = True
-                    CheckInFile(blnCheckinClose)
-                    Cancel = True
+                    Cancel = CheckInFile(blnCheckinClose)
+                    blnCheckinClose = False
                 End If
             End If
 
-            ' With no documents left there is no ActiveDocument, so the ribbon is reset and the
-            ' table clean-up below is skipped.
+            ' With no documents left (the check-in closed the last one, and its close removed its
+            ' entries), the ribbon is reset and the table clean-up below is skipped.
             If Application.Documents.Count = 0 Then
                 Globals.Ribbons.RibbonCtrl.btnCheckin.Enabled = False
                 Globals.Ribbons.RibbonCtrl.btnSave.Enabled = False
@@ -436,8 +438,8 @@ Public NotInheritable Class ThisAddIn
                 Globals.Ribbons.RibbonCtrl.btnSaveasNew.Enabled = False
                 Exit Sub
             End If
-            RemoveHashTableData(ArrCheckOutDocument, Globals.ThisAddIn.Application.ActiveDocument.FullName)
-            RemoveHashTableData(ArrOpenDocument, Globals.ThisAddIn.Application.ActiveDocument.FullName)
+            RemoveHashTableData(ArrCheckOutDocument, en)
+            RemoveHashTableData(ArrOpenDocument, en)
         Catch ex As Exception
             WriteLog(ex.ToString())
             If show_error Then MsgBox(ex.ToString())

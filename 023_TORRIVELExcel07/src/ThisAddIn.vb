@@ -478,14 +478,16 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     Private Sub Application_WorkbookBeforeClose(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByRef Cancel As Boolean) Handles Application.WorkbookBeforeClose
+        Dim strFileName As String = Wb.FullName
         Try
             ' When the user closes a checked-out workbook, it is checked in instead. This close is
-            ' cancelled because CheckInFile closes the workbook itself.
+            ' cancelled when CheckInFile closed the workbook itself; when the check-in is declined
+            ' or fails, the close goes ahead. The flag is cleared after it, so later closes check in.
             If ArrCheckOutDocument.Item(Wb.FullName) Is Nothing = False Then
                 If blnCheckinClose = False Then
                     blnCheckinClose = True
-                    CheckInFile(blnCheckinClose)
-                    Cancel = True
+                    Cancel = CheckInFile(blnCheckinClose)
+                    blnCheckinClose = False
                 End If
             End If
 
@@ -495,8 +497,8 @@ Public NotInheritable Class ThisAddIn
                 Globals.Ribbons.RibbonCtrl.btnUndochkout.Enabled = False
                 Globals.Ribbons.RibbonCtrl.btnSaveasNew.Enabled = False
             Else
-                RemoveHashTableData(ArrCheckOutDocument, Globals.ThisAddIn.Application.ActiveWorkbook.FullName)
-                RemoveHashTableData(ArrOpenDocument, Globals.ThisAddIn.Application.ActiveWorkbook.FullName)
+                RemoveHashTableData(ArrCheckOutDocument, strFileName)
+                RemoveHashTableData(ArrOpenDocument, strFileName)
             End If
 
         Catch ex As Exception
