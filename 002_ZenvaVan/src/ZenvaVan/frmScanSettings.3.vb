@@ -293,25 +293,25 @@ Partial Public Class frmScanSettings
             sValues.Add(drscansetting("Locked"))
             sValues.Add(drscansetting("Owner"))
 
-            ' The shared table is changed before the stored procedure runs. If the call throws,
-            ' the table keeps the change, and Disable_All and the button updates below are
-            ' skipped.
+            ' The stored procedure runs before the shared table and scanid are changed. If the
+            ' call throws, both keep their old values, Disable_All and the button updates below
+            ' are skipped, and the error goes on to the Save button.
             If scanid = "-1" Then
+                objDB.storeProcedureNonQuery("ADDSCANSETTING", sColumns, sValues)
                 scanid = CStr(drscansetting("Scan_Setting_ID"))
                 dtscanSetting.Rows.Add(drscansetting)
-                objDB.storeProcedureNonQuery("ADDSCANSETTING", sColumns, sValues)
                 ' Switches back from the name text box to the lookup, now pointing at the new id.
                 lkpscansettings.Visible = True
                 lkpscansettings.EditValue = scanid
                 txtScanSetting.Visible = False
             Else
+                objDB.storeProcedureNonQuery("UPDATESCANSETTING", sColumns, sValues)
                 ' The row is replaced rather than edited: the old row, found by the key in column
                 ' 0, is removed before the new one is added, so the key is never held by two rows.
                 dtscanSetting.Rows.Remove(dtscanSetting.Rows.Find(drscansetting(0)))
 
                 dtscanSetting.AcceptChanges()
                 dtscanSetting.Rows.Add(drscansetting)
-                objDB.storeProcedureNonQuery("UPDATESCANSETTING", sColumns, sValues)
                 drLkpup = dtscanSetting.Rows.Find(drscansetting(0))
             End If
             ' Clears the naming controls to match the "-1" just saved, so that old values are not
@@ -346,6 +346,7 @@ Partial Public Class frmScanSettings
             If show_error = True Then
                 MsgBox(ex.ToString())
             End If
+            Throw
         End Try
     End Sub
     Private Sub addBrcdItems()

@@ -193,8 +193,8 @@ Partial Public Class frmgdpict_scanner
                     clstrft.Add(rwsetting(20))
                     clstrft.Add(rwsetting(21))
                     clstrft.Add(rwsetting(22))
-                    dsScan_Setting.Tables(0).Rows.Add(rwsetting)
                     objDB.storeProcedureNonQuery("ADDSCANSETTING", clstrval, clstrft)
+                    dsScan_Setting.Tables(0).Rows.Add(rwsetting)
                 Else
                     clstrft.Add(rwsetting(0))
                     clstrft.Add(rwsetting(1))
@@ -219,12 +219,12 @@ Partial Public Class frmgdpict_scanner
                     clstrft.Add(rwsetting(20))
                     clstrft.Add(rwsetting(21))
                     clstrft.Add(rwsetting(22))
+                    objDB.storeProcedureNonQuery("UPDATESCANSETTING", clstrval, clstrft)
                     ' Removing the old row before adding its replacement keeps the primary key
                     ' unique, so Rows.Add does not throw for a duplicate of rwsetting(0).
                     dsScan_Setting.Tables(0).Rows.Remove(dsScan_Setting.Tables(0).Rows.Find(rwsetting(0)))
                     dsScan_Setting.Tables(0).AcceptChanges()
                     dsScan_Setting.Tables(0).Rows.Add(rwsetting)
-                    objDB.storeProcedureNonQuery("UPDATESCANSETTING", clstrval, clstrft)
                 End If
                 dsScan_Setting.Tables(0).AcceptChanges()
                 If ScanSetting = "-1" Then
