@@ -53,6 +53,24 @@ Public Class AppFormsTests
         End Using
     End Sub
 
+    ' Quick e-mail: Delete pressed while typing in the To box (the form sees the key first) leaves
+    ' the attachments listed; pressed in the attachment list, it drops the focused one.
+    <Fact>
+    Public Sub DeleteInTheToBoxKeepsTheAttachments()
+        AppDocumentsTests.Start()
+        Using f As New ZenvaVan.frmQuickEmail(New ArrayList From {"C:\a.txt", "C:\b.txt"})
+            f.Show()
+            f.txtTo.Focus()
+            Application.DoEvents()
+            AppDocumentsTests.Handler(f, "frmQuickEmail_KeyDown", New KeyEventArgs(Keys.Delete))
+            Assert.Equal(2, f.GridView1.RowCount)
+            f.GridControl1.Focus()
+            Application.DoEvents()
+            AppDocumentsTests.Handler(f, "frmQuickEmail_KeyDown", New KeyEventArgs(Keys.Delete))
+            Assert.Equal(1, f.GridView1.RowCount)
+        End Using
+    End Sub
+
     ' 014 setup (VeldaLix S): "<b>Repository Location:</b>" is drawn as its words in bold, without
     ' the tags: its ink ends past the plain words' width and within the bold words' width.
     <Fact>

@@ -269,7 +269,7 @@ Public Class frmQuickEmail
                 ' KeyPreview lets the form see Delete first. The key only removes a row when the
                 ' grid holds focus. Because the grid is bound to dt, the file is dropped from the
                 ' send.
-                If GridView1.IsFocusedView AndAlso GridView1.SelectedRowsCount > 0 Then
+                If GridControl1.ContainsFocus AndAlso GridView1.SelectedRowsCount > 0 Then
                     GridView1.DeleteRow(GridView1.FocusedRowHandle)
                     SetFormHeight()
                 End If
