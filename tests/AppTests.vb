@@ -123,6 +123,23 @@ Public Class AppTests
         Assert.Matches("^UR\d{4}$", GetMaxNo("", "", "UR", 6))
     End Sub
 
+    ' The rule wizard's next rule id (getMaxRule) on a lost connection: the error goes back to the
+    ' wizard's save, which rolls back, rather than the query being tried again for ever.
+    <Fact>
+    Public Sub NextRuleIdOnALostConnectionFails()
+        If objDB Is Nothing Then Assert.True(ServerLogin(False, False))
+        Dim saved As clsDBOperation = objDB
+        Dim lost As New clsDBOperation(connectionString)
+        lost.closeConnection()
+        objDB = lost
+        Try
+            Dim t As Threading.Tasks.Task(Of Integer) = Threading.Tasks.Task.Run(Function() getMaxRule())
+            Assert.ThrowsAny(Of Exception)(Sub() t.Wait(10000))
+        Finally
+            objDB = saved
+        End Try
+    End Sub
+
     ' The Firebird password prompt (frmDBpwd) checks the database of the Firebird folder with the
     ' password typed, so a server whose SYSDBA password is not the default one lets its own in.
     <Fact>

@@ -364,7 +364,6 @@ CreatePicture:
     End Function
     Public Function getMaxRule() As Integer
 
-tryagain:
         Try
             Dim r As Integer = objDB.cmdExecuteScalar("select  max(ruleid)  from rulemaster", False)
 
@@ -372,8 +371,8 @@ tryagain:
             getMaxRule = IIf(r = -1, 1, r + 1)
         Catch ex As Exception
 
-            ' Retries without limit until the query succeeds.
-            GoTo tryagain
+            ' The error goes to the caller: the rule wizard's save rolls back and stays open.
+            Throw
         End Try
     End Function
     Public Sub NewCabinetFolder(ByVal blnIsFolder As Boolean, ByVal strpath As String, Optional ByVal blnTop As Boolean = False) Handles objOpenvault.NewCabinetFolder

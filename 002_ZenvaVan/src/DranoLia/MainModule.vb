@@ -425,8 +425,9 @@ Partial Module MainModule
 
     ''' <summary>
     ''' The block runs only while FirstRun compares equal to True. It is later rewritten as the
-    ''' string "False", which no longer matches, so the block runs once. If an installer fails
-    ''' first, FirstRun stays set and the whole block runs again on the next start.
+    ''' string "False", which no longer matches, so the block runs once. If the database upgrade
+    ''' or an installer fails first, FirstRun stays set and the whole block runs again on the next
+    ''' start.
     ''' </summary>
     Public Sub FirtRunCode()
         Dim proc As Diagnostics.Process
@@ -455,8 +456,8 @@ Partial Module MainModule
                     If objDB.blnConOpen Then
                         ' Only 3.0 and 3.1 are upgraded, and any other version is left alone. A
                         ' 3.0 database has its procedures dropped and recreated. A 3.1 database
-                        ' needs only the XML change. An empty result makes Trim throw, and that is
-                        ' swallowed by the empty Catch.
+                        ' needs only the XML change. An empty result comes back as -1 and is left
+                        ' alone.
                         Val = CType(objDB.cmdExecuteScalar("Select dbversion from setting where sr_no=1", False), String)
                         If Val.Trim = "3.0" Then
                             DeleteProcedure()
@@ -466,8 +467,8 @@ Partial Module MainModule
                             EditXmlFile()
                             ' Reached only if every step above succeeded, because DeleteProcedure
                             ' and the create routines rethrow. After a failure the version keeps
-                            ' its old value. FirstRun is still cleared below, so the upgrade does
-                            ' not run again.
+                            ' its old value and the Catch below leaves FirstRun set, so the
+                            ' upgrade runs again at the next start.
                             objDB.cmdExecuteNonQuery("Update setting set Dbversion=3.5 where sr_no = 1", Nothing, Nothing)
                             objDB.closeConnection()
                             objDB.Dispose()
@@ -479,6 +480,8 @@ Partial Module MainModule
                         End If
                     End If
                 Catch ex As Exception
+                    WriteLog(ex.ToString)
+                    Exit Sub
                 End Try
                 ' The three installers run one after another, each waited on before the next
                 ' starts. Their exit codes are not read. FirstRun is cleared only if all three
