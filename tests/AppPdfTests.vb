@@ -706,4 +706,55 @@ Public Class AppPdfTests
             If folderId IsNot Nothing Then RemoveTryData(folderId)
         End Try
     End Sub
+
+    ' Print of a TIFF whose pages differ in shape (black, 200 x 100 and 100 x 200 pixels): each
+    ' printed page keeps its own page's shape, so the second is drawn taller than wide.
+    <Fact>
+    Public Sub PrintedTiffPagesKeepTheirOwnShape()
+        AppDocumentsTests.Start()
+        Dim file As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "shapes" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".tif")
+        Try
+            EZTwain.BeginMultipageFile(file)
+            For Each sz As Size In {New Size(200, 100), New Size(100, 200)}
+                Using b As New Bitmap(sz.Width, sz.Height)
+                    Using g As Graphics = Graphics.FromImage(b)
+                        g.Clear(Color.Black)
+                    End Using
+                    b.Save(file & ".png", Imaging.ImageFormat.Png)
+                End Using
+                Dim h As IntPtr = EZTwain.DIB_LoadFromFilename(file & ".png")
+                EZTwain.DibWritePage(h)
+                EZTwain.DIB_Free(h)
+            Next
+            EZTwain.EndMultipageFile()
+            Using prev As New frmPreviewPdf(file, 0, True)
+                prev.Show()
+                Application.DoEvents()
+                AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(prev, "tbtnprint_ItemClick"), DialogResult.Cancel)
+                Dim pc As New Printing.PreviewPrintController
+                Using doc As Printing.PrintDocument = prev.PrintingSystem1.CreatePrintDocument()
+                    doc.PrintController = pc
+                    doc.Print()
+                End Using
+                Dim pages() As Printing.PreviewPageInfo = pc.GetPreviewPageInfo()
+                Assert.Equal(2, pages.Length)
+                ' The ink of the second page: its black picture's bounds.
+                Using pg As New Bitmap(pages(1).Image)
+                    Dim ink As New List(Of Point)
+                    For x As Integer = 0 To pg.Width - 1 Step 2
+                        For y As Integer = 0 To pg.Height - 1 Step 2
+                            If pg.GetPixel(x, y).GetBrightness() < 0.2 AndAlso pg.GetPixel(x, y).A > 0 Then ink.Add(New Point(x, y))
+                        Next
+                    Next
+                    Assert.NotEmpty(ink)
+                    Assert.True(ink.Max(Function(p) p.Y) - ink.Min(Function(p) p.Y) > ink.Max(Function(p) p.X) - ink.Min(Function(p) p.X))
+                End Using
+                prev.PrintingSystem1.PreviewFormEx.Close()
+                prev.Close()
+            End Using
+        Finally
+            System.IO.File.Delete(file)
+            System.IO.File.Delete(file & ".png")
+        End Try
+    End Sub
 End Class

@@ -151,8 +151,9 @@ Partial Public Class frmPreviewPdf
                 For i As Integer = iStartPg To ied
                     ibrick = New ImageBrick()
                     ibrick.Image = images(i)
-                    ibrick.Rect = rectSource
-                    Dim rectDest As New RectangleF(New PointF(0, 0), New SizeF(orgwd, orght))
+                    ' images(i) has just set w and h to this page's own size.
+                    ibrick.Rect = New RectangleF(New PointF(0, 0), New SizeF(w, h))
+                    Dim rectDest As New RectangleF(New PointF(0, 0), New SizeF(w, h))
                     Dim picWidth As Single = rectDest.Width
                     Dim picHeight As Single = rectDest.Height
                     ibrick.BorderColor = Color.Empty
