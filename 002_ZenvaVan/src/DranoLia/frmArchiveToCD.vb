@@ -271,7 +271,6 @@ Public Class frmArchiveToCD
                         Else
                             intBefore = Val(cmbSpeed.Properties.Items(I - 1))
                             intAfter = Val(cmbSpeed.Properties.Items(I))
-                            intTmpCDSpeed = Val(IIf(MCDBurner.DiscIs < 5, strCDWriteSpeed, strDVDWriteSpeed))
                             If (intAfter - intTmpCDSpeed) < (intTmpCDSpeed - intBefore) Then
                                 cmbSpeed.SelectedIndex = I
                             Else
