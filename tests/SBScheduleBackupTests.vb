@@ -64,4 +64,13 @@ Public Class SBScheduleBackupTests
             Directory.Delete(root, True)
         End Try
     End Sub
+
+    ' The backup alert is queued in the server's database. One that cannot be queued (here no
+    ' database is named) is logged and leaves the run to go on: the run's catch would otherwise
+    ' take a finished backup for a failed one and delete it.
+    <Fact>
+    Public Sub AnAlertThatCannotBeQueuedDoesNotFailTheRun()
+        Dim alert As Reflection.MethodInfo = GetType(SBScheduleBackup.main_module).GetMethod("SendEmailAlert4Backup", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        Assert.Null(Record.Exception(Sub() alert.Invoke(Nothing, New Object() {True})))
+    End Sub
 End Class

@@ -109,6 +109,20 @@ Public Class VeldaLixTests
         End Using
     End Sub
 
+    ' Database settings, Change (frmDBChange), Check Connection...: the check logs in as 'sa' with
+    ' the password typed in the 'sa' password field, not as the Windows user.
+    <Fact>
+    Public Sub TheDatabaseCheckLogsInAsSaWithTheTypedPassword()
+        Using frm As New frmDBChange()
+            frm.txtInstanceName.Text = "localhost,1"
+            frm.txtpwd.Text = "wrongpass"
+            frm.hlSAValidate.ShowBrowser()
+            Dim used As New Data.SqlClient.SqlConnectionStringBuilder(Module_AdvSetting.connectionString)
+            Assert.False(used.IntegratedSecurity)
+            Assert.Equal(New String() {"sa", "wrongpass"}, New String() {used.UserID, used.Password})
+        End Using
+    End Sub
+
     ' Licence: with no activation the trial of this machine counts as over, and keys that break
     ' the key rules are refused.
     <Fact>

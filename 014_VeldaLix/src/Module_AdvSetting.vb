@@ -1048,7 +1048,7 @@ Module Module_AdvSetting
                     If docsFileServer.Status = ServiceControllerStatus.Stopped Then
                         docsFileServer.Start()
 
-                        docsFileServer.WaitForStatus(ServiceControllerStatus.Running)
+                        docsFileServer.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
                 Case Service.Misc_Service
                 Case Service.OCRService
@@ -1058,7 +1058,7 @@ Module Module_AdvSetting
                         If docsOCR.Status = ServiceControllerStatus.Stopped Then
                             docsOCR.Start()
 
-                            docsOCR.WaitForStatus(ServiceControllerStatus.Running)
+                            docsOCR.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
                     End If
 
@@ -1067,7 +1067,7 @@ Module Module_AdvSetting
                         docsSQL.Refresh()
                         If docsSQL.Status = ServiceControllerStatus.Stopped Then
                             docsSQL.Start()
-                            docsSQL.WaitForStatus(ServiceControllerStatus.Running)
+                            docsSQL.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
                         connectionString = "Data Source=" & sqlInstanceName & ";Initial Catalog=" & dbName & ";Integrated Security=True"
 
@@ -1083,7 +1083,7 @@ Module Module_AdvSetting
                         docsSQL.Refresh()
                         If docsSQL.Status = ServiceControllerStatus.Stopped Then
                             docsSQL.Start()
-                            docsSQL.WaitForStatus(ServiceControllerStatus.Running)
+                            docsSQL.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
                         connectionString = "Data Source=" & sqlInstanceName & ";Initial Catalog=" & dbName & ";Integrated Security=True"
 
@@ -1098,7 +1098,7 @@ Module Module_AdvSetting
                     If docsFileServer.Status = ServiceControllerStatus.Stopped Then
                         docsFileServer.Start()
 
-                        docsFileServer.WaitForStatus(ServiceControllerStatus.Running)
+                        docsFileServer.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
 
                     If Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).GetValue("OCRService") = True Then
@@ -1106,7 +1106,7 @@ Module Module_AdvSetting
                         If docsOCR.Status = ServiceControllerStatus.Stopped Then
                             docsOCR.Start()
 
-                            docsOCR.WaitForStatus(ServiceControllerStatus.Running)
+                            docsOCR.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     End If
@@ -1162,7 +1162,7 @@ Module Module_AdvSetting
                     docsFileServer.Refresh()
                     If docsFileServer.Status = ServiceControllerStatus.Running Then
                         docsFileServer.Stop()
-                        docsFileServer.WaitForStatus(ServiceControllerStatus.Stopped)
+                        docsFileServer.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                     End If
 
                 Case Service.Misc_Service
@@ -1173,7 +1173,7 @@ Module Module_AdvSetting
                         docsOCR.Refresh()
                         If docsOCR.Status = ServiceControllerStatus.Running Then
                             docsOCR.Stop()
-                            docsOCR.WaitForStatus(ServiceControllerStatus.Stopped)
+                            docsOCR.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                         End If
                     End If
 
@@ -1184,7 +1184,7 @@ Module Module_AdvSetting
                         docsSQL.Refresh()
                         If docsSQL.Status = ServiceControllerStatus.Running Then
                             docsSQL.Stop()
-                            docsSQL.WaitForStatus(ServiceControllerStatus.Stopped)
+                            docsSQL.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                         End If
                     End If
 
@@ -1196,7 +1196,7 @@ Module Module_AdvSetting
                     docsFileServer.Refresh()
                     If docsFileServer.Status = ServiceControllerStatus.Running Then
                         docsFileServer.Stop()
-                        docsFileServer.WaitForStatus(ServiceControllerStatus.Stopped)
+                        docsFileServer.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                     End If
                     If blnSQLhandleByUS Then
 
@@ -1206,7 +1206,7 @@ Module Module_AdvSetting
                         docsSQL.Refresh()
                         If docsSQL.Status = ServiceControllerStatus.Running Then
                             docsSQL.Stop()
-                            docsSQL.WaitForStatus(ServiceControllerStatus.Stopped)
+                            docsSQL.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                         End If
                     End If
 
@@ -1217,7 +1217,7 @@ Module Module_AdvSetting
                         docsOCR.Refresh()
                         If docsOCR.Status = ServiceControllerStatus.Running Then
                             docsOCR.Stop()
-                            docsOCR.WaitForStatus(ServiceControllerStatus.Stopped)
+                            docsOCR.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                         End If
                     End If
             End Select

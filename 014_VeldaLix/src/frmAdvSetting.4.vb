@@ -348,9 +348,9 @@ Partial Public Class frmAdvSetting
             docsOCR.Refresh()
             If docsOCR.Status = ServiceControllerStatus.Stopped Then
                 docsOCR.Start()
-                ' WaitForStatus has no timeout here, so this thread waits until the service
-                ' reports Running.
-                docsOCR.WaitForStatus(ServiceControllerStatus.Running)
+                ' The wait ends after a minute: a service that does not reach Running in that
+                ' time (one that failed and went back to Stopped) ends in the Catch below.
+                docsOCR.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString)
@@ -360,10 +360,10 @@ Partial Public Class frmAdvSetting
     Public Sub Stop_OCRService()
         Try
             docsOCR.Refresh()
-            ' Only a Running service is stopped. The wait below has no timeout.
+            ' Only a Running service is stopped. The wait below ends after a minute.
             If docsOCR.Status = ServiceControllerStatus.Running Then
                 docsOCR.Stop()
-                docsOCR.WaitForStatus(ServiceControllerStatus.Stopped)
+                docsOCR.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString)

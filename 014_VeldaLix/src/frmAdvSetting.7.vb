@@ -402,13 +402,10 @@ Partial Public Class frmAdvSetting
     Sub StopIndexService()
         Try
             docsOCR.Refresh()
-            ' Blocks the UI thread, polling every 100 ms, until the service reports Stopped.
+            ' Blocks the UI thread until the service reports Stopped, for a minute at most.
             If docsOCR.Status = ServiceControllerStatus.Running Then
                 docsOCR.Stop()
-                While docsOCR.Status <> ServiceControllerStatus.Stopped
-                    System.Threading.Thread.Sleep(100)
-                    docsOCR.Refresh()
-                End While
+                docsOCR.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString())

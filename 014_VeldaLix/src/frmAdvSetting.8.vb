@@ -73,7 +73,9 @@ Partial Public Class frmAdvSetting
         Dim serviceName As String
         Dim servicePath As String
         Dim serviceDispName As String
-        servicePath = "D:\devuser\Project\Test Application\installService\installService\bin\Release\installService.exe"
+        ' The service program is taken from this program's folder; the path is quoted, as that
+        ' folder may hold spaces.
+        servicePath = """" & Application.StartupPath & "\installService.exe"""
         serviceName = "installService"
         serviceDispName = "Install Service"
         Try

@@ -52,9 +52,10 @@ Public Class frmDBChange
         Dim sqlConPath As SqlConnection
         Try
 
-            ' This test opens master with Windows authentication, so it does not check the 'sa'
-            ' password field.
-            connectionString = "Data Source=" & txtInstanceName.Text & ";Initial Catalog=master;Integrated Security=True"
+            ' This test opens master as 'sa' with the password typed in the 'sa' password field.
+            Dim csb As New SqlConnectionStringBuilder("Data Source=" & txtInstanceName.Text & ";Initial Catalog=master;User ID=sa")
+            csb.Password = txtpwd.Text
+            connectionString = csb.ConnectionString
             sqlConPath = New SqlConnection(connectionString)
 
             Try 'test if you can open the connection
@@ -241,8 +242,8 @@ Public Class frmDBChange
 
             Try
 
-                ' As in hlSAValidate_OpenLink, the test uses Windows authentication. The typed
-                ' password is only passed to the enumerator below.
+                ' The test uses Windows authentication. The typed password is only passed to the
+                ' enumerator below.
                 connectionString = "Data Source=" & txtInstanceName.Text & ";Initial Catalog=master;Integrated Security=True"
                 sqlConPath = New SqlConnection(connectionString)
 

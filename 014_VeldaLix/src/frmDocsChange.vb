@@ -822,7 +822,7 @@ Public Class frmDocsChange
             docsSQL.Refresh()
             If docsSQL.Status = ServiceControllerStatus.Running Then
                 docsSQL.Stop()
-                docsSQL.WaitForStatus(ServiceControllerStatus.Stopped)
+                docsSQL.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
             Dim ObjPath As String = String.Format("Win32_Service.Name='{0}'", "MSSQL$ZENVAVAN")
             blnRepositoryLocation = CType(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation_Local"), Boolean)
@@ -837,7 +837,7 @@ Public Class frmDocsChange
                     docsSQL.Refresh()
                     If docsSQL.Status = ServiceControllerStatus.Stopped Then
                         docsSQL.Start()
-                        docsSQL.WaitForStatus(ServiceControllerStatus.Running)
+                        docsSQL.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
 
                 Catch ex As Exception
@@ -867,7 +867,7 @@ Public Class frmDocsChange
                         docsSQL.Refresh()
                         If docsSQL.Status = ServiceControllerStatus.Stopped Then
                             docsSQL.Start()
-                            docsSQL.WaitForStatus(ServiceControllerStatus.Running)
+                            docsSQL.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     Catch ex As Exception
@@ -892,7 +892,7 @@ Public Class frmDocsChange
                         docsSQL.Refresh()
                         If docsSQL.Status = ServiceControllerStatus.Stopped Then
                             docsSQL.Start()
-                            docsSQL.WaitForStatus(ServiceControllerStatus.Running)
+                            docsSQL.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     Catch ex As Exception
@@ -935,7 +935,7 @@ Public Class frmDocsChange
             docsFileServer.Refresh()
             If docsFileServer.Status = ServiceControllerStatus.Running Then
                 docsFileServer.Stop()
-                docsFileServer.WaitForStatus(ServiceControllerStatus.Stopped)
+                docsFileServer.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
             Dim ObjPath As String = String.Format("Win32_Service.Name='{0}'", "DranoLiaileServer")
             blnRepositoryLocation = CType(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation_Local"), Boolean)
@@ -950,7 +950,7 @@ Public Class frmDocsChange
                     docsFileServer.Refresh()
                     If docsFileServer.Status = ServiceControllerStatus.Stopped Then
                         docsFileServer.Start()
-                        docsFileServer.WaitForStatus(ServiceControllerStatus.Running)
+                        docsFileServer.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
 
                 Catch ex As Exception
@@ -972,7 +972,7 @@ Public Class frmDocsChange
                         docsFileServer.Refresh()
                         If docsFileServer.Status = ServiceControllerStatus.Stopped Then
                             docsFileServer.Start()
-                            docsFileServer.WaitForStatus(ServiceControllerStatus.Running)
+                            docsFileServer.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     Catch ex As Exception
@@ -992,7 +992,7 @@ Public Class frmDocsChange
                         docsFileServer.Refresh()
                         If docsFileServer.Status = ServiceControllerStatus.Stopped Then
                             docsFileServer.Start()
-                            docsFileServer.WaitForStatus(ServiceControllerStatus.Running)
+                            docsFileServer.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     Catch ex As Exception
@@ -1030,7 +1030,7 @@ Public Class frmDocsChange
             docsOCRSB.Refresh()
             If docsOCRSB.Status = ServiceControllerStatus.Running Then
                 docsOCRSB.Stop()
-                docsOCRSB.WaitForStatus(ServiceControllerStatus.Stopped)
+                docsOCRSB.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
             Dim ObjPath As String = String.Format("Win32_Service.Name='{0}'", "MelranexOCRPro")
             blnRepositoryLocation = CType(Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("DocsLocation_Local"), Boolean)
@@ -1045,7 +1045,7 @@ Public Class frmDocsChange
                     docsOCRSB.Refresh()
                     If docsOCRSB.Status = ServiceControllerStatus.Stopped Then
                         docsOCRSB.Start()
-                        docsOCRSB.WaitForStatus(ServiceControllerStatus.Running)
+                        docsOCRSB.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
 
                 Catch ex As Exception
@@ -1067,7 +1067,7 @@ Public Class frmDocsChange
                         docsOCRSB.Refresh()
                         If docsOCRSB.Status = ServiceControllerStatus.Stopped Then
                             docsOCRSB.Start()
-                            docsOCRSB.WaitForStatus(ServiceControllerStatus.Running)
+                            docsOCRSB.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     Catch ex As Exception
@@ -1087,7 +1087,7 @@ Public Class frmDocsChange
                         docsOCRSB.Refresh()
                         If docsOCRSB.Status = ServiceControllerStatus.Stopped Then
                             docsOCRSB.Start()
-                            docsOCRSB.WaitForStatus(ServiceControllerStatus.Running)
+                            docsOCRSB.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                         End If
 
                     Catch ex As Exception

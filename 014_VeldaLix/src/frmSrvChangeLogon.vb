@@ -149,15 +149,15 @@ Public Class frmSrvChangeLogon
                     docsOCRSB.Refresh()
                     If docsOCRSB.Status = ServiceProcess.ServiceControllerStatus.Running Then
                         docsOCRSB.Stop()
-                        ' There is no timeout, so the dialog blocks until the service has stopped.
-                        docsOCRSB.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+                        ' The dialog waits up to a minute for the service to stop.
+                        docsOCRSB.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                     End If
                 End If
             ElseIf strSerName = "DranoLiaileServer" Then
                 docsFileServer.Refresh()
                 If docsFileServer.Status = ServiceProcess.ServiceControllerStatus.Running Then
                     docsFileServer.Stop()
-                    docsFileServer.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+                    docsFileServer.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                 End If
 
                 Try
@@ -174,7 +174,7 @@ Public Class frmSrvChangeLogon
                 docsSQL.Refresh()
                 If docsSQL.Status = ServiceProcess.ServiceControllerStatus.Running Then
                     docsSQL.Stop()
-                    docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+                    docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
                 End If
 
                 Try
@@ -252,14 +252,14 @@ Public Class frmSrvChangeLogon
                     ' before the change.
                     If docsOCRSB.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                         docsOCRSB.Start()
-                        docsOCRSB.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                        docsOCRSB.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
                 ElseIf strSerName = "DranoLiaileServer" Then
                     docsFileServer.Refresh()
 
                     If docsFileServer.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                         docsFileServer.Start()
-                        docsFileServer.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                        docsFileServer.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
 
                     Try
@@ -273,7 +273,7 @@ Public Class frmSrvChangeLogon
 
                     If docsSQL.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                         docsSQL.Start()
-                        docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                        docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                     End If
 
                     Try

@@ -277,7 +277,7 @@ Public Class setupStatus
 
             If docsSQL.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 docsSQL.Start()
-                docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString())
@@ -921,7 +921,7 @@ Public Class setupStatus
             docsSQL.Refresh()
             If docsSQL.Status = ServiceProcess.ServiceControllerStatus.Running Then
                 docsSQL.Stop()
-                docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+                docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
             'Making sure that the service login is in system.
             Dim secedit3 As String = String.Format("Win32_Service.Name='{0}'", "MSSQL$ZENVAVAN")
@@ -931,7 +931,7 @@ Public Class setupStatus
             docsSQL.Refresh()
             If docsSQL.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 docsSQL.Start()
-                docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                docsSQL.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
             End If
             docsSQL.Dispose()
             Return True

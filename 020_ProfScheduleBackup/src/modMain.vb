@@ -509,17 +509,14 @@ Module modMain
     End Function
 
     ''' <summary>
-    ''' This polls every 100 ms with no time limit until the service reports Stopped.
+    ''' This waits for the service to report Stopped, for a minute at most.
     ''' </summary>
     Private Sub stop_indexing()
         Try
             docsIndexer.Refresh()
             If docsIndexer.Status = ServiceControllerStatus.Running Then
                 docsIndexer.Stop()
-                While docsIndexer.Status <> ServiceControllerStatus.Stopped
-                    Threading.Thread.Sleep(100)
-                    docsIndexer.Refresh()
-                End While
+                docsIndexer.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)
@@ -537,10 +534,7 @@ Module modMain
             docsIndexer.Refresh()
             If docsIndexer.Status = ServiceControllerStatus.Stopped Then
                 docsIndexer.Start()
-                While docsIndexer.Status <> ServiceControllerStatus.Running
-                    Threading.Thread.Sleep(100)
-                    docsIndexer.Refresh()
-                End While
+                docsIndexer.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)

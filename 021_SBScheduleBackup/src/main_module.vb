@@ -354,10 +354,12 @@ Module main_module
                 End If
             End If
         Catch ex As Exception
+            ' A mail that cannot be queued is only logged: the backup it reports on stands as
+            ' it is, and the caller does not take this error for a failed backup.
+            WriteLogServer(ex.ToString)
             If blnShowError = True Then
                 MessageBox.Show(ex.ToString)
             End If
-            Throw ex
         Finally
 
             sdbop.closeConnection()
@@ -559,26 +561,20 @@ Module main_module
 
 #Region "Stop Start Indexing Servcie"
     ''' <summary>
-    ''' The guard service is stopped before the indexer and started after it; each wait polls every
-    ''' 100 ms with no time limit.
+    ''' The guard service is stopped before the indexer and started after it; each wait lasts a
+    ''' minute at most.
     ''' </summary>
     Private Sub stop_indexing()
         Try
             docsGuard.Refresh()
             If docsGuard.Status = ServiceProcess.ServiceControllerStatus.Running Then
                 docsGuard.Stop()
-                While Not docsGuard.Status = ServiceProcess.ServiceControllerStatus.Stopped
-                    Threading.Thread.Sleep(100)
-                    docsGuard.Refresh()
-                End While
+                docsGuard.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
             docsIndexer.Refresh()
             If docsIndexer.Status = ServiceProcess.ServiceControllerStatus.Running Then
                 docsIndexer.Stop()
-                While Not docsIndexer.Status = ServiceProcess.ServiceControllerStatus.Stopped
-                    Threading.Thread.Sleep(100)
-                    docsIndexer.Refresh()
-                End While
+                docsIndexer.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString)
@@ -592,19 +588,13 @@ Module main_module
             docsIndexer.Refresh()
             If docsIndexer.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 docsIndexer.Start()
-                While Not docsIndexer.Status = ServiceProcess.ServiceControllerStatus.Running
-                    Threading.Thread.Sleep(100)
-                    docsIndexer.Refresh()
-                End While
+                docsIndexer.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
             End If
             docsGuard.Refresh()
 
             If docsGuard.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 docsGuard.Start()
-                While Not docsGuard.Status = ServiceProcess.ServiceControllerStatus.Running
-                    Threading.Thread.Sleep(100)
-                    docsGuard.Refresh()
-                End While
+                docsGuard.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
             End If
         Catch ex As Exception
             WriteLogServer(ex.ToString)
