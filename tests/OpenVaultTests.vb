@@ -261,6 +261,36 @@ Public Class OpenVaultTests
         End Try
     End Sub
 
+    ' The Relation picker: OK at the root with nothing chosen keeps it open, and a folder chosen
+    ' after it is the only path handed back.
+    <Fact>
+    Public Sub RelationOkAtTheRootLeavesNoPathForTheLaterChoice()
+        Dim db As clsDBOperation = OpenDb()
+        Dim cabinetFolder As String = CStr(db.cmdExecuteScalar("select folderid from drawer where drawername = 'Accounts Payable'"))
+        Dim fid As String = "FD9" & New Random().Next(1000000, 9999999).ToString()
+        Dim lastVault As Object = Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro").GetValue("OpenVault")
+        db.storeProcedureNonQuery("NEWFOLDER", New ArrayList From {"PRF", "SEC", "INTID", "UID", "FID", "FHEAD", "FNAME", "FDELFLG", "FDESC"},
+                                  New ArrayList From {2, 2, 1, "UR0001", fid, cabinetFolder, "Minutes " & fid, "N", "made for the try"})
+        Try
+            Dim frm = ShowPicker(Sub(f)
+                                     Dim lv As ListView = Find(Of ListView)(f, "lvdrfl")
+                                     lv.SelectedItems.Clear()
+                                     Raise(Find(Of Control)(f, "btnOk"), "OnClick")
+                                     Choose(lv, "Accounts Payable")
+                                     Raise(lv, "OnDoubleClick")
+                                     Choose(lv, "Minutes " & fid)
+                                     Raise(Find(Of Control)(f, "btnOk"), "OnClick")
+                                 End Sub, "RELATION")
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+            Assert.Equal({"Melranex\Accounts Payable\Minutes " & fid}, frm.arrNamePath.Cast(Of String)())
+        Finally
+            db.cmdExecuteNonQuery("delete from foldersetting where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.cmdExecuteNonQuery("delete from folderstructure where folderid = @FID", New ArrayList From {"FID"}, New ArrayList From {fid})
+            db.closeConnection()
+            If lastVault IsNot Nothing Then Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPro", True).SetValue("OpenVault", lastVault)
+        End Try
+    End Sub
+
     ' OK at the root with nothing chosen is no choice: the picker stays open and hands back no path.
     <Fact>
     Public Sub OkAtTheRootWithoutAChoiceReturnsNothing()

@@ -109,6 +109,34 @@ Public Class TORRIVELExcel07Tests
         End Try
     End Sub
 
+    ' Two checked-out workbooks are open and the user closes the one that is not active, as
+    ' Excel does for each open workbook on exit: that workbook is checked in and closed, and the
+    ' active one stays open.
+    <Fact>
+    Public Sub ClosingAnInactiveWorkbookChecksThatOneIn()
+        Dim addIn As TORRIVELExcel07.ThisAddIn = Loaded()
+        Dim ribbon As New TORRIVELExcel07.RibbonCtrl()
+        ribbon.OnLoad()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "TORRIVELExcel07Tests")
+        Dim closing As String = IO.Path.Combine(dir, "Quote.xlsx"), active As String = IO.Path.Combine(dir, "Order.xlsx")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(closing, "quote") : IO.File.WriteAllText(active, "order")
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & closing & "|DV000010|0||NEW")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & active & "|DV000011|0||NEW")
+            AppIpcTests.Acting(Sub() App.Workbooks.Cast(Of Excel.Workbook)().First(Function(d) d.FullName = closing).Close(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_EXCEL", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal(active, App.ActiveWorkbook.FullName)
+            AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
     ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
     ' box comes up.
     <Fact>

@@ -107,6 +107,34 @@ Public Class TORRIVELWord07Tests
         End Try
     End Sub
 
+    ' Two checked-out documents are open and the user closes the one that is not active, as
+    ' Word does for each open document on exit: that document is checked in and closed, and the
+    ' active one stays open.
+    <Fact>
+    Public Sub ClosingAnInactiveDocumentChecksThatOneIn()
+        Dim addIn As TORRIVELWord07.ThisAddIn = Loaded()
+        Dim ribbon As New TORRIVELWord07.RibbonCtrl()
+        ribbon.OnLoad()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "TORRIVELWord07Tests")
+        Dim closing As String = IO.Path.Combine(dir, "Quote.docx"), active As String = IO.Path.Combine(dir, "Order.docx")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(closing, "quote") : IO.File.WriteAllText(active, "order")
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & closing & "|DV000010|0||NEW")
+            WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & active & "|DV000011|0||NEW")
+            AppIpcTests.Acting(Sub() App.Documents.Cast(Of Word.Document)().First(Function(d) d.FullName = closing).Close(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_WORD", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal(active, App.ActiveDocument.FullName)
+            AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
     ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
     ' box comes up.
     <Fact>

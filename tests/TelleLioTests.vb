@@ -21,6 +21,27 @@ Public Class TelleLioTests
         Assert.Equal({"a.pdf", "b.txt"}, draft.Attachments.Cast(Of Outlook.Attachment)().Select(Function(a) a.FileName).ToArray())
     End Sub
 
+    ' A task is selected in the explorer and the user clicks the toolbar's "Save Task": the task is
+    ' saved as a message file and offered to the client (ADSO). "LIn" is set as the client's login
+    ' sets it.
+    <Fact>
+    Public Sub SavingATaskOffersItToTheClient()
+        Dim addIn As TelleLio.ThisAddIn = Loaded()
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            App.Explorer.Select(New Outlook.TaskItem With {.Subject = "Call supplier"})
+            Dim save As Microsoft.Office.Core.CommandBarControl = App.Explorer.CommandBars("Standard").FindControl(Tag:="DVPRO Save Mail From ToolBar")
+            Assert.Equal("Sa&ve Task", save.Caption)
+            AppIpcTests.Acting(Sub() save.Execute(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?Call supplier.msg<?*.msg?", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
     ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
     ' box comes up.
     <Fact>

@@ -46,11 +46,10 @@ Partial Public Class frmImport
             Return True
         Catch ex As Exception
             If System.IO.File.Exists(path) Then
-                ' In SendKeys syntax "%{F4}" is Alt+F4. It is sent to whichever window is active
-                ' after the file is launched.
-                Process.Start(path)
-                Dim str = "%{F4}"
-                SendKeys.SendWait(str)
+                ' The file is launched and the started program's own main window is asked to
+                ' close; no other window is touched.
+                Dim objProc As Process = Process.Start(path)
+                If objProc IsNot Nothing Then objProc.CloseMainWindow()
                 Application.DoEvents()
             End If
 

@@ -39,6 +39,10 @@ Partial Public Class frmOpenvault
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim blnrights As Boolean = False
         Try
+            ' Each OK starts the returned paths afresh, so nothing added by an earlier attempt
+            ' that left the dialog open is handed to the caller.
+            arrIDPath.Clear()
+            arrNamePath.Clear()
             'If Node Zero then load other topmost drawers and use Docsvaull as a Root Folder
             If strfolid.StartsWith("0") Then
                 strfolid = strfolid.Substring(1).ToString
@@ -141,9 +145,9 @@ Partial Public Class frmOpenvault
                     arrNamePath.Add(strnamepath)
                 Case "TASK"
                     If lvdrfl.SelectedItems.Count > 0 Then
-                        ' Any list item not tagged FL aborts the whole selection, but IDs and
-                        ' names added for earlier items stay in arrIDPath and arrNamePath. Int16
-                        ' limits the loop to 32767 items.
+                        ' Any list item not tagged FL aborts the whole selection; IDs and names
+                        ' added for earlier items are dropped at the next OK. Int16 limits the
+                        ' loop to 32767 items.
                         For j As Int16 = 0 To lvdrfl.SelectedItems.Count - 1
                             If Not lvdrfl.SelectedItems(j).Tag.ToString.StartsWith("FL") Then
                                 XtraMessageBox.Show(Me, Message("A7"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -270,8 +274,7 @@ Partial Public Class frmOpenvault
                 OwnerID = lvdrfl.SelectedItems(0).SubItems(5).Text
             End If
 
-            ' At the root the dialog stays open, but paths added above remain in arrIDPath and
-            ' arrNamePath.
+            ' At the root the dialog stays open; paths added above are dropped at the next OK.
             If strnamepath = "Melranex" Then
                 Exit Sub
             End If

@@ -296,7 +296,7 @@ Public NotInheritable Class ThisAddIn
         End Try
 
     End Function
-    Public Function CheckInFile(Optional ByVal blnClose As Boolean = True) As Boolean
+    Public Function CheckInFile(Optional ByVal blnClose As Boolean = True, Optional ByVal Pres As Microsoft.Office.Interop.PowerPoint.Presentation = Nothing) As Boolean
         Dim strPara As String, strpathToCheckOut As String
         Try
             If check_DV_Before() = False Then Exit Function
@@ -304,19 +304,22 @@ Public NotInheritable Class ThisAddIn
                 MsgBox("Melranex did not find any open file to save.", MsgBoxStyle.Information, strDVTitleClient)
                 Exit Function
             End If
+            ' The close handler passes the presentation being closed, which need not be the active
+            ' one; the ribbon's Check In passes none and the active presentation is checked in.
+            If Pres Is Nothing Then Pres = Application.ActivePresentation
             ' Saving first makes sure the stored copy holds the latest edits. FullName is read
             ' before Close because the document is gone afterwards.
-            Application.ActivePresentation.Save()
+            Pres.Save()
             ' The value stored at PresentationOpen is sent back as the check-in parameter, keyed by
             ' the document's full path.
-            strPara = ArrCheckOutDocument.Item(Application.ActivePresentation.FullName)
-            strpathToCheckOut = Application.ActivePresentation.FullName
+            strPara = ArrCheckOutDocument.Item(Pres.FullName)
+            strpathToCheckOut = Pres.FullName
             ' While this flag is True, the Close below re-enters PresentationBeforeClose without
             ' starting a second check-in. It is cleared once the close returns.
             If blnClose Then
                 blnCheckinClose = blnClose
             End If
-            Application.ActivePresentation.Close()
+            Pres.Close()
             blnCheckinClose = False
             clsSendDVIPC.setAndSendMessage(("ADCI?" & strpathToCheckOut & "?" & strPara & "?SV?" & "ZENVAVAN_TO_POWERPOINT"), "MELRANEX_IDENTITY_PROF")
             Return True
@@ -424,7 +427,7 @@ Public NotInheritable Class ThisAddIn
             If Not ArrCheckOutDocument.Item(Pres.FullName) Is Nothing Then
                 If blnCheckinClose = False Then
                     blnCheckinClose = True
-                    Cancel = CheckInFile(blnCheckinClose)
+                    Cancel = CheckInFile(blnCheckinClose, Pres)
                     blnCheckinClose = False
                 End If
             End If

@@ -330,7 +330,7 @@ Public NotInheritable Class ThisAddIn
     ''' Saves the workbook first so the client receives the current contents. The path and id are
     ''' read before Close, while FullName still names this workbook.
     ''' </summary>
-    Public Function CheckInFile(Optional ByVal blnClose As Boolean = True) As Boolean
+    Public Function CheckInFile(Optional ByVal blnClose As Boolean = True, Optional ByVal Wb As Microsoft.Office.Interop.Excel.Workbook = Nothing) As Boolean
         Try
             If check_DV_Before() = False Then
                 Return False
@@ -339,16 +339,19 @@ Public NotInheritable Class ThisAddIn
                 MsgBox("Docsvault did not find any open file to save.", MsgBoxStyle.Information, strDVTitleClient)
                 Exit Function
             End If
-            Application.ActiveWorkbook.Save()
+            ' The close handler passes the workbook being closed, which need not be the active
+            ' one; the ribbon's Check In passes none and the active workbook is checked in.
+            If Wb Is Nothing Then Wb = Application.ActiveWorkbook
+            Wb.Save()
             Dim strdvid, strdoclpath As String
-            strdvid = ArrCheckOutDocument.Item(Application.ActiveWorkbook.FullName)
-            strdoclpath = Application.ActiveWorkbook.FullName
+            strdvid = ArrCheckOutDocument.Item(Wb.FullName)
+            strdoclpath = Wb.FullName
             ' Close raises WorkbookBeforeClose. With the flag True, that handler neither starts a
             ' second check-in nor cancels this close.
             If blnClose Then
                 blnCheckinClose = blnClose
             End If
-            Application.ActiveWorkbook.Close()
+            Wb.Close()
             ' Reset after Close so the next close of a checked-out workbook by the user runs a
             ' check-in again.
             blnCheckinClose = False
@@ -486,7 +489,7 @@ Public NotInheritable Class ThisAddIn
             If ArrCheckOutDocument.Item(Wb.FullName) Is Nothing = False Then
                 If blnCheckinClose = False Then
                     blnCheckinClose = True
-                    Cancel = CheckInFile(blnCheckinClose)
+                    Cancel = CheckInFile(blnCheckinClose, Wb)
                     blnCheckinClose = False
                 End If
             End If

@@ -479,9 +479,10 @@ Partial Public NotInheritable Class ThisAddIn
             If IO.Directory.Exists(tmpStoreDir) = False Then IO.Directory.CreateDirectory(tmpStoreDir)
             'take the objects in the seelcted Array 
             For DVCount = 0 To SelectedItemArray.Count - 1
-                ' Item properties are read late-bound, so each selected item must expose Subject,
-                ' ReceivedTime and SaveAs. An item lacking one throws and stops the whole save in
-                ' the handler below. Files already written stay in the temporary folder.
+                ' Item properties are read late-bound, so each selected item must expose Subject
+                ' and SaveAs, and ReceivedTime when it has no subject. An item lacking one throws
+                ' and stops the whole save in the handler below. Files already written stay in the
+                ' temporary folder.
                 StrFileName = ModMain.changeString(SelectedItemArray(DVCount).Subject)
                 If (StrFileName Is Nothing) Then
                     StrFileName = ModMain.changeString("No Subject - " & SelectedItemArray(DVCount).ReceivedTime)
@@ -504,7 +505,13 @@ Partial Public NotInheritable Class ThisAddIn
                 If StrFileName.EndsWith(".msg") = False Then StrFileName = StrFileName & ".msg"
                 ItmSelCount = SelectedItemArray(DVCount)
                 ItmSelCount.SaveAs(tmpStoreDir & StrFileName)
-                FileNameAttch = FileNameAttch & SelectedItemArray(DVCount).ReceivedTime & "<"
+                ' Only mail has ReceivedTime; a contact, task, note or appointment gives the time
+                ' it was created.
+                If TypeOf SelectedItemArray(DVCount) Is Outlook.MailItem Then
+                    FileNameAttch = FileNameAttch & SelectedItemArray(DVCount).ReceivedTime & "<"
+                Else
+                    FileNameAttch = FileNameAttch & SelectedItemArray(DVCount).CreationTime & "<"
+                End If
             Next
             StrFileName = ""
             For DVMailcount As Integer = 0 To tmpFileNameList.Count - 1

@@ -202,14 +202,14 @@ namespace Microsoft.Office.Interop.Outlook
         public string EntryID { get; }
         public string Subject { get; set; }
         public string Body { get; set; } = "";
-        public DateTime ReceivedTime { get; set; } = DateTime.Now;
+        public DateTime CreationTime { get; set; } = DateTime.Now;
         public MAPIFolder Parent { get; set; } = new MAPIFolder();
         public bool Saved { get; private set; }
         public void Save() { Saved = true; }
         // Written as a plain text message file: the subject, the date and the body.
         public void SaveAs(string Path, object Type = null)
         {
-            File.WriteAllText(Path, "Subject: " + Subject + "\r\nDate: " + ReceivedTime.ToString("R") + "\r\n\r\n" + Body, Encoding.UTF8);
+            File.WriteAllText(Path, "Subject: " + Subject + "\r\nDate: " + ((this as MailItem)?.ReceivedTime ?? CreationTime).ToString("R") + "\r\n\r\n" + Body, Encoding.UTF8);
         }
         public void Display(object Modal = null) { }
     }
@@ -217,6 +217,7 @@ namespace Microsoft.Office.Interop.Outlook
     public class MailItem : OutlookItem
     {
         public MailItem() { Attachments = new Attachments(this); }
+        public DateTime ReceivedTime { get; set; } = DateTime.Now;
         public Attachments Attachments { get; }
         public string To { get; set; } = "";
         public string SenderName { get; set; } = "";
