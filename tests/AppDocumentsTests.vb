@@ -458,6 +458,34 @@ Public Class AppDocumentsTests
         End Try
     End Sub
 
+    ' A property value cleared in the import's grid (null there): a required one is refused as a
+    ' blank one is, with Cancel and Add still usable; an optional one is stored empty and the
+    ' values after it are stored too.
+    <Fact>
+    Public Sub ImportWithAClearedPropertyValue()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cleared" & Guid.NewGuid().ToString("N"))
+        Dim subject As String = Unique("Cleared subject")
+        Try
+            cab = NewCabinet(Unique("Cleared cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir), Sub(af)
+                                                               af.gvProp.SetRowCellValue(1, "REQUIREDFIELD", 1)
+                                                               af.gvProp.SetRowCellValue(0, "DEFAULTVALUE", DBNull.Value)
+                                                               af.gvProp.SetRowCellValue(1, "DEFAULTVALUE", DBNull.Value)
+                                                               Assert.Single(Answering(Sub() af.cmdImport_Click(Nothing, EventArgs.Empty)))
+                                                               Assert.Equal(0, CInt(Scalar("select count(*) from CONTAINER where FOLDERID = @p0", cab(1))))
+                                                               Assert.True(af.cmdCancel.Enabled AndAlso af.LinkLabel1.Enabled)
+                                                               af.gvProp.SetRowCellValue(1, "DEFAULTVALUE", subject)
+                                                           End Sub)
+            Assert.Equal(subject, CStr(Scalar("select PROPERTYVALUE from FILEPROFILE where FILEID = @p0 and PROPERTYID = 'PR0002'", FileId(cab(1), "one.txt"))))
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            Exec("delete from PROPERTYVALUE where PROPERTYVALUE = @p0", subject)
+            If IO.Directory.Exists(dir) Then IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     ' Runs action while a timer drives the first visible form of type formName with act (the
     ' user's answer to a modal dialog the code opens); message boxes met on the way are answered OK.
     Friend Shared Function Driving(formName As String, act As Action(Of Form), action As Action) As Boolean
@@ -853,6 +881,39 @@ Public Class AppDocumentsTests
             For Each id As String In purged
                 Exec("delete from INDEX_DELETE where IDPATH = @p0", id)
             Next
+            For Each d As String In {dir, dir & "out"}
+                If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+            Next
+        End Try
+    End Sub
+
+    ' A file with an earlier version, cut and pasted into another folder: the version moved with
+    ' it keeps the date it was made.
+    <Fact>
+    Public Sub MovedVersionKeepsItsDate()
+        Start()
+        Dim cab() As String = Nothing
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "moveversion" & Guid.NewGuid().ToString("N"))
+        Dim one As String = Nothing
+        Try
+            cab = NewCabinet(Unique("Move cabinet"))
+            ImportInto(TreePath(cab(1)), SourceFiles(dir))
+            one = FileId(cab(1), "one.txt")
+            NewVersion(cab(1), one, dir & "out", "version two", "second")
+            Exec("update FILEVERSION set FILECREATEDATE = '1990-06-01' where FILEID starting with @p0", one)
+            Assert.Empty(NewFolder(cab(1), "Moved"))
+            Dim moved As String = CStr(Scalar("select FOLDERID from FOLDERSTRUCTURE where FOLDERHEADER = @p0 and FOLDERNAME = 'Moved'", cab(1)))
+            OpenFolder(cab(1), one)
+            SelectRows(one)
+            Handler(objMain, "popCutGrid_ItemClick")
+            objMain.trvExplorer.SetFocusedNode(TreeNode(moved))
+            objMain.FillTabPage()
+            blnClickOnGrid = False
+            Answering(Sub() clsFile.FilePaste())
+            Assert.Equal(New Date(1990, 6, 1), CDate(Scalar("select FILECREATEDATE from FILEVERSION where FILEID starting with @p0", FileId(moved, "one.txt"))))
+        Finally
+            If cab IsNot Nothing Then RemoveCabinet(cab(0))
+            If one IsNot Nothing Then Exec("delete from INDEX_DELETE where IDPATH containing @p0", one)
             For Each d As String In {dir, dir & "out"}
                 If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
             Next

@@ -140,6 +140,22 @@ Public Class AppTests
         End Try
     End Sub
 
+    ' The next id of a table (Max_ID, e.g. a new property value's PID) on a lost connection: the
+    ' error goes back to the caller rather than 1, an id already taken, coming back.
+    <Fact>
+    Public Sub NextIdOnALostConnectionFails()
+        If objDB Is Nothing Then Assert.True(ServerLogin(False, False))
+        Dim saved As clsDBOperation = objDB
+        Dim lost As New clsDBOperation(connectionString)
+        lost.closeConnection()
+        objDB = lost
+        Try
+            Assert.ThrowsAny(Of Exception)(Function() Max_ID("PID", "PROPERTYVALUE"))
+        Finally
+            objDB = saved
+        End Try
+    End Sub
+
     ' The Firebird password prompt (frmDBpwd) checks the database of the Firebird folder with the
     ' password typed, so a server whose SYSDBA password is not the default one lets its own in.
     <Fact>

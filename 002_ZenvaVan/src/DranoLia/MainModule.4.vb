@@ -177,9 +177,10 @@ Partial Module MainModule
         Catch ex As Exception
             WriteLog(ex.ToString)
             If Show_Error Then MsgBox(ex.ToString)
+            ' The error goes to the caller, whose insert then does not run with a made-up ID.
+            Throw
         Finally
-            ' A result of -1 means the table is empty, so the first ID is 1. This runs in Finally,
-            ' so an error also yields 1.
+            ' A result of -1 means the table is empty, so the first ID is 1.
             If intMaxUS = -1 Then intMaxUS = 0
             Max_ID = intMaxUS + 1
         End Try

@@ -51,7 +51,7 @@ Partial Public Class clsFile
                     'agar duplicatefile ke liye copy kar rahe hain aur versions ko milana hai
                     If blnCreateVersion Then
                         Dim strSourceFilePath As String = IO.Path.GetDirectoryName(SfilePath) & "\" & FileID & strExtension
-                        strNewFileID = clsVer.Addversion(DestFileID, DestPath & strExtension, CDbl(drVersion.Item("filesize")), GetServerDateTime, True, CStr(drVersion.Item("versionnote")))
+                        strNewFileID = clsVer.Addversion(DestFileID, DestPath & strExtension, CDbl(drVersion.Item("filesize")), drVersion.Item("filecreatedate"), True, CStr(drVersion.Item("versionnote")))
                         AddEvent(DestFileID, AuditEvent.CopySource)
                         Dim strNewVersionPath As String = IO.Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension
                         mySocket.FileMove(strDocsPath & "\" & strSourceFilePath, strDocsPath & "\" & strNewVersionPath)
@@ -71,13 +71,13 @@ Partial Public Class clsFile
                             objDB.cmdExecuteNonQuery("delete from fileversion where substring(fileid from 1 for 10)='" & DestFileID & "'") 'fileversion is not deleted in audittrail, when replace version option is selected.
                             blnTransaction = True
                         End If
-                        strNewFileID = clsVer.Addversion(DestFileID, DestPath & strExtension, CDbl(drVersion.Item("filesize")), GetServerDateTime, True, CStr(drVersion.Item("versionnote")))
+                        strNewFileID = clsVer.Addversion(DestFileID, DestPath & strExtension, CDbl(drVersion.Item("filesize")), drVersion.Item("filecreatedate"), True, CStr(drVersion.Item("versionnote")))
                         AddEvent(DestFileID, AuditEvent.CopySource)
                         arrSource.Add(Path.GetDirectoryName(SfilePath) & "\" & FileID & strExtension & ">" & Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension)
                     End If
                 Else
                     Dim strSourceFilePath As String = IO.Path.GetDirectoryName(SfilePath) & "\" & FileID & strExtension
-                    strNewFileID = clsVer.Addversion(DestFileID, DestPath, CDbl(drVersion.Item("filesize")), GetServerDateTime, True, CStr(drVersion.Item("versionnote")))
+                    strNewFileID = clsVer.Addversion(DestFileID, DestPath, CDbl(drVersion.Item("filesize")), drVersion.Item("filecreatedate"), True, CStr(drVersion.Item("versionnote")))
                     AddEvent(DestFileID, AuditEvent.CopySource)
                     Dim strNewVersionPath As String = IO.Path.GetDirectoryName(DestPath) & "\" & strNewFileID & strExtension
                     mySocket.FileMove(strDocsPath & "\" & strSourceFilePath, strDocsPath & "\" & strNewVersionPath)

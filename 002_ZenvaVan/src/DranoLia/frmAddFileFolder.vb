@@ -381,6 +381,8 @@ Public Class frmAddFileFolder
                 If blnRequiredFieldBlank Then
                     XtraMessageBox.Show(Message("A73"), strDVTitle, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
                     cmdImport.Enabled = True
+                    LinkLabel1.Enabled = True
+                    cmdCancel.Enabled = True
                     ' Exit Sub still runs the Finally block, which resets blnImport and sets
                     ' dsFile to Nothing.
                     Exit Sub
@@ -440,7 +442,7 @@ Public Class frmAddFileFolder
                 ' 3 is DEFAULTVALUE and column 4 is DATATYPE, so changing that query's column
                 ' order breaks every numeric column index in this form. An exception here returns
                 ' the default False, and the import then goes ahead.
-                If (gvProp.GetRowCellValue(intLoop, gvProp.Columns("REQUIREDFIELD")) = 1) And (gvProp.GetRowCellValue(intLoop, gvProp.Columns(3)) = "") Then
+                If (gvProp.GetRowCellValue(intLoop, gvProp.Columns("REQUIREDFIELD")) = 1) And (Convert.ToString(gvProp.GetRowCellValue(intLoop, gvProp.Columns(3))) = "") Then
                     RequiredFldCheck = True
                     Exit Function
                 End If
@@ -626,7 +628,7 @@ Public Class frmAddFileFolder
                     End If
 
                 Else
-                    strPropertyVal = Trim(gvProp.GetRowCellValue(intLoop, gvProp.Columns(3)))
+                    strPropertyVal = Trim(Convert.ToString(gvProp.GetRowCellValue(intLoop, gvProp.Columns(3))))
                 End If
                 dtrPropertyValue = dsFile.Tables("FileProfile").NewRow
                 ' strProfID is the profile chosen in lkupProfile.

@@ -111,7 +111,7 @@ Partial Public Class clsFile
                         Dim version_copy As String
                         version_copy = Path.GetDirectoryName(SfilePath) & "\" & CurrentFileID & strExtension
 
-                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), GetServerDateTime(), True, fileversion.Rows(i).Item("versionnote"), "")
+                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), fileversion.Rows(i).Item("filecreatedate"), True, fileversion.Rows(i).Item("versionnote"), "")
                         AddEvent(DestFileName_WithoutExt, AuditEvent.VersionChanged, 2)
                         ' From here DestPath names the version file just created (without its
                         ' extension), and later passes build on it.
@@ -149,7 +149,7 @@ Partial Public Class clsFile
 
                         End If
 
-                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), GetServerDateTime(), True, fileversion.Rows(i).Item("versionnote"), "")
+                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), fileversion.Rows(i).Item("filecreatedate"), True, fileversion.Rows(i).Item("versionnote"), "")
                         AddEvent(DestFileName_WithoutExt, AuditEvent.VersionChanged, 2)
                         ' Nothing is sent in this branch; the "source>destination" pairs are only
                         ' collected. arrSource and arrDestination are shared fields recreated at
@@ -165,7 +165,7 @@ Partial Public Class clsFile
                         Dim version_copy As String
                         version_copy = Path.GetDirectoryName(SfilePath) & "\" & CurrentFileID & strExtension
 
-                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), GetServerDateTime(), True, fileversion.Rows(i).Item("versionnote"), "")
+                        Filename = clsVer.Addversion(DestFileName_WithoutExt, DestPath & strExtension, fileversion.Rows(i).Item("filesize"), fileversion.Rows(i).Item("filecreatedate"), True, fileversion.Rows(i).Item("versionnote"), "")
                         AddEvent(DestFileName_WithoutExt, AuditEvent.VersionChanged, 2)
                         DestPath = Path.GetDirectoryName(DestPath) & "\" & Filename
 
