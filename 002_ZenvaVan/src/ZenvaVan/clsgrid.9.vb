@@ -155,6 +155,9 @@ Namespace ZenvaVan
             Finally
                 mypen.Dispose()
                 mypenu.Dispose()
+                ' An image decoded from the cell's bytes is this paint's own; the cell's Bitmap is kept.
+                If myFrom IsNot Nothing AndAlso myFrom IsNot lvexplorer.GetRowCellValue(e.RowHandle, "Thumbnail") Then myFrom.Dispose()
+                If myImg IsNot Nothing AndAlso myImg IsNot lvexplorer.GetRowCellValue(e.RowHandle, "Thumbnail") Then myImg.Dispose()
             End Try
         End Sub
 

@@ -420,11 +420,11 @@ test:
                                 FolderOpenByPath(nodecu, strPath)
                             End If
                         Case "MN", "MWN"
+                            strPath = CStr(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, objMain.gvActiveView.Columns("Name")))
                             If strPath = ".." Then
                                 objMain.trvExplorer.SetFocusedNode(nodecu.ParentNode)
                                 objMain.FillTabPage()
                             Else
-                                strPath = CStr(objMain.gvActiveView.GetRowCellValue(objMain.gvActiveView.FocusedRowHandle, objMain.gvActiveView.Columns("Name")))
                                 FolderOpenByName(nodecu, strPath)
                             End If
                     End Select

@@ -76,8 +76,8 @@ Public Class frmPDFReorderAdv
             If PDFViewer.pageCount = 1 Then btnDelete.Enabled = False
 
 
-            ' Thumbnails are rendered on a worker thread so the dialog opens before every page is
-            ' drawn.
+            ' Thumbnails are loaded by a worker thread, each page drawn on the UI thread through
+            ' Invoke, so the dialog opens before every page is drawn.
             th = New Thread(AddressOf LoadDocuments)
             th.Start()
             ' Changing the height and restoring it raises a resize so the viewer lays itself out
@@ -108,7 +108,8 @@ Public Class frmPDFReorderAdv
 
         Try
 
-            For i As Integer = 1 To PDFViewer.pageCount
+            ' The editor control is used only on the UI thread, so it is read through Invoke.
+            For i As Integer = 1 To Me.Invoke(New Func(Of Integer)(Function() PDFViewer.pageCount))
                 ' Checked once per page, so closing the dialog stops any further rendering.
                 If blnThreadStoped Then Exit Sub
                 Dim dr As DataRow
@@ -119,7 +120,7 @@ Public Class frmPDFReorderAdv
                 dr("OrderId") = i
                 dr("FileName") = 1
                 ' 170x220 matches the viewer's 1.7:2.2 aspect ratio.
-                Using imgPage As System.Drawing.Image = CreateThumbnailFromVisage(PDFViewer, i, 170, 220, 0, 0)
+                Using imgPage As System.Drawing.Image = Me.Invoke(New Func(Of Integer, System.Drawing.Image)(Function(page) CreateThumbnailFromVisage(PDFViewer, page, 170, 220, 0, 0)), i)
                     dr("img") = imgPage.GetThumbnailImage(170, 220, Nothing, Nothing)
                 End Using
                 ' dtChild is bound to DvReorder, so rows are added on the UI thread through
