@@ -757,4 +757,39 @@ Public Class AppPdfTests
             System.IO.File.Delete(file & ".png")
         End Try
     End Sub
+
+    ' Zoom In on a TIFF page turned with Rotate draws the turned page afresh and lets go of what it
+    ' made for it (the turned copy and its bitmap handle): the image toolkit holds no more images
+    ' after the click than before.
+    <Fact>
+    Public Sub ZoomOnATurnedTiffPageKeepsNoImages()
+        AppDocumentsTests.Start()
+        Dim file As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "turned" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".tif")
+        Dim held As Func(Of Integer) = Function() {"dibs", "sections"}.Sum(Function(n) CInt(CallByName(GetType(EZTwain).GetField(n, Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), "Count", CallType.Get)))
+        Try
+            Using b As New Bitmap(200, 100)
+                b.Save(file & ".png", Imaging.ImageFormat.Png)
+            End Using
+            EZTwain.BeginMultipageFile(file)
+            Dim h As IntPtr = EZTwain.DIB_LoadFromFilename(file & ".png")
+            EZTwain.DibWritePage(h)
+            EZTwain.DIB_Free(h)
+            EZTwain.EndMultipageFile()
+            Using prev As New frmPreviewPdf(file, 0, True)
+                Dim seen As List(Of String) = AppDocumentsTests.Answering(Sub()
+                                                                             prev.Show()
+                                                                             Application.DoEvents()
+                                                                             AppDocumentsTests.Handler(prev, "tbtnRotate_ItemClick")
+                                                                         End Sub)
+                Dim before As Integer = held()
+                seen.AddRange(AppDocumentsTests.Answering(Sub() AppDocumentsTests.Handler(prev, "tbtnZoomIn_ItemClick")))
+                Assert.Empty(seen)
+                Assert.Equal(before, held())
+                prev.Close()
+            End Using
+        Finally
+            System.IO.File.Delete(file)
+            System.IO.File.Delete(file & ".png")
+        End Try
+    End Sub
 End Class

@@ -725,4 +725,77 @@ Public Class AppSearchLinkTests
             AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
         End Try
     End Sub
+
+    ' A folder path (no "\\server") given to the network listing for the grid lists the folder's
+    ' subfolders.
+    <Fact>
+    Public Sub NetworkListingOfAFolderListsItsSubfolders()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), Unique("Net").Replace(" ", "_"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(dir, "Shared"))
+        Try
+            Dim found As ArrayList = New clsEntireNetwork(True).EntireNetwork(dir)
+            Assert.Equal({IO.Path.Combine(dir, "Shared")}, If(found, New ArrayList).Cast(Of String).ToArray())
+        Finally
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ' Archive to CD/DVD prepares the first disc in the temp folder's Melranex\Export\Disk1: a file
+    ' the store keeps in its Docs folder itself is copied there under its own name.
+    <Fact>
+    Public Sub ArchivePreparesAFileOfTheDocsFolderItself()
+        AppDocumentsTests.Start()
+        Dim cab() As String = Nothing
+        Dim tmp As String = IO.Path.Combine(IO.Path.GetTempPath(), Unique("ArchiveCD").Replace(" ", "_")) & "/"
+        Dim rootFile As String = Nothing
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Try
+            cab = MakeFolder("ArchiveCD")
+            Dim id As String = NewFile(cab(1), "minutes.txt", "minutes")
+            rootFile = IO.Path.Combine(strDocsPath, id & ".txt")
+            IO.File.WriteAllText(rootFile, "minutes")
+            Using f As New frmArchiveToCD
+                f.Show()
+                GetType(frmArchiveToCD).GetField("TmpDir", flags).SetValue(f, tmp)
+                GetType(frmArchiveToCD).GetField("splitSize", flags).SetValue(f, 1L << 30)
+                Assert.True(CBool(GetType(frmArchiveToCD).GetMethod("MakeData", flags).Invoke(f, Nothing)))
+                CType(GetType(frmArchiveToCD).GetField("tmrProgress", flags).GetValue(f), Threading.Timer).Dispose()
+            End Using
+            Assert.Equal("minutes", IO.File.ReadAllText(tmp & "Melranex/Export/Disk1/minutes.txt"))
+        Finally
+            If rootFile IsNot Nothing Then IO.File.Delete(rootFile)
+            If IO.Directory.Exists(tmp) Then IO.Directory.Delete(tmp, True)
+            AppDocumentsTests.RemoveCabinet(If(cab Is Nothing, Nothing, cab(0)))
+        End Try
+    End Sub
+
+    ' A burner with three drives, the second a CD writer only.
+    Private Class ThreeDrives
+        Inherits AxMCDBXLib.AxMCDBControl
+        Public Selected As Short = -1
+        Public Overrides Function DeviceCount() As Short
+            Return 3
+        End Function
+        Public Overrides Function DeviceName(ByVal deviceId As Short) As String
+            Return {"0,DVD-RW One", "1,CD-RW Two", "2,DVD-RW Three"}(deviceId)
+        End Function
+        Public Overrides Function SelectDevice(ByVal deviceId As Short) As Boolean
+            Selected = deviceId
+            Return True
+        End Function
+    End Class
+
+    ' Archive to DVD lists only the DVD writers: the second entry of that list selects the second
+    ' DVD writer (device 2), not device 1, the CD writer.
+    <Fact>
+    Public Sub ArchiveToDvdSelectsThePickedDvdWriter()
+        Using f As New frmArchiveToCD
+            Dim drives As New ThreeDrives
+            f.MCDBurner = drives
+            f.rbtnExportType.SelectedIndex = 1
+            Assert.Equal({"DVD-RW One", "DVD-RW Three"}, f.cmbDevices.Properties.Items.Cast(Of Object).Select(Function(x) CStr(x)).ToArray())
+            f.cmbDevices.SelectedIndex = 1
+            Assert.Equal(2S, drives.Selected)
+        End Using
+    End Sub
 End Class

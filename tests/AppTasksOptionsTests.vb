@@ -828,4 +828,24 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
+
+    ' Options, Indexing: ticking "disable indexing" checks the rights to change Windows Search but
+    ' leaves its crawl scopes as they were: a folder the user included stays in, no c:\temp rule.
+    <Fact>
+    Public Sub DisableIndexingTickKeepsTheSearchScopes()
+        AppDocumentsTests.Start()
+        Dim scopes As Microsoft.Search.Interop.CSearchCrawlScopeManager = New Microsoft.Search.Interop.CSearchManager().GetCatalog("SystemIndex").GetCrawlScopeManager()
+        Dim mine As String = "file:///" & IO.Path.GetTempPath() & "scope" & Guid.NewGuid().ToString("N").Substring(0, 8) & "/"
+        Dim f As New frmOptions
+        f.Show()
+        Try
+            scopes.AddUserScopeRule(mine, 1, 1, 1)
+            f.chkIndex_Disable.Checked = Not f.chkIndex_Disable.Checked
+            Assert.Equal(1, scopes.IncludedInCrawlScope(mine))
+            Assert.Equal(0, scopes.IncludedInCrawlScope("c:\temp"))
+        Finally
+            f.Dispose()
+            scopes.RemoveScopeRule(mine)
+        End Try
+    End Sub
 End Class

@@ -129,4 +129,17 @@ Public Class OpenDialogTests
         Assert.DoesNotContain(Path.Combine(dir, "main.c"), listed)
     End Sub
 
+    ' A folder path (no "\\server") given to the network listing for the grid lists the folder's
+    ' subfolders.
+    <Fact>
+    Public Sub NetworkListingOfAFolderListsItsSubfolders()
+        Dim dir As String = MakeFolder()
+        Try
+            Dim found As ArrayList = New clsEntireNetwork(True).EntireNetwork(dir)
+            Assert.Equal({Path.Combine(dir, "Scans")}, If(found, New ArrayList).Cast(Of String).ToArray())
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class

@@ -265,12 +265,13 @@ Public Class clsEntireNetwork
                     Else
 
                         Dim strPath As String
-
+                        strPaths = IO.Directory.GetDirectories(STRnodes)
                         For Each strPath In strPaths
                             'This gets the shared name
                             Dim strShareName As String = strPath.Substring(strPath.LastIndexOf("\") + 1)
-
+                            aList.Add(strPath)
                         Next
+                        If blnGrid Then Return aList
                     End If
 
             End Select

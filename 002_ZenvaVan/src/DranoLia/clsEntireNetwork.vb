@@ -240,11 +240,13 @@ Public Class clsEntireNetwork
                         For Each o In aList
                         Next
                     Else
-                        Dim sItems As String()
+                        Dim sItems As String() = IO.Directory.GetDirectories(STRnodes)
                         Dim it1 As String
                         For Each it1 In sItems
                             strName = it1.Substring(it1.LastIndexOf("\") + 1)
+                            aList.Add(it1)
                         Next
+                        If blnGrid Then Return aList
 
                     End If
             End Select

@@ -587,7 +587,7 @@ Public Class frmArchiveToCD
             Else
                 strDestPath = spath & "\Disk1"
             End If
-            If drRow IsNot Nothing Then IO.Directory.CreateDirectory(strDestPath)
+            IO.Directory.CreateDirectory(strDestPath)
             subDirs = dirInfo.GetDirectories
             files = dirInfo.GetFiles
             For I = 0 To files.Length - 1
@@ -684,7 +684,17 @@ Public Class frmArchiveToCD
     Private Sub cmbDevices_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDevices.SelectedIndexChanged
         Try
             If cmbDevices.SelectedIndex > -1 And Not blnMediaChanged Then
-                MCDBurner.SelectDevice(cmbDevices.SelectedIndex)
+                Dim intDevice As Short = cmbDevices.SelectedIndex
+                If rbtnExportType.SelectedIndex = 1 Then
+                    ' The DVD list holds only the devices whose names contain "DVD", so entry N is
+                    ' the (N+1)th such device, not device N.
+                    Dim intDVDCount As Short = -1
+                    For intDevice = 0 To MCDBurner.DeviceCount - 1
+                        If InStr(MCDBurner.DeviceName(intDevice), "DVD", CompareMethod.Text) > 0 Then intDVDCount += 1
+                        If intDVDCount = cmbDevices.SelectedIndex Then Exit For
+                    Next
+                End If
+                MCDBurner.SelectDevice(intDevice)
             End If
         Catch ex As Exception
             WriteLog(ex.ToString)

@@ -416,7 +416,7 @@ Partial Public Class frmBackupRestore
         Dim lngDirSize As Long
         Dim lngFreeBlocks As Long
         Try
-            cmdCancel.Text = "&Cancel"
+            Me.Invoke(New dlg(Sub() cmdCancel.Text = "&Cancel"))
             If cbxEraseDisk.Checked = True Then
                 ' A disc that already holds data is erased first, and this call ends without
                 ' burning.
@@ -448,7 +448,7 @@ Partial Public Class frmBackupRestore
                     Exit While
                 End If
             End While
-            picProcessImage.Image = Image.FromStream(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType, "MediaBackup.gif"))
+            Me.Invoke(New dlg(Sub() picProcessImage.Image = Image.FromStream(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType, "MediaBackup.gif"))))
             Dim strBackUpFolderWithOutBackUpSlash As String = IIf(txtMediaBackupFileName.Text.EndsWith("\"), txtMediaBackupFileName.Text.Substring(0, txtMediaBackupFileName.Text.Length - 1), txtMediaBackupFileName.Text)
             MCDBurner.JolietFS = True
             MCDBurner.BurnProof = True
@@ -518,7 +518,7 @@ Partial Public Class frmBackupRestore
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes
                 strLabelMessage = "Backup aborted by user."
                 Me.Invoke(wl)
-                Me.Close()
+                Me.Invoke(New dlg(AddressOf Close))
                 Exit Sub
             End If
         Catch ex As Exception
@@ -538,7 +538,7 @@ Partial Public Class frmBackupRestore
             Do
                 If MCDBurner.Erasable() Then
                     ' Cancel stays disabled while an erase is running.
-                    cmdCancel.Enabled = False
+                    Me.Invoke(New dlg(Sub() cmdCancel.Enabled = False))
                     If MCDBurner.FreeBlocksOnDisc = MCDBurner.TotalBlocksOnDisc Then
                         Exit Do
                     Else

@@ -235,17 +235,16 @@ Partial Public Class frmOptions
     Private Sub chkIndex_Disable_EditValueChanging(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ChangingEventArgs) Handles chkIndex_Disable.EditValueChanging
 
         Try
-            ' Probes for the rights to change Windows Search before the check value changes. The
-            ' probe really resets the SystemIndex crawl scopes to their defaults and adds a rule
-            ' for c:\temp.
+            ' Probes for the rights to change Windows Search before the check value changes.
+            ' SaveAll writes the SystemIndex crawl scopes, which needs those rights; with nothing
+            ' changed it leaves the user's scopes as they are.
             Dim objSM As New Microsoft.Search.Interop.CSearchManager
             Dim objCatalogManger As Microsoft.Search.Interop.CSearchCatalogManager
             Dim objScopeManager As Microsoft.Search.Interop.CSearchCrawlScopeManager
 
             objCatalogManger = objSM.GetCatalog("SystemIndex")
             objScopeManager = objCatalogManger.GetCrawlScopeManager()
-            objScopeManager.RevertToDefaultScopes()
-            objScopeManager.AddUserScopeRule("c:\temp", 1, 1, 1)
+            objScopeManager.SaveAll()
 
             blnIdxRights = True
         Catch ex As Exception

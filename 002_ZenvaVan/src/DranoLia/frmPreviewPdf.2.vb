@@ -314,7 +314,7 @@ Partial Public Class frmPreviewPdf
                             hbmp = EZTwain.DIB_ToDibSection(hdib)
                             img = System.Drawing.Bitmap.FromHbitmap(hbmp)
 
-                            EZTwain.DIB_Free(hbmp)
+                            DeleteObject(hbmp)
                             hbmp = IntPtr.Zero
 
                             ' Now let's clean up

@@ -83,7 +83,10 @@ Label1:             img = New Bitmap(lwidth, lheight)
                         If dibhand.Equals(IntPtr.Zero) = False Then
                             rotator = EZTwain.DIB_Rotate90(dibhand, introtate)
 
-                            bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(rotator))
+                            Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(rotator)
+                            bm = Image.FromHbitmap(hbm)
+                            DeleteObject(hbm)
+                            EZTwain.DIB_Free(rotator)
                             EZTwain.DIB_Free(dibhand)
                         Else
                             ' Exit Try leaves before any sizing, so newwd and newht keep their
@@ -102,7 +105,9 @@ Label1:             img = New Bitmap(lwidth, lheight)
                         dibhand = getimage()
 
                         If dibhand.Equals(IntPtr.Zero) = False Then
-                            bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(dibhand))
+                            Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(dibhand)
+                            bm = Image.FromHbitmap(hbm)
+                            DeleteObject(hbm)
                             EZTwain.DIB_Free(dibhand)
                         Else
                             XtraMessageBox.Show(Me, Message("A157"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -267,7 +272,10 @@ Label2:             img = New Bitmap(lwidth, lheight)
                         If dibhand.Equals(IntPtr.Zero) = False Then
                             rotator = EZTwain.DIB_Rotate90(dibhand, introtate)
 
-                            bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(rotator))
+                            Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(rotator)
+                            bm = Image.FromHbitmap(hbm)
+                            DeleteObject(hbm)
+                            EZTwain.DIB_Free(rotator)
                             EZTwain.DIB_Free(dibhand)
                         Else
                             XtraMessageBox.Show(Me, Message("A157"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -282,7 +290,9 @@ Label2:             img = New Bitmap(lwidth, lheight)
                         dibhand = getimage()
 
                         If dibhand.Equals(IntPtr.Zero) = False Then
-                            bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(dibhand))
+                            Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(dibhand)
+                            bm = Image.FromHbitmap(hbm)
+                            DeleteObject(hbm)
                             EZTwain.DIB_Free(dibhand)
                         Else
                             XtraMessageBox.Show(Me, Message("A157"), strDVTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -503,11 +513,17 @@ Label1:         img = New Bitmap(lwidth, lheight)
 
                 If introtate > 0 Then
                     dibhand = getimage()
-                    bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(EZTwain.DIB_Rotate90(dibhand, introtate)))
+                    Dim rotator As IntPtr = EZTwain.DIB_Rotate90(dibhand, introtate)
+                    Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(rotator)
+                    bm = Image.FromHbitmap(hbm)
+                    DeleteObject(hbm)
+                    EZTwain.DIB_Free(rotator)
                     EZTwain.DIB_Free(dibhand)
                 ElseIf introtate = 0 Then
                     dibhand = getimage()
-                    bm = Image.FromHbitmap(EZTwain.DIB_ToDibSection(dibhand))
+                    Dim hbm As IntPtr = EZTwain.DIB_ToDibSection(dibhand)
+                    bm = Image.FromHbitmap(hbm)
+                    DeleteObject(hbm)
                     EZTwain.DIB_Free(dibhand)
                 End If
             Else

@@ -109,7 +109,7 @@ Partial Public Class frmPreviewPdf
                 ' as the source rectangle.
                 h = img.Height
                 w = img.Width
-                EZTwain.DIB_Free(hBitmap)
+                DeleteObject(hBitmap)
                 EZTwain.DIB_Free(Hdib)
                 Return img
             End If

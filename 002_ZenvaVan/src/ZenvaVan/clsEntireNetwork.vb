@@ -270,10 +270,12 @@ Public Class clsEntireNetwork
 
                         Next
                     Else
-                        Dim arr() As String
+                        Dim arr() As String = IO.Directory.GetDirectories(STRnodes)
                         For Each iStr In arr
                             Dim name As String = iStr.Substring(iStr.LastIndexOf("\") + 1)
+                            aList.Add(iStr)
                         Next
+                        If blnGrid = True Then Return aList
                     End If
             End Select
 
