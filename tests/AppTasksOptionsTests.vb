@@ -828,7 +828,6 @@ Public Class AppTasksOptionsTests
         End Try
     End Sub
 
-
     ' Options, Indexing: ticking "disable indexing" checks the rights to change Windows Search but
     ' leaves its crawl scopes as they were: a folder the user included stays in, no c:\temp rule.
     <Fact>

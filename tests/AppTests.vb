@@ -123,10 +123,12 @@ Public Class AppTests
         Assert.Matches("^UR\d{4}$", GetMaxNo("", "", "UR", 6))
     End Sub
 
-    ' The rule wizard's next rule id (getMaxRule) on a lost connection: the error goes back to the
-    ' wizard's save, which rolls back, rather than the query being tried again for ever.
+    ' The next ids on a lost connection: the error goes back to the caller. The rule wizard's next
+    ' rule id (getMaxRule) goes to the wizard's save, which rolls back, rather than the query being
+    ' tried again for ever; the next id of a table (Max_ID, e.g. a new property value's PID) rather
+    ' than 1, an id already taken, coming back.
     <Fact>
-    Public Sub NextRuleIdOnALostConnectionFails()
+    Public Sub NextIdsOnALostConnectionFail()
         If objDB Is Nothing Then Assert.True(ServerLogin(False, False))
         Dim saved As clsDBOperation = objDB
         Dim lost As New clsDBOperation(connectionString)
@@ -135,21 +137,6 @@ Public Class AppTests
         Try
             Dim t As Threading.Tasks.Task(Of Integer) = Threading.Tasks.Task.Run(Function() getMaxRule())
             Assert.ThrowsAny(Of Exception)(Sub() t.Wait(10000))
-        Finally
-            objDB = saved
-        End Try
-    End Sub
-
-    ' The next id of a table (Max_ID, e.g. a new property value's PID) on a lost connection: the
-    ' error goes back to the caller rather than 1, an id already taken, coming back.
-    <Fact>
-    Public Sub NextIdOnALostConnectionFails()
-        If objDB Is Nothing Then Assert.True(ServerLogin(False, False))
-        Dim saved As clsDBOperation = objDB
-        Dim lost As New clsDBOperation(connectionString)
-        lost.closeConnection()
-        objDB = lost
-        Try
             Assert.ThrowsAny(Of Exception)(Function() Max_ID("PID", "PROPERTYVALUE"))
         Finally
             objDB = saved
