@@ -113,6 +113,7 @@ Public Class AppBackupTests
     ' A full backup to a folder made by the wizard (File > Backup) restores, through the
     ' wizard's Restore (File > Restore), into a working DVPro.FDB with the documents and index; at
     ' the usual umask 022 the Tab folder the restore makes anew is writable for the database server.
+    ' With its document archive corrupt the same set's restore fails and keeps the documents.
     <Fact>
     Public Sub FullBackupToAFolderRestoresIntoAWorkingDatabase()
         Dim oldDocs As String = strDocsLocation, oldCon As String = connectionString, oldDB As clsDBOperation = objDB
@@ -165,6 +166,22 @@ Public Class AppBackupTests
             Assert.True(File.Exists(root & "Idx Data/Backup.idx"))
             Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
             Assert.Equal(0, CInt(AppDocumentsTests.Scalar("select count(*) from RDB$RELATIONS where RDB$RELATION_NAME = 'AFTERBACKUP'")))
+
+            ' The same set with its document archive made corrupt: the restore fails, says so, and
+            ' puts the documents back from its safe point.
+            File.WriteAllText(root & "Docs/FD99999912/FL99999912.txt", "Kept document")
+            File.WriteAllText(Directory.GetFiles(target, "FL99999912.txt.zip", SearchOption.AllDirectories)(0), "not a zip")
+            rst = New frmBackupRestore(False)
+            rst.Show()
+            Application.DoEvents()
+            rst.cmbBackupIncrements.SelectedIndex = 0
+            rst.rbtnRestoreType.SelectedIndex = 0
+            Click(rst, "cmdNext_Click")
+            WaitForWorker(rst)
+            Assert.Equal("Restore failed due to errors.", rst.lblMessage.Text)
+            rst.Dispose()
+            Assert.Equal("Kept document", File.ReadAllText(root & "Docs/FD99999912/FL99999912.txt"))
+            Assert.Equal(drawers, AppDocumentsTests.Scalar("select count(*) from DRAWER"))
         Finally
             umask(oldMask)
             If objDB IsNot Nothing AndAlso objDB IsNot oldDB Then objDB.Dispose()

@@ -411,7 +411,8 @@ Public Class AppDocumentsTests
 
     ' Two files and a folder (with a file in it) imported into a new cabinet with profile
     ' properties: CONTAINER rows (NEWFILE), the sub-folder, the copies in the store, FILEPROFILE;
-    ' a required property left empty is refused; a shortcut alone leaves Import disabled.
+    ' a required property left empty is refused; a shortcut alone leaves Import disabled, and a
+    ' folder holding one does not keep the next folder from being listed and counted.
     <Fact>
     Public Sub ImportFilesAndFolders()
         Start()
@@ -450,6 +451,13 @@ Public Class AppDocumentsTests
             f.Show()
             f.AddFileFolder(New ArrayList From {IO.Path.Combine(dir, "x.lnk")})
             Assert.False(f.cmdImport.Enabled)
+            ' Two folders, the first holding a shortcut: the second (empty) is still listed and counted.
+            IO.Directory.CreateDirectory(IO.Path.Combine(dir, "Lnk"))
+            IO.Directory.CreateDirectory(IO.Path.Combine(dir, "Empty"))
+            IO.File.WriteAllText(IO.Path.Combine(dir, "Lnk", "y.lnk"), "")
+            f.AddFileFolder(New ArrayList From {IO.Path.Combine(dir, "Lnk"), IO.Path.Combine(dir, "Empty")})
+            Assert.Equal("Files (0) and Folders (1)", f.lblCount.Text)
+            Assert.Single(f.lstFileFolder.Items)
             f.Dispose()
         Finally
             If cab IsNot Nothing Then RemoveCabinet(cab(0))

@@ -152,6 +152,9 @@ Public Class frmAddFileFolder
                     End If
 
                 ElseIf IO.Directory.Exists(arrFLFD(intLoop).ToString) Then
+                    ' The flag is reset for each top-level folder, as for subfolders below, so
+                    ' what an earlier folder set does not skip this one.
+                    blnDuplicateItem = False
                     AddFileFolder(arrFLFD(intLoop).ToString)
                     ' The recursive call leaves this flag set. It is True when an empty folder was
                     ' already listed or a .lnk entry was met inside the folder, and in that case

@@ -414,6 +414,7 @@ Partial Public Class frmBackupRestore
                     If TypeOf ex Is Threading.ThreadAbortException Then
                         Throw (ex)
                     End If
+                    Throw
                 Finally
                     If zip IsNot Nothing Then zip.Close()
                 End Try
