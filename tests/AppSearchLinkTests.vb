@@ -798,4 +798,52 @@ Public Class AppSearchLinkTests
             Assert.Equal(2S, drives.Selected)
         End Using
     End Sub
+
+    ' The drives holding a disc of type 4 (DiscIs 4) that writes at 16x.
+    Private Class CdAt16x
+        Inherits ThreeDrives
+        Private speed As Integer
+        Public Overrides Function DeviceIsBurner() As Boolean
+            Return True
+        End Function
+        Public Overrides Function TestUnitReady() As Boolean
+            Return True
+        End Function
+        Public Overrides Function Writable() As Boolean
+            Return True
+        End Function
+        Public Overrides Function DiscIs() As Short
+            Return 4
+        End Function
+        Public Overrides Function MaxWriteSpeed() As Integer
+            Return 2823
+        End Function
+        Public Overrides Sub SetDeviceSpeed(ByVal readSpeed As Integer, ByVal writeSpeed As Integer)
+            speed = writeSpeed
+        End Sub
+        Public Overrides Function WriteSpeed() As Integer
+            Return speed
+        End Function
+    End Class
+
+    ' A disc of type 4 passes the media check as a CD: archive, burn and media backup list CD
+    ' speeds up to 16x, not speeds divided by a DVD's 8.
+    <Fact>
+    Public Sub CdSpeedsOfADiscOfType4()
+        Using a As New frmArchiveToCD, b As New frmBurnToCD(New DataTable, True), c As New frmBackupRestore(True)
+            a.MCDBurner = New CdAt16x
+            b.MCDBurner = New CdAt16x
+            c.MCDBurner = New CdAt16x
+            a.rbtnExportType.SelectedIndex = 0
+            a.cmbDevices.Properties.Items.Add("CD-RW Two")
+            b.cmbDevices.Properties.Items.Add("CD-RW Two")
+            c.cmbBackupDevice.Properties.Items.Add("CD-RW Two")
+            For Each f As Form In {a, b, c}
+                f.GetType().GetMethod("MediaCheck", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            Next
+            Assert.Equal("16x (2400 KB/s)", CStr(a.cmbSpeed.Properties.Items(a.cmbSpeed.Properties.Items.Count - 1)))
+            Assert.Equal("16x (2400 KB/s)", CStr(b.cmbSpeed.Properties.Items(b.cmbSpeed.Properties.Items.Count - 1)))
+            Assert.Equal("16x (2400 KB/s)", CStr(c.cmbSpeed.Properties.Items(c.cmbSpeed.Properties.Items.Count - 1)))
+        End Using
+    End Sub
 End Class

@@ -228,7 +228,7 @@ Public Class frmArchiveToCD
             ' timer tick.
             If cmbSpeed.Properties.Items.Count > 0 Then Exit Sub
             intCurrentSpeed = MCDBurner.DiscIs
-            If intCurrentSpeed >= 4 Then
+            If intCurrentSpeed > 4 Then
                 'Burn as a DVD
                 intDivisor = 8
             Else
@@ -238,7 +238,7 @@ Public Class frmArchiveToCD
             cmbSpeed.Properties.Items.Clear()
             ' Worked example: MaxWriteSpeed 8468 gives 48 steps. Each step requests a speed and
             ' reads back what the drive accepted, so entries repeat. A read-back of 2823 becomes
-            ' "16x (2400 KB/s)" for a CD and "2x (300 KB/s)" when DiscIs is 4 or more (divisor 8).
+            ' "16x (2400 KB/s)" for a CD and "2x (300 KB/s)" when DiscIs is above 4 (divisor 8).
             dblTotalSeeds = Math.Round(MCDBurner.MaxWriteSpeed / 176.46)
             For I = 1 To CShort(dblTotalSeeds)
                 MCDBurner.SetDeviceSpeed(Math.Round(I * 176.46), Math.Round(I * 176.46))
@@ -311,8 +311,8 @@ Public Class frmArchiveToCD
             End If
             ' Val reads the leading number of the label, for example 16 from "16x (2400 KB/s)".
             ' The drive takes KB/s in the steps of 176.46 that SetCDSpeed probed, eight steps to
-            ' each x of a DVD (DiscIs 4 and above), so 16x on a CD asks for 2823.
-            Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs >= 4, 8, 1) * 176.46)
+            ' each x of a DVD (DiscIs above 4), so 16x on a CD asks for 2823.
+            Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs > 4, 8, 1) * 176.46)
             MCDBurner.SetDeviceSpeed(intWriteSpeed, intWriteSpeed)
             MCDBurner.FinalizeDisc = cbxFinalizeDisk.Checked
             ' Assigned unconditionally, so ExportDocs always splits at the free space on the

@@ -458,8 +458,8 @@ Partial Public Class frmBackupRestore
             Me.Invoke(wl)
             ' Val reads the leading number of the label, for example 16 from "16x (2400 KB/s)".
             ' The drive takes KB/s in the steps of 176.46 that the speed list probed, eight steps to
-            ' each x of a DVD (DiscIs 4 and above), so 16x on a CD asks for 2823.
-            Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs >= 4, 8, 1) * 176.46)
+            ' each x of a DVD (DiscIs above 4), so 16x on a CD asks for 2823.
+            Dim intWriteSpeed As Integer = Math.Round(Val(cmbSpeed.Text) * IIf(MCDBurner.DiscIs > 4, 8, 1) * 176.46)
             MCDBurner.SetDeviceSpeed(intWriteSpeed, intWriteSpeed)
             ' The first disc uses the plain name. The second appends "1" to the name typed in the
             ' wizard, so a retry on another disc does not append it twice, and later discs replace

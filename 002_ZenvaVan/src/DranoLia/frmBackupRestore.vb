@@ -178,8 +178,8 @@ Partial Public Class frmBackupRestore
             Dim maxBurnSpeed As Short
             Dim stepBurnSpeed As Short
             Dim disktype As Short = MCDBurner.DiscIs()
-            ' DiscIs 4 and above shows speeds in steps of 8, and values below 4 in steps of 1.
-            If disktype >= 4 Then
+            ' DiscIs above 4 shows speeds in steps of 8, and values up to 4 in steps of 1.
+            If disktype > 4 Then
                 stepBurnSpeed = 8
             Else
                 stepBurnSpeed = 1

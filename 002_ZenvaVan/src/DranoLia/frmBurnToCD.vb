@@ -397,7 +397,7 @@ Public Class frmBurnToCD
             ' Set a coeff
             ' 1 for musics and 8 for datas
             Dim strSpeed, strOldSpeed As String
-            If iDiscS >= 4 Then
+            If iDiscS > 4 Then
                 coeff = 8
             Else
                 coeff = 1
@@ -419,7 +419,7 @@ Public Class frmBurnToCD
                 End If
             Next
             ' And binds tighter than Or, so this reads as (CD and no saved CD speed) or (DVD and
-            ' no saved DVD speed). The CD/DVD split here is at 5, while coeff above switches at 4.
+            ' no saved DVD speed). The CD/DVD split here is at 5, as for coeff above.
             If MCDBurner.DiscIs() < 5 And getXml("CDWriteSpeed") = "" Or MCDBurner.DiscIs() > 4 And getXml("DVDWriteSpeed") = "" Then
                 cmbSpeed.SelectedIndex = 0
                 Exit Sub

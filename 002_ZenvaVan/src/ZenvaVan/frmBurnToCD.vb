@@ -424,9 +424,9 @@ Public Class frmBurnToCD
 
             media = MCDBurner.DiscIs
 
-            ' DiscIs of 4 or more divides the step count by 8 when building the labels; lower
+            ' DiscIs above 4 (a DVD) divides the step count by 8 when building the labels; lower
             ' values use the step count as is.
-            If media >= 4 Then
+            If media > 4 Then
                 CDSpeed = 8
             Else
                 CDSpeed = 1

@@ -146,10 +146,12 @@ Partial Public Class frmSearch
                                 End If
 
                             End If
-                            objDB.cmdDataset("Select FileID as ID from container where " + strSearchText + " and FILEDELETEFLAG <> 'Y') Order by Filename", dc, "Container")
+                            objDB.cmdDataset("Select FileID as ID from container where " + strSearchText + " and (FileID='" & dsContainer.Tables(0).Rows(i).Item("ID") & "' and FILEDELETEFLAG <> 'Y') Order by Filename", dc, "Container")
                         Else
-                            objDB.cmdDataset("SELECT CONTAINER.fileid as ID FROM CONTAINER INNER JOIN (FLAGMASTER INNER JOIN FLAGASSIGN ON FLAGMASTER.FLAGID = FLAGASSIGN.FLAGID) ON CONTAINER.FILEID = FLAGASSIGN.FILEID  WHERE " + strSearchText + "  and FILEDELETEFLAG <> 'Y') Order by Filename", dc, "Container")
+                            objDB.cmdDataset("SELECT CONTAINER.fileid as ID FROM CONTAINER INNER JOIN (FLAGMASTER INNER JOIN FLAGASSIGN ON FLAGMASTER.FLAGID = FLAGASSIGN.FLAGID) ON CONTAINER.FILEID = FLAGASSIGN.FILEID  WHERE " + strSearchText + "  and (CONTAINER.FileID='" & dsContainer.Tables(0).Rows(i).Item("ID") & "' and FILEDELETEFLAG <> 'Y') Order by Filename", dc, "Container")
                         End If
+                        ' A row whose file does not match the text is left out of the result below.
+                        If dc.Tables(0).Rows.Count = 0 Then dsContainer.Tables(0).Rows(i).Item("ID") = DBNull.Value
 
                     End If
 
