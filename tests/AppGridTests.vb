@@ -1,6 +1,7 @@
 Imports Xunit
 Imports DranoLia
 Imports DranoLia.MainModule
+Imports FirebirdSql.Data.FirebirdClient
 Imports Docs = Tests.AppDocumentsTests
 
 ' 002 App: editing in place in the main window's tree and grid and in the forms' grids, driven as
@@ -52,8 +53,9 @@ Public Class AppGridTests
     End Sub
 
     ' Edit > Rename on a folder's grid row (details view) opens the Name cell's editor; the
-    ' name typed there renames the folder. A file renamed there with its extension typed in other
-    ' letters keeps one extension.
+    ' name typed there renames the folder. A folder whose rename on its thumbnail fails shows its
+    ' saved name again. A file renamed there with its extension typed in other letters keeps one
+    ' extension.
     <Fact>
     Public Sub RenameInGrid()
         Start()
@@ -69,6 +71,21 @@ Public Class AppGridTests
             Type(objMain.gvActiveView.GridControl, "New name")
             Assert.Equal("New name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
 
+            ' Renamed on its thumbnail while another user's open change holds the folder's row, the
+            ' save fails: the row and the tile show the saved name again.
+            Docs.Handler(objMain, "tbtnThumbnail_ItemClick")
+            Docs.OpenFolder(cab(1), id)
+            Dim tile As UCth = objMain.tcMain.SelectedTabPage.Controls("pnlThControl").Controls("pnlWindow").Controls.OfType(Of UCth)().Single(Function(t) t.Fid = id)
+            WhileRowIsHeld(id, Sub()
+                                   tile.Focus()
+                                   blnClickOnGrid = True
+                                   Docs.Handler(objMain, "mnuRename_ItemClick")
+                                   Docs.Answering(Sub() Type(tile, "Held name"))
+                               End Sub)
+            Assert.Equal("New name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+            Assert.Equal("New name", CStr(objMain.gvActiveView.GetFocusedRowCellValue("Name")))
+            Assert.Equal("New name", tile.lblName.Text)
+
             Docs.ImportInto(Docs.TreePath(cab(1)), Docs.SourceFiles(dir))
             id = Docs.FileId(cab(1), "one.txt")
             Details(cab(1), id)
@@ -83,8 +100,21 @@ Public Class AppGridTests
         End Try
     End Sub
 
+    ' Runs act while another user's open change holds the folder's row, so the client's save fails.
+    Private Shared Sub WhileRowIsHeld(ByVal id As String, ByVal act As Action)
+        Using con As New FbConnection(connectionString)
+            con.Open()
+            Using tr As FbTransaction = con.BeginTransaction(), cmd As New FbCommand("update FOLDERSTRUCTURE set FOLDERNAME = FOLDERNAME where FOLDERID = @p0", con, tr)
+                cmd.Parameters.AddWithValue("@p0", id)
+                cmd.ExecuteNonQuery()
+                act()
+            End Using
+        End Using
+    End Sub
+
     ' Rename in the tree's menu on a folder node opens the node's editor; the name typed there
-    ' renames the folder (the main window's tree CellValueChanged).
+    ' renames the folder (the main window's tree CellValueChanged). When the save fails, the node
+    ' shows the saved name again.
     <Fact>
     Public Sub RenameInTree()
         Start()
@@ -97,6 +127,14 @@ Public Class AppGridTests
             Docs.Handler(objMain, "popRenameTree_ItemClick")
             Type(objMain.trvExplorer, "Tree name")
             Assert.Equal("Tree name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+            Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = Docs.TreeNode(id)
+            objMain.trvExplorer.SetFocusedNode(node)
+            WhileRowIsHeld(id, Sub()
+                                   Docs.Handler(objMain, "popRenameTree_ItemClick")
+                                   Type(objMain.trvExplorer, "Held name")
+                               End Sub)
+            Assert.Equal("Tree name", CStr(Docs.Scalar("select FOLDERNAME from FOLDERSTRUCTURE where FOLDERID = @p0", id)))
+            Assert.Equal("Tree name", node.GetDisplayText(0))
         Finally
             If cab IsNot Nothing Then Docs.RemoveCabinet(cab(0))
         End Try

@@ -738,6 +738,9 @@ Public Class UCth
     End Sub
 
     Private Sub RenameFromThumbnail(ByVal Strname As String)
+        ' False from the start of a rename until its name is saved: a failure in between puts the
+        ' old name back in the row and on the tile.
+        Dim blnApplied As Boolean = Not blnRename
         Try
             If blnSearchThread = False Then
                 ' Exit Try still runs the Finally block, which resets blnRename and the grid edit
@@ -839,6 +842,7 @@ Public Class UCth
                                 objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & _
                                     Trim(Strname.Replace("'", "''")) & "'," & " FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & _
                                       " INDEXFLG='N' where FOLDERID='" & Replace(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "ID")), "'", "''") & "'", Nothing, Nothing)
+                                blnApplied = True
                             End If
                         ElseIf objMain.gvActiveView.GetRowCellValue(intRow, "ID").substring(0, 2) = "FL" Then
                             Dim FLID As String = CStr(objMain.gvActiveView.GetRowCellValue(intRow, "Path"))
@@ -883,6 +887,7 @@ Public Class UCth
                             objDB.cmdExecuteNonQuery("Update CONTAINER set FileName ='" & _
                                     Trim(Strname.Replace("'", "''")) & "'," & " FILEACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'," & _
                                       " INDEXFLG='N' where FILEID='" & Replace(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "ID")), "'", "''") & "'", Nothing, Nothing)
+                            blnApplied = True
                             ' The rename is written to the audit trail only for files.
                             Call AddEvent(CStr(objMain.gvActiveView.GetRowCellValue(intRow, "ID")), AuditEvent.Rename, False)
                         ElseIf objMain.gvActiveView.GetRowCellValue(intRow, "ID").substring(0, 2) = "DR" Then
@@ -901,6 +906,7 @@ Public Class UCth
                             objMain.gvActiveView.SetRowCellValue(intRow, "Name", Trim(Strname))
                             objDB.cmdExecuteNonQuery("Update DRAWER set DRAWERNAME ='" & _
                                     Trim(Strname.Replace("'", "''")) & "' where DRAWERID='" & Replace(DrId, "'", "''") & "'", Nothing, Nothing)
+                            blnApplied = True
                             ' Folders whose FOLDERHEADER is the drawer ID take the new drawer name
                             ' too, so both tables stay in step.
                             objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FOLDERNAME ='" & _
@@ -942,9 +948,10 @@ Public Class UCth
                                     objMain.gvActiveView.SetRowCellValue(intRow, "Name", Trim(Strname))
                                 End If
                                 ' File.Move throws if desFile already exists or the source is
-                                ' missing; the Catch below logs it and the row's Path and ID are
-                                ' left unchanged.
+                                ' missing; the Catch below logs it, puts the old name back and
+                                ' leaves the row's Path and ID unchanged.
                                 System.IO.File.Move(strSource, desFile)
+                                blnApplied = True
                                 objMain.gvActiveView.SetRowCellValue(intRow, "Path", desFile)
                                 ' For local files the row ID is the file name itself, so it
                                 ' changes with the rename.
@@ -957,6 +964,10 @@ Public Class UCth
             objMain.ReDrawThumbnail()
         Catch ex As Exception
             WriteLog(ex.ToString)
+            If Not blnApplied Then
+                objMain.gvActiveView.SetRowCellValue(objMain.gvActiveView.FocusedRowHandle, "Name", Trim(objMain.strOldObjName))
+                lblName.Text = objMain.strOldObjName
+            End If
             If Show_Error Then MessageBox.Show(ex.ToString)
         Finally
             ' This runs on every exit, including the early ones and the blnSearchThread exit, so

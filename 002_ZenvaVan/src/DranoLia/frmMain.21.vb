@@ -280,6 +280,9 @@ Partial Public Class frmMain
 #Region "Rename Treelist Node"
 
     Private Sub trvExplorer_CellValueChanged(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.CellValueChangedEventArgs) Handles trvExplorer.CellValueChanged
+        ' False from the start of a rename until its name is saved: a failure in between puts the
+        ' old name back on the node.
+        Dim blnApplied As Boolean = Not blnRename
         Try
             If blnRename = True Then
                 Dim strmesg, ar_strmesg(), folderid, strParentPath As String
@@ -342,6 +345,7 @@ Partial Public Class frmMain
                                     trvExplorer.Columns(0).OptionsColumn.AllowEdit = False
                                     trvExplorer.OptionsSelection.InvertSelection = True
                                     objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "' where FOLDERID='" & tempnode.GetDisplayText(1).ToString & "'", Nothing, Nothing)
+                                    blnApplied = True
                                     objDB.cmdExecuteNonQuery("UPDATE DRAWER SET DRAWERNAME = @NAME WHERE FOLDERID = @FID", New ArrayList({"NAME", "FID"}), New ArrayList({Trim(strmesg), tempnode.GetDisplayText(1)}))
                                     blnRename = False
 
@@ -359,6 +363,7 @@ Partial Public Class frmMain
                                         Exit Sub
                                     End If
                                     objDB.cmdExecuteNonQuery("Update FOLDERSTRUCTURE set FolderName ='" & Trim(strmesg.Replace("'", "''")) & "', FOLDERACCESSEDDATE ='" & Format(GetServerDateTime(), "MM-dd-yyyy HH:mm:ss") & "'  where FOLDERID='" & System.IO.Path.GetFileName(tempnode.GetDisplayText(1)) & "'", Nothing, Nothing)
+                                    blnApplied = True
                                     blnRename = False
                                 End If
 
@@ -393,6 +398,7 @@ Partial Public Class frmMain
                             strOldpath = trvExplorer.FocusedNode.Item("Path")
                             strNewPath = System.IO.Path.GetDirectoryName(strOldpath) & "\" & strmesg
                             System.IO.Directory.Move(strOldpath, strNewPath)
+                            blnApplied = True
                             trvExplorer.FocusedNode.Item("Path") = strNewPath
                             RenameTreeListNodes(trvExplorer.FocusedNode, strOldpath, strNewPath)
                             For i = 0 To tcmain.TabPages.Count - 1
@@ -417,6 +423,7 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             WriteLog(ex.ToString)
+            If Not blnApplied Then tempnode.SetValue(0, strOldObjName)
             If show_error = True Then MessageBox.Show(ex.ToString)
         End Try
     End Sub
