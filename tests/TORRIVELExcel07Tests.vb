@@ -28,9 +28,10 @@ Public Class TORRIVELExcel07Tests
         Assert.Equal("btnSave- btnCheckin+ btnUndochkout+ btnSaveasNew+ btnCheckout+ btnView+", String.Join(" ", ribbon.Buttons.Select(Function(b) b.Name & If(b.Enabled, "+", "-"))))
     End Sub
 
-    ' Undo check-out of one workbook, then the user closes another checked-out workbook: the close
-    ' checks that one in (ADCI). The client's window is not found, so the add-in asks to start it
-    ' (answered Yes, the client started is ended); "LIn" is set as the client's login sets it.
+    ' Undo check-out of one workbook with unsaved edits closes it without saving them (no prompt),
+    ' then the user closes another checked-out workbook: the close checks that one in (ADCI). The
+    ' client's window is not found, so the add-in asks to start it (answered Yes, the client
+    ' started is ended); "LIn" is set as the client's login sets it.
     <Fact>
     Public Sub CloseAfterAnUndoChecksTheOtherWorkbookIn()
         Dim addIn As TORRIVELExcel07.ThisAddIn = Loaded()
@@ -45,7 +46,9 @@ Public Class TORRIVELExcel07Tests
         Try
             hklm.SetValue("LIn", "True")
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & undone & "|DV000004|0||NEW")
+            App.ActiveWorkbook.Content = Text.Encoding.UTF8.GetBytes("edited") : App.ActiveWorkbook.Saved = False
             AppIpcTests.Acting(Sub() addIn.UndoCheckoutFile(), New Dictionary(Of String, Action(Of Form)))
+            Assert.Equal("draft", IO.File.ReadAllText(undone))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & kept & "|DV000005|0||NEW")
             AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
             Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)

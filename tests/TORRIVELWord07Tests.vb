@@ -26,9 +26,10 @@ Public Class TORRIVELWord07Tests
         Assert.Equal("btnSave+ btnCheckin- btnUndochkout- btnSaveasNew+ btnCheckout+ btnView+", State(ribbon))
     End Sub
 
-    ' Undo check-out of one document, then the user closes another checked-out document: the close
-    ' checks that one in (ADCI). The client's window is not found, so the add-in asks to start it
-    ' (answered Yes, the client started is ended); "LIn" is set as the client's login sets it.
+    ' Undo check-out of one document with unsaved edits closes it without saving them (no prompt),
+    ' then the user closes another checked-out document: the close checks that one in (ADCI). The
+    ' client's window is not found, so the add-in asks to start it (answered Yes, the client
+    ' started is ended); "LIn" is set as the client's login sets it.
     <Fact>
     Public Sub CloseAfterAnUndoChecksTheOtherDocumentIn()
         Dim addIn As TORRIVELWord07.ThisAddIn = Loaded()
@@ -43,7 +44,9 @@ Public Class TORRIVELWord07Tests
         Try
             hklm.SetValue("LIn", "True")
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & undone & "|DV000004|0||NEW")
+            App.ActiveDocument.Content = Text.Encoding.UTF8.GetBytes("edited") : App.ActiveDocument.Saved = False
             AppIpcTests.Acting(Sub() addIn.UndoCheckoutFile(), New Dictionary(Of String, Action(Of Form)))
+            Assert.Equal("draft", IO.File.ReadAllText(undone))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & kept & "|DV000005|0||NEW")
             AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
             Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)

@@ -42,6 +42,31 @@ Public Class TelleLioTests
         End Try
     End Sub
 
+    ' A mail with an attachment and a meeting are selected and the user clicks the toolbar's "Save
+    ' Attachments": the mail's attachment is saved and offered to the client (ADSO), the meeting is
+    ' passed over.
+    <Fact>
+    Public Sub SavingAttachmentsPassesOverAMeeting()
+        Dim addIn As TelleLio.ThisAddIn = Loaded()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "TelleLioTests", "minutes.pdf")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
+        IO.File.WriteAllText(file, "minutes")
+        Dim mail As New Outlook.MailItem With {.Subject = "Minutes"}
+        mail.Attachments.Add(file)
+        Dim hklm As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Melranex\DVPro")
+        Dim loggedIn As Object = hklm.GetValue("LIn")
+        Try
+            hklm.SetValue("LIn", "True")
+            App.Explorer.Select(mail, New Outlook.AppointmentItem With {.Subject = "Review"})
+            Dim save As Microsoft.Office.Core.CommandBarControl = App.Explorer.CommandBars("Standard").FindControl(Tag:="DVPRO Save Attachment From ToolBar")
+            AppIpcTests.Acting(Sub() save.Execute(), New Dictionary(Of String, Action(Of Form)))
+            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?minutes.pdf<?*.*?", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+        Finally
+            If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
+        End Try
+    End Sub
+
     ' Windows hands the receiver window WM_DESTROY when it is destroyed (its Dispose): no message
     ' box comes up.
     <Fact>

@@ -222,14 +222,14 @@ Public NotInheritable Class ThisAddIn
                         ' The system is running but not logged in. Its window is shown using the
                         ' handle it stored under "DVHandle", and "LIn" is reset to "False" before
                         ' the wait, so only a fresh login can end the loop.
-                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
+                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", False).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
                         Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", True).SetValue("LIn", "False")
                     End If
                     Return manual_IsLoggedIn()
                 Else
                     If MsgBox("The Melranex Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, strDVTitleClient) = MsgBoxResult.Yes Then
                         Dim keyDV As RegistryKey
-                        keyDV = Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
+                        keyDV = Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", False)
                         ' "AppPath" must end with a path separator because "DVPro.exe" is appended
                         ' directly.
                         Process.Start(keyDV.GetValue("AppPath").ToString & "DVPro.exe", "A")

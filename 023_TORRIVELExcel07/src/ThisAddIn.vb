@@ -227,7 +227,7 @@ Public NotInheritable Class ThisAddIn
 
                     If Not Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True" Then
                         ' The window handle is read from the client's DVHandle registry value.
-                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), SW_SHOWNORMAL)
+                        ShowWindow(Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", False).GetValue("DVHandle"), SW_SHOWNORMAL)
                         ' Sets the login value back to "False" before waiting, so a leftover "2"
                         ' cannot end the wait at once. This needs write access to HKLM; if the
                         ' write fails, the check returns False.
@@ -240,7 +240,7 @@ Public NotInheritable Class ThisAddIn
                     If MsgBox("The Docsvault Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, strDVTitleClient) = MsgBoxResult.Yes Then
                         Dim areg As RegistryKey
 
-                        areg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
+                        areg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", False)
 
                         ' AppPath is joined directly to the file name, so it must end with a path
                         ' separator.
@@ -377,7 +377,7 @@ Public NotInheritable Class ThisAddIn
             ' Set before Close so the close handler does not turn this undo into a check-in. No
             ' save is made, so edits are dropped.
             blnCheckinClose = True
-            Application.ActiveWorkbook.Close()
+            Application.ActiveWorkbook.Close(SaveChanges:=False)
             blnCheckinClose = False
             clsSendDVIPC.setAndSendMessage("ADUC?" & strdoclpath & "?" & strdvid & "?" & "ZENVAVAN_TO_EXCEL", "MELRANEX_IDENTITY_PROF")
             UndoCheckoutFile = True

@@ -566,7 +566,7 @@ Partial Public NotInheritable Class ThisAddIn
             End If
             If clsSendDVIPC.DOCSVAULT_exists("MELRANEX_IDENTITY_PROF") Then
                 If Not (Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Melranex\DVPRO", False).GetValue("LIn") = "True") Then
-                    ShowWindow(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
+                    ShowWindow(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", False).GetValue("DVHandle"), SW_SHOWMAXIMIZED)
                     ' This sets "False" before waiting, so a leftover "2" from an earlier wait
                     ' does not end the wait below at once. Writing under HKLM needs write access
                     ' to the key. If that fails, the exception handler leaves the result False.
@@ -575,7 +575,7 @@ Partial Public NotInheritable Class ThisAddIn
                 Return manual_IsLoggedIn()
             Else
                 If MsgBox("The Docsvault Professional needs to be started to perform this action. Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, strDVTitleClient) = MsgBoxResult.Yes Then
-                    Dim tmpReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", True)
+                    Dim tmpReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Melranex\DVPRO", False)
                     ' AppPath is joined straight to "DVPro.exe", so the stored path must end in a
                     ' backslash. "A" is passed as the command-line argument, and the wait starts
                     ' right after launch.
@@ -620,8 +620,8 @@ Partial Public NotInheritable Class ThisAddIn
                 MsgBox("Please select an item to save", MsgBoxStyle.Information, strDVTitleClient)
                 Exit Sub
             End If
-            ' Every item in the passed list must be a MailItem for the cast below; the first one
-            ' that is not raises an exception that ends the save.
+            ' The selection must start with a mail; only the mails in the passed list have their
+            ' attachments saved, other items (a meeting request, a task) are passed over.
             If TypeOf Globals.ThisAddIn.Application.ActiveExplorer.Selection.Item(1) IsNot Outlook.MailItem Then
                 MsgBox("Please select mail item", MsgBoxStyle.Information, strDVTitleClient)
                 Exit Sub
@@ -629,6 +629,7 @@ Partial Public NotInheritable Class ThisAddIn
             tmpPath = System.IO.Path.GetTempPath() & "Docsvault\Addins\Dest\"
             If IO.Directory.Exists(tmpPath) = False Then IO.Directory.CreateDirectory(tmpPath)
             For DVMailcount = 0 To SyslectedItemArray.Count - 1
+                If TypeOf SyslectedItemArray(DVMailcount) IsNot Outlook.MailItem Then Continue For
                 tmpMailItem = SyslectedItemArray(DVMailcount)
                 tmpAttchColl = tmpMailItem.Attachments
                 For AttachCount = 1 To tmpAttchColl.Count

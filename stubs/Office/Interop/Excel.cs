@@ -1,6 +1,7 @@
 // Stand-in for Microsoft.Office.Interop.Excel: the Excel application object, its workbooks and
 // windows, with the application events the add-ins handle (WorkbookOpen, WorkbookActivate,
-// WorkbookBeforeClose, WindowActivate, WindowDeactivate), raised as Excel does.
+// WorkbookBeforeClose, WindowActivate, WindowDeactivate), raised as Excel does. Close asks to save a
+// changed file (Saved False) unless SaveChanges says.
 using System;
 using System.Runtime.InteropServices;
 using Microsoft.Office.Core;
@@ -88,6 +89,15 @@ namespace Microsoft.Office.Interop.Excel
         {
             if (!app.Workbooks.Items.Contains(this)) return;
             if (app.RaiseBeforeClose(this)) return;
+            // A changed workbook: SaveChanges True saves, False drops the changes; omitted, Excel asks.
+            if (!Saved)
+            {
+                var answer = Opt.Given(SaveChanges) ? (Convert.ToBoolean(SaveChanges) ? System.Windows.Forms.DialogResult.Yes : System.Windows.Forms.DialogResult.No)
+                    : !app.DisplayAlerts ? System.Windows.Forms.DialogResult.No
+                    : System.Windows.Forms.MessageBox.Show("Do you want to save the changes you made to '" + Name + "'?", "Microsoft Excel", System.Windows.Forms.MessageBoxButtons.YesNoCancel);
+                if (answer == System.Windows.Forms.DialogResult.Cancel) return;
+                if (answer == System.Windows.Forms.DialogResult.Yes) Save();
+            }
             bool wasActive = app.Workbooks.Active == this;
             app.Workbooks.Drop(this);
             if (wasActive && app.Workbooks.Active != null) { var next = app.Workbooks.Active; app.Workbooks.Active = null; app.Switch(next); }

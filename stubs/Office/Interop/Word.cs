@@ -1,6 +1,7 @@
 // Stand-in for Microsoft.Office.Interop.Word: the Word application object, its documents and
 // windows, with the application events the add-ins handle (DocumentOpen, DocumentBeforeClose,
-// WindowActivate, Quit). Documents.Open/Add, Document.Activate/Close raise them as Word does.
+// WindowActivate, Quit). Documents.Open/Add, Document.Activate/Close raise them as Word does. Close
+// asks to save a changed file (Saved False) unless SaveChanges says.
 using System;
 using System.Runtime.InteropServices;
 using Microsoft.Office.Core;
@@ -8,6 +9,7 @@ using OfficeStandIn;
 
 namespace Microsoft.Office.Interop.Word
 {
+    public enum WdSaveOptions { wdDoNotSaveChanges = 0, wdSaveChanges = -1, wdPromptToSaveChanges = -2 }
     public delegate void ApplicationEvents4_DocumentOpenEventHandler(Document Doc);
     public delegate void ApplicationEvents4_DocumentBeforeCloseEventHandler(Document Doc, ref bool Cancel);
     public delegate void ApplicationEvents4_WindowActivateEventHandler(Document Doc, Window Wn);
@@ -81,6 +83,18 @@ namespace Microsoft.Office.Interop.Word
         {
             if (!app.Documents.Items.Contains(this)) return;
             if (app.RaiseBeforeClose(this)) return;
+            // A changed document: wdSaveChanges saves, wdDoNotSaveChanges drops the changes;
+            // omitted or wdPromptToSaveChanges, Word asks.
+            if (!Saved)
+            {
+                int how = Opt.Given(SaveChanges) ? Convert.ToInt32(SaveChanges) : (int)WdSaveOptions.wdPromptToSaveChanges;
+                var answer = how == (int)WdSaveOptions.wdDoNotSaveChanges ? System.Windows.Forms.DialogResult.No
+                    : how != (int)WdSaveOptions.wdPromptToSaveChanges ? System.Windows.Forms.DialogResult.Yes
+                    : !app.DisplayAlerts ? System.Windows.Forms.DialogResult.No
+                    : System.Windows.Forms.MessageBox.Show("Do you want to save the changes to " + Name + "?", "Microsoft Word", System.Windows.Forms.MessageBoxButtons.YesNoCancel);
+                if (answer == System.Windows.Forms.DialogResult.Cancel) return;
+                if (answer == System.Windows.Forms.DialogResult.Yes) Save();
+            }
             app.Documents.Drop(this);
         }
     }
