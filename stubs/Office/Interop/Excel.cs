@@ -90,14 +90,8 @@ namespace Microsoft.Office.Interop.Excel
             if (!app.Workbooks.Items.Contains(this)) return;
             if (app.RaiseBeforeClose(this)) return;
             // A changed workbook: SaveChanges True saves, False drops the changes; omitted, Excel asks.
-            if (!Saved)
-            {
-                var answer = Opt.Given(SaveChanges) ? (Convert.ToBoolean(SaveChanges) ? System.Windows.Forms.DialogResult.Yes : System.Windows.Forms.DialogResult.No)
-                    : !app.DisplayAlerts ? System.Windows.Forms.DialogResult.No
-                    : System.Windows.Forms.MessageBox.Show("Do you want to save the changes you made to '" + Name + "'?", "Microsoft Excel", System.Windows.Forms.MessageBoxButtons.YesNoCancel);
-                if (answer == System.Windows.Forms.DialogResult.Cancel) return;
-                if (answer == System.Windows.Forms.DialogResult.Yes) Save();
-            }
+            if (!SettleChanges(Opt.Given(SaveChanges) ? Convert.ToBoolean(SaveChanges) : (bool?)null, app.DisplayAlerts,
+                "Do you want to save the changes you made to '" + Name + "'?", "Microsoft Excel")) return;
             bool wasActive = app.Workbooks.Active == this;
             app.Workbooks.Drop(this);
             if (wasActive && app.Workbooks.Active != null) { var next = app.Workbooks.Active; app.Workbooks.Active = null; app.Switch(next); }

@@ -37,6 +37,17 @@ namespace OfficeStandIn
             if (fullName == null) throw new InvalidOperationException("The file has never been saved: use SaveAs.");
             WriteTo(fullName);
         }
+        // On Close, a changed file (Saved False): save True saves, False drops the changes; null asks
+        // the user when alerts are on. False when the user cancels the close.
+        protected bool SettleChanges(bool? save, bool alerts, string question, string title)
+        {
+            if (Saved) return true;
+            var answer = save.HasValue ? (save.Value ? System.Windows.Forms.DialogResult.Yes : System.Windows.Forms.DialogResult.No)
+                : !alerts ? System.Windows.Forms.DialogResult.No
+                : System.Windows.Forms.MessageBox.Show(question, title, System.Windows.Forms.MessageBoxButtons.YesNoCancel);
+            if (answer == System.Windows.Forms.DialogResult.Yes) Save();
+            return answer != System.Windows.Forms.DialogResult.Cancel;
+        }
     }
 
     public class HostFiles<T> : IEnumerable where T : HostFile

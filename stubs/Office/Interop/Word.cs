@@ -85,16 +85,9 @@ namespace Microsoft.Office.Interop.Word
             if (app.RaiseBeforeClose(this)) return;
             // A changed document: wdSaveChanges saves, wdDoNotSaveChanges drops the changes;
             // omitted or wdPromptToSaveChanges, Word asks.
-            if (!Saved)
-            {
-                int how = Opt.Given(SaveChanges) ? Convert.ToInt32(SaveChanges) : (int)WdSaveOptions.wdPromptToSaveChanges;
-                var answer = how == (int)WdSaveOptions.wdDoNotSaveChanges ? System.Windows.Forms.DialogResult.No
-                    : how != (int)WdSaveOptions.wdPromptToSaveChanges ? System.Windows.Forms.DialogResult.Yes
-                    : !app.DisplayAlerts ? System.Windows.Forms.DialogResult.No
-                    : System.Windows.Forms.MessageBox.Show("Do you want to save the changes to " + Name + "?", "Microsoft Word", System.Windows.Forms.MessageBoxButtons.YesNoCancel);
-                if (answer == System.Windows.Forms.DialogResult.Cancel) return;
-                if (answer == System.Windows.Forms.DialogResult.Yes) Save();
-            }
+            int how = Opt.Given(SaveChanges) ? Convert.ToInt32(SaveChanges) : (int)WdSaveOptions.wdPromptToSaveChanges;
+            if (!SettleChanges(how == (int)WdSaveOptions.wdPromptToSaveChanges ? (bool?)null : how != (int)WdSaveOptions.wdDoNotSaveChanges,
+                app.DisplayAlerts, "Do you want to save the changes to " + Name + "?", "Microsoft Word")) return;
             app.Documents.Drop(this);
         }
     }
