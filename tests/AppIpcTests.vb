@@ -20,7 +20,7 @@ Imports Docs = Tests.AppDocumentsTests
 Public Class AppIpcTests
 
     ' The text a sender (010's clsDVIPC, 015's) would have handed to SendMessage.
-    Private Shared Function Sent(ipc As Object) As String
+    Friend Shared Function Sent(ipc As Object) As String
         Return CStr(ipc.GetType().GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(ipc))
     End Function
 

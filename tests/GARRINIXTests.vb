@@ -43,8 +43,7 @@ Public Class GARRINIXTests
             AppIpcTests.Acting(Sub() addIn.UndoCheckoutFile(), New Dictionary(Of String, Action(Of Form)))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & kept & "|DV000005|0||NEW")
             AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_POWERPOINT", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -70,8 +69,7 @@ Public Class GARRINIXTests
             Assert.Empty(App.Presentations.Cast(Of PowerPoint.Presentation)().Where(Function(d) d.FullName = declined))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & later & "|DV000007|0||NEW")
             AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_POWERPOINT", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -97,8 +95,7 @@ Public Class GARRINIXTests
             AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
             Assert.Equal(first, App.ActivePresentation.FullName)
             AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_POWERPOINT", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -123,8 +120,7 @@ Public Class GARRINIXTests
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & closing & "|DV000010|0||NEW")
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & active & "|DV000011|0||NEW")
             AppIpcTests.Acting(Sub() App.Presentations.Cast(Of PowerPoint.Presentation)().First(Function(d) d.FullName = closing).Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_POWERPOINT", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_POWERPOINT", AppIpcTests.Sent(addIn.clsSendDVIPC))
             Assert.Equal(active, App.ActivePresentation.FullName)
             AppIpcTests.Acting(Sub() App.ActivePresentation.Close(), New Dictionary(Of String, Action(Of Form)))
         Finally

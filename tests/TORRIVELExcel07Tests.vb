@@ -51,8 +51,7 @@ Public Class TORRIVELExcel07Tests
             Assert.Equal("draft", IO.File.ReadAllText(undone))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & kept & "|DV000005|0||NEW")
             AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_EXCEL", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_EXCEL", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -78,8 +77,7 @@ Public Class TORRIVELExcel07Tests
             Assert.Empty(App.Workbooks.Cast(Of Excel.Workbook)().Where(Function(d) d.FullName = declined))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & later & "|DV000007|0||NEW")
             AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_EXCEL", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_EXCEL", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -105,8 +103,7 @@ Public Class TORRIVELExcel07Tests
             AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
             Assert.Equal(first, App.ActiveWorkbook.FullName)
             AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_EXCEL", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_EXCEL", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -131,8 +128,7 @@ Public Class TORRIVELExcel07Tests
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & closing & "|DV000010|0||NEW")
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & active & "|DV000011|0||NEW")
             AppIpcTests.Acting(Sub() App.Workbooks.Cast(Of Excel.Workbook)().First(Function(d) d.FullName = closing).Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_EXCEL", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_EXCEL", AppIpcTests.Sent(addIn.clsSendDVIPC))
             Assert.Equal(active, App.ActiveWorkbook.FullName)
             AppIpcTests.Acting(Sub() App.ActiveWorkbook.Close(), New Dictionary(Of String, Action(Of Form)))
         Finally

@@ -49,8 +49,7 @@ Public Class TORRIVELWord07Tests
             Assert.Equal("draft", IO.File.ReadAllText(undone))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & kept & "|DV000005|0||NEW")
             AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_WORD", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & kept & "?DV000005?SV?ZENVAVAN_TO_WORD", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -76,8 +75,7 @@ Public Class TORRIVELWord07Tests
             Assert.Empty(App.Documents.Cast(Of Word.Document)().Where(Function(d) d.FullName = declined))
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & later & "|DV000007|0||NEW")
             AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_WORD", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & later & "?DV000007?SV?ZENVAVAN_TO_WORD", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -103,8 +101,7 @@ Public Class TORRIVELWord07Tests
             AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
             Assert.Equal(first, App.ActiveDocument.FullName)
             AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_WORD", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & first & "?DV000008?SV?ZENVAVAN_TO_WORD", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -129,8 +126,7 @@ Public Class TORRIVELWord07Tests
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & closing & "|DV000010|0||NEW")
             WindowMessages.SendCopyData(addIn.clsRecieveIpc, "DVCO|1|" & active & "|DV000011|0||NEW")
             AppIpcTests.Acting(Sub() App.Documents.Cast(Of Word.Document)().First(Function(d) d.FullName = closing).Close(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_WORD", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.Equal("ADCI?" & closing & "?DV000010?SV?ZENVAVAN_TO_WORD", AppIpcTests.Sent(addIn.clsSendDVIPC))
             Assert.Equal(active, App.ActiveDocument.FullName)
             AppIpcTests.Acting(Sub() App.ActiveDocument.Close(), New Dictionary(Of String, Action(Of Form)))
         Finally

@@ -35,8 +35,7 @@ Public Class TelleLioTests
             Dim save As Microsoft.Office.Core.CommandBarControl = App.Explorer.CommandBars("Standard").FindControl(Tag:="DVPRO Save Mail From ToolBar")
             Assert.Equal("Sa&ve Task", save.Caption)
             AppIpcTests.Acting(Sub() save.Execute(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?Call supplier.msg<?*.msg?", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?Call supplier.msg<?*.msg?", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
@@ -60,8 +59,7 @@ Public Class TelleLioTests
             App.Explorer.Select(mail, New Outlook.AppointmentItem With {.Subject = "Review"})
             Dim save As Microsoft.Office.Core.CommandBarControl = App.Explorer.CommandBars("Standard").FindControl(Tag:="DVPRO Save Attachment From ToolBar")
             AppIpcTests.Acting(Sub() save.Execute(), New Dictionary(Of String, Action(Of Form)))
-            Dim sent As Reflection.FieldInfo = GetType(DVProIPC.clsDVIPC).GetField("messageADDIN", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?minutes.pdf<?*.*?", CStr(sent.GetValue(addIn.clsSendDVIPC)))
+            Assert.StartsWith("ADSO?" & IO.Path.GetTempPath() & "Docsvault\Addins\Dest\?minutes.pdf<?*.*?", AppIpcTests.Sent(addIn.clsSendDVIPC))
         Finally
             If loggedIn Is Nothing Then hklm.DeleteValue("LIn", False) Else hklm.SetValue("LIn", loggedIn)
         End Try
